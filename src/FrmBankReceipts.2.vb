@@ -1,0 +1,4 @@
+Partial Public Class FrmBankReceipts
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,5 @@
+Partial Public Class FrmCRDE
+    Inherits System.Windows.Forms.Form
+
+
+End Class

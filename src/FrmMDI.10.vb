@@ -1,0 +1,719 @@
+Partial Public Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+
+    ''' <summary>
+    ''' Every handler in this class follows the same order: set a busy cursor, create a new child
+    ''' form, make this window its MdiParent, assign the menu key and caption, call Show, then
+    ''' restore the cursor and call disableMenus with the clicked item. MdiParent must be set before
+    ''' Show so the form opens inside this window rather than as a separate top-level window, and
+    ''' Windows Forms throws if this form is not an MDI container.
+    ''' </summary>
+    Private Sub mnuAdvancePayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdvancePayment.Click
+        ' AppStarting is set before the constructor runs, so any loading work in the child's
+        ' constructor shows a busy cursor. There is no Try block, so if the constructor or Show
+        ' throws, the cursor stays AppStarting and disableMenus is never reached.
+        Me.Cursor = Cursors.AppStarting
+        ' A new instance is created on every click, and nothing here looks for a copy that is
+        ' already open.
+        Dim frmAdvPay As New FrmAdvancePayment
+        frmAdvPay.MdiParent = Me
+        ' The menu key is assigned before Show, so it is already set when the child's Load event
+        ' runs during Show.
+        frmAdvPay.strMnuItem = "mnuAdvancePayment"
+        frmAdvPay.Text = "Advance Payment"
+        frmAdvPay.Show()
+        ' Show is modeless and returns without waiting for the child to close, so the busy cursor
+        ' covers only construction and first display.
+        Me.Cursor = Cursors.Default
+        ' disableMenus receives the clicked MenuItem as sender together with this window, and it
+        ' runs only after the child has been shown.
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuIntransitImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitImport.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmIntransit As New FrmIntransitImport
+        frmIntransit.MdiParent = Me
+        frmIntransit.strMnuItem = "mnuIntransitImport"
+        frmIntransit.Text = "Intransit Data Import"
+        frmIntransit.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuBatchImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchImport.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmBtchImport As New FrmBatchImport
+        frmBtchImport.MdiParent = Me
+        frmBtchImport.strMnuItem = "mnuBatchImport"
+        frmBtchImport.Text = "Batch Import"
+        frmBtchImport.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' This is the credit note price-difference request for institutions. gblnCN True is paired
+    ''' with the C-prefixed reason code C000017, and gblnCNDNRequest is set as well. All flags are
+    ''' assigned before Show. This handler changes no cursor.
+    ''' </summary>
+    Private Sub mnuCNPDRequestInsti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNPDRequestInsti.Click
+        Dim frmCrde As New FrmCRDE_InstNew
+
+        frmCrde.MdiParent = Me
+        frmCrde.gstrCDReasonType = "C000017"
+        frmCrde.gblnCN = True
+        frmCrde.strMnuItem = "mnuCNPDRequestInsti"
+        frmCrde.Text = "Credit Note(Price Difference Request Institution(NEW))"
+        frmCrde.gblnCNDNRequest = True
+        frmCrde.Show()
+
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' This uses the same form class, reason code C000017 and gblnCN as the request handler above,
+    ''' but it leaves gblnCNDNRequest unassigned and passes its own menu key and caption.
+    ''' </summary>
+    Private Sub mnuCNPriceDiffInsti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNPriceDiffInsti.Click
+        Dim FrmCRDENEW As New FrmCRDE_InstNew
+        FrmCRDENEW.MdiParent = Me
+        FrmCRDENEW.gstrCDReasonType = "C000017"
+        FrmCRDENEW.gblnCN = True
+
+
+        FrmCRDENEW.strMnuItem = "mnuCNPriceDiffInsti"
+        FrmCRDENEW.Text = "Credit Note(Price Difference Institution(NEW))"
+
+
+        FrmCRDENEW.gblnCN = True
+        FrmCRDENEW.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Stock transfer order entry uses TranType INV, sub-type GS and document type SOIN.
+    ''' mnuSTNGSOrderEntry_Click sets exactly the same values, including the key mnuSTNOrder, so
+    ''' both menu items open an identically configured screen.
+    ''' </summary>
+    Private Sub mnuSTNOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNOrder.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "GS"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSTNOrder"
+        frmEntry.Text = "Order Entry(New Stock Transfer Note)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' The key passed here is mnuSalePacklist, the same key used by the invoice, stockist and
+    ''' retailer packlist handlers, so only gstrSubTranType GS and the caption differ.
+    ''' mnuSTNGSPacklist_Click sets identical values.
+    ''' </summary>
+    Private Sub mnuSTNPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        ' The packlist form takes document type ININ, where order entry uses SOIN, and it receives
+        ' its key through mstrMnuItem rather than strMnuItem.
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "GS"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Order process is given no document type, only TranType INV and a sub-type. The key
+    ''' mnuOrderProcessINV is shared by the STN, invoice, stockist and retailer process handlers.
+    ''' The no-tax, retail and non-saleable process handlers pass their own item names instead.
+    ''' </summary>
+    Private Sub mnuSTNOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "GS"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' Stockist and retailer order entry differ only by gstrSubTranType and caption: 02 is paired
+    ''' with the stockist caption and 01 with the retailer caption. Both pass mnuSaleOrder as the
+    ''' key.
+    ''' </summary>
+    Private Sub mnuOrderEntryForStockist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderEntryForStockist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "02"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry For Stockist (Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuOrderEntryForRetailer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderEntryForRetailer.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "01"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry For Retailor (Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' This sets the same values as the stockist handler above, sub-type 02 and key mnuSaleOrder,
+    ''' with only the caption spelled differently.
+    ''' </summary>
+    Private Sub mnuOrderEntryForDistributor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "02"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry For Stocktist (Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The values are identical to mnusi_Click: sub-type SI, document type SOIN and key
+    ''' mnuSaleOrder.
+    ''' </summary>
+    Private Sub mnuOrderEntryForAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "SI"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry(Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Packlist sub-types repeat the entry codes, 02 here and 01 in the retailer handler below, so
+    ''' a stockist order and its packlist are given the same code.
+    ''' </summary>
+    Private Sub mnuSalesStockistPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesStockistPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "02"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Stockist Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuSalesRetailorPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesRetailorPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "01"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Retailor Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Process sub-types 02 and 01 match the stockist and retailer entry and packlist handlers, so
+    ''' all three screens for one customer group receive the same code.
+    ''' </summary>
+    Private Sub mnuOrderProcessStockistInv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessStockistInv.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "02"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Stockist Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuOrderProcessRetailorInv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessRetailorInv.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "01"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Retailor Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' General invoice entry uses sub-type SI, while the packlist and process handlers that follow
+    ''' pass IN. The entry screen and the later screens in this group therefore receive different
+    ''' codes.
+    ''' </summary>
+    Private Sub mnusi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnusi.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "SI"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry(Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+
+    ''' <summary>
+    ''' The sub-type here is IN, not the SI passed by mnusi_Click.
+    ''' </summary>
+    Private Sub mnupl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupl.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "IN"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+
+    ''' <summary>
+    ''' This matches mnupl_Click with sub-type IN, under the shared process key mnuOrderProcessINV.
+    ''' </summary>
+    Private Sub mnuIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIN.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "IN"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' The values are identical to mnuSTNOrder_Click, including the key mnuSTNOrder and sub-type
+    ''' GS.
+    ''' </summary>
+    Private Sub mnuSTNGSOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSOrderEntry.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "GS"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSTNOrder"
+        frmEntry.Text = "Order Entry(New Stock Transfer Note)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Non-scheduled STN uses sub-type G1 across entry, packlist and process, where the other STN
+    ''' handlers use GS. The entry key mnuSTNOrder stays the same for both kinds.
+    ''' </summary>
+    Private Sub mnuSTN01OrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01OrderEntry.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "G1"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSTNOrder"
+        frmEntry.Text = "Order Entry(Non-Scheduled Stock Transfer Note)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' The values are identical to mnuSTNPacklist_Click.
+    ''' </summary>
+    Private Sub mnuSTNGSPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "GS"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' G1 matches the non-scheduled entry handler above, and the key is the shared mnuSalePacklist.
+    ''' </summary>
+    Private Sub mnuSTN01Packlist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01Packlist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "G1"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Non-Scheduled STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' The values are identical to mnuSTNOrderProcess_Click.
+    ''' </summary>
+    Private Sub mnuSTNGSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "GS"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuSTN01OrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01OrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "G1"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Non-Scheduled STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' No-tax entry uses frmOrderEntryNew, which receives document type and sub-type through
+    ''' mstrDocType and mstrDocSubType and has no TranType assigned. Sub-type NT is repeated by the
+    ''' no-tax packlist and process handlers below.
+    ''' </summary>
+    Private Sub mnuNoTaxSalesOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrder.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New frmOrderEntryNew
+        frmEntry.MdiParent = Me
+        frmEntry.mstrDocType = "SOIN"
+        frmEntry.mstrDocSubType = "NT"
+        frmEntry.mstrMnuItem = "mnuNoTaxSalesOrder"
+        frmEntry.Text = "Order Entry (No Tax Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Unlike the invoice and STN packlists, this handler passes its own item name as the key, with
+    ''' sub-type NT.
+    ''' </summary>
+    Private Sub mnuNoTaxSalesPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "NT"
+        frm.mstrMnuItem = "mnuNoTaxSalesPacklist"
+        frm.Text = "Packlist (No Tax Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuNoTaxSalesOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "NT"
+        frmProcess.strMnuItem = "mnuNoTaxSalesOrderProcess"
+        frmProcess.Text = "Order Process (No Tax Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Retail invoice opens FrmQuickInvoice with the key mnuQuickSales rather than this handler's
+    ''' own item name. The retail process handler below uses sub-type RT.
+    ''' </summary>
+    Private Sub mnuRetailInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailInvoice.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmQuickInv As New FrmQuickInvoice
+        frmQuickInv.MdiParent = Me
+        frmQuickInv.strMnuItem = "mnuQuickSales"
+        frmQuickInv.Text = "RetailSales Invoice"
+        frmQuickInv.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuRetailOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "RT"
+        frmProcess.strMnuItem = "mnuRetailOrderProcess"
+        frmProcess.Text = "Order Process (Retail Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' The OS-VAT screen is given only a key and caption before Show.
+    ''' </summary>
+    Private Sub mnuOSVAT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOSVAT.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmOSVatHeld As New FrmOSVat
+        frmOSVatHeld.MdiParent = Me
+        frmOSVatHeld.strMnuItem = "mnuOSVAT"
+        frmOSVatHeld.Text = "OS-VAT with Held"
+        frmOSVatHeld.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuIncentive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIncentive.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmIncent As New FrmIncentive
+        frmIncent.MdiParent = Me
+        frmIncent.strMnuItem = "mnuIncentive"
+        frmIncent.Text = "Incentive"
+        frmIncent.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Non-saleable STN uses sub-type GN through entry, packlist and process, and each of the three
+    ''' passes its own key instead of the shared ones.
+    ''' </summary>
+    Private Sub mnuNSOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderEntry.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "GN"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuNSSaleOrder"
+        frmEntry.Text = "Order Entry(Non Salebale STN)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNSPackList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSPackList.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "GN"
+        frm.mstrMnuItem = "mnuNSPacklist"
+        frm.Text = "Packlist (Non Saleable STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "GN"
+        frmProcess.strMnuItem = "mnuNSOrderProcess"
+        frmProcess.Text = "Order Process (Non Saleable STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' The location check runs before any cursor change or form creation. When gStrLocCode is HDOF,
+    ''' the form opens. Any other value, for example BR01, shows a critical message box and leaves
+    ''' the sub, so no form is created and disableMenus is not called for that click.
+    ''' </summary>
+    Private Sub mnuBatchHoldLocwise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldLocwise.Click
+        'Only HDOF has rights for Batch Hold
+        If gStrLocCode <> "HDOF" Then
+            MsgBox("You don't have rights to Hold the Batches.Please Contact HO", MsgBoxStyle.Critical, "Message")
+            ' The cursor is reset on the denied path as well, so that click always leaves the
+            ' default cursor.
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
+        Me.Cursor = Cursors.AppStarting
+        Dim frmBtchHold As New FrmBatchHold
+        frmBtchHold.MdiParent = Me
+        frmBtchHold.strMnuItem = "mnuBatchHold"
+        ' batchhold_type L is assigned before Show. The key is mnuBatchHold, the declared item's
+        ' name, while the item handled here is mnuBatchHoldLocwise.
+        frmBtchHold.batchhold_type = "L"
+        frmBtchHold.Text = "Batch Hold"
+        frmBtchHold.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+
+    ''' <summary>
+    ''' Job work service invoice reuses the credit and debit note form with the D-prefixed reason
+    ''' code D000099, gblnJobWorkInvoice True and sub-type JI. Unlike the miscellaneous handlers, it
+    ''' does not assign gblnCN, so that flag keeps whatever value the form gives it.
+    ''' </summary>
+    Private Sub mnuJobWorkServiceInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJobWorkServiceInvoice.Click
+        Dim frmDN As New FrmCNDN
+        frmDN.MdiParent = Me
+        frmDN.gstrCDReasonType = "D000099"
+
+        frmDN.gblnJobWorkInvoice = True
+
+        frmDN.gstrSubTranType = "JI"
+        frmDN.strMnuItem = "mnuJobWorkServiceInvoice"
+        frmDN.Text = "Debit Note(Job Work Service Invoice)"
+        frmDN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Non-saleable goods receipt sets transfer mode N, gblnLocalsap False and document type NGRN,
+    ''' all before Show, so the purchase form has them when it loads.
+    ''' </summary>
+    Private Sub mnuNonSaleablePurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleablePurchase.Click
+        Dim frmGRN As New FrmPurchase
+        frmGRN.MdiParent = Me
+        frmGRN.gstrTransferMode = "N"
+        frmGRN.gblnLocalsap = False
+        frmGRN.gDocType = "NGRN"
+        frmGRN.strMnuItem = "mnuNonSaleablePurchase"
+        frmGRN.Text = "Goods Reciept Note(NonSaleable Purchase)"
+        frmGRN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' The four miscellaneous handlers pair the reason code with gblnCN: C000001 goes with True for
+    ''' credit notes and D000001 with False for debit notes. Sub-type GS is used for direct notes
+    ''' and GA for requests, and only the GA handlers also set gblnCNDNRequest True.
+    ''' </summary>
+    Private Sub mnuTaxCNMiscellaneous_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxCNMiscellaneous.Click
+        Dim frmCN As New FrmCNDN
+        frmCN.MdiParent = Me
+        frmCN.gstrCDReasonType = "C000001"
+        frmCN.gblnCN = True
+
+        frmCN.gstrSubTranType = "GS"
+        frmCN.strMnuItem = "mnuTaxCNMiscellaneous"
+        frmCN.Text = "Credit Note(Miscelleanous With Tax)"
+        frmCN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuTaxDNMiscellaneousD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxDNMiscellaneousD.Click
+        Dim frmDN As New FrmCNDN
+        frmDN.MdiParent = Me
+        frmDN.gstrCDReasonType = "D000001"
+        frmDN.gblnCN = False
+
+        frmDN.gstrSubTranType = "GS"
+        frmDN.strMnuItem = "mnuTaxDNMiscellaneousD"
+        frmDN.Text = "Debit Note(Miscelleanous With Tax)"
+        frmDN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' This uses the same reason code and flag as the direct credit note above, with sub-type GA
+    ''' and the request flag.
+    ''' </summary>
+    Private Sub mnuTaxMiscCNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxMiscCNRequest.Click
+        Dim frmCN As New FrmCNDN
+        frmCN.MdiParent = Me
+        frmCN.gstrCDReasonType = "C000001"
+        frmCN.gblnCN = True
+
+        frmCN.gstrSubTranType = "GA"
+        frmCN.strMnuItem = "mnuTaxMiscCNRequest"
+        frmCN.Text = "Credit Note(Miscelleanous Request With Tax)"
+        frmCN.gblnCNDNRequest = True
+        frmCN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' This is the debit counterpart of the request above: D000001, gblnCN False, sub-type GA and
+    ''' gblnCNDNRequest True.
+    ''' </summary>
+    Private Sub mnuTaxMiscDNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxMiscDNRequest.Click
+        Dim frmDN As New FrmCNDN
+        frmDN.MdiParent = Me
+        frmDN.gstrCDReasonType = "D000001"
+        frmDN.gblnCN = False
+
+        frmDN.gstrSubTranType = "GA"
+        frmDN.strMnuItem = "mnuTaxMiscDNRequest"
+        frmDN.Text = "Debit Note(Miscelleanous Request With Tax)"
+        frmDN.gblnCNDNRequest = True
+        frmDN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Claim settlement uses its own form, with document type DBNT and sub-type CS. Like the credit
+    ''' and debit note handlers, it changes no cursor.
+    ''' </summary>
+    Private Sub mnuDNClaimSettlement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNClaimSettlement.Click
+        Dim frmClmStld As New FrmClaimSettlement
+        frmClmStld.MdiParent = Me
+        frmClmStld.mstrDocType = "DBNT"
+        frmClmStld.gstrSubTranType = "CS"
+        frmClmStld.strMnuItem = "mnuDNClaimSettlement"
+        frmClmStld.Text = "Debit Note(Claim Settlement)"
+        frmClmStld.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+
+End Class

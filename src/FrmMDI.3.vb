@@ -1,0 +1,11 @@
+Imports BusServices
+Imports DosPrinting
+Imports Utilities
+Imports System.Data.SqlClient
+Partial Public Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+#End Region
+
+End Class

@@ -1,0 +1,970 @@
+Option Strict Off
+Option Explicit On
+Imports System.Windows.Forms
+Imports BusServices
+Partial Public Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+    ''' <summary>
+    ''' Pushes this branch's data to head office through two web-service proxies. The whole handler
+    ''' runs only when the global location code is not "HDOF", so at head office the click does
+    ''' nothing. The user must also answer Yes, and any other answer leaves everything untouched. An
+    ''' exception from either proxy or from reading the dataset lands in the Catch, which restores
+    ''' the cursor and shows the exception text.
+    ''' </summary>
+    Private Sub mnuExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExport.Click
+        Try
+
+
+            If gStrLocCode <> "HDOF" Then
+                ' The prompt is modal and blocks until answered, so no service call starts without
+                ' an explicit Yes.
+                If MsgBox("Export Data????", vbYesNo + vbQuestion) = vbYes Then
+                    Dim lngEndId As Long, strMsg As String
+                    Dim dtsExport As New System.Data.DataSet
+                    ' The wait cursor is set before the proxies are created, so it also covers the
+                    ' time spent building the proxies, not only the remote calls.
+                    Me.Cursor = Cursors.AppStarting
+                    ' The two proxies play opposite roles here. The export proxy builds the data
+                    ' at this branch, while the import proxy supplies the end id and then receives
+                    ' the finished dataset.
+                    Dim wsObj As New BusServices.WsExport.WsExport
+                    Dim wsImport As New BusServices.WsImport.WsImport
+                    ' The end id is asked for "HDOF", not for this location, and is handed to
+                    ' ExportData, so the export is bounded by head office's end id.
+                    lngEndId = wsImport.GetEndID("HDOF")
+                    ' The returned string doubles as the error channel: an empty string means
+                    ' success, and anything else is shown as a critical message while the dataset
+                    ' is not sent. dtsExport is read right after this call, so ExportData is
+                    ' relied on to fill it.
+                    strMsg = wsObj.ExportData(gStrCompCode, gStrLocCode, dtsExport, lngEndId)
+                    If strMsg <> "" Then
+                        Me.Cursor = Cursors.Default
+                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
+                    Else
+                        ' Only a dataset with at least one table goes on to
+                        ' ExecuteExportedQueries. Whatever text that call returns is shown as an
+                        ' information message, and is not checked for failure.
+                        If dtsExport.Tables.Count > 0 Then
+                            strMsg = wsImport.ExecuteExportedQueries(dtsExport)
+                            Me.Cursor = Cursors.Default
+                            MsgBox(strMsg, MsgBoxStyle.Information, "Message")
+                        End If
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            ' The cursor is reset here as well, because an exception can interrupt the normal path
+            ' while the wait cursor is still set.
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Pulls head-office data into this branch. It mirrors the export handler, with the same "HDOF"
+    ''' guard and Yes/No prompt, but the two proxies swap roles.
+    ''' </summary>
+    Private Sub mnuImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImport.Click
+        Try
+            If gStrLocCode <> "HDOF" Then
+                If MsgBox("Import HO Data????", vbYesNo + vbQuestion) = vbYes Then
+                    Dim lngEndId As Long, strMsg As String, strRes As String
+                    Dim wsObj As New BusServices.WsExport.WsExport
+                    Dim wsImport As New BusServices.WsImport.WsImport
+                    Dim dtsExport As New System.Data.DataSet
+                    Me.Cursor = Cursors.AppStarting
+                    ' Here the end id comes from the export proxy and is asked for this branch's
+                    ' own location code. The export path, by contrast, asks the import proxy for
+                    ' "HDOF".
+                    lngEndId = wsObj.GetEndID(gStrLocCode)
+                    ' The third argument is passed as an empty string. strMsg is not treated as an
+                    ' error on its own; the outcome is decided by what came back in dtsExport.
+                    strMsg = wsImport.ImportData(gStrCompCode, gStrLocCode, "", dtsExport, lngEndId)
+                    ' There are three outcomes. If the first table has rows, they go to
+                    ' ExecuteImportedQueries and its text is shown as information. If the first
+                    ' table is empty, strMsg is shown as critical only when it is non-empty. If
+                    ' there are no tables at all, strMsg is shown as critical even when it is
+                    ' empty. Only the first table's row count is tested.
+                    If dtsExport.Tables.Count > 0 Then
+                        If dtsExport.Tables(0).Rows.Count > 0 Then
+                            ' The rows are handed back to the export proxy, the same service that
+                            ' produced the end id, not to the import proxy that fetched them.
+                            strRes = wsObj.ExecuteImportedQueries(dtsExport)
+                            Me.Cursor = Cursors.Default
+                            MsgBox(strRes, MsgBoxStyle.Information, "Message")
+                        Else
+                            If strMsg <> "" Then
+                                Me.Cursor = Cursors.Default
+                                MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
+                            End If
+                        End If
+                    Else
+                        Me.Cursor = Cursors.Default
+                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            ' This also catches failures of any of the three remote calls, so a service error
+            ' surfaces as its exception message, not as strMsg.
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Most handlers below follow one pattern: set the wait cursor, create a new child form and
+    ''' make this window its MDI parent. They then pass a menu-item key and any mode flags, show the
+    ''' form, restore the cursor and call disableMenus with the clicked item. A new instance is
+    ''' created per click, so repeated clicks open separate windows. Here FrmRGA opens in request
+    ''' mode with its own caption.
+    ''' </summary>
+    Private Sub mnuRgaRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRgaRequest.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRGA As FrmRGA
+        objFrmRGA = New FrmRGA
+        With objFrmRGA
+            .MdiParent = Me
+            ' Properties are assigned before Show, because Show raises the form's Load event.
+            ' Values set only after Show would not yet be there while Load runs.
+            .strMnuItem = "mnuRgaRequest"
+            .Text = "Sales Returns Request"
+            .blnRGARequest = True
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        ' disableMenus is called after the form is shown. It receives the clicked menu item as
+        ' sender, together with this window.
+        disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' FrmDueDate needs only its menu key and keeps its designer caption, since no Text is set.
+    ''' </summary>
+    Private Sub mnuDueDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDueDate.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmDueDate As FrmDueDate
+        objFrmDueDate = New FrmDueDate
+        With objFrmDueDate
+            .MdiParent = Me
+            .strMnuItem = "mnuDueDate"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuPerformance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPerformance.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmPerformance As FrmPerformance
+        objFrmPerformance = New FrmPerformance
+        With objFrmPerformance
+            .MdiParent = Me
+            .strMnuItem = "mnuDueDate"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The batch manufacture/expiry update form gets only its menu key and designer caption.
+    ''' </summary>
+    Private Sub mnuMfgExpDateUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMfgExpDateUpdation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmBatchMfgExpUpdate As FrmBatchMfgExpUpdate
+        objFrmBatchMfgExpUpdate = New FrmBatchMfgExpUpdate
+        With objFrmBatchMfgExpUpdate
+            .MdiParent = Me
+            .strMnuItem = "mnuMfgExpDateUpdation"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The shared packing-list form is opened for invoices. The document type "ININ" and the
+    ''' sub-transaction type "IN" select what it handles. The menu key passed is "mnuSalePacklist",
+    ''' not the clicked item's own name, so the form sees that key.
+    ''' </summary>
+    Private Sub mnuPackListInvNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPackListInvNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfpack As frmPacklistNew
+        objfpack = New frmPacklistNew
+
+        With objfpack
+            .MdiParent = Me
+            .mstrDocType = "ININ"
+            .gstrSubTranType = "IN"
+            .mstrMnuItem = "mnuSalePacklist"
+            .Text = "Packlist (Invoice)"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' The approval matrix and document approval screens are separate form classes, each opened
+    ''' with just its menu key.
+    ''' </summary>
+    Private Sub mnuApprovalMatrix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuApprovalMatrix.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmApprovalMatrix As FrmApprovalMatrix
+        objFrmApprovalMatrix = New FrmApprovalMatrix
+        With objFrmApprovalMatrix
+            .MdiParent = Me
+            .strMnuItem = "mnuApprovalMatrix"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' frmOrderEntryNew serves both invoice orders and stock-transfer orders. The type/subtype pair
+    ''' ("SOIN"/"SI" here, "SOST"/"ST" in the stock-transfer handler), the menu key and the caption
+    ''' are all that tell them apart.
+    ''' </summary>
+    Private Sub mnuInvOrdEntryNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInvOrdEntryNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfOrder As frmOrderEntryNew
+        objfOrder = New frmOrderEntryNew
+        With objfOrder
+            .MdiParent = Me
+            .mstrDocType = "SOIN"
+            .mstrDocSubType = "SI"
+            .mstrMnuItem = "mnuSaleOrder"
+            .Text = "Order Entry(Invoice)"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDocApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDocApproval.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmApproval As FrmApproval
+        objFrmApproval = New FrmApproval
+        With objFrmApproval
+            .MdiParent = Me
+            .strMnuItem = "mnuDocApproval"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' All credit/debit note requests share FrmCRDE. Each handler sets a reason-type code, gblnCN
+    ''' (True for credit notes, False for debit notes), a menu key, a caption and gblnCNDNRequest =
+    ''' True. These handlers leave the cursor alone.
+    ''' </summary>
+    Private Sub mnuCNPORequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNPORequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+
+        With FrmObj
+            .MdiParent = Me
+            ' The reason-type code string is passed to the form exactly as written; only the form
+            ' itself interprets it.
+            .gstrCDReasonType = "C000002"
+            .gblnCN = True
+            .strMnuItem = "mnuCNPORequest"
+            .Text = "Credit Note(Price Overcharged Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuCNSTORequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNSTORequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "C000003"
+            .gblnCN = True
+            .strMnuItem = "mnuCNSTORequest"
+            .Text = "Credit Note(Sales Tax Overcharged Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' This handler and the customerwise one below both pass "C000005". Only the menu key and the
+    ''' caption differ between them.
+    ''' </summary>
+    Private Sub mnuCNDiscRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNDiscRequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "C000005"
+            .gblnCN = True
+            .strMnuItem = "mnuCNDiscRequest"
+            .Text = "Credit Note(Scheme Discount Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCNSchDiscRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNSchDiscRequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "C000005"
+            .gblnCN = True
+            .strMnuItem = "mnuCNSchDiscRequest"
+            .Text = "Credit Note(Scheme Discount Customerwise Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCNPDRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNPDRequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+        With FrmObj
+            .MdiParent = Me
+            ' "C000017" is also passed by both FrmCRDENew handlers further down, so this code is
+            ' shared by the old and the new price-difference screens.
+            .gstrCDReasonType = "C000017"
+            .gblnCN = True
+            .strMnuItem = "mnuCNPDRequest"
+            .Text = "Credit Note(Price Difference Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Debit-note requests pass gblnCN = False and take their reason codes from the "D" series,
+    ''' while credit notes use the "C" series.
+    ''' </summary>
+    Private Sub mnuDNPURequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNPURequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "D000002"
+            .gblnCN = False
+            .strMnuItem = "mnuDNPURequest"
+            .Text = "Debit Note(Price Undercharge Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDNSTORequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNSTORequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "D000003"
+            .gblnCN = False
+            .strMnuItem = "mnuDNSTORequest"
+            .Text = "Debit Note(Sales Tax Undercharge Request)"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDNIntRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNIntRequest.Click
+        Dim FrmObj As FrmCRDE
+        FrmObj = New FrmCRDE
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "D000004"
+            .gblnCN = False
+            .strMnuItem = "mnuDNIntRequest"
+            ' All assignments happen before Show, so their order does not matter. Here the request
+            ' flag is set before the caption.
+            .gblnCNDNRequest = True
+            .Text = "Debit Note(Interest Request)"
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Stock-transfer order entry uses the same form class as invoice order entry, with a different
+    ''' document type pair, menu key and caption.
+    ''' </summary>
+    Private Sub mnuStnOrdEntryNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStnOrdEntryNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfOrder As frmOrderEntryNew
+        objfOrder = New frmOrderEntryNew
+        With objfOrder
+            .MdiParent = Me
+            .mstrDocType = "SOST"
+            .mstrDocSubType = "ST"
+            .mstrMnuItem = "mnuTrfOrder"
+            .Text = "Order Entry(Stock Transfer)"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+    End Sub
+
+
+    ''' <summary>
+    ''' frmRgaNew covers both actual sales returns and return requests. Here mblnRgaRequest is
+    ''' False; the request handler below sets it to True and passes its own menu key and caption.
+    ''' </summary>
+    Private Sub mnuRGANew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGANew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRGA As frmRgaNew
+        objFrmRGA = New frmRgaNew
+        With objFrmRGA
+            .MdiParent = Me
+            .mstrMnuItem = "mnuRGA"
+            .Text = "Sales Returns"
+            .mblnRgaRequest = False
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuRGARequestNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGARequestNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRGA As frmRgaNew
+        objFrmRGA = New frmRgaNew
+        With objFrmRGA
+            .MdiParent = Me
+            .mstrMnuItem = "mnuRGARequestNew"
+            .Text = "Sales Returns Request"
+            .mblnRgaRequest = True
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Logging out closes every MDI child, then compares the database version reported by
+    ''' FrmLogin.GetDBVersion with this application's product version. On a mismatch the user gets a
+    ''' message and no login dialog appears. Otherwise the login dialog is shown modally. The main
+    ''' window's load handler runs again only if a company was selected in that dialog; otherwise
+    ''' the window stays with all children closed.
+    ''' </summary>
+    Private Sub lblLogOut_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Dim ChildForm As Form
+        ' Form.MdiChildren returns an array, so closing forms while looping over it does not
+        ' disturb the loop.
+        For Each ChildForm In Me.MdiChildren
+            ChildForm.Close()
+        Next
+        Dim frmObj As New FrmLogin
+        ' This is an exact string comparison, so any difference at all blocks the login, whether
+        ' the database version is newer or older.
+        If frmObj.GetDBVersion() <> Application.ProductVersion.ToString Then
+            MsgBox("This Application is of an older version. Please contact H.O")
+            frmObj = Nothing
+        Else
+
+            ' ShowDialog blocks until the login form closes, so the company check that follows
+            ' sees the user's final choice.
+            frmObj.ShowDialog()
+            If Not frmObj.CmbCompany.SelectedItem Is Nothing Then
+                ' The Load handler is called directly, with this link click's sender and arguments
+                ' passed through.
+                FrmMDI_Load(sender, e)
+            End If
+        End If
+    End Sub
+    Private Sub TableLayoutPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+
+    End Sub
+
+    ''' <summary>
+    ''' On a click of the Window menu, the panel is moved to the back of its sibling controls'
+    ''' z-order, so the other siblings are drawn over it. The panel is reached through objFrmMdi,
+    ''' not Me.
+    ''' </summary>
+    Private Sub mnuWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWindow.Click
+        objFrmMdi.TableLayoutPanel1.SendToBack()
+    End Sub
+
+    Private Sub mnuWindow_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Disposed
+
+    End Sub
+
+    Private Sub mnuWindow_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles mnuWindow.DrawItem
+
+    End Sub
+
+    ''' <summary>
+    ''' The same z-order change also happens on Popup, so the panel goes back as soon as the menu
+    ''' opens, not only on a click.
+    ''' </summary>
+    Private Sub mnuWindow_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Popup
+        objFrmMdi.TableLayoutPanel1.SendToBack()
+    End Sub
+
+    Private Sub mnuWindow_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Select
+
+    End Sub
+
+    ''' <summary>
+    ''' This handler uses the form's default instance through its class name, a Visual Basic
+    ''' feature. Repeated clicks therefore return the same window, and no menu key, cursor change or
+    ''' disableMenus call is applied.
+    ''' </summary>
+    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
+        FrmReportsRights.MdiParent = Me
+        FrmReportsRights.Show()
+    End Sub
+
+    ''' <summary>
+    ''' FrmHierarchy serves two hierarchies, picked by strType: "ATTB" here and "EMP" in the
+    ''' employee hierarchy handler. Each passes its own menu key.
+    ''' </summary>
+    Private Sub mnuMISAttributes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISAttributes.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmHierarchy As FrmHierarchy
+        objFrmHierarchy = New FrmHierarchy
+        With objFrmHierarchy
+            .MdiParent = Me
+            .strMnuItem = "mnuMISAttributes"
+            .strType = "ATTB"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+
+    End Sub
+
+    ''' <summary>
+    ''' The sales target form is opened without changing the cursor, but disableMenus still runs.
+    ''' </summary>
+    Private Sub mnuMIASalesTarget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMIASalesTarget.Click
+        Dim FrmObj As FrmMISTarget
+        FrmObj = New FrmMISTarget
+
+        With FrmObj
+            .MdiParent = Me
+            .strMnuItem = "mnuMIASalesTarget"
+            .Text = "MIS Sales Target"
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuMISEmpHierarchy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISEmpHierarchy.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmHierarchy As FrmHierarchy
+        objFrmHierarchy = New FrmHierarchy
+        With objFrmHierarchy
+            .MdiParent = Me
+            .strMnuItem = "mnuMISEmpHierarchy"
+            .strType = "EMP"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The bank receipts form is opened for RTGS/NEFT cheques. Three values configure it:
+    ''' gstrBankRP "BR", gstrBC_PC_DD "C" and strChequeType "RTGS". The form then shows the caption
+    ''' set here instead of its designer caption.
+    ''' </summary>
+    Private Sub mnuRTGSCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRTGSCheques.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmBankReceip As FrmBankReceipts
+        objFrmBankReceip = New FrmBankReceipts
+        With objFrmBankReceip
+            .MdiParent = Me
+            .gstrBankRP = "BR"
+            .gstrBC_PC_DD = "C"
+            .strMnuItem = "mnuRTGSCheques"
+            .strChequeType = "RTGS"
+            .Text = "Bank Reciepts(RTGS / NEFT Cheque)"
+            .Show()
+
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The journal voucher form gets only its menu key and keeps its designer caption.
+    ''' </summary>
+    Private Sub mnuRAJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRAJV.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmAcc As FrmRAJournalVoucher
+        objFrmAcc = New FrmRAJournalVoucher
+        With objFrmAcc
+            .MdiParent = Me
+            .strMnuItem = "mnuRAJV"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+
+    ''' <summary>
+    ''' The finished-goods entry and approval handlers never set the wait cursor. They only reset it
+    ''' to the default after showing the form.
+    ''' </summary>
+    Private Sub menuFGoodsEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuFGoodsEntry.Click
+        Dim objFrmEntry As FrmEntryFinishedGoods
+        objFrmEntry = New FrmEntryFinishedGoods
+        With objFrmEntry
+
+            .MdiParent = Me
+            .strMnuItem = "menuFGoodsEntry"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+
+    End Sub
+
+    ''' <summary>
+    ''' The approval screen is a separate class from the entry screen, and its menu key
+    ''' "mnuFGoodsApproval" matches the handled item.
+    ''' </summary>
+    Private Sub menuFGoodsApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFGoodsApproval.Click
+        Dim objFrmApproval As FrmFinishedGoodsApproval
+        objFrmApproval = New FrmFinishedGoodsApproval
+        With objFrmApproval
+
+            .MdiParent = Me
+            .strMnuItem = "mnuFGoodsApproval"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuDoctorFreeLimit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDoctorFreeLimit.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmCust As FrmDoctorFreeLimit
+        objFrmCust = New FrmDoctorFreeLimit
+        With objFrmCust
+            .MdiParent = Me
+            .strMnuItem = "mnuDoctorFreeLimit"
+            .Text = "Doctor Free Value Limit Master"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' FrmFForm handles both F and C forms. strFormType ("F_Form" or "C_Form") picks which one, and
+    ''' the caption and menu key are set to match.
+    ''' </summary>
+    Private Sub menuFForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFForm.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmF As FrmFForm
+        objFrmF = New FrmFForm
+        With objFrmF
+            .MdiParent = Me
+            .strMnuItem = "menuFForm"
+            .Text = "F Form"
+            .strFormType = "F_Form"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuCForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCForm.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmF As FrmFForm
+        objFrmF = New FrmFForm
+        With objFrmF
+            .MdiParent = Me
+            .strMnuItem = "mnuCForm"
+            .Text = "C Form"
+            .strFormType = "C_Form"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' The MIS customer hierarchy has its own form class, unlike the attribute and employee
+    ''' hierarchies, which share FrmHierarchy.
+    ''' </summary>
+    Private Sub mnuMISCustomer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISCustomer.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmHierarchy As FrmMISCustomerHierarchy
+        objFrmHierarchy = New FrmMISCustomerHierarchy
+        With objFrmHierarchy
+            .MdiParent = Me
+            .strMnuItem = "mnuMISCustomer"
+            .Text = "MIS Customer Hierarchy"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuOpenNClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenNClose.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfOrder As frmOrderOpenClose
+        objfOrder = New frmOrderOpenClose
+        With objfOrder
+            .MdiParent = Me
+            .strMnuItem = "mnuOpenNClose"
+            .Text = "Order Open/Close"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuEmployee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEmployee.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfEmp As frmEmployee
+        objfEmp = New frmEmployee
+        With objfEmp
+            .MdiParent = Me
+            .strMnuItem = "mnuEmployee"
+            .Text = "Employee Master"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' FrmCRDENew is opened with reason code "C000017" and gblnCN True. This handler leaves
+    ''' gblnCNDNRequest unset, while the request handler below sets it True. Neither of the two
+    ''' changes the cursor or calls disableMenus.
+    ''' </summary>
+    Private Sub mnuCNPriceDiffNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNPriceDiffNew.Click
+        Dim FrmObj As FrmCRDENew
+        FrmObj = New FrmCRDENew
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "C000017"
+            .gblnCN = True
+            .strMnuItem = "mnuCNPriceDiffNew"
+            .Text = "Credit Note(Price Difference(NEW))"
+            .Show()
+        End With
+    End Sub
+
+    Private Sub mnuCNPDRequestNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNPDRequestNew.Click
+        Dim FrmObj As FrmCRDENew
+        FrmObj = New FrmCRDENew
+        With FrmObj
+            .MdiParent = Me
+            .gstrCDReasonType = "C000017"
+            .gblnCN = True
+            .strMnuItem = "mnuCNPDRequestNew"
+            .Text = "Credit Note(Price Difference Request(NEW))"
+            .gblnCNDNRequest = True
+            .Show()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The purchase return request opens FrmPurchaseReturn with gblnPurchaseRequest = True and
+    ''' passes the key "MnuPurchaseReturnNew". It neither changes the cursor nor calls disableMenus.
+    ''' </summary>
+    Private Sub MnuPurchaseReturnRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturnRequest.Click
+        Dim FrmObj As New FrmPurchaseReturn
+        With FrmObj
+            .MdiParent = Me
+            .strMnuItem = "MnuPurchaseReturnNew"
+
+            .Text = "Purchase Returns Request"
+            .gblnPurchaseRequest = True
+            .Show()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Cheque number update and cheque clearance are separate form classes, each opened with just
+    ''' its menu key.
+    ''' </summary>
+    Private Sub mnuChequeUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChequeUpdation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmChq As FrmChqNoUpdate
+        objFrmChq = New FrmChqNoUpdate
+        With objFrmChq
+            .MdiParent = Me
+            .strMnuItem = "mnuChequeUpdation"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuChqClearance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChqClearance.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmChq As FrmChqClearance
+        objFrmChq = New FrmChqClearance
+        With objFrmChq
+            .MdiParent = Me
+            .strMnuItem = "mnuChqClearance"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfirmation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRbc As FrmConfirmationLetter
+        objFrmRbc = New FrmConfirmationLetter
+        With objFrmRbc
+            .MdiParent = Me
+            .strMnuItem = "mnuConfirmation"
+            .Text = "Confirmation Letter"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Bounce receipts use FrmReceipts, not FrmBankReceipts, with their own menu key and caption.
+    ''' </summary>
+    Private Sub mnuBounceReceipts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBounceReceipts.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRec As FrmReceipts
+        objFrmRec = New FrmReceipts
+        With objFrmRec
+            .MdiParent = Me
+            .strMnuItem = "mnuBounceReceipts"
+            .Text = "Bounce Receipts"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    Private Sub mnuDispatchConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDispatchConfirmation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRBC As FrmDispatchConfirmation
+        objFrmRBC = New FrmDispatchConfirmation
+        With objFrmRBC
+            .MdiParent = Me
+            .strMnuItem = "mnuDispatchConfirmation"
+            .Text = "Dispatch Confirmation"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+    ''' <summary>
+    ''' Month close is limited to head office. At any location other than "HDOF", a critical message
+    ''' is shown and no form opens. The cursor change and the disableMenus call happen only on the
+    ''' head-office path.
+    ''' </summary>
+    Private Sub mnuMonthCloseController_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthCloseController.Click
+        If gStrLocCode <> "HDOF" Then
+            MsgBox("You don't have rights to Close the Month.Please Contact HO", MsgBoxStyle.Critical, "Message")
+        Else
+            Me.Cursor = Cursors.AppStarting
+            Dim objFrmMonthClose As FrmMonthCloseController
+            objFrmMonthClose = New FrmMonthCloseController
+            With objFrmMonthClose
+                .MdiParent = Me
+                .strMnuItem = "mnuMonthCloseController"
+                .Text = "Month Close Controller"
+                .Show()
+            End With
+            Me.Cursor = Cursors.Default
+            disableMenus(sender, Me)
+        End If
+    End Sub
+
+    Private Sub mnuLRUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLRUpdate.Click
+        If gStrLocCode <> "HDOF" And gstrUserId = "Administrator" Then
+            MsgBox("You don't have rights to update LR,Please Contact HO", MsgBoxStyle.Critical, "MessageBox")
+        Else
+            Me.Cursor = Cursors.AppStarting
+            Dim FrmObj As frmUpdateLR
+            FrmObj = New frmUpdateLR
+            With FrmObj
+                .MdiParent = Me
+                .strMnuItem = "mnuLRUpdate"
+                .Text = "LR Update"
+                .Show()
+            End With
+            Me.Cursor = Cursors.Default
+            disableMenus(sender, Me)
+        End If
+    End Sub
+    ''' <summary>
+    ''' The commission master screen is captioned "BDSS Master". The order and payment commission
+    ''' handlers below use the same "BDSS" wording.
+    ''' </summary>
+    Private Sub mnuCommissionMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommissionMaster.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmComm As FrmCommisionMaster
+        objFrmComm = New FrmCommisionMaster
+        objFrmComm = New FrmCommisionMaster
+        With objFrmComm
+            .MdiParent = Me
+            .strMnuItem = "mnuCommissionMaster"
+            .Text = "BDSS Master"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Order commission is a separate form class from the master screen and gets its own menu key.
+    ''' </summary>
+    Private Sub mnuOrderCommission_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderCommission.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmComm As frmOrderCommission
+        objFrmComm = New frmOrderCommission
+        With objFrmComm
+            .MdiParent = Me
+            .strMnuItem = "mnuOrderCommission"
+            .Text = "Order BDSS"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCommissionPay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommissionPay.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmComm As FrmCommissionPayment
+        objFrmComm = New FrmCommissionPayment
+        With objFrmComm
+            .MdiParent = Me
+            .strMnuItem = "mnuCommissionPay"
+            .Text = "BDSS Payment"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Here the form is created in its declaration with As New, which has the same effect as the
+    ''' separate New used in the other handlers.
+    ''' </summary>
+    Private Sub mnuPayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPayment.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmPay As New FrmPayment
+        With objFrmPay
+            .MdiParent = Me
+            .strMnuItem = "mnuPayment"
+            .Text = "Payment"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ssbarUser As System.Windows.Forms.StatusBarPanel
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTransfer As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrfOrder As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTrfPackList As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSales As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSaleOrder As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSalePacklist As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRGA As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPurchase As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuInterDepot As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFactory As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSam As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSamDocumentShortage As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSamDocumentExcess As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSamDocumentSample As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSamDocumentBreakage As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSamDocumentExpiry As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuReceipts As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPostDated As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuBlankCheques As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuProperCheques As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSamDocumentBatchTransfer As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFrc As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFRCDocumentSa As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnucredit As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCNMiscellaneous As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDNMiscellaneousD As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMatching As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCNRGA As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCNPO As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCNSTO As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCNDiscount As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDNPU As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDNSTU As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDNI As System.Windows.Forms.MenuItem
+    Friend WithEvents QueryBuilder As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuReports As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMaster As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCustMstr As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCustomer As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuTransporter As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAccounting As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuBlankChq As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPostDtChq As System.Windows.Forms.MenuItem
+    Friend WithEvents TbExit As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents mnuWindow As System.Windows.Forms.MenuItem
+End Class

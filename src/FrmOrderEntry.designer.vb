@@ -1,0 +1,52 @@
+Partial Public Class FrmOrderEntry
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents flxFind As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents lblDestination As System.Windows.Forms.Label
+    Friend WithEvents ibisProdCategory As System.Windows.Forms.Label
+    Friend WithEvents CmdGetProducts As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents CmbStatus As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolTipOrderEntry As System.Windows.Forms.ToolTip
+    Friend WithEvents CmbProdCategory As IBISComboBox.IBISComboBox
+    Friend WithEvents CmbProduct As IBISComboBox.IBISComboBox
+    Friend WithEvents TxtSpPrice As System.Windows.Forms.TextBox
+    Friend WithEvents TxtFreeQty As System.Windows.Forms.TextBox
+    Friend WithEvents TxtQty As System.Windows.Forms.TextBox
+    Friend WithEvents DtpDelDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CmbTaxForm As IBISComboBox.IBISComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblChqNo As System.Windows.Forms.Label
+    Friend WithEvents TxtChqNo As System.Windows.Forms.TextBox
+    Friend WithEvents CmdDOSPrint As System.Windows.Forms.Button
+    Friend WithEvents lblPCustName As System.Windows.Forms.Label
+    Friend WithEvents chkInst As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbDoctor As IBISComboBox.IBISComboBox
+    Friend WithEvents lblDoctor As System.Windows.Forms.Label
+    Friend WithEvents chkCashDisc As System.Windows.Forms.CheckBox
+    Friend WithEvents txtCashDisc As System.Windows.Forms.TextBox
+    Friend WithEvents cmbFSO As IBISComboBox.IBISComboBox
+    Friend WithEvents lblFSO As System.Windows.Forms.Label
+    Friend WithEvents lblChqAmt As System.Windows.Forms.Label
+    Friend WithEvents txtchqAmt As System.Windows.Forms.TextBox
+    Friend WithEvents cmdStockStatus As System.Windows.Forms.Button
+    Friend WithEvents lblCashDisc As System.Windows.Forms.Label
+    Friend WithEvents cmdSchemeStatus As System.Windows.Forms.Button
+    Friend WithEvents cmbCustCode As IBISComboBox.IBISComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents ChkIsSaleSTN As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkIsServiceSTN As System.Windows.Forms.CheckBox
+    Friend WithEvents cmbProdCode As IBISComboBox.IBISComboBox
+    Friend WithEvents lblNoOfProducts As System.Windows.Forms.Label
+    Friend WithEvents chkBilltoAgency As System.Windows.Forms.CheckBox
+    Friend WithEvents txtBulkPurchDisc As System.Windows.Forms.TextBox
+    Friend WithEvents txtSpDisc As System.Windows.Forms.TextBox
+    Friend WithEvents LblBulkPurchaseDisc As System.Windows.Forms.Label
+    Friend WithEvents LblSpDisc As System.Windows.Forms.Label
+    Friend WithEvents TxtCreditDays As System.Windows.Forms.TextBox
+    Friend WithEvents LblCreditDays As System.Windows.Forms.Label
+    Friend WithEvents txtTradeDisc As System.Windows.Forms.TextBox
+    Friend WithEvents LblTradeDiscPer As System.Windows.Forms.Label
+    Friend WithEvents cmbDoctorList As IBISComboBox.IBISComboBox
+    Friend WithEvents cmbPfCustName As IBISComboBox.IBISComboBox
+End Class

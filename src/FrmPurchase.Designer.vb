@@ -1,0 +1,54 @@
+Partial Class FrmPurchase
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pctRed As System.Windows.Forms.PictureBox
+    Friend WithEvents CmdCancel As System.Windows.Forms.Button
+    Friend WithEvents CmdPrint As System.Windows.Forms.Button
+    Friend WithEvents CmdSave As System.Windows.Forms.Button
+    Friend WithEvents CmdDelete As System.Windows.Forms.Button
+    Friend WithEvents CmdEdit As System.Windows.Forms.Button
+    Friend WithEvents txtInformation As System.Windows.Forms.TextBox
+    Friend WithEvents cmdTaxDetails As System.Windows.Forms.Button
+    Friend WithEvents txtDcQty As System.Windows.Forms.TextBox
+    Friend WithEvents txtRecQty As System.Windows.Forms.TextBox
+    Friend WithEvents txtFreeQty As System.Windows.Forms.TextBox
+    Friend WithEvents txtBatchId As System.Windows.Forms.TextBox
+    Friend WithEvents cmbProduct As IBISComboBox.IBISComboBox
+    Friend WithEvents txtGrnValue As System.Windows.Forms.TextBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents lblS As System.Windows.Forms.Label
+    Friend WithEvents cmdView As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents cmbSource As IBISComboBox.IBISComboBox
+    Friend WithEvents txtGpNo As System.Windows.Forms.TextBox
+    Friend WithEvents txtRemark As System.Windows.Forms.TextBox
+    Friend WithEvents txtTransporter As System.Windows.Forms.TextBox
+    Friend WithEvents txtRefNo As System.Windows.Forms.TextBox
+    Friend WithEvents txtShippers As System.Windows.Forms.TextBox
+    Friend WithEvents txtStnValue As System.Windows.Forms.TextBox
+    Friend WithEvents txtGrnNo As System.Windows.Forms.TextBox
+    Friend WithEvents lblRemark As System.Windows.Forms.Label
+    Friend WithEvents lblTransporter As System.Windows.Forms.Label
+    Friend WithEvents lblGp As System.Windows.Forms.Label
+    Friend WithEvents lblRef As System.Windows.Forms.Label
+    Friend WithEvents lblStn As System.Windows.Forms.Label
+    Friend WithEvents lblLr As System.Windows.Forms.Label
+    Friend WithEvents lblSource As System.Windows.Forms.Label
+    Friend WithEvents lblGrn As System.Windows.Forms.Label
+    Friend WithEvents txtLrNo As System.Windows.Forms.TextBox
+    Friend WithEvents txtTaxablecharges As System.Windows.Forms.TextBox
+    Friend WithEvents cmdAdd As System.Windows.Forms.Button
+    Friend WithEvents cmdFind As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents grdFind As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents tbFind As System.Windows.Forms.TabPage
+    Friend WithEvents tbDetails As System.Windows.Forms.TabPage
+    Friend WithEvents tbGrn As System.Windows.Forms.TabControl
+    Friend WithEvents dtpExpDate As DateTimePicker
+    Friend WithEvents dtpMfgDate As DateTimePicker
+End Class

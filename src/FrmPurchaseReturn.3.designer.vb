@@ -1,0 +1,4 @@
+Partial Class FrmPurchaseReturn
+    Inherits System.Windows.Forms.Form
+
+End Class

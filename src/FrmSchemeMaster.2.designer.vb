@@ -1,0 +1,63 @@
+Partial Class FrmSchemeMaster
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents chkSelectAllCustTypes As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents FlxCustType As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents FlxCustomer As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents FlxLocation As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents FlxProduct As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents chkSelectAllCustomers As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSelectAllLocations As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents chkOrderBased As System.Windows.Forms.CheckBox
+    Friend WithEvents chkIsExclusive As System.Windows.Forms.CheckBox
+    Friend WithEvents lblFreeValue As System.Windows.Forms.Label
+    Friend WithEvents txtFreeValue As System.Windows.Forms.TextBox
+    Friend WithEvents txtBaseValue As System.Windows.Forms.TextBox
+    Friend WithEvents lblBaseValue As System.Windows.Forms.Label
+    Friend WithEvents lblToSlab As System.Windows.Forms.Label
+    Friend WithEvents txtUptoSlab As System.Windows.Forms.TextBox
+    Friend WithEvents txtFromSlab As System.Windows.Forms.TextBox
+    Friend WithEvents lblFromSlab As System.Windows.Forms.Label
+    Friend WithEvents dtpupto_dt As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents dtpfrom_dt As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents cmbscheme_type As IBISComboBox.IBISComboBox
+    Friend WithEvents lblSchemeType As System.Windows.Forms.Label
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents dtpUptoDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpFromDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmdView As System.Windows.Forms.Button
+    Friend WithEvents icmbSchemeType As IBISComboBox.IBISComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents icmbLocation As IBISComboBox.IBISComboBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents icmbProduct As IBISComboBox.IBISComboBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cmdUpdate As System.Windows.Forms.Button
+    Friend WithEvents LstDetails As System.Windows.Forms.ListView
+    Friend WithEvents Scheme_No As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Scheme_typeid As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Scheme_Type As System.Windows.Forms.ColumnHeader
+    Friend WithEvents From_Dt As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Upto_Dt As System.Windows.Forms.ColumnHeader
+    Friend WithEvents PROD_ID As System.Windows.Forms.ColumnHeader
+    Friend WithEvents PROD_CODE As System.Windows.Forms.ColumnHeader
+    Friend WithEvents PROD_NAME As System.Windows.Forms.ColumnHeader
+    Friend WithEvents FROM_SLAB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents UPTO_SLAB As System.Windows.Forms.ColumnHeader
+    Friend WithEvents DISC_RATE As System.Windows.Forms.ColumnHeader
+    Friend WithEvents FREE_QTY As System.Windows.Forms.ColumnHeader
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class FrmCustomer
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtcust_max_inv_limit As System.Windows.Forms.TextBox
+    Friend WithEvents icmbcust_mkth_anal_id As IBISComboBox.IBISComboBox
+    Friend WithEvents icmb3TransporterID As IBISComboBox.IBISComboBox
+    Friend WithEvents txtcust_min_desp_limit As System.Windows.Forms.TextBox
+    Friend WithEvents fgrSmanPool As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents flxBankDetails As AxMSFlexGridLib.AxMSFlexGrid
+    Friend WithEvents lblMkthAtrb As System.Windows.Forms.Label
+    Friend WithEvents lblTransporter As System.Windows.Forms.Label
+    Friend WithEvents lblMaxInvValue As System.Windows.Forms.Label
+    Friend WithEvents lblMinInvValue As System.Windows.Forms.Label
+    Friend WithEvents lblClearancePeriod As System.Windows.Forms.Label
+    Friend WithEvents lblCreditLimit As System.Windows.Forms.Label
+    Friend WithEvents lblCreditPeriod As System.Windows.Forms.Label
+    Friend WithEvents lblDepositLeadTime As System.Windows.Forms.Label
+    Friend WithEvents lblCustomerType As System.Windows.Forms.Label
+    Friend WithEvents cmdTeamDataView As System.Windows.Forms.Button
+    Friend WithEvents lblteam As System.Windows.Forms.Label
+    Friend WithEvents lblLocation As System.Windows.Forms.Label
+    Friend WithEvents ChkIsActive As System.Windows.Forms.CheckBox
+    Friend WithEvents icmbbstate_id As IBISComboBox.IBISComboBox
+    Friend WithEvents icmbdstate_id As IBISComboBox.IBISComboBox
+    Friend WithEvents txtdurl As System.Windows.Forms.TextBox
+    Friend WithEvents txtdfax_no As System.Windows.Forms.TextBox
+    Friend WithEvents txtdemail_id As System.Windows.Forms.TextBox
+    Friend WithEvents txtdpin As System.Windows.Forms.TextBox
+    Friend WithEvents txtdtel_no As System.Windows.Forms.TextBox
+    Friend WithEvents txtdcity As System.Windows.Forms.TextBox
+    Friend WithEvents txtdadd2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtdadd1 As System.Windows.Forms.TextBox
+    Friend WithEvents chkBillToDestination As System.Windows.Forms.CheckBox
+    Friend WithEvents txtdperson As System.Windows.Forms.TextBox
+    Friend WithEvents txtburl As System.Windows.Forms.TextBox
+    Friend WithEvents txtbfax_no As System.Windows.Forms.TextBox
+    Friend WithEvents txtbemail_id As System.Windows.Forms.TextBox
+    Friend WithEvents txtbpin As System.Windows.Forms.TextBox
+    Friend WithEvents txtbtel_no As System.Windows.Forms.TextBox
+    Friend WithEvents txtbcity As System.Windows.Forms.TextBox
+    Friend WithEvents txtbadd2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtbadd1 As System.Windows.Forms.TextBox
+    Friend WithEvents chkBillToBusiness As System.Windows.Forms.CheckBox
+    Friend WithEvents txtbperson As System.Windows.Forms.TextBox
+    Friend WithEvents icmbtax_base As IBISComboBox.IBISComboBox
+    Friend WithEvents cmbMandatory As IBISComboBox.IBISComboBox
+    Friend WithEvents txtrange As System.Windows.Forms.TextBox
+    Friend WithEvents txtce_division As System.Windows.Forms.TextBox
+End Class
