@@ -271,13 +271,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuChangePassword_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChangePassword.Click
-        ' This uses the Visual Basic default instance rather than New. A second click while the
-        ' window is open shows the same instance again instead of creating another one.
-        FrmChangePassword.MdiParent = Me
-        FrmChangePassword.Show()
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuRoadPermit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRoadPermit.Click
         Cursor = Cursors.AppStarting

@@ -477,34 +477,10 @@ Partial Public Class FrmMDI
 
     End Sub
 
-    ''' <summary>
-    ''' On a click of the Window menu, the panel is moved to the back of its sibling controls'
-    ''' z-order, so the other siblings are drawn over it. The panel is reached through objFrmMdi,
-    ''' not Me.
-    ''' </summary>
-    Private Sub mnuWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWindow.Click
-        objFrmMdi.TableLayoutPanel1.SendToBack()
-    End Sub
 
-    Private Sub mnuWindow_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Disposed
 
-    End Sub
 
-    Private Sub mnuWindow_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles mnuWindow.DrawItem
 
-    End Sub
-
-    ''' <summary>
-    ''' The same z-order change also happens on Popup, so the panel goes back as soon as the menu
-    ''' opens, not only on a click.
-    ''' </summary>
-    Private Sub mnuWindow_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Popup
-        objFrmMdi.TableLayoutPanel1.SendToBack()
-    End Sub
-
-    Private Sub mnuWindow_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Select
-
-    End Sub
 
     ''' <summary>
     ''' This handler uses the form's default instance through its class name, a Visual Basic

@@ -528,7 +528,7 @@ Module ModGlobal
                 ' Val reads the text with the new character appended. For example, with a smallint
                 ' limit of 500, "49" plus '9' gives 499 and passes, while "50" plus '1' gives 501
                 ' and is rejected.
-                If Val(vValue & IIf(Key = 8, "", Chr$(Key))) > dblLimit Then
+                If Val(vValue & IIf(Key = 8, "", Chr(Key))) > dblLimit Then
                     Key = 0
                     If Key = 0 Then
                         e.Handled = True
@@ -601,7 +601,7 @@ Module ModGlobal
                     If dblLimit > 32767 Then dblLimit = 32767
                 End If
                 ' With no positive limit given, 32767 is used as the cap for smallint.
-                If Val(vValue & IIf(Key = 8, "", Chr$(Key))) > IIf(dblLimit > 0, dblLimit, 32767) Then
+                If Val(vValue & IIf(Key = 8, "", Chr(Key))) > IIf(dblLimit > 0, dblLimit, 32767) Then
                     Key = 0
                     If Key = 0 Then
                         e.Handled = True
@@ -615,7 +615,7 @@ Module ModGlobal
         ' A positive dblLimit applies to every type, so for smallint the cap is checked a second
         ' time.
         If dblLimit > 0 Then
-            If Val(vValue & IIf(Key = 8, "", Chr$(Key))) > dblLimit Then
+            If Val(vValue & IIf(Key = 8, "", Chr(Key))) > dblLimit Then
                 Key = 0
                 If Key = 0 Then
                     e.Handled = True
