@@ -109,13 +109,15 @@ Public Class bsLoginData
         End Try
     End Function
 
-    ''' <summary>Writes the parameters of the company, team and location to IbisParameters.xml in the folder.</summary>
+    ''' <summary>Writes the parameters of the company, team and location to IbisParameters.xml in the folder, and the team's marketing hierarchy to Territory.xml.</summary>
     Public Sub GetAllParameter(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strFolder As String)
         Try
             Dim dsParam As DataSet = Db.GetDataSet("PARAMETER", "SELECT COM_ID, LOB_ID, LOC_ID, PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE COM_ID = ? AND LOB_ID = ? AND LOC_ID = ?", strCompId, strLobId, strLocId)
             dsParam.DataSetName = "IbisParameters"
             If Not Directory.Exists(strFolder) Then Directory.CreateDirectory(strFolder)
             dsParam.WriteXml(strFolder & "IbisParameters.xml")
+            ' The team's marketing hierarchy (territories …) that the customer master reads by id.
+            Db.GetDataSet("TERRITORY", "SELECT MKTH_ANAL_ID, MKTH_ANAL_NAME, MKTH_ATTB_ID FROM SndHoMkthAnalysis WHERE LOB_ID = ?", strLobId).WriteXml(strFolder & "Territory.xml")
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try

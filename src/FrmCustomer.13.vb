@@ -72,10 +72,10 @@ Partial Public Class FrmCustomer
             .Columns("Tel_No1").Width = 100
             .Columns("Tel_No2").HeaderText = "Tel No 2"
             .Columns("Tel_No2").Width = 100
-            .Columns("Email_ID").HeaderText = "Email Id"
-            .Columns("Email_ID").Width = 100
+            .Columns("Email_Id").HeaderText = "Email Id"
+            .Columns("Email_Id").Width = 100
             .Columns("Partner_ID").Visible = False
-            .Columns("Partner_TypeID").Visible = False
+            .Columns("Partner_TypeId").Visible = False
         End With
     End Sub
 
