@@ -305,7 +305,7 @@ Public Class AdminTests
         frm.cmdExecute.PerformClick()
         Assert.Equal("1 row(s) affected", frm.txtResult.Text)
         frm.rdGrid.Checked = True
-        frm.txtQuery.Text = "SELECT STATE_ID, STATE_NAME FROM SndHoState ORDER BY STATE_ID"
+        frm.txtQuery.Text = "SELECT STATE_ID, STATE_NAME FROM SndHoState WHERE STATE_ID = 'KA'"
         frm.cmdExecute.PerformClick()
         Assert.Equal("KARNATAKA", CType(frm.grdResult.DataSource, DataTable).Rows(0)("STATE_NAME"))
         frm.rdSchema.Checked = True
