@@ -5,7 +5,7 @@ Imports Mono.Data.Sqlite
 ''' The services' one way to the database: a SQLite file named by the CALDEMEX_DB environment
 ''' variable or the DatabaseFile application setting. The schema and seed rows in Schema\*.sql
 ''' are applied, in name order, when the file holds no tables yet. Values travel as parameters
-''' (? in the SQL, in order); a date is stored as yyyy-MM-dd, with HH:mm:ss when it has a time.
+''' (? in the SQL, in order); a date is stored as yyyy-MM-dd HH:mm:ss.
 ''' </summary>
 Public Module Db
 
@@ -63,7 +63,7 @@ Public Module Db
     Private Function NewCommand(ByVal cn As SqliteConnection, ByVal strSql As String, ByVal objParams() As Object) As SqliteCommand
         Dim cmd As New SqliteCommand(strSql, cn)
         For Each objValue As Object In objParams
-            If TypeOf objValue Is Date Then objValue = CDate(objValue).ToString(If(CDate(objValue).TimeOfDay = TimeSpan.Zero, "yyyy-MM-dd", "yyyy-MM-dd HH:mm:ss"))
+            If TypeOf objValue Is Date Then objValue = CDate(objValue).ToString("yyyy-MM-dd HH:mm:ss")
             cmd.Parameters.Add(New SqliteParameter(DbType.Object) With {.Value = If(objValue, DBNull.Value)})
         Next
         Return cmd
