@@ -36,7 +36,7 @@ Partial Public Class bsBatchMaster
             Dim strLocWhere As String = If(strLocId = "HDOF", "", " WHERE LOC_ID = ?")
             Dim objParams() As Object = If(strLocId = "HDOF", New Object() {}, New Object() {strLocId})
             Dim ds As DataSet = Db.GetDataSet("STATE", "SELECT STATE_ID, STATE_NAME FROM SndHoState ORDER BY STATE_NAME")
-            Db.Fill(ds, "LOCATION", "SELECT LOC_ID, LOC_NAME, LOC_STATE FROM SndHoLocation" & strLocWhere & " ORDER BY LOC_NAME", objParams)
+            Db.Fill(ds, "LOCATION", "SELECT LOC_ID, LOC_NAME, LOC_ID AS LOC_CODE, LOC_STATE FROM SndHoLocation" & strLocWhere & " ORDER BY LOC_NAME", objParams)
             Db.Fill(ds, "LocationPrice", "SELECT LOC_ID, LOC_NAME, LOC_STATE FROM SndHoLocation" & strLocWhere & " ORDER BY LOC_NAME", objParams)
             Return ds
         Catch ex As Exception
@@ -86,10 +86,17 @@ Partial Public Class bsBatchMaster
     ''' </summary>
     Public Function OpenBatchRate(ByVal strStateId As String, ByVal strProdId As String, ByVal strBatchId As String, ByVal strLocId As String, ByVal blnOnlyLatest As Boolean) As DataSet
         Try
-            Return Db.GetDataSet("SndBatchRate", "SELECT R.*, CASE WHEN R.STATE_ID = 'ALL' THEN '(ALL)' ELSE S.STATE_NAME END AS STATE_NAME FROM SndBatchRate R " & _
+            Dim ds As DataSet = Db.GetDataSet("SndBatchRate", "SELECT R.*, CASE WHEN R.STATE_ID = 'ALL' THEN '(ALL)' ELSE S.STATE_NAME END AS STATE_NAME FROM SndBatchRate R " & _
                 "LEFT JOIN SndHoState S ON S.STATE_ID = R.STATE_ID " & _
                 "WHERE (? = '' OR R.STATE_ID = ?) AND R.PROD_ID = ? AND (? = '' OR R.BATCH_ID = ?) AND R.LOC_ID LIKE ? ORDER BY R.BATCH_ID, STATE_NAME", _
                 strStateId, strStateId, strProdId, strBatchId, strBatchId, strLocId)
+            ' CHK: the state is ticked for the price screens' grids.
+            ds.Tables(0).Columns.Add("CHK", GetType(Boolean)).DefaultValue = True
+            For Each dr As DataRow In ds.Tables(0).Rows
+                dr("CHK") = True
+            Next
+            ds.AcceptChanges()
+            Return ds
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try
@@ -135,6 +142,41 @@ Partial Public Class bsBatchMaster
                 End Using
             End Using
             Return "Batch " & strBatchId & " Saved Sucessfully." & vbCrLf
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A new batch priced from another (FrmBatchPrice): table Batch holds one row a ticked state
+    ''' with the batch's location, dates, manufacturer and rates. Adds the batch at each location
+    ''' named and the rates for each state; "... Sucessfully" or the reason nothing was saved.
+    ''' </summary>
+    Public Function InsertBatchPrice(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strUserId As String, ByVal strYear As String, ByVal dtmLoginDate As Date, ByVal dsChild As DataSet, ByVal strIPAddress As String) As String
+        Try
+            If dsChild Is Nothing OrElse dsChild.Tables.Count = 0 OrElse dsChild.Tables(0).Rows.Count = 0 Then Return "Please Select atleast One State"
+            Dim strBatchId As String = ""
+            Using cn = Db.Open()
+                Using tx = cn.BeginTransaction()
+                    For Each dr As DataRow In dsChild.Tables(0).Rows
+                        strBatchId = Trim(CStr(dr("BATCH_ID")))
+                        Dim strLoc As String = CStr(dr("LOC_ID"))
+                        Dim strProdId As String = CStr(dr("PROD_ID"))
+                        Dim intCount As Integer = CInt(Db.Scalar(cn, "SELECT COUNT(*) FROM SndBatch WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", strLoc, strProdId, strBatchId))
+                        If intCount > 0 AndAlso CInt(Db.Scalar(cn, "SELECT COUNT(*) FROM SndBatchRate WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ? AND STATE_ID = ?", strLoc, strProdId, strBatchId, CStr(dr("STATE_ID")))) > 0 Then
+                            Return "Batch " & strBatchId & " already exists for " & CStr(dr("STATE_NAME") & "") & "."
+                        End If
+                        If intCount = 0 Then
+                            Db.Execute(cn, "INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, BATCH_HOLD, TAX_PAID, MFG_DATE, EXP_DATE, MFG_NAME, MFG_TYPE, ISUCP, QTY, HOLD_QTY, USER_ID, LOG_DATE, SYSTEM_IP) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, 0, 0, ?, ?, ?)", _
+                                strCompId, strLobId, strLoc, strProdId, strBatchId, Nz(dr("BATCH_HOLD"), "N"), Nz(dr("TAX_PAID"), "N"), ToDate(dr("MFG_DATE")), ToDate(dr("EXP_DATE")), _
+                                Nz(dr("MFG_NAME"), ""), Nz(dr("MFG_TYPE"), ""), Nz(dr("ISUCP"), "N"), strUserId, Now, strIPAddress)
+                        End If
+                        SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, CStr(dr("STATE_ID")), dr, strUserId, strIPAddress)
+                    Next
+                    tx.Commit()
+                End Using
+            End Using
+            Return "Batch " & strBatchId & " Saved Sucessfully."
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try

@@ -88,4 +88,44 @@ Public Class BatchTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub BatchPriceMakesANewBatchFromAnOldBatchsRates()
+        Ui.Login()
+        Dim frmMaster As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frmMaster, "B101", "50", "40", "35")
+        frmMaster.Close()
+        Dim frm As New FrmBatchPrice
+        frm.strMnuItem = "mnuBatchPrice"
+        frm.Text = "Batch Price"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbprod_name, "PARACETAMOL 500MG TAB")
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txtOldBatchNo.Text = "B101"
+        frm.cmdView.PerformClick()
+        Assert.Equal(1, frm.dgRate.Rows.Count)
+        Assert.Equal("MAHARASHTRA", frm.dgRate.Rows(0).Cells("STATE_NAME").Value)
+        frm.CmdEdit.PerformClick()
+        frm.dgRate.Rows(0).Cells("MRP").Value = "55"
+        frm.txtBatchNo.Text = "B201"
+        frm.dtpMfgDate.Value = New Date(2026, 2, 1)
+        frm.dtpExpDate.Value = New Date(2028, 1, 1)
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'")(0)
+        Assert.Equal(55.0, CDbl(dr("MRP")))
+        Assert.Equal(40.0, CDbl(dr("NRP")))
+        Assert.Equal(New Date(2028, 1, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE BATCH_ID = 'B201'")(0)(0)))
+        ' A second save of the same batch is refused and a blank batch asks for one.
+        frm.txtBatchNo.Text = "B201"
+        frm.CmdSave.PerformClick()
+        frm.txtBatchNo.Text = ""
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("already exists"))
+        Assert.Contains("Please Enter Batch", Ui.Messages)
+        Assert.Equal(1, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'").Count)
+        frm.Close()
+    End Sub
+
 End Class
