@@ -182,6 +182,45 @@ Partial Public Class bsBatchMaster
         End Try
     End Function
 
+    ''' <summary>
+    ''' Edits the ticked batches (table Batch) at every location of dsLoc that holds them: dates,
+    ''' manufacturer, type and tax-paid flag, and the rates for each state of dsState (or for ALL
+    ''' when the batch is priced alike everywhere). Returns what was done.
+    ''' </summary>
+    Public Function UpdateData(ByVal strCompId As String, ByVal strLobId As String, ByVal strUserId As String, ByVal strYear As String, ByVal dtmLoginDate As Date, ByVal dsData As DataSet, ByVal dsLoc As DataSet, ByVal dsState As DataSet, ByVal strLocId As String, ByVal strIPAddress As String) As String
+        Try
+            Dim intUpdated As Integer = 0
+            Using cn = Db.Open()
+                Using tx = cn.BeginTransaction()
+                    For Each drBatch As DataRow In dsData.Tables(0).Rows
+                        Dim strProdId As String = CStr(drBatch("PROD_ID"))
+                        Dim strBatchId As String = Trim(CStr(drBatch("BATCH_ID")))
+                        For Each drLoc As DataRow In dsLoc.Tables(0).Rows
+                            Dim strLoc As String = CStr(drLoc("LOC_ID"))
+                            Dim objUcp As Object = Db.Scalar(cn, "SELECT ISUCP FROM SndBatch WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", strLoc, strProdId, strBatchId)
+                            If objUcp Is Nothing OrElse IsDBNull(objUcp) Then Continue For
+                            Db.Execute(cn, "UPDATE SndBatch SET TAX_PAID = ?, MFG_DATE = IFNULL(?, MFG_DATE), EXP_DATE = IFNULL(?, EXP_DATE), MFG_NAME = ?, MFG_TYPE = ?, USER_ID = ?, LOG_DATE = ?, SYSTEM_IP = ? WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", _
+                                Nz(drBatch("TAX_PAID"), "N"), ToDate(drBatch("MFG_DATE")), ToDate(drBatch("EXP_DATE")), Nz(drBatch("MFG_NAME"), ""), Nz(drBatch("MFG_TYPE"), ""), strUserId, Now, strIPAddress, strLoc, strProdId, strBatchId)
+                            If CStr(objUcp) = "Y" Then
+                                For Each drState As DataRow In dsState.Tables(0).Rows
+                                    SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, CStr(drState("STATE_ID")), drBatch, strUserId, strIPAddress)
+                                Next
+                            Else
+                                SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, "ALL", drBatch, strUserId, strIPAddress)
+                            End If
+                            intUpdated += 1
+                        Next
+                    Next
+                    tx.Commit()
+                End Using
+            End Using
+            If intUpdated = 0 Then Return "No batch of the selected locations was updated."
+            Return intUpdated & " Batch(es) Updated Sucessfully."
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
     ''' <summary>Writes (adds or replaces) the rate row of a batch for a state from a row holding MRP … RATE9.</summary>
     Friend Shared Sub SaveRate(ByVal cn As Mono.Data.Sqlite.SqliteConnection, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strProdId As String, ByVal strBatchId As String, ByVal strStateId As String, ByVal drRate As DataRow, ByVal strUserId As String, ByVal strIPAddress As String)
         Dim objValues As New List(Of Object) From {strCompId, strLobId, strLocId, strProdId, strBatchId, strStateId}

@@ -116,7 +116,7 @@ Partial Public Class frmBatchMaster
                 dstState.Tables(0).DefaultView.Sort = "STATE_NAME"
                 With objBizUtils
                     strHide = {"STATE_NAME", "STATE_ID", "", "", ""}
-                    .Fill_IBISCombo(Me.icmbprod_name, Me.dstProduct.Tables(0), strHide)
+                    .Fill_IBISCombo(Me.icmbState, dstState.Tables(0), strHide)
                 End With
             End If
             ' The sort is set again outside the If, so the binding is sorted even when table 0 has

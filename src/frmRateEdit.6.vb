@@ -348,7 +348,7 @@ Partial Public Class FrmRateEdit
                 arrColumns(2) = ""
                 arrColumns(3) = ""
                 arrColumns(4) = ""
-                objUtilities.Fill_IBISCombo(icmbprod_name, dstProduct.Tables(0), arrColumns)
+                objUtilities.Fill_IBISCombo(icmbState, dsLocation.Tables(0), arrColumns)
             End If
             dsLocation.Tables(0).DefaultView.Sort = "STATE_NAME"
             ' The sort is set on the DefaultView before binding, so the list shows states in name

@@ -14,6 +14,16 @@ Public Class BatchTests
         ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
+    ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
+    Private Shared Sub ClickCell(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        Dim typ As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
+        typ.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intRow)
+        typ.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intCol)
+        grd.Row = intRow
+        grd.Col = intCol
+        Raise(grd, "OnClick")
+    End Sub
+
     Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
         Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
     End Function
@@ -25,7 +35,7 @@ Public Class BatchTests
         frm.Show()
         Ui.Pump()
         Ui.Pick(frm.icmbprod_name, "PARACETAMOL 500MG TAB")
-        Raise(frm.icmbprod_name, "OnValidated")
+        frm.ActiveControl = frm.IbisLocation     ' leaving the product validates it: the locations are listed
         Ui.Pick(frm.IbisLocation, "HEAD OFFICE")
         Return frm
     End Function
@@ -125,6 +135,46 @@ Public Class BatchTests
         Assert.Contains(Ui.Messages, Function(m) m.Contains("already exists"))
         Assert.Contains("Please Enter Batch", Ui.Messages)
         Assert.Equal(1, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RateEditChangesTheRatesOfATickedBatch()
+        Ui.Login()
+        Dim frmMaster As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frmMaster, "B101", "50", "40", "35")
+        AddBatch(frmMaster, "B102", "60", "48", "42")
+        frmMaster.Close()
+        Dim frm As New FrmRateEdit
+        frm.strMnuItem = "mnuBatchPriceEdit"
+        frm.Text = "Edit Batch Price Master"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.icmbprod_name, "PARACETAMOL 500MG TAB")
+        frm.ActiveControl = frm.IbisLocation     ' leaving the product validates it: the locations are listed
+        Ui.Pick(frm.IbisLocation, "HEAD OFFICE")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("B101", frm.fgrBatch.get_TextMatrix(1, 4))
+        frm.CmdEdit.PerformClick()
+        Assert.Equal("Editing", frm.txtInformation.Text)
+        ClickCell(frm.fgrBatch, 1, 1)
+        ' (A double-click would copy the row into the boxes; under Mono the MM/yyyy date pickers
+        ' refuse the dd/MM/yyyy text it sets, so the values are typed as a user would.)
+        frm.txtmrp.Text = "70"
+        frm.txtnrp.Text = "45"
+        frm.txttrf.Text = "35"
+        frm.txtrate.Text = "45"
+        frm.txtrate1.Text = "35"
+        frm.lstState.Items(0).Checked = True
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Updated Sucessfully"))
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101'")(0)
+        Assert.Equal(70.0, CDbl(dr("MRP")))
+        Assert.Equal(45.0, CDbl(dr("NRP")))
+        Assert.Equal(60.0, CDbl(Rows("SELECT MRP FROM SndBatchRate WHERE BATCH_ID = 'B102'")(0)(0)))
         frm.Close()
     End Sub
 
