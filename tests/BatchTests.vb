@@ -1,0 +1,181 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Batches, batch prices, rate edit, batch holds, stock opening balances and the rest of issue 8.</summary>
+<Collection("UI")>
+Public Class BatchTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    ''' <summary>Raises a control's protected On… event method (Validated, Leave …), as the user's moving on does.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
+    Private Shared Sub ClickCell(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        Dim typ As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
+        typ.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intRow)
+        typ.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intCol)
+        grd.Row = intRow
+        grd.Col = intCol
+        Raise(grd, "OnClick")
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    Private Shared Function OpenBatchMaster() As frmBatchMaster
+        Dim frm As New frmBatchMaster
+        frm.strMnuItem = "mnuBatchRate"
+        frm.Text = "Batch Master"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.icmbprod_name, "PARACETAMOL 500MG TAB")
+        frm.ActiveControl = frm.IbisLocation     ' leaving the product validates it: the locations are listed
+        Ui.Pick(frm.IbisLocation, "HEAD OFFICE")
+        Return frm
+    End Function
+
+    Private Shared Sub AddBatch(ByVal frm As frmBatchMaster, ByVal strBatch As String, ByVal strMrp As String, ByVal strNrp As String, ByVal strTrf As String)
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        frm.txtbatch_id.Text = strBatch
+        frm.medmfg_date.Checked = True
+        frm.medmfg_date.Value = New Date(2026, 1, 1)
+        frm.medexp_date.Checked = True
+        frm.medexp_date.Value = New Date(2028, 12, 1)
+        frm.txtmrp.Text = strMrp
+        frm.txtnrp.Text = strNrp
+        frm.txttrf.Text = strTrf
+        frm.txtrate.Text = strNrp
+        frm.txtrate1.Text = strTrf
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub BatchMasterAddsBatchesWithTheirRatesAndListsThem()
+        Ui.Login()
+        Dim frm As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frm, "B101", "50", "40", "35")
+        AddBatch(frm, "B102", "60", "48", "42")
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Saved Sucessfully"))
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatch WHERE BATCH_ID = 'B101'")(0)
+        Assert.Equal("HDOF", dr("LOC_ID"))
+        Assert.Equal("P0001", dr("PROD_ID"))
+        Assert.Equal(New Date(2028, 12, 31), CDate(dr("EXP_DATE")))
+        Dim drRate As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102'")(0)
+        Assert.Equal("MH", drRate("STATE_ID"))     ' UCP (one price a state) is on by default
+        Assert.Equal(60.0, CDbl(drRate("MRP")))
+        Assert.Equal(42.0, CDbl(drRate("RATE2")))
+        ' The grid lists what was saved.
+        Dim strBatches As New List(Of String)
+        For i As Integer = 1 To frm.fgrBatch.Rows - 1
+            strBatches.Add(frm.fgrBatch.get_TextMatrix(i, 3))
+        Next
+        Assert.Contains("B101", strBatches)
+        Assert.Contains("B102", strBatches)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchMasterRefusesABlankBatchAndAnNspAboveMrp()
+        Ui.Login()
+        Dim frm As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frm, "", "50", "40", "35")
+        Assert.Contains("Enter Batch ID.", Ui.Messages)
+        frm.txtbatch_id.Text = "B103"
+        frm.txtnrp.Text = "55"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("NSP cannot be more than MRP value", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndBatch").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchPriceMakesANewBatchFromAnOldBatchsRates()
+        Ui.Login()
+        Dim frmMaster As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frmMaster, "B101", "50", "40", "35")
+        frmMaster.Close()
+        Dim frm As New FrmBatchPrice
+        frm.strMnuItem = "mnuBatchPrice"
+        frm.Text = "Batch Price"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbprod_name, "PARACETAMOL 500MG TAB")
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txtOldBatchNo.Text = "B101"
+        frm.cmdView.PerformClick()
+        Assert.Equal(1, frm.dgRate.Rows.Count)
+        Assert.Equal("MAHARASHTRA", frm.dgRate.Rows(0).Cells("STATE_NAME").Value)
+        frm.CmdEdit.PerformClick()
+        frm.dgRate.Rows(0).Cells("MRP").Value = "55"
+        frm.txtBatchNo.Text = "B201"
+        frm.dtpMfgDate.Value = New Date(2026, 2, 1)
+        frm.dtpExpDate.Value = New Date(2028, 1, 1)
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'")(0)
+        Assert.Equal(55.0, CDbl(dr("MRP")))
+        Assert.Equal(40.0, CDbl(dr("NRP")))
+        Assert.Equal(New Date(2028, 1, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE BATCH_ID = 'B201'")(0)(0)))
+        ' A second save of the same batch is refused and a blank batch asks for one.
+        frm.txtBatchNo.Text = "B201"
+        frm.CmdSave.PerformClick()
+        frm.txtBatchNo.Text = ""
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("already exists"))
+        Assert.Contains("Please Enter Batch", Ui.Messages)
+        Assert.Equal(1, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RateEditChangesTheRatesOfATickedBatch()
+        Ui.Login()
+        Dim frmMaster As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frmMaster, "B101", "50", "40", "35")
+        AddBatch(frmMaster, "B102", "60", "48", "42")
+        frmMaster.Close()
+        Dim frm As New FrmRateEdit
+        frm.strMnuItem = "mnuBatchPriceEdit"
+        frm.Text = "Edit Batch Price Master"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.icmbprod_name, "PARACETAMOL 500MG TAB")
+        frm.ActiveControl = frm.IbisLocation     ' leaving the product validates it: the locations are listed
+        Ui.Pick(frm.IbisLocation, "HEAD OFFICE")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("B101", frm.fgrBatch.get_TextMatrix(1, 4))
+        frm.CmdEdit.PerformClick()
+        Assert.Equal("Editing", frm.txtInformation.Text)
+        ClickCell(frm.fgrBatch, 1, 1)
+        ' (A double-click would copy the row into the boxes; under Mono the MM/yyyy date pickers
+        ' refuse the dd/MM/yyyy text it sets, so the values are typed as a user would.)
+        frm.txtmrp.Text = "70"
+        frm.txtnrp.Text = "45"
+        frm.txttrf.Text = "35"
+        frm.txtrate.Text = "45"
+        frm.txtrate1.Text = "35"
+        frm.lstState.Items(0).Checked = True
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Updated Sucessfully"))
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101'")(0)
+        Assert.Equal(70.0, CDbl(dr("MRP")))
+        Assert.Equal(45.0, CDbl(dr("NRP")))
+        Assert.Equal(60.0, CDbl(Rows("SELECT MRP FROM SndBatchRate WHERE BATCH_ID = 'B102'")(0)(0)))
+        frm.Close()
+    End Sub
+
+End Class
