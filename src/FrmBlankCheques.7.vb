@@ -8,6 +8,7 @@ Partial Public Class FrmBlankCheques
     ''' <summary>
     ''' Startup states, numbered 0 for browse and 1 for add.
     ''' </summary>
+    Private sngPixPerTwip As Single = 15 ' the grid's sizes are in twips, 15 to a pixel
     Private Enum enumStartupState
         StateBrowse = 0
         StateAdd = 1
