@@ -160,6 +160,29 @@ Public Class ChequeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub IntransitChequesNeedADivisionAndAnExpectedDate()
+        Ui.Login()
+        SeedCustomer()
+        Dim frm As FrmBlankCheques = OpenChequesMaster("T", "Intransit Cheques Master", "mnuIntransitChq")
+        StartAdd(frm)
+        SetRow(frm, 1, "678901", "AXIS BANK", "AUNDH", DMY(gStrLoginDate.AddDays(1)), "2500")
+        frm.flxChequeDetails.TextMatrix(1, 4) = DMY(gStrLoginDate.AddDays(3))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Division is Missing in the Row: 1", Ui.Messages)
+        Assert.Equal(0L, Rows("SELECT COUNT(*) FROM SndBlankcheque")(0)(0))
+
+        Ui.Pick(frm.cmbLob, "PHARMA")
+        frm.CmdSave.PerformClick()
+        Assert.Contains("1 Cheque(s) Saved Successfully", Ui.Messages)
+        Dim dr = Rows("SELECT DOC_SUB_TYPE, LOB_ID, EXPECTED_DT FROM SndBlankcheque")(0)
+        Assert.Equal("TC", dr("DOC_SUB_TYPE"))
+        Assert.Equal("L01", dr("LOB_ID"))
+        Assert.Equal(gStrLoginDate.Date.AddDays(3), CDate(dr("EXPECTED_DT")))
+        frm.Close()
+    End Sub
+
     ''' <summary>Makes a PDC of 4000 on the seeded invoice through the service the PDC master uses.</summary>
     Private Sub SeedPDC(ByVal strChqNo As String, ByVal dtmChq As Date)
         Dim obj As New BusServices.WsPDCMaster.PDCCheques With {.BankAccountNo = "G0100", .BankName = "SBI", .BranchName = "CAMP", .ChequeAmount = 4000,
