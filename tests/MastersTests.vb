@@ -90,4 +90,85 @@ Public Class MastersTests
         frm.Close()
     End Sub
 
+    Private Shared Function OpenReasons(ByVal strType As String, ByVal strMnuItem As String) As FrmReasonMaster
+        Dim frm As New FrmReasonMaster
+        frm.FrmType = strType
+        frm.strMnuItem = strMnuItem
+        If strType = "REASON" Then frm.Text = "Reason Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub ReasonsAreAddedFoundAndEdited()
+        Ui.Login()
+        Dim frm As FrmReasonMaster = OpenReasons("REASON", "mnuReasonMaster")
+        Ui.Answer("Yes")
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.icmbSourceID, "RGA")
+        frm.txtReasonName.Text = "DAMAGED IN TRANSIT"
+        frm.chkUpdateStock.Checked = True
+        frm.CmdSave.PerformClick()
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.icmbSourceID, "Credit Note")
+        frm.txtReasonName.Text = "RATE DIFFERENCE"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Saved with code R001", Ui.Messages)
+        Dim dtr As DataRow = Rows("SELECT * FROM SndHoReason WHERE REASON_ID = 'C001'")(0)
+        Assert.Equal("RATE DIFFERENCE", dtr("REASON_NAME"))
+        Assert.Equal("N", dtr("UPDATE_STOCK"))
+        Assert.Equal("REASON", dtr("FRM_TYPE"))
+        Assert.Equal("Y", Rows("SELECT UPDATE_STOCK FROM SndHoReason WHERE REASON_ID = 'R001'")(0)(0))
+
+        ' Find by name, load the row, edit its name and type.
+        frm.txtReasonName.Text = "DAMAGED"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(2, frm.flxReason.Rows)
+        frm.flxReason.Row = 1
+        DoubleClick(frm.flxReason)
+        Assert.Equal("R001", frm.txtReasonID.Text)
+        Assert.Equal("RGA", frm.icmbSourceID.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtReasonName.Text = "DAMAGED ON ARRIVAL"
+        frm.CmdSave.PerformClick()
+        Assert.Equal("DAMAGED ON ARRIVAL", Rows("SELECT REASON_NAME FROM SndHoReason WHERE REASON_ID = 'R001'")(0)(0))
+
+        ' A reason needs its type and its name.
+        frm.CmdAdd.PerformClick()
+        frm.txtReasonName.Text = "NO TYPE"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Select a Source for Reason", Ui.Messages)
+        Ui.Pick(frm.icmbSourceID, "RGA")
+        frm.txtReasonName.Text = ""
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Enter Reason Name ", Ui.Messages)
+        Assert.Equal(2, Rows("SELECT * FROM SndHoReason").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReceiversAreKeptApartFromReasons()
+        Ui.Login()
+        Dim frm As FrmReasonMaster = OpenReasons("RECEIV", "mnuReceiverMst")
+        Assert.Equal("Receiver Name", frm.lblName.Text)
+        Ui.Answer("Yes")
+        For Each strName As String In New String() {"CENTRAL STORES", "QUALITY LAB"}
+            frm.CmdAdd.PerformClick()
+            frm.txtReasonName.Text = strName
+            frm.CmdSave.PerformClick()
+        Next
+        Assert.Equal(2, Rows("SELECT * FROM SndHoReason WHERE SOURCE_ID = 'I' AND UPDATE_STOCK = 'Y' AND FRM_TYPE = 'RECEIV'").Count)
+        frm.CmdFind.PerformClick()
+        Assert.Equal(3, frm.flxReason.Rows)
+        Assert.Equal("CENTRAL STORES", frm.flxReason.get_TextMatrix(1, 2))
+        frm.Close()
+
+        ' The reason master does not list receivers.
+        frm = OpenReasons("REASON", "mnuReasonMaster")
+        frm.CmdFind.PerformClick()
+        Assert.Equal(1, frm.flxReason.Rows)
+        frm.Close()
+    End Sub
+
 End Class
