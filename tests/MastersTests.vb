@@ -171,4 +171,68 @@ Public Class MastersTests
         frm.Close()
     End Sub
 
+    Private Shared Function OpenTransporter() As FrmTransporter
+        Dim frm As New FrmTransporter
+        frm.strMnuItem = "mnuTransporter"
+        frm.Text = "Transporter Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub TransportersAreAddedFoundAndEdited()
+        Ui.Login()
+        Dim frm As FrmTransporter = OpenTransporter()
+        Ui.Answer("Yes")
+        frm.CmdAdd.PerformClick()
+        frm.txtTransporter_Name.Text = "BLUE DART"
+        frm.txtPerson.Text = "R. Kulkarni"
+        frm.txtCity.Text = "PUNE"
+        Ui.Pick(frm.icmbState_ID, "MAHARASHTRA")
+        frm.TxtGSTNO.Text = "27AAACB0446L1ZS"
+        frm.CmdSave.PerformClick()
+        frm.CmdAdd.PerformClick()
+        frm.txtTransporter_Name.Text = "SAFE EXPRESS"
+        frm.txtCity.Text = "MUMBAI"
+        Ui.Pick(frm.icmbState_ID, "MAHARASHTRA")
+        frm.TxtGSTNO.Text = "27AAFCS1234K1Z1"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Transporter saved with code TR0001", Ui.Messages)
+        Dim dtr As DataRow = Rows("SELECT * FROM SndTransporter WHERE TRANSPORTER_ID = 'TR0001'")(0)
+        Assert.Equal("BLUE DART", dtr("TRANSPORTER_NAME"))
+        Assert.Equal("MH", dtr("STATE_ID"))
+        Assert.Equal("HDOF", dtr("LOC_ID"))
+        Assert.Equal("27AAACB0446L1ZS", dtr("GST_NO"))
+
+        ' Find by city, load the row with its details, edit it.
+        frm.txtCity.Text = "PUN"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(2, frm.flxTransporter.Rows)
+        Assert.Equal("MAHARASHTRA", frm.flxTransporter.get_TextMatrix(1, 3))
+        frm.flxTransporter.Row = 1
+        DoubleClick(frm.flxTransporter)
+        Assert.Equal("R. Kulkarni", frm.txtPerson.Text)
+        Assert.Equal("27AAACB0446L1ZS", frm.TxtGSTNO.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtPerson.Text = "S. Joshi"
+        frm.CmdSave.PerformClick()
+        Assert.Equal("S. Joshi", Rows("SELECT PERSON FROM SndTransporter WHERE TRANSPORTER_ID = 'TR0001'")(0)(0))
+
+        ' A transporter needs its state and GST number; a name already there is refused.
+        frm.CmdAdd.PerformClick()
+        frm.txtTransporter_Name.Text = "VRL LOGISTICS"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Select Transporter's State  ", Ui.Messages)
+        Ui.Pick(frm.icmbState_ID, "MAHARASHTRA")
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Enter GST/Registration No ", Ui.Messages)
+        frm.txtTransporter_Name.Text = "Blue Dart"
+        frm.TxtGSTNO.Text = "27X"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("ERROR: Transporter Blue Dart already exists.", Ui.Messages)
+        Assert.Equal(2, Rows("SELECT * FROM SndTransporter").Count)
+        frm.Close()
+    End Sub
+
 End Class
