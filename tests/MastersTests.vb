@@ -18,6 +18,15 @@ Public Class MastersTests
         ctl.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
+    ''' <summary>A left mouse press on a grid cell, as a user's first click gives it (sets MouseRow and MouseCol).</summary>
+    Private Shared Sub ClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        flx.Row = intRow
+        flx.Col = intCol
+        Dim intX As Integer = flx.CellLeft \ 15 + 3
+        Dim intY As Integer = flx.CellTop \ 15 + 3
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {New MouseEventArgs(MouseButtons.Left, 1, intX, intY, 0)})
+    End Sub
+
     Private Shared Function OpenState() As FrmState
         Dim frm As New FrmState
         frm.strMnuItem = "mnuState"
@@ -232,6 +241,93 @@ Public Class MastersTests
         frm.CmdSave.PerformClick()
         Assert.Contains("ERROR: Transporter Blue Dart already exists.", Ui.Messages)
         Assert.Equal(2, Rows("SELECT * FROM SndTransporter").Count)
+        frm.Close()
+    End Sub
+
+    Private Shared Function OpenSupplier() As frmSupplier
+        Dim frm As New frmSupplier
+        frm.strMnuItem = "mnuSupplier"
+        frm.Text = "Supplier Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SuppliersAreAddedFoundAndEdited()
+        BusServices.Db.Execute("INSERT INTO SndHoState (STATE_ID, STATE_NAME, STATE_SHORT) VALUES ('GJ', 'GUJARAT', 'GJ')")
+        Ui.Login()
+        Dim frm As frmSupplier = OpenSupplier()
+        Ui.Answer("Yes")
+        frm.CmdAdd.PerformClick()
+        frm.txtACC_NAME.Text = "CIPLA LTD"
+        frm.txtACC_SHORT.Text = "CIPLA"
+        frm.txtACC_CITY.Text = "MUMBAI"
+        Ui.Pick(frm.icmbstate_id, "MAHARASHTRA")
+        frm.txtGSTNo.Text = "27AAACC1450B1ZM"
+        frm.CmbGSTType.SelectedValue = "R"
+        frm.CmdSave.PerformClick()
+        frm.CmdAdd.PerformClick()
+        frm.txtACC_NAME.Text = "LOCAL PACKERS"
+        frm.txtACC_SHORT.Text = "LPACK"
+        Ui.Pick(frm.icmbstate_id, "GUJARAT")
+        frm.CmbGSTType.SelectedValue = "N"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Supplier saved with code SUP0001", Ui.Messages)
+        Dim dtr As DataRow = Rows("SELECT * FROM SndAccounts WHERE ACC_ID = 'SUP0001'")(0)
+        Assert.Equal("CIPLA LTD", dtr("ACC_NAME"))
+        Assert.Equal("C", dtr("ACC_TYPE"))
+        Assert.Equal("MH", dtr("STATE_ID"))
+        Assert.Equal("R", dtr("GST_TYPE"))
+        dtr = Rows("SELECT * FROM SndAccounts WHERE ACC_NAME = 'LOCAL PACKERS'")(0)
+        Assert.Equal("N", dtr("GST_TYPE"))
+        Assert.Equal("GJ", dtr("STATE_ID"))
+
+        ' Find lists both; pick the first, edit it (the form never enables Delete).
+        frm.CmdFind.PerformClick()
+        Assert.Equal(3, frm.flxSupplierList.Rows)
+        Assert.Equal("CIPLA LTD", frm.flxSupplierList.get_TextMatrix(1, 1))
+        ClickCell(frm.flxSupplierList, 1, 1)
+        DoubleClick(frm.flxSupplierList)
+        Assert.Equal("SUP0001", frm.txtACC_ID.Text)
+        Assert.Equal("Register", frm.CmbGSTType.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtContactPerson.Text = "A. Mehta"
+        frm.txtACC_CITY.Text = "THANE"
+        frm.CmdSave.PerformClick()
+        dtr = Rows("SELECT * FROM SndAccounts WHERE ACC_ID = 'SUP0001'")(0)
+        Assert.Equal("A. Mehta", dtr("PERSON"))
+        Assert.Equal("THANE", dtr("CITY"))
+
+        frm.CmdFind.PerformClick()
+        Assert.Equal("GUJARAT", frm.flxSupplierList.get_TextMatrix(2, 7))
+        Assert.False(frm.CmdDelete.Enabled)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ASupplierNeedsAFreshNameAndItsGstNumber()
+        Ui.Login()
+        Dim frm As frmSupplier = OpenSupplier()
+        Ui.Answer("Yes")
+        frm.CmdAdd.PerformClick()
+        frm.txtACC_NAME.Text = "CIPLA LTD"
+        frm.txtACC_SHORT.Text = "CIPLA"
+        Ui.Pick(frm.icmbstate_id, "MAHARASHTRA")
+        frm.CmbGSTType.SelectedValue = "R"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("ENTER GST NO. ", Ui.Messages)
+        frm.txtGSTNo.Text = "27AAACC1450B1ZM"
+        frm.CmdSave.PerformClick()
+        frm.CmdAdd.PerformClick()
+        frm.txtACC_NAME.Text = "Cipla Ltd"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Entered Supplier Name already exists.", Ui.Messages)
+        frm.txtACC_NAME.Text = "CIPLA HEALTH"
+        frm.txtACC_SHORT.Text = "CIPLA"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Entered Supplier Short A/c Name already exists.", Ui.Messages)
+        Assert.Equal(1, Rows("SELECT * FROM SndAccounts").Count)
         frm.Close()
     End Sub
 

@@ -1,0 +1,21 @@
+''' <summary>The order entry services; here the customer list that the supplier master also loads.</summary>
+Partial Public Class bsOrderEntry
+
+    ''' <summary>
+    ''' The customers (accounts of type D) of the location and company, as table SndAccounts with
+    ''' ACC_NAME_CITY; a failure is reported in objOrderEntry.ErrorMessage when one is given.
+    ''' </summary>
+    Public Function GetAccMasters(ByVal strLobId As String, ByVal strLocId As String, ByVal strCompId As String, Optional ByVal objOrderEntry As WsOrderEntry.SndOrderEntry = Nothing) As DataSet
+        Try
+            Return Db.GetDataSet("SndAccounts", "SELECT ACC_ID, ACC_CODE, ACC_NAME, ACC_NAME || IFNULL(', ' || CITY, '') AS ACC_NAME_CITY, CUST_TYPE_ID, STATE_ID, TAX_BASE, CITY " & _
+                "FROM SndAccounts WHERE ACC_TYPE = 'D' AND LOC_ID = ? AND COM_ID = ? ORDER BY ACC_NAME", strLocId, strCompId)
+        Catch ex As Exception
+            If objOrderEntry Is Nothing Then Throw New ApplicationException(ex.Message)
+            objOrderEntry.ErrorMessage = ex.Message
+            Dim dsEmpty As New DataSet
+            dsEmpty.Tables.Add("SndAccounts")
+            Return dsEmpty
+        End Try
+    End Function
+
+End Class
