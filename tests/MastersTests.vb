@@ -331,4 +331,73 @@ Public Class MastersTests
         frm.Close()
     End Sub
 
+    Private Shared Function OpenSalesTax() As frmSalesTaxMaster
+        Dim frm As New frmSalesTaxMaster
+        frm.strMnuItem = "mnuSalesTaxForm"
+        frm.Text = "Sales Tax Form Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SalesTaxFormsAreAddedFoundAndEdited()
+        Ui.Login()
+        Dim frm As frmSalesTaxMaster = OpenSalesTax()
+        Ui.Answer("Yes")
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbBillingBase, "LOCAL")
+        frm.txttax_form_name.Text = "VAT 5%"
+        frm.txttax_rate.Text = "5"
+        frm.CmdSave.PerformClick()
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbBillingBase, "OUTSIDE STATE")
+        frm.txttax_form_name.Text = "CST AGAINST C FORM"
+        frm.txttax_rate.Text = "2"
+        frm.chkFormReq.Checked = True
+        frm.RdbOther.Checked = True
+        frm.ChkTaxOnMRP.Checked = True
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Tax form saved with code TF002", Ui.Messages)
+        Dim dtr As DataRow = Rows("SELECT * FROM SndTaxForm WHERE TAX_FORM_ID = 'TF002'")(0)
+        Assert.Equal("CST AGAINST C FORM", dtr("TAX_FORM_NAME"))
+        Assert.Equal("HDOF", dtr("LOC_ID"))
+        Assert.Equal("O", dtr("TAX_BASE"))
+        Assert.Equal(2.0, CDbl(dtr("TAX_RATE")))
+        Assert.Equal("Y", dtr("TAX_FORM_REQD"))
+        Assert.Equal("N", dtr("TaxOnMaster"))
+        Assert.Equal("Y", dtr("TaxOnMRP"))
+        Assert.Equal("Y", Rows("SELECT TaxOnMaster FROM SndTaxForm WHERE TAX_FORM_ID = 'TF001'")(0)(0))
+
+        ' Find needs a location; then list the location's forms, load one, edit it.
+        frm.CmdFind.PerformClick()
+        Assert.Contains("Location Name Not Selected.", Ui.Messages)
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.CmdFind.PerformClick()
+        Assert.Equal(3, frm.flxSalesTax.Rows)
+        Assert.Same(frm.ssTabList, frm.tabSalesTax.SelectedTab)
+        frm.flxSalesTax.Row = 1
+        DoubleClick(frm.flxSalesTax)
+        Assert.Equal("TF002", frm.txttax_form_id.Text)
+        Assert.True(frm.RdbOther.Checked)
+        Assert.True(frm.ChkTaxOnMRP.Checked)
+        frm.CmdEdit.PerformClick()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbBillingBase, "OUTSIDE STATE")
+        frm.txttax_rate.Text = "3"
+        frm.CmdSave.PerformClick()
+        Assert.Equal(3.0, CDbl(Rows("SELECT TAX_RATE FROM SndTaxForm WHERE TAX_FORM_ID = 'TF002'")(0)(0)))
+
+        ' A tax form needs its name and rate.
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txttax_form_name.Text = "NO RATE"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Enter Tax Rate", Ui.Messages)
+        Assert.Equal(2, Rows("SELECT * FROM SndTaxForm").Count)
+        frm.Close()
+    End Sub
+
 End Class
