@@ -97,6 +97,17 @@ Public Class MastersTests
         Assert.Contains("State name entered is already exists.", Ui.Messages)
         Assert.Equal(1, Rows("SELECT * FROM SndHoState").Count)
         frm.Close()
+
+        ' The head office's state can't be deleted.
+        frm = OpenState()
+        frm.txtName.Text = "MAHA"
+        frm.CmdFind.PerformClick()
+        frm.flxList.Row = 1
+        DoubleClick(frm.flxList)
+        frm.CmdDelete.PerformClick()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("State MH is used by a location and cannot be deleted."))
+        Assert.Equal(1, Rows("SELECT * FROM SndHoState").Count)
+        frm.Close()
     End Sub
 
     Private Shared Function OpenReasons(ByVal strType As String, ByVal strMnuItem As String) As FrmReasonMaster
