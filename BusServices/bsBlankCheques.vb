@@ -16,7 +16,7 @@ Partial Public Class bsBlankCheques
     Public Function GetCustomer(ByVal strLocId As String, ByVal strCompId As String) As DataSet
         Try
             Return Db.GetDataSet("Customer", "SELECT ACC_NAME || CASE WHEN IFNULL(CITY, '') = '' THEN '' ELSE ' - ' || CITY END AS ACC_NAME_CITY, ACC_ID AS Acc_id, ACC_CODE, IFNULL(TAX_BASE, '') AS TAX_BASE, ACC_NAME " & _
-                "FROM SndAccounts WHERE LOC_ID = ? AND COM_ID = ? AND ACC_TYPE = 'D' AND IFNULL(IS_ACTIVE, 'Y') = 'Y' ORDER BY ACC_NAME", strLocId, strCompId)
+                "FROM SndAccounts WHERE LOC_ID = ? AND COM_ID = ? AND ACC_TYPE = 'D' AND IFNULL(ACTIVE, 'Y') = 'Y' ORDER BY ACC_NAME", strLocId, strCompId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try

@@ -9,7 +9,7 @@ Partial Public Class bsPDCMaster
         Try
             Return Db.GetDataSet("Customers", "SELECT a.ACC_ID, a.ACC_CODE, a.ACC_NAME, a.ACC_NAME || CASE WHEN IFNULL(a.CITY, '') = '' THEN '' ELSE ' - ' || a.CITY END AS ACC_NAME_CITY, " & _
                 "(SELECT cb.BANKNAME FROM SndBlankcheque c JOIN SndCashBank cb ON cb.ACC_ID = c.BANK_ID WHERE c.ACC_ID = a.ACC_ID AND c.DOC_SUB_TYPE = 'PD' ORDER BY c.DOC_NO DESC LIMIT 1) AS BANKBOOK " & _
-                "FROM SndAccounts a WHERE a.COM_ID = ? AND a.LOC_ID = ? AND a.ACC_ID LIKE ? AND a.ACC_TYPE LIKE ? AND IFNULL(a.IS_ACTIVE, 'Y') = 'Y' ORDER BY a.ACC_NAME", _
+                "FROM SndAccounts a WHERE a.COM_ID = ? AND a.LOC_ID = ? AND a.ACC_ID LIKE ? AND a.ACC_TYPE LIKE ? AND IFNULL(a.ACTIVE, 'Y') = 'Y' ORDER BY a.ACC_NAME", _
                 strCompId, strLocId, strAccId, strAccType)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)

@@ -301,7 +301,7 @@ Public Class AdminTests
         frm.Show()
         Ui.Pump()
         frm.rdNonQuery.Checked = True
-        frm.txtQuery.Text = "INSERT INTO SndHoState VALUES ('KA', 'KARNATAKA', 'C01', 'SOUTH')"
+        frm.txtQuery.Text = "INSERT INTO SndHoState (STATE_ID, STATE_NAME, COM_ID, ZONE) VALUES ('KA', 'KARNATAKA', 'C01', 'SOUTH')"
         frm.cmdExecute.PerformClick()
         Assert.Equal("1 row(s) affected", frm.txtResult.Text)
         frm.rdGrid.Checked = True

@@ -18,10 +18,6 @@ CREATE TABLE SndTransporter (TRANSPORTER_ID TEXT PRIMARY KEY, TRANSPORTER_NAME T
 
 -- Accounts (shared: customers ACC_TYPE 'D', suppliers 'C', general ledger 'G'); the columns the
 -- supplier master and the account lists it calls need.
-CREATE TABLE SndAccounts (ACC_ID TEXT PRIMARY KEY, ACC_CODE TEXT, ACC_NAME TEXT, ACC_SHORT TEXT, ACC_TYPE TEXT,
-  ACC_INTERFACE TEXT, ADD1 TEXT, ADD2 TEXT, CITY TEXT, STATE_ID TEXT, CST TEXT, LST TEXT, DLN TEXT, DLN1 TEXT,
-  PERSON TEXT, TEL_NO TEXT, EMAIL_ID TEXT, GSTNO TEXT, GST_TYPE TEXT, CUST_TYPE_ID TEXT, TAX_BASE TEXT,
-  COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
 
 -- Tax bases (L local, O outside the state, X exempt) and the sales tax forms of each location.
 CREATE TABLE SndTaxBase (TAX_BASE TEXT PRIMARY KEY, TAX_BASE_DESC TEXT);
