@@ -22,7 +22,7 @@ Public Class FrmReportsRights
     ''' out of the Load handler.
     ''' </summary>
     Private Sub FrmReportsRights_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim primaryConnStringReports As String = "data source=192.168.1.50\SQL2008R2;Initial Catalog=LANRIVEX_120404;User ID=sa;Password=<password>;persist security info=False;Min Pool Size=1;Max Pool Size=30;Connection Timeout=300"
+        Dim primaryConnStringReports As String = System.Configuration.ConfigurationManager.AppSettings("ReportsConnectionString")
         Dim conn As New System.Data.SqlClient.SqlConnection(primaryConnStringReports)
         conn.Open()
 
@@ -165,7 +165,7 @@ Public Class FrmReportsRights
 
     Private Sub cmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Dim conn As New SqlClient.SqlConnection
-        conn.ConnectionString = "data source=192.168.1.50\SQL2008R2;Initial Catalog=LANRIVEX_120404;User ID=sa;Password=<password>;persist security info=False;Min Pool Size=1;Max Pool Size=30;Connection Timeout=300"
+        conn.ConnectionString = System.Configuration.ConfigurationManager.AppSettings("ReportsConnectionString")
         conn.Open()
         Try
             Dim strSql As String
