@@ -18,15 +18,15 @@ Public Class FrmReportsRights
 
     ''' <summary>
     ''' Opens its own connection and closes it at the end of the Try, or in the Catch if a query
-    ''' throws. Open sits before the Try, so a failure to connect is not caught here and propagates
-    ''' out of the Load handler.
+    ''' throws. Open sits inside the Try, so without its SQL Server (the ReportsConnectionString
+    ''' setting) the form still opens, with no reports listed.
     ''' </summary>
     Private Sub FrmReportsRights_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim primaryConnStringReports As String = System.Configuration.ConfigurationManager.AppSettings("ReportsConnectionString")
         Dim conn As New System.Data.SqlClient.SqlConnection(primaryConnStringReports)
-        conn.Open()
 
         Try
+            conn.Open()
             Dim strSql As String
             ' The constant '...' column named Dimensions gives every row a clickable cell, which
             ' dgvDetails_CellClick watches for. The reportpath filter drops rows with an empty
@@ -166,8 +166,8 @@ Public Class FrmReportsRights
     Private Sub cmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdView.Click
         Dim conn As New SqlClient.SqlConnection
         conn.ConnectionString = System.Configuration.ConfigurationManager.AppSettings("ReportsConnectionString")
-        conn.Open()
         Try
+            conn.Open()
             Dim strSql As String
             ' Pairs each user with their location's name through loc_id. Users whose loc_id has no
             ' location row are dropped by the inner join, and DISTINCT collapses repeated rows.

@@ -182,6 +182,22 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ReportRightsOpensWithoutItsSqlServerAndListsNothing()
+        ' The test runner's configuration names no SQL Server (ReportsConnectionString), so the
+        ' form reaches none: it opens as FrmMDI opens it, with an empty report list.
+        Ui.Login()
+        Dim frm As FrmReportsRights = CALDEMEX.My.MyProject.Forms.FrmReportsRights
+        frm.Show()
+        Ui.Pump()
+        Assert.True(frm.Visible)
+        Assert.Equal(0, frm.dgvDetails.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Empty(Ui.Messages)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ThePayInSlipReportOpensAtTheLoginDate()
         Ui.Login()
         Dim frm As New Report
