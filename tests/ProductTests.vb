@@ -1,0 +1,94 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>The product masters: product, tax details, analysis, mapping, CST and octroi.</summary>
+<Collection("UI")>
+Public Class ProductTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Function OpenProductMaster() As FrmProductMaster
+        Ui.Login()
+        Dim frm As New FrmProductMaster
+        frm.strMnuItem = "mnuProduct"
+        frm.Text = "Product Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Sub AddProduct(ByVal frm As FrmProductMaster, ByVal strCode As String, ByVal strName As String, ByVal strHsn As String)
+        frm.cmdAdd.PerformClick()
+        frm.txtprod_short_name.Text = strCode
+        frm.txtprod_name.Text = strName
+        frm.txtprodshortCode.Text = strCode.Substring(0, 3)
+        frm.txtuom.Text = "STRIP"
+        frm.cmbProdIdentity.SelectedIndex = 0
+        frm.txtHSNCode.Text = strHsn
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>A double click on a data cell of the grid, as the mouse gives it.</summary>
+    Private Sub DoubleClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        flx.Row = intRow
+        flx.Col = intCol
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, flx.CellLeft \ 15 + 3, flx.CellTop \ 15 + 3, 0)
+        Dim tp As Type = GetType(Control)
+        tp.GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {e})
+        flx.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub ProductMasterAddsFindsAndEditsProducts()
+        Dim frm As FrmProductMaster = OpenProductMaster()
+        AddProduct(frm, "PARA500", "PARACETAMOL 500 TAB", "3004")
+        AddProduct(frm, "AMOX250", "AMOXYCILLIN 250 CAP", "3004.10")
+        Dim ds As DataSet = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoProduct ORDER BY PROD_ID")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal("P00001", ds.Tables(0).Rows(0)("PROD_ID"))
+        Assert.Equal("PARACETAMOL 500 TAB", ds.Tables(0).Rows(0)("PROD_NAME"))
+        Assert.Equal("STRIP", ds.Tables(0).Rows(0)("UOM"))
+        Assert.Equal("F", ds.Tables(0).Rows(0)("PROD_IDENTITY"))
+        Assert.Equal("3004.10", ds.Tables(0).Rows(1)("HSNCODE"))
+
+        frm.txtprod_name.Text = "AMOX"
+        frm.cmdFind.PerformClick()
+        Assert.Equal("AMOX250", frm.txtprod_short_name.Text)
+        Assert.Equal("P00002", frm.txtProductID.Text)
+
+        frm.CmdCancel.PerformClick()
+        frm.cmdFind.PerformClick()
+        Assert.Equal(3, frm.flxProductList.Rows)
+        DoubleClickCell(frm.flxProductList, 2, 2)
+        Assert.Equal("PARACETAMOL 500 TAB", frm.txtprod_name.Text)
+        Assert.True(frm.CmdEdit.Enabled)
+        frm.CmdEdit.PerformClick()
+        frm.txtHSNCode.Text = "30049099"
+        frm.txtStckMargin.Text = "12.5"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ds = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoProduct WHERE PROD_ID = 'P00001'")
+        Assert.Equal("30049099", ds.Tables(0).Rows(0)("HSNCODE"))
+        Assert.Equal(12.5, CDbl(ds.Tables(0).Rows(0)("STCK_MARGIN")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProductMasterRefusesABlankHsnCodeAndARepeatedCode()
+        Dim frm As FrmProductMaster = OpenProductMaster()
+        AddProduct(frm, "PARA500", "PARACETAMOL 500 TAB", "")
+        Assert.Contains("Enter Product HSN Code", Ui.Messages)
+        frm.CmdCancel.PerformClick()
+        AddProduct(frm, "PARA500", "PARACETAMOL 500 TAB", "3004")
+        AddProduct(frm, "PARA500", "PARACETAMOL 650 TAB", "3004")
+        Assert.Contains("Entered Product Code already exists.", Ui.Messages)
+        Assert.Equal(1L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoProduct"))
+        frm.Close()
+    End Sub
+
+End Class
