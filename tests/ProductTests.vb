@@ -91,4 +91,55 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    Private Function OpenProductAnalysis() As FrmProductAnalysis
+        Ui.Login()
+        Dim frm As New FrmProductAnalysis
+        frm.strMnuItem = "mnuProdAnal"
+        frm.Text = "Product Analysis Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Sub AddAnalysis(ByVal frm As FrmProductAnalysis, ByVal strName As String)
+        frm.icmbprod_attb_id.SelectedIndex = -1
+        Ui.Pick(frm.icmbprod_attb_id, "THERAPEUTIC GROUP")
+        frm.CmdAdd.PerformClick()
+        frm.txtprod_anal_name.Text = strName
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub ProductAnalysisAddsListsAndEditsValues()
+        Dim frm As FrmProductAnalysis = OpenProductAnalysis()
+        AddAnalysis(frm, "ANALGESIC")
+        AddAnalysis(frm, "ANTIBIOTIC")
+        Dim ds As DataSet = BusServices.Db.GetDataSet("A", "SELECT * FROM SndHoProdAnalysis ORDER BY PROD_ANAL_ID")
+        Dim strFirstId As String = CStr(ds.Tables(0).Rows(0)("PROD_ANAL_ID"))
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal("A01", ds.Tables(0).Rows(1)("PROD_ATTB_ID"))
+        Assert.Equal("ANTIBIOTIC", ds.Tables(0).Rows(1)("PROD_ANAL_NAME"))
+
+        frm.icmbprod_attb_id.SelectedIndex = -1
+        Ui.Pick(frm.icmbprod_attb_id, "THERAPEUTIC GROUP")
+        frm.cmdTeamDataView.PerformClick()
+        Assert.Equal(3, frm.fgrProdAnal.Rows)
+        frm.fgrProdAnal.Row = 1
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.fgrProdAnal, New Object() {EventArgs.Empty})
+        Assert.Equal("ANALGESIC", frm.txtprod_anal_name.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtprod_anal_name.Text = "ANALGESICS"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal("ANALGESICS", BusServices.Db.GetDataSet("A", "SELECT PROD_ANAL_NAME FROM SndHoProdAnalysis WHERE PROD_ANAL_ID = ?", strFirstId).Tables(0).Rows(0)(0))
+
+        AddAnalysis(frm, "ANTIBIOTIC")
+        Assert.Contains("Entered Attribute Name for this Attribute Type already exists.", Ui.Messages)
+        Assert.Equal(2L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoProdAnalysis"))
+        frm.Close()
+    End Sub
+
 End Class
