@@ -142,4 +142,48 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    Private Sub SeedProductsAndCustomer()
+        BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, UOM, ISACTIVE) VALUES " &
+            "('C01', 'L01', 'P00001', 'PARA500', 'PARACETAMOL 500 TAB', 'STRIP', 'Y'), ('C01', 'L01', 'P00002', 'AMOX250', 'AMOXYCILLIN 250 CAP', 'STRIP', 'Y')")
+        BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOB_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'L01', 'HDOF', 'D0001', 'ABC01', 'ABC CHEMISTS', 'D')")
+    End Sub
+
+    <Fact>
+    Public Sub ProductOctroiSetsOctroiForACustomersProducts()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Dim frm As New frmProductOctroi
+        frm.strMnuItem = "mnuProductOctroi"
+        frm.Text = "Product Octroi Master"
+        frm.Show()
+        Ui.Pump()
+        frm.CmdView.PerformClick()
+        Assert.Contains("Please select a location and customer", Ui.Messages)
+
+        Ui.Pick(frm.CmbLocation, "HEAD OFFICE")
+        frm.cmdGetCustomers.PerformClick()
+        Ui.Pick(frm.CmbCustomer, "ABC CHEMISTS")
+        frm.CmdView.PerformClick()
+        Assert.Equal(3, frm.Flx.Rows)
+        frm.CmdEdit.PerformClick()
+        frm.txtOctroiPer.Text = "2.5"
+        Ui.Answer("Yes")
+        frm.CmdView.PerformClick()
+        Assert.Equal("2.5", frm.Flx.TextMatrix(1, 4))
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Octroi Updates Sucessfully", Ui.Messages)
+        Dim ds As DataSet = BusServices.Db.GetDataSet("O", "SELECT * FROM SndHoProductOctroi ORDER BY PROD_ID")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal(2.5, CDbl(ds.Tables(0).Rows(1)("OCTROI")))
+        Assert.Equal("D0001", ds.Tables(0).Rows(1)("ACC_ID"))
+
+        Ui.Pick(frm.CmbLocation, "HEAD OFFICE")
+        frm.cmdGetCustomers.PerformClick()
+        Ui.Pick(frm.CmbCustomer, "ABC CHEMISTS")
+        frm.CmdView.PerformClick()
+        Assert.Equal("2.5", frm.Flx.TextMatrix(2, 4))
+        frm.Close()
+    End Sub
+
 End Class
