@@ -186,4 +186,36 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ProductMappingSetsWhatALocationMayInvoice()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Dim frm As New frmProductMapping
+        frm.strMnuItem = "mnuProductMapping"
+        frm.Text = "Product Mapping Master"
+        frm.Show()
+        Ui.Pump()
+        Assert.Equal("PHARMA", frm.cmbTeam.Text)
+        frm.cmdView.PerformClick()
+        Assert.Equal(3, frm.flx.Rows)
+        Assert.Equal("AMOXYCILLIN 250 CAP", frm.flx.TextMatrix(1, 9))
+        frm.CmdEdit.PerformClick()
+        DoubleClickCell(frm.flx, 1, 11)
+        Assert.Equal("Y", frm.flx.TextMatrix(1, 11))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim ds As DataSet = BusServices.Db.GetDataSet("R", "SELECT * FROM SndHoProductRights ORDER BY PROD_ID")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal("N", ds.Tables(0).Rows(0)("INV"))
+        Assert.Equal("Y", ds.Tables(0).Rows(1)("INV"))
+        Assert.Equal("HDOF", ds.Tables(0).Rows(1)("LOC_ID"))
+
+        frm.cmbViewType.Text = "YES"
+        frm.cmdView.PerformClick()
+        Assert.Equal(2, frm.flx.Rows)
+        Assert.Equal("P00002", frm.flx.TextMatrix(1, 10))
+        frm.Close()
+    End Sub
+
 End Class
