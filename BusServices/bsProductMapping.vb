@@ -25,10 +25,10 @@ Partial Public Class bsProductMapping
         End Try
     End Function
 
-    ''' <summary>The locations of a company: LOC_NAME, LOC_CODE, LOC_ID, STATE_ID, STATE_NAME.</summary>
+    ''' <summary>The locations of a company: LOC_NAME, LOC_CODE, LOC_ID, LOC_STATE, STATE_ID, STATE_NAME.</summary>
     Public Function FillLocation(ByVal strCompId As String) As DataSet
         Try
-            Return Db.GetDataSet("Location", "SELECT L.LOC_NAME, L.LOC_ID AS LOC_CODE, L.LOC_ID, L.LOC_STATE AS STATE_ID, S.STATE_NAME FROM SndHoLocation L " &
+            Return Db.GetDataSet("Location", "SELECT L.LOC_NAME, L.LOC_ID AS LOC_CODE, L.LOC_ID, L.LOC_STATE, L.LOC_STATE AS STATE_ID, S.STATE_NAME FROM SndHoLocation L " &
                 "LEFT JOIN SndHoState S ON S.STATE_ID = L.LOC_STATE WHERE L.COM_ID = ? ORDER BY L.LOC_NAME", strCompId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)

@@ -218,4 +218,41 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ProductCstSetsRatesIntoAnotherState()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Dim frm As New frmProductCST
+        frm.strMnuItem = "mnuProductCST"
+        frm.Text = "Product Tax Master(CST)"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbState, "MAHARASHTRA")
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        frm.CmdApplyToAll.PerformClick()
+        Assert.Contains("Location-State and To-State cannot be same.", Ui.Messages)
+
+        Ui.Pick(frm.cmbState, "GUJARAT")
+        frm.CmdApplyToAll.PerformClick()
+        Assert.Equal(3, frm.flxTax.Rows)
+        frm.CmdEdit.PerformClick()
+        frm.txtCST.Text = "2"
+        Ui.Answer("Yes")
+        frm.cmdApply.PerformClick()
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim ds As DataSet = BusServices.Db.GetDataSet("C", "SELECT * FROM SndHoProductCST ORDER BY PROD_ID")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal(2.0, CDbl(ds.Tables(0).Rows(0)("CST_RATE")))
+        Assert.Equal("GJ", ds.Tables(0).Rows(0)("STATE_ID"))
+
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbState, "GUJARAT")
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        frm.CmdApplyToAll.PerformClick()
+        Assert.Equal("2", frm.flxTax.TextMatrix(1, 4))
+        frm.Close()
+    End Sub
+
 End Class
