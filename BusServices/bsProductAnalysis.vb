@@ -4,7 +4,7 @@ Partial Public Class bsProductAnalysis
     ''' <summary>The attributes of the team: PROD_ATTB_NAME, PROD_ATTB_ID, PROD_ATTB_CONV.</summary>
     Public Function OpenProdAttribute(ByVal strLobId As String) As DataSet
         Try
-            Return Db.GetDataSet("Attributes", "SELECT PROD_ATTB_NAME, PROD_ATTB_ID, PROD_ATTB_CONV FROM SndHoProdAttribute WHERE IFNULL(LOB_ID, ?) LIKE ? ORDER BY PROD_ATTB_NAME", strLobId, strLobId)
+            Return Db.GetDataSet("MyTable", "SELECT PROD_ATTB_NAME, PROD_ATTB_ID, PROD_ATTB_CONV FROM SndHoProdAttribute WHERE IFNULL(LOB_ID, ?) LIKE ? ORDER BY PROD_ATTB_NAME", strLobId, strLobId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try
