@@ -790,7 +790,7 @@ Public Class FrmBankBook
     ''' </summary>
     Private Sub flxBankBookList_DblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles flxBankBookList.DblClick
         ' Purpose :  Display the selected record details in the form
-        Dim BuildIN As Boolean = True
+        Dim Builtin As Boolean = True
         Try
             Dim lngRow As Long
             With Me

@@ -112,4 +112,88 @@ Public Class Masters2Tests
 
 #End Region
 
+#Region "Bank book"
+
+    Private Function OpenBankBook() As FrmBankBook
+        Ui.Login()
+        Dim Obj As New FrmBankBook
+        Obj.strMnuItem = "mnuBankBook"
+        Obj.Text = "Bank Book Master"
+        Obj.Show()
+        Ui.Pump()
+        Return Obj
+    End Function
+
+    Private Sub AddBankBook(ByVal frm As FrmBankBook, ByVal strCode As String, ByVal strName As String, ByVal strType As String, ByVal strAccountNo As String)
+        frm.CmdAdd.PerformClick()
+        frm.txtCode.Text = strCode
+        frm.txtName.Text = strName
+        If strType <> "" Then Ui.Pick(frm.cmbBankAccountType, strType)
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txtAccountNo.Text = strAccountNo
+        frm.txtBANKADD1.Text = "MG Road"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub BankBookMasterAddsFindsAndEditsBankBooks()
+        Dim frm As FrmBankBook = OpenBankBook()
+        AddBankBook(frm, "HDFC01", "HDFC BANK", "Current", "5010001")
+        AddBankBook(frm, "SBI01", "STATE BANK OF INDIA", "Savings", "3020002")
+        Assert.Contains("Bank Book HDFC01 saved", Ui.Messages)
+        Dim dt As DataTable = Q("SELECT B.BANK_ACC, B.BANKNAME, B.BANKACCOUNTTYPE, B.BANKACCOUNT, B.LOC_ID, B.CASHBANK, A.ACC_NAME, A.ACC_TYPE FROM SndCashBank B JOIN SndAccounts A ON A.ACC_ID = B.ACC_ID ORDER BY B.BANK_ACC")
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal("HDFC BANK", dt.Rows(0)("BANKNAME"))
+        Assert.Equal("Current", dt.Rows(0)("BANKACCOUNTTYPE"))
+        Assert.Equal("5010001", dt.Rows(0)("BANKACCOUNT"))
+        Assert.Equal("HDOF", dt.Rows(0)("LOC_ID"))
+        Assert.Equal("B", dt.Rows(0)("CASHBANK"))
+        Assert.Equal("G", dt.Rows(0)("ACC_TYPE"))
+        Assert.Equal("Savings", dt.Rows(1)("BANKACCOUNTTYPE"))
+
+        ' Find the location's bank books, open HDFC and change its name.
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.CmdFind.PerformClick()
+        Assert.Equal(3, frm.flxBankBookList.Rows)
+        Assert.Equal("HDFC01", frm.flxBankBookList.get_TextMatrix(1, 1))
+        DblClick(frm.flxBankBookList, 1, 1)
+        Assert.Equal("HDFC BANK", frm.txtName.Text)
+        Assert.Equal("5010001", frm.txtAccountNo.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtName.Text = "HDFC BANK LTD"
+        frm.CmdSave.PerformClick()
+        Assert.Equal("HDFC BANK LTD", Q("SELECT BANKNAME FROM SndCashBank WHERE BANK_ACC = 'HDFC01'").Rows(0)(0))
+
+        ' Find by name part.
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txtName.Text = "STATE"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(2, frm.flxBankBookList.Rows)
+        Assert.Equal("SBI01", frm.flxBankBookList.get_TextMatrix(1, 1))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BankBookWithoutANameOrWithAUsedCodeIsNotSaved()
+        Dim frm As FrmBankBook = OpenBankBook()
+        AddBankBook(frm, "HDFC01", "", "Current", "1")
+        Assert.Contains("Name is missing", Ui.Messages)
+        ' Still adding: give the name, take the type away.
+        frm.txtName.Text = "HDFC BANK"
+        frm.cmbBankAccountType.SelectedIndex = -1
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Bank Account Type is missing", Ui.Messages)
+        frm.CmdCancel.PerformClick()
+        Assert.Equal(0, Q("SELECT * FROM SndCashBank").Rows.Count)
+        AddBankBook(frm, "HDFC01", "HDFC BANK", "Current", "1")
+        AddBankBook(frm, "HDFC01", "ANOTHER BANK", "Current", "2")
+        Assert.Contains("Entered Bank Code already exists.", Ui.Messages)
+        Assert.Equal(1, Q("SELECT * FROM SndCashBank").Rows.Count)
+        frm.Close()
+    End Sub
+
+#End Region
+
 End Class
