@@ -249,6 +249,7 @@ Partial Public Class FrmLocation
                 ' rows 0 to 2 get COM_ID, COM_NAME and "Y". A fourth company with only three rows
                 ' makes Rows.Item throw, and that error is rethrown.
                 For introw = 0 To objDsComapany.Tables(0).Rows.Count - 1
+                    If dgCompany.Rows.Item(introw).IsNewRow Then dgCompany.Rows.Add()
                     dgCompany.Rows.Item(introw).Cells("txtCompanyId").Value = objDsComapany.Tables(0).Rows(introw).Item("COM_ID")
                     dgCompany.Rows.Item(introw).Cells("txtCompanyName").Value = objDsComapany.Tables(0).Rows(introw).Item("COM_NAME")
                     dgCompany.Rows.Item(introw).Cells("txtIsActive").Value = "Y"

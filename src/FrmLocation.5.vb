@@ -187,6 +187,7 @@ Partial Public Class FrmLocation
                     ' have at least as many rows as the view returns.
                     For ctr = 0 To dstLocationDetails.Tables("LocationCommission").DefaultView.Count - 1
                         drv = dstLocationDetails.Tables("LocationCommission").DefaultView(ctr)
+                        If dgSlab.Rows(ctr).IsNewRow Then dgSlab.Rows.Add()
                         dgSlab.Rows(ctr).Cells("Loc_Id").Value = drv("Loc_Id")
                         dgSlab.Rows(ctr).Cells("From_Slab").Value = drv("FROM_SLAB")
                         dgSlab.Rows(ctr).Cells("To_Slab").Value = drv("TO_SLAB")
@@ -209,6 +210,7 @@ Partial Public Class FrmLocation
                 If dstLocationDetails.Tables("LocationCompany").DefaultView.Count > 0 Then
                     For ctr = 0 To dstLocationDetails.Tables("LocationCompany").DefaultView.Count - 1
                         drv = dstLocationDetails.Tables("LocationCompany").DefaultView(ctr)
+                        If dgCompany.Rows(ctr).IsNewRow Then dgCompany.Rows.Add()
                         ' As with slabs, view row k goes into dgCompany row k, filling company ID,
                         ' name and the LOC_ACTIVE flag.
                         dgCompany.Rows(ctr).Cells("txtCompanyID").Value = drv("COM_ID")

@@ -196,4 +196,102 @@ Public Class Masters2Tests
 
 #End Region
 
+#Region "Location"
+
+    Private Function OpenLocation() As FrmLocation
+        Ui.Login()
+        Dim frm As New FrmLocation
+        frm.strMnuItem = "mnuLocation"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Sub FillLocation(ByVal frm As FrmLocation, ByVal strId As String, ByVal strName As String, ByVal strCity As String)
+        frm.cmdAdd.PerformClick()
+        frm.txtLoc_ID.Text = strId
+        frm.txtLoc_Name.Text = strName
+        Ui.Pick(frm.cmbLocationType, "DEPOT")
+        Ui.Pick(frm.cmbState, "MAHARASHTRA")
+        frm.txtLOC_ADD1.Text = "5 Station Road"
+        frm.txtLOC_CITY.Text = strCity
+        frm.txtLOC_PIN.Text = "411005"
+        frm.txtBusinessContactPerson.Text = "MR JOSHI"
+        frm.txtLOC_ADD1_D.Text = "Godown 7, MIDC"
+        frm.txtLOC_CITY_D.Text = strCity
+        Ui.Pick(frm.cmbState_D, "MAHARASHTRA")
+        frm.txtLOC_LST.Text = "LST-" & strId
+        frm.txtLOC_CST.Text = "CST-" & strId
+        frm.txtLOC_DLN1.Text = "DL-" & strId
+        frm.txtInsuranceNo.Text = "POL-" & strId
+        frm.txtInsValue.Text = "500000"
+        frm.DtpInsDate.Value = New Date(2026, 4, 1)
+        frm.DtpInsDate.Checked = True
+        frm.DtpValidUptoDate.Value = New Date(2027, 3, 31)
+        frm.DtpValidUptoDate.Checked = True
+        frm.DtpLOC_START_DT.Checked = True
+        Ui.Answer("Yes")
+    End Sub
+
+    <Fact>
+    Public Sub LocationMasterAddsFindsAndEditsLocations()
+        Dim frm As FrmLocation = OpenLocation()
+        FillLocation(frm, "PUN1", "PUNE DEPOT", "PUNE")
+        frm.dgSlab.Rows.Add(Nothing, "1", "100000", "1.5")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        FillLocation(frm, "NSK1", "NASHIK DEPOT", "NASHIK")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.True(Ui.Messages.Contains("Location PUN1 saved."), String.Join(" | ", Ui.Messages))
+        Dim dt As DataTable = Q("SELECT LOC_NAME, LOC_TYPE_ID, LOC_STATE, LOC_CITY, LOC_LST, LOC_DLN1, INSURANCE_NO, INS_DATE, VALID_UPTO, LOC_ACC_ID FROM SndHoLocation WHERE LOC_ID = 'PUN1'")
+        Assert.Equal("PUNE DEPOT", dt.Rows(0)("LOC_NAME"))
+        Assert.Equal("D", dt.Rows(0)("LOC_TYPE_ID"))
+        Assert.Equal("MH", dt.Rows(0)("LOC_STATE"))
+        Assert.Equal("DL-PUN1", dt.Rows(0)("LOC_DLN1"))
+        Assert.Equal(New Date(2027, 3, 31), dt.Rows(0)("VALID_UPTO"))
+        Assert.Equal(1, Q("SELECT COM_ID FROM SndHoLocCompany WHERE LOC_ID = 'PUN1' AND COM_ID = 'C01'").Rows.Count)
+        Assert.Equal("Godown 7, MIDC", Q("SELECT ADD1 FROM SndHoLocAddress WHERE ACC_ID = 'LPUN1' AND ACC_ADDR_ID = 'D'").Rows(0)(0))
+        Assert.Equal(1.5, CDbl(Q("SELECT COMMISSION_PC FROM SndHoLocCommission WHERE LOC_ID = 'PUN1'").Rows(0)(0)))
+        Assert.Equal(2, Q("SELECT * FROM SndHoLocation WHERE LOC_ID IN ('PUN1', 'NSK1')").Rows.Count)
+
+        ' Find by name, open it, change the city.
+        frm.txtLoc_Name.Text = "PUNE"
+        frm.cmdFind.PerformClick()
+        Assert.Equal("PUN1", frm.dglist.Rows(0).Cells("txtLocId").Value)
+        frm.dglist.CurrentCell = frm.dglist.Rows(0).Cells("txtLocName")
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dglist, New Object() {EventArgs.Empty})
+        Assert.Equal("PUNE DEPOT", frm.txtLoc_Name.Text)
+        Assert.Equal("Godown 7, MIDC", frm.txtLOC_ADD1_D.Text)
+        Assert.Equal("MR JOSHI", frm.txtBusinessContactPerson.Text)
+        Assert.Equal("DEPOT", frm.cmbLocationType.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtLOC_CITY.Text = "PIMPRI"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Assert.Equal("PIMPRI", Q("SELECT LOC_CITY FROM SndHoLocation WHERE LOC_ID = 'PUN1'").Rows(0)(0))
+        Assert.Equal("PUNE DEPOT", Q("SELECT LOC_NAME FROM SndHoLocation WHERE LOC_ID = 'PUN1'").Rows(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LocationWithoutANameOrAFourCharacterIdOrWithAUsedIdIsNotSaved()
+        Dim frm As FrmLocation = OpenLocation()
+        FillLocation(frm, "PUN1", "", "PUNE")
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Enter Location Name.", Ui.Messages)
+        frm.txtLoc_Name.Text = "PUNE DEPOT"
+        frm.txtLoc_ID.Text = "PUN"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("The Location ID should be of 4 characters", Ui.Messages)
+        frm.txtLoc_ID.Text = "HDOF"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Location Code HDOF already exists.", Ui.Messages)
+        Assert.Equal("HEAD OFFICE", Q("SELECT LOC_NAME FROM SndHoLocation WHERE LOC_ID = 'HDOF'").Rows(0)(0))
+        Assert.Equal(1, Q("SELECT * FROM SndHoLocation").Rows.Count)
+        frm.Close()
+    End Sub
+
+#End Region
+
 End Class
