@@ -294,4 +294,83 @@ Public Class Masters2Tests
 
 #End Region
 
+#Region "Road permit"
+
+    Private Function OpenRoadPermit() As frmRoadPermit
+        Ui.Login()
+        Dim frm As New frmRoadPermit
+        frm.strMnuItem = "mnuRoadPermit"
+        frm.Text = "Road Permit Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Sub AddRoadPermit(ByVal frm As frmRoadPermit, ByVal strPermitNo As String, ByVal strState As String)
+        frm.CmdAdd.PerformClick()
+        frm.txtPermitNo.Text = strPermitNo
+        If strState <> "" Then Ui.Pick(frm.cmbState, strState)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub RoadPermitMasterAddsFindsEditsAndDeletesPermits()
+        BusServices.Db.Execute("INSERT INTO SndHoState (STATE_ID, STATE_NAME, COM_ID) VALUES ('KA', 'KARNATAKA', 'C01')")
+        Dim frm As frmRoadPermit = OpenRoadPermit()
+        AddRoadPermit(frm, "RP-1001", "MAHARASHTRA")
+        AddRoadPermit(frm, "RP-1002", "KARNATAKA")
+        AddRoadPermit(frm, "KA-77", "KARNATAKA")
+        Dim dt As DataTable = Q("SELECT PermitNumber, STATE_ID, IS_ACTIVE, LOC_ID FROM SndRoadPermit ORDER BY PermitNumber")
+        Assert.Equal(3, dt.Rows.Count)
+        Assert.Equal("KA-77", dt.Rows(0)("PermitNumber"))
+        Assert.Equal("KA", dt.Rows(0)("STATE_ID"))
+        Assert.Equal("HDOF", dt.Rows(1)("LOC_ID"))
+        Assert.Equal("MH", dt.Rows(1)("STATE_ID"))
+
+        ' Find the RP permits, open the second, make it inactive for Maharashtra.
+        frm.txtPermitNo.Text = "RP"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(3, frm.flxList.Rows)
+        Assert.Equal("RP-1002", frm.flxList.TextMatrix(2, 2))
+        DblClick(frm.flxList, 2, 2)
+        Assert.Equal("KARNATAKA", frm.cmbState.Text)
+        frm.CmdEdit.PerformClick()
+        Ui.Pick(frm.cmbState, "MAHARASHTRA")
+        frm.chkActive.Checked = False
+        frm.CmdSave.PerformClick()
+        dt = Q("SELECT STATE_ID, IS_ACTIVE FROM SndRoadPermit WHERE PermitNumber = 'RP-1002'")
+        Assert.Equal("MH", dt.Rows(0)("STATE_ID"))
+        Assert.Equal("N", dt.Rows(0)("IS_ACTIVE"))
+
+        ' Find by state, delete the first.
+        Ui.Pick(frm.cmbState, "KARNATAKA")
+        frm.CmdFind.PerformClick()
+        Assert.Equal(2, frm.flxList.Rows)
+        DblClick(frm.flxList, 1, 2)
+        frm.CmdDelete.PerformClick()
+        Assert.Equal(0, Q("SELECT * FROM SndRoadPermit WHERE PermitNumber = 'KA-77'").Rows.Count)
+        Assert.Equal(2, Q("SELECT * FROM SndRoadPermit").Rows.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RoadPermitWithoutANumberOrStateOrTwiceIsNotSaved()
+        Dim frm As frmRoadPermit = OpenRoadPermit()
+        AddRoadPermit(frm, "", "MAHARASHTRA")
+        Assert.Contains("Please enter the Permit Number", Ui.Messages)
+        frm.CmdCancel.PerformClick()
+        AddRoadPermit(frm, "RP-1", "")
+        Assert.Contains("Please select State", Ui.Messages)
+        frm.CmdCancel.PerformClick()
+        Assert.Equal(0, Q("SELECT * FROM SndRoadPermit").Rows.Count)
+        AddRoadPermit(frm, "RP-1", "MAHARASHTRA")
+        AddRoadPermit(frm, "RP-1", "MAHARASHTRA")
+        Assert.Contains("Road Permit RP-1 already exists", Ui.Messages)
+        Assert.Equal(1, Q("SELECT * FROM SndRoadPermit").Rows.Count)
+        frm.Close()
+    End Sub
+
+#End Region
+
 End Class

@@ -61,3 +61,7 @@ INSERT INTO SndHoLocCompany VALUES ('HDOF', 'C01', 'Y');
 INSERT INTO SndHoLocAddress (ACC_ID, LOC_ID, ACC_ADDR_ID, PERSON, ADD1, CITY, PIN, STATE_ID) VALUES
   ('LHDOF', 'HDOF', 'B', 'ADMIN', '12 Market Road', 'PUNE', '411001', 'MH'),
   ('LHDOF', 'HDOF', 'D', 'ADMIN', '12 Market Road', 'PUNE', '411001', 'MH');
+
+-- Road permits of a location, each for a state; the order process lists PermitNumber.
+CREATE TABLE SndRoadPermit (PERMIT_ID INTEGER PRIMARY KEY AUTOINCREMENT, COM_ID TEXT, LOC_ID TEXT, PermitNumber TEXT,
+  STATE_ID TEXT, IS_ACTIVE TEXT DEFAULT 'Y', USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
