@@ -4,7 +4,7 @@ Partial Public Class bsProductCST
     ''' <summary>Tables State (STATE_NAME, STATE_SHORT, STATE_ID) and LOB (LOB_NAME, LOB_ID).</summary>
     Public Function FillState() As DataSet
         Try
-            Dim dsData As DataSet = Db.GetDataSet("State", "SELECT STATE_NAME, STATE_ID AS STATE_SHORT, STATE_ID FROM SndHoState ORDER BY STATE_NAME")
+            Dim dsData As DataSet = Db.GetDataSet("State", "SELECT STATE_NAME, IFNULL(STATE_SHORT, STATE_ID) AS STATE_SHORT, STATE_ID FROM SndHoState ORDER BY STATE_NAME")
             Db.Fill(dsData, "LOB", "SELECT LOB_NAME, LOB_ID FROM SndHoLob ORDER BY LOB_NAME")
             Return dsData
         Catch ex As Exception

@@ -4,8 +4,6 @@
 -- Accounts (shared: customers ACC_TYPE 'D', suppliers 'C', ledgers 'G', banks 'B'); only if no
 -- earlier file made it. The doctor master lists a location's customers from it; the bank book
 -- master lists the ledger accounts.
-CREATE TABLE IF NOT EXISTS SndAccounts (ACC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOC_ID TEXT, ACC_CODE TEXT, ACC_NAME TEXT,
-  ACC_TYPE TEXT DEFAULT 'D', ACTIVE TEXT DEFAULT 'Y');
 
 -- Doctors / institutions of a location (STATUS Y active, N deleted), with one customer (CUST_ID)
 -- or, with gstrMultipleCustomersInDoctorMstr TRUE, several (SndInstitutionCustomer).

@@ -4,8 +4,6 @@
 -- renumbered by the clearance and cheque number forms). Tables that other areas share (accounts,
 -- bank books, documents, pay-in slip lines) are created only if missing: the columns below are
 -- those the cheque services read and write.
-CREATE TABLE IF NOT EXISTS SndCashBank (BANKCODE TEXT, COM_ID TEXT, LOC_ID TEXT, ACC_ID TEXT, BANKNAME TEXT,
-  BANK_ACC TEXT, CASHBANK TEXT);
 CREATE TABLE IF NOT EXISTS SndDocument (DOC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, DOC_TYPE TEXT,
   DOC_SUB_TYPE TEXT, DOC_NO INTEGER, USER_DOC_NO TEXT, DOC_DATE DATETIME, ACC_ID TEXT, DOC_AMT REAL, DUE_DATE DATETIME,
   ORDER_NO TEXT, ORDER_DATE DATETIME, ORDER_REF_NO TEXT, ORDER_REF_DATE DATETIME, BANK_ID TEXT, REMARKS TEXT,
