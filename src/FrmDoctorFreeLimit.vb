@@ -65,14 +65,14 @@ Public Class FrmDoctorFreeLimit
             ' Users at any other location see only their own. For example, gStrLocCode "X1" gives
             ' the filter LOC_ID ='X1'. HDOF users see every location except HDOF itself.
             If gStrLocCode <> "HDOF" Then
-                dsGetLocation.Tables("Mytable").DefaultView.RowFilter = "LOC_ID ='" & gStrLocCode & "'"
+                dsGetLocation.Tables("LOCATION").DefaultView.RowFilter = "LOC_ID ='" & gStrLocCode & "'"
             Else
-                dsGetLocation.Tables("Mytable").DefaultView.RowFilter = "LOC_ID<>'HDOF'"
+                dsGetLocation.Tables("LOCATION").DefaultView.RowFilter = "LOC_ID<>'HDOF'"
             End If
-            If dsGetLocation.Tables("Mytable").DefaultView.Count > 0 Then
+            If dsGetLocation.Tables("LOCATION").DefaultView.Count > 0 Then
                 ' ToTable copies only the rows that pass the filter, so the combo cannot show
                 ' filtered-out locations.
-                cmbLocation.DataSource = dsGetLocation.Tables("Mytable").DefaultView.ToTable
+                cmbLocation.DataSource = dsGetLocation.Tables("LOCATION").DefaultView.ToTable
                 cmbLocation.DisplayMember = "LOC_NAME"
                 cmbLocation.ValueMember = "LOC_ID"
             End If
