@@ -1,0 +1,276 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>MIS and field force: hierarchies, MIS attributes and employee tree, customers, targets, performance, doctor free limits, employees.</summary>
+<Collection("UI")>
+Public Class MisTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Q(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataTable
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0)
+    End Function
+
+    Private Shared Sub DblClick(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
+        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
+        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
+        If intRow > 0 Then flx.Row = intRow
+        flx.Col = intCol
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
+        GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Products()
+        BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME) VALUES ('C01', 'L01', 'P1', 'AMX', 'AMOXY 500'), ('C01', 'L01', 'P2', 'PCM', 'PARACET 650')")
+    End Sub
+
+    Private Shared Function OpenMkth(ByVal strAttributeId As String, ByVal strCaption As String, ByVal strMnuItem As String) As frmMkthHierarchy
+        Dim frm As New frmMkthHierarchy
+        frm.gstrstrAttributeId = strAttributeId
+        frm.Text = strCaption
+        frm.strMnuItem = strMnuItem
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SalesHierarchyTerritoriesAreAddedFoundAndEdited()
+        Ui.Login()
+        Dim frm As frmMkthHierarchy = OpenMkth("D", "Sales Hierarchy", "mnuSalesHeirarchy")
+        Ui.Pick(frm.iCmbMKTH_ATTB_ID, "TERRITORY")
+        Assert.Equal("DM AREA", frm.LblMKTH_ANAL_PARENT.Text)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.iCmbMKTH_ANAL_PARENT, "PUNE DM")
+        frm.txtMKTH_ANAL_CODE.Text = "t003"
+        frm.txtMKTH_ANAL_NAME.Text = "NASHIK"
+        frm.ChkPool.Checked = True
+        frm.txtNoofFso.Text = "3"
+        frm.txtFreeValue.Text = "5000"
+        frm.txtFreeLimitPer.Text = "2.5"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dtb As DataTable = Q("SELECT * FROM SndHoMkthAnalysis WHERE MKTH_ANAL_CODE = 'T003'")
+        Assert.Equal(1, dtb.Rows.Count)
+        Assert.Equal("NASHIK", dtb.Rows(0)("MKTH_ANAL_NAME"))
+        Assert.Equal("D01", dtb.Rows(0)("MKTH_ANAL_PARENT"))
+        Assert.Equal("Y", dtb.Rows(0)("SMAN_POOL"))
+        Assert.Equal(5000.0, CDbl(dtb.Rows(0)("FREE_LIMIT")))
+        ' The list shows the three territories; the new one is edited.
+        Assert.Equal(4, frm.fgrMktAnalysis.Rows)
+        Dim intRow As Integer = 0
+        For i As Integer = 1 To 3
+            If frm.fgrMktAnalysis.TextMatrix(i, 1) = "T003" Then intRow = i
+        Next
+        Assert.Equal("PUNE DM", frm.fgrMktAnalysis.TextMatrix(intRow, 4))
+        DblClick(frm.fgrMktAnalysis, intRow, 2)
+        frm.CmdEdit.PerformClick()
+        frm.txtMKTH_ANAL_NAME.Text = "NASHIK ROAD"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal("NASHIK ROAD", Q("SELECT MKTH_ANAL_NAME FROM SndHoMkthAnalysis WHERE MKTH_ANAL_CODE = 'T003'").Rows(0)(0))
+        Assert.Equal("D01", Q("SELECT MKTH_ANAL_PARENT FROM SndHoMkthAnalysis WHERE MKTH_ANAL_CODE = 'T003'").Rows(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FieldHierarchyNeedsCodeAndHQAndRefusesADuplicateCode()
+        Ui.Login()
+        Dim frm As frmMkthHierarchy = OpenMkth("M", "Field Hierarchy", "mnuFieldHeirarchy")
+        Ui.Pick(frm.iCmbMKTH_ATTB_ID, "REGIONAL MANAGER")
+        frm.CmdAdd.PerformClick()
+        frm.txtMKTH_ANAL_NAME.Text = "WEST RSM"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Enter Code", Ui.Messages)
+        frm.txtMKTH_ANAL_CODE.Text = "R01"
+        frm.txtContactno.Text = "9822000000"
+        frm.txtEmail.Text = "rsm@caldemex.in"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal("9822000000", Q("SELECT PHONE_NO FROM SndHoMkthAnalysis WHERE MKTH_ANAL_CODE = 'R01'").Rows(0)(0))
+        ' A field officer needs an HQ.
+        Ui.Pick(frm.iCmbMKTH_ATTB_ID, "AREA MANAGER")
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.iCmbMKTH_ANAL_PARENT, "WEST RSM")
+        frm.txtMKTH_ANAL_CODE.Text = "A01"
+        frm.txtMKTH_ANAL_NAME.Text = "PUNE ABM"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.iCmbMKTH_ATTB_ID, "FIELD OFFICER")
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.iCmbMKTH_ANAL_PARENT, "PUNE ABM")
+        frm.txtMKTH_ANAL_CODE.Text = "F10"
+        frm.txtMKTH_ANAL_NAME.Text = "SUNIL JOSHI"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select HQ", Ui.Messages)
+        Assert.Equal(0, Q("SELECT * FROM SndHoMkthAnalysis WHERE MKTH_ANAL_CODE = 'F10'").Rows.Count)
+        Ui.Pick(frm.icmbHeadQuarters, "PUNE CITY")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dtb As DataTable = Q("SELECT HQ_ID, IS_ACTIVE FROM SndHoMkthAnalysis WHERE MKTH_ANAL_CODE = 'F10'")
+        Assert.Equal("T001", dtb.Rows(0)("HQ_ID"))
+        Assert.Equal("Y", dtb.Rows(0)("IS_ACTIVE"))
+        ' The same code again in the field hierarchy.
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.iCmbMKTH_ANAL_PARENT, "PUNE ABM")
+        frm.txtMKTH_ANAL_CODE.Text = "R01"
+        frm.txtMKTH_ANAL_NAME.Text = "DUPLICATE"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("This code exist for this Hierarchy", Ui.Messages)
+        Assert.Equal(0, Q("SELECT * FROM SndHoMkthAnalysis WHERE MKTH_ANAL_NAME = 'DUPLICATE'").Rows.Count)
+        frm.Close()
+    End Sub
+
+    Private Shared Function OpenTarget() As FrmTarget
+        Dim frm As New FrmTarget
+        frm.strMnuItem = "mnuSalesTarget"
+        frm.Text = "Sales Target"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SalesTargetsAreSavedAndShownAgain()
+        Ui.Login()
+        Products()
+        Dim frm As FrmTarget = OpenTarget()
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select Territory", Ui.Messages)
+        Ui.Pick(frm.icmbTerritoryCode, "T001")
+        Assert.Equal("PUNE CITY", frm.icmbTerritoryName.Text)
+        Ui.Pick(frm.icmbYear, "2026-2027")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, frm.dgList.Rows.Count)
+        Assert.Equal("AMOXY 500", frm.dgList.Rows(0).Cells("PROD_NAME").Value)
+        frm.CmdEdit.PerformClick()
+        frm.dgList.Rows(0).Cells("APR").Value = 100
+        frm.dgList.Rows(0).Cells("MAR").Value = 120
+        frm.dgList.Rows(1).Cells("MAY").Value = 40
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Target Saved Successfully", Ui.Messages)
+        Dim dtb As DataTable = Q("SELECT M1, M12 FROM SndSalesTarget WHERE TERRITORY_ID = 'T001' AND YEAR_ID = '2026' AND PROD_ID = 'P1'")
+        Assert.Equal(100.0, CDbl(dtb.Rows(0)("M1")))
+        Assert.Equal(120.0, CDbl(dtb.Rows(0)("M12")))
+        frm.Close()
+        frm = OpenTarget()
+        Ui.Pick(frm.icmbTerritoryName, "PUNE CITY")
+        Ui.Pick(frm.icmbYear, "2026-2027")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(40.0, CDbl(frm.dgList.Rows(1).Cells("MAY").Value))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MisTargetsAreSavedByTypeWithARate()
+        Ui.Login()
+        Products()
+        Dim frm As New FrmMISTarget
+        frm.strMnuItem = "mnuMIASalesTarget"
+        frm.Text = "MIS Sales Target"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.icmbTerritoryCode, "T002")
+        Ui.Pick(frm.icmbYear, "2026-2027")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select Type", Ui.Messages)
+        Ui.Pick(frm.icmbType, "SECONDARY")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        frm.CmdEdit.PerformClick()
+        frm.dgList.Rows(1).Cells("RATE").Value = 12.5
+        frm.dgList.Rows(1).Cells("JAN").Value = 200
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dtb As DataTable = Q("SELECT RATE, M10 FROM SndMISTarget WHERE TERRITORY_ID = 'T002' AND TYPE_ID = 'S' AND PROD_ID = 'P2'")
+        Assert.Equal(12.5, CDbl(dtb.Rows(0)("RATE")))
+        Assert.Equal(200.0, CDbl(dtb.Rows(0)("M10")))
+        Assert.Equal(0, Q("SELECT * FROM SndMISTarget WHERE TYPE_ID = 'P'").Rows.Count)
+        frm.Close()
+    End Sub
+
+    Private Shared Function OpenEmployee() As frmEmployee
+        Dim frm As New frmEmployee
+        frm.strMnuItem = "mnuEmployee"
+        frm.Text = "Employee Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Shared Sub AddEmployee(ByVal frm As frmEmployee, ByVal strCode As String, ByVal strName As String, ByVal strDesignation As String, ByVal strHQ As String)
+        frm.CmdAdd.PerformClick()
+        frm.txtCode.Text = strCode
+        frm.txtName.Text = strName
+        frm.cmbDesignation.Text = strDesignation
+        frm.cmbUserRole.SelectedIndex = 0
+        frm.cmbHQ.Text = strHQ
+        frm.dtpDOJ.Value = New Date(2024, 6, 1)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub EmployeesAreAddedFoundAndEdited()
+        Ui.Login()
+        Dim frm As frmEmployee = OpenEmployee()
+        AddEmployee(frm, "e01", "ASHOK RAO", "ZONAL MANAGER", "PUNE CITY")
+        AddEmployee(frm, "E02", "MEERA NAIK", "AREA MANAGER", "MUMBAI WEST")
+        Assert.Contains("Employee EMP0002 Saved Successfully", Ui.Messages)
+        Dim dtb As DataTable = Q("SELECT * FROM SndHoEmployee WHERE EMP_CODE = 'E01'")
+        Assert.Equal("ASHOK RAO", dtb.Rows(0)("EMP_NAME"))
+        Assert.Equal("E1", dtb.Rows(0)("DESIGNATION_ID"))
+        Assert.Equal("T001", dtb.Rows(0)("HQ_ID"))
+        ' A blank name and a code in use are refused.
+        frm.CmdAdd.PerformClick()
+        frm.txtCode.Text = "E03"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Enter Name", Ui.Messages)
+        frm.txtCode.Text = "E01"
+        frm.txtName.Text = "X"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("This code exist for another Employee", Ui.Messages)
+        Assert.Equal(2L, CLng(Q("SELECT COUNT(*) FROM SndHoEmployee").Rows(0)(0)))
+        ' Find and edit.
+        Ui.Answer("No")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.txtName.Enabled = True
+        frm.txtName.Text = "MEERA"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(1, frm.dgList.Rows.Count)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgList, New Object() {New DataGridViewCellEventArgs(1, 0)})
+        Assert.Equal("E02", frm.txtCode.Text)
+        Assert.Equal("MUMBAI WEST", frm.cmbHQ.Text)
+        frm.CmdEdit.PerformClick()
+        frm.txtPhone.Text = "9000000001"
+        frm.chkActive.Checked = False
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        dtb = Q("SELECT PHONE_NO, IS_ACTIVE FROM SndHoEmployee WHERE EMP_CODE = 'E02'")
+        Assert.Equal("9000000001", dtb.Rows(0)("PHONE_NO"))
+        Assert.Equal("N", dtb.Rows(0)("IS_ACTIVE"))
+        frm.Close()
+    End Sub
+
+End Class
