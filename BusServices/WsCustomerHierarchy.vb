@@ -9,7 +9,7 @@ Namespace WsCustomerHierarchy
         ''' <summary>Table Customer: every active customer with its territory of the month (ISEDIT 0).</summary>
         Public Function cmdView_Click(ByVal strCompId As String, ByVal strLobId As String, ByVal strYearId As String, ByVal strPeriodId As String, ByVal strFlag As String) As DataSet
             Try
-                Dim strPeriod As String = CStr(If(Db.Scalar("SELECT MAX(PERIOD_ID) FROM SndMISCustHierarchy WHERE COM_ID = ? AND LOB_ID = ? AND PERIOD_ID <= ?", strCompId, strLobId & "", strPeriodId & ""), ""))
+                Dim strPeriod As String = Convert.ToString(Db.Scalar("SELECT MAX(PERIOD_ID) FROM SndMISCustHierarchy WHERE COM_ID = ? AND LOB_ID = ? AND PERIOD_ID <= ?", strCompId, strLobId & "", strPeriodId & ""))
                 Return Db.GetDataSet("Customer", "SELECT c.LOC_ID, l.LOC_NAME, c.ACC_CODE, c.ACC_NAME, h.MKTH_ANAL_ID, t.MKTH_ANAL_NAME, 0 AS ISEDIT " &
                     "FROM SndAccounts c LEFT JOIN SndHoLocation l ON l.LOC_ID = c.LOC_ID " &
                     "LEFT JOIN SndMISCustHierarchy h ON h.ACC_CODE = c.ACC_CODE AND h.LOC_ID = c.LOC_ID AND h.COM_ID = ? AND h.LOB_ID = ? AND h.PERIOD_ID = ? " &

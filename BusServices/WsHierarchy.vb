@@ -52,7 +52,7 @@ Namespace WsHierarchy
                         "WHERE e.COM_ID = ? AND e.LOB_ID = ? AND IFNULL(e.IS_ACTIVE, 'Y') = 'Y' AND IFNULL(a.MKTH_ATTB_PARENT, '') = '' ORDER BY e.EMP_NAME", strYearId & "", strPeriodId & "", strCompId, strLobId & ""))
                 Else
                     Dim objLast As Object = Db.Scalar("SELECT MAX(PERIOD_ID) FROM SndMISEmpHierarchy WHERE COM_ID = ? AND LOB_ID = ? AND PERIOD_ID < ?", strCompId, strLobId & "", strPeriodId & "")
-                    dsTree = ToAttributes(Db.GetDataSet("T", CONST_EMP_SQL, strYearId & "", strPeriodId & "", "LASTMONTH", strCompId, strLobId & "", If(objLast, "").ToString))
+                    dsTree = ToAttributes(Db.GetDataSet("T", CONST_EMP_SQL, strYearId & "", strPeriodId & "", "LASTMONTH", strCompId, strLobId & "", Convert.ToString(objLast)))
                 End If
                 If dsTree.Tables("Attributes").Rows.Count = 0 Then dsTree = cmdView_Click(strCompId, strLobId, strYearId, strPeriodId, "ATTB")
                 Return dsTree

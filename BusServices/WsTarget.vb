@@ -73,7 +73,7 @@ Namespace WsTarget
 
         ''' <summary>The last region level (the territory level) named by gstrLastRegionAttribute.</summary>
         Friend Shared Function LastRegionAttribute(ByVal strCompId As String, ByVal strLobId As String) As String
-            Return CStr(If(Db.Scalar("SELECT PARAM_VALUE FROM SndIbisParameter WHERE COM_ID = ? AND LOB_ID = ? AND PARAM_ID = 'gstrLastRegionAttribute' LIMIT 1", strCompId, strLobId), ""))
+            Return Convert.ToString(Db.Scalar("SELECT PARAM_VALUE FROM SndIbisParameter WHERE COM_ID = ? AND LOB_ID = ? AND PARAM_ID = 'gstrLastRegionAttribute' LIMIT 1", strCompId, strLobId))
         End Function
 
     End Class

@@ -25,7 +25,7 @@ Partial Public Class bsMkthHeirarchy
     ''' </summary>
     Public Function OpenANALYSIS_NAME(ByVal strLobId As String, ByVal strAttbId As String, ByVal strParentAttbId As String, ByRef strParentATTB As String, ByVal strAttributeId As String) As DataSet
         Try
-            strParentATTB = CStr(If(Db.Scalar("SELECT MKTH_ATTB_NAME FROM SndHoMkthAttribute WHERE MKTH_ATTB_ID = ?", strParentAttbId & ""), ""))
+            strParentATTB = Convert.ToString(Db.Scalar("SELECT MKTH_ATTB_NAME FROM SndHoMkthAttribute WHERE MKTH_ATTB_ID = ?", strParentAttbId & ""))
             Return Db.GetDataSet("ANALYSIS", "SELECT MKTH_ANAL_NAME, MKTH_ANAL_ID, MKTH_ANAL_CODE FROM SndHoMkthAnalysis WHERE LOB_ID = ? AND MKTH_ATTB_ID = ? ORDER BY MKTH_ANAL_NAME", strLobId, strParentAttbId & "")
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
@@ -67,7 +67,7 @@ Partial Public Class bsMkthHeirarchy
         Try
             Dim intNext As Integer = CInt(Db.Scalar("SELECT IFNULL(MAX(CAST(SUBSTR(MKTH_ANAL_ID, 2) AS INTEGER)), 0) + 1 FROM SndHoMkthAnalysis WHERE MKTH_ANAL_ID LIKE ?", strAttributeId & "0%"))
             strAnalId = strAttributeId & intNext.ToString("00000")
-            Dim strCompId As String = CStr(If(Db.Scalar("SELECT COM_ID FROM SndHoMkthAttribute WHERE MKTH_ATTB_ID = ?", strAttbId), ""))
+            Dim strCompId As String = Convert.ToString(Db.Scalar("SELECT COM_ID FROM SndHoMkthAttribute WHERE MKTH_ATTB_ID = ?", strAttbId))
             Db.Execute("INSERT INTO SndHoMkthAnalysis (MKTH_ANAL_ID, MKTH_ANAL_CODE, MKTH_ANAL_NAME, MKTH_ANAL_SHORT, MKTH_ATTB_ID, MKTH_ANAL_PARENT, LOB_ID, COM_ID, " &
                 "SMAN_POOL, NO_OF_SMAN, IS_ACTIVE, PHONE_NO, EMAIL_ID, HQ_ID, FREE_LIMIT, FREE_LIMIT_PER, LOC_ID, USER_ID, LOG_DATE, SYSTEM_IP) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                 strAnalId, Trim(strCode), Trim(strName), Left(Trim(strName), 10), strAttbId, NullText(strParentId), strLobId, strCompId,

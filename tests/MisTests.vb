@@ -273,4 +273,208 @@ Public Class MisTests
         frm.Close()
     End Sub
 
+    Private Shared Function OpenHierarchy(ByVal strMnuItem As String, ByVal strType As String) As FrmHierarchy
+        Dim frm As New FrmHierarchy
+        frm.strMnuItem = strMnuItem
+        frm.strType = strType
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub MisAttributesShowAsATreeAndANewLevelNeedsAParent()
+        Ui.Login()
+        Dim frm As FrmHierarchy = OpenHierarchy("mnuMISAttributes", "ATTB")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("ZONAL MANAGER", frm.tvwAttributes.Nodes(0).Text)
+        Assert.Equal("MEDICAL REPRESENTATIVE", frm.tvwAttributes.Nodes(0).Nodes(0).Nodes(0).Text)
+        frm.txtAttbName.Text = "TRAINEE"
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Root Parent Attribute is already defined,Please select Parent Attribute", Ui.Messages)
+        Assert.Equal(0, Q("SELECT * FROM SndMISAttribute WHERE MKTH_ATTB_NAME = 'TRAINEE'").Rows.Count)
+        frm.txtAttbName.Text = "TRAINEE"
+        frm.cmbParent.SelectedValue = "E3"
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Attribute Saved Successfully", Ui.Messages)
+        Assert.Equal("E3", Q("SELECT MKTH_ATTB_PARENT FROM SndMISAttribute WHERE MKTH_ATTB_NAME = 'TRAINEE'").Rows(0)(0))
+        Assert.Equal("TRAINEE", frm.tvwAttributes.Nodes(0).Nodes(0).Nodes(0).Nodes(0).Text)
+        frm.Close()
+    End Sub
+
+    Private Shared Sub Employees()
+        BusServices.Db.Execute("INSERT INTO SndHoEmployee (EMP_ID, COM_ID, LOB_ID, EMP_CODE, EMP_NAME, DESIGNATION_ID, USER_ROLE, DOJ, HQ_ID, IS_ACTIVE) VALUES " &
+            "('EMP0001', 'C01', 'L01', 'E01', 'ASHOK RAO', 'E1', 'MGR', '2020-01-15', 'T001', 'Y'), ('EMP0002', 'C01', 'L01', 'E02', 'MEERA NAIK', 'E2', 'MGR', '2021-07-01', 'T002', 'Y')")
+    End Sub
+
+    ''' <summary>Right-clicks the node and picks Add; the dialog is filled and confirmed by a timer.</summary>
+    Private Shared Sub AddOnNode(ByVal frm As FrmHierarchy, ByVal tvNode As TreeNode, ByVal fill As Action(Of FrmMarketingHierarchy))
+        GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.tvwHierarchy, New Object() {New TreeNodeMouseClickEventArgs(tvNode, MouseButtons.Right, 1, 0, 0)})
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 Dim dlg As FrmMarketingHierarchy = Application.OpenForms.OfType(Of FrmMarketingHierarchy)().FirstOrDefault()
+                                 If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
+                                 tmr.Stop()
+                                 fill(dlg)
+                                 dlg.cmdOk.PerformClick()
+                                 If dlg.Visible Then dlg.Close()
+                             End Sub
+        tmr.Start()
+        frm.mnuAdd.PerformClick()
+        tmr.Stop()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub EmployeeHierarchyStartsFromTheEmployeesAndGrowsWithVacantPosts()
+        Ui.Login()
+        Employees()
+        Dim frm As FrmHierarchy = OpenHierarchy("mnuMISEmpHierarchy", "EMP")
+        frm.cmbYear.SelectedIndex = 0
+        Ui.Pump()
+        frm.cmbMonth.SelectedIndex = 0
+        Ui.Answer("Yes")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Hiearchy not defined for selected Period", String.Join("|", Ui.Messages))
+        Assert.Equal(1, frm.tvwHierarchy.Nodes.Count)
+        Assert.StartsWith("ASHOK RAO / E01 / 15/01/2020 / (ZONAL MANAGER) / PUNE CITY", frm.tvwHierarchy.Nodes(0).Text)
+        AddOnNode(frm, frm.tvwHierarchy.Nodes(0), Sub(dlg)
+                                                      dlg.txtNoofPersons.Text = "2"
+                                                      dlg.cmbReportingDesign.SelectedValue = "E2"
+                                                      dlg.cmbReportingUserRole.SelectedValue = "MGR"
+                                                  End Sub)
+        Assert.Equal(2, frm.tvwHierarchy.Nodes(0).Nodes.Count)
+        Assert.StartsWith("VACANT AREA MANAGER1", frm.tvwHierarchy.Nodes(0).Nodes(0).Text)
+        ' The first post goes to MEERA NAIK.
+        AddOnNode(frm, frm.tvwHierarchy.Nodes(0).Nodes(0), Sub(dlg)
+                                                               dlg.cmbEmployee.SelectedValue = "EMP0002"
+                                                               dlg.cmbHQ.SelectedValue = "T002"
+                                                           End Sub)
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Hierarchy Saved Successfully", Ui.Messages)
+        Dim dtb As DataTable = Q("SELECT MKTH_ANAL_ID, MKTH_ANAL_PARENT, MKTH_ATTB_ID, TERRITORY_ID, NO_OF_PERSON FROM SndMISEmpHierarchy WHERE PERIOD_ID = '202604' ORDER BY ROWID")
+        Assert.Equal(3, dtb.Rows.Count)
+        Assert.Equal("EMP0001", dtb.Rows(0)("MKTH_ANAL_ID")) : Assert.Equal(2L, CLng(dtb.Rows(0)("NO_OF_PERSON")))
+        Assert.Equal("EMP0002", dtb.Rows(1)("MKTH_ANAL_ID")) : Assert.Equal("EMP0001", dtb.Rows(1)("MKTH_ANAL_PARENT"))
+        Assert.Equal("E2", dtb.Rows(1)("MKTH_ATTB_ID")) : Assert.Equal("T002", dtb.Rows(1)("TERRITORY_ID"))
+        Assert.Equal("V2EMP0001", dtb.Rows(2)("MKTH_ANAL_ID"))
+        ' The next month starts from this one.
+        frm.cmbMonth.SelectedIndex = 1
+        Ui.Answer("No")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.lblInformation.Visible)
+        Assert.StartsWith("MEERA NAIK", frm.tvwHierarchy.Nodes(0).Nodes(0).Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MisCustomersGetATerritoryForTheMonth()
+        Ui.Login()
+        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('A1', 'C01', 'PNB1', 'C001', 'SHAH MEDICALS', 'D'), ('A2', 'C01', 'PNB1', 'C002', 'LIFE PHARMA', 'D')")
+        Dim frm As New FrmMISCustomerHierarchy
+        frm.strMnuItem = "mnuMISCustomer"
+        frm.Text = "MIS Customer Hierarchy"
+        frm.Show()
+        Ui.Pump()
+        frm.cmbYear.SelectedIndex = 0
+        frm.cmbMonth.SelectedIndex = 0
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, frm.dgList.Rows.Count)
+        Assert.Equal("LIFE PHARMA", frm.dgList.Rows(0).Cells("ACC_NAME").Value)
+        ' EDIT on the first row, then the territory in the drop-down over its cell.
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgList, New Object() {New DataGridViewCellEventArgs(frm.dgList.Columns("EDIT").Index, 0)})
+        frm.dgList.CurrentCell = frm.dgList.Rows(0).Cells("MKTH_ANAL_NAME")
+        Ui.Pump()
+        Assert.True(frm.cmbTerritory.Visible)
+        frm.cmbTerritory.SelectedValue = "T001"
+        Assert.Equal("PUNE CITY", frm.dgList.Rows(0).Cells("MKTH_ANAL_NAME").Value)
+        Ui.Answer("Yes")
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Dim dtb As DataTable = Q("SELECT ACC_CODE, MKTH_ANAL_ID FROM SndMISCustHierarchy WHERE PERIOD_ID = '202604'")
+        Assert.Equal(1, dtb.Rows.Count)
+        Assert.Equal("C002", dtb.Rows(0)("ACC_CODE"))
+        Assert.Equal("T001", dtb.Rows(0)("MKTH_ANAL_ID"))
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("PUNE CITY", frm.dgList.Rows(0).Cells("MKTH_ANAL_NAME").Value)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PerformanceOfTheHQEmployeesIsSavedForTheMonth()
+        Ui.Login()
+        Employees()
+        Dim frm As New FrmPerformance
+        frm.strMnuItem = "mnuDueDate"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbLOB, "PHARMA")
+        Ui.Pick(frm.cmbYear, "2026-2027")
+        Ui.Pick(frm.cmbMonth, "APR-2026")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select Zone Code!!!", Ui.Messages)
+        Ui.Pick(frm.cmbZoneCode, "Z01")
+        Assert.Equal("WEST ZONE", frm.cmbZoneName.Text)
+        Ui.Pick(frm.cmbHQCode, "T001")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgDetails.Rows.Count)
+        Assert.Equal("ASHOK RAO", frm.dgDetails.Rows(0).Cells("EMPLOYEE_NAME").Value)
+        Assert.Equal("WEST ZONE", frm.dgDetails.Rows(0).Cells("ZONE_NAME").Value)
+        frm.CmdEdit.PerformClick()
+        frm.dgDetails.Rows(0).Cells("NET_VALUE").Value = 45000
+        frm.dgDetails.Rows(0).Cells("TARGET_VALUE").Value = 50000
+        frm.dgDetails.Rows(0).Cells("ACH").Value = 90
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Performance Saved Successfully", Ui.Messages)
+        Dim dtb As DataTable = Q("SELECT NET_VALUE, TARGET_VALUE, ACH, HQ_CODE FROM SndPerformance WHERE EMPLOYEE_ID = 'EMP0001' AND PERIOD_ID = '202604'")
+        Assert.Equal(45000.0, CDbl(dtb.Rows(0)("NET_VALUE")))
+        Assert.Equal(50000.0, CDbl(dtb.Rows(0)("TARGET_VALUE")))
+        Assert.Equal("T001", dtb.Rows(0)("HQ_CODE"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DoctorFreeLimitsAreSavedPerTeamAndLocation()
+        Ui.Login()
+        BusServices.Db.Execute("INSERT INTO SndInstitution (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, STATUS) VALUES ('DR1', 'C01', 'PNB1', 'D001', 'DR. KULKARNI', 'Y'), ('DR2', 'C01', 'PNB1', 'D002', 'DR. MEHTA', 'Y')")
+        Dim frm As New FrmDoctorFreeLimit
+        frm.strMnuItem = "mnuDoctorFreeLimit"
+        frm.Text = "Doctor Free Value Limit Master"
+        frm.Show()
+        Ui.Pump()
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select Team", Ui.Messages)
+        frm.cmbTeam.SelectedValue = "L01"
+        Raise(frm.cmbTeam, "OnValidated")
+        Assert.Equal("PUNE DM", frm.cmbDM.Text)
+        frm.cmbLocation.SelectedValue = "PNB1"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, frm.dgvDetails.Rows.Count)
+        frm.CmdEdit.PerformClick()
+        frm.dgvDetails.Rows(1).Cells("FREE_LIMIT").Value = 2500
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Doctor Free Limit Saved Successfully", Ui.Messages)
+        Assert.Equal(2500.0, CDbl(Q("SELECT FREE_LIMIT FROM SndDoctorFreeLimit WHERE ACC_ID = 'DR2' AND LOB_ID = 'L01' AND LOC_ID = 'PNB1'").Rows(0)(0)))
+        frm.cmbTeam.SelectedValue = "L01"
+        frm.cmbLocation.SelectedValue = "PNB1"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2500.0, CDbl(frm.dgvDetails.Rows(1).Cells("FREE_LIMIT").Value))
+        frm.Close()
+    End Sub
+
 End Class
