@@ -1,10 +1,5 @@
--- Masters: states (short name and audit columns on 01_core's SndHoState), reasons, transporters,
--- suppliers and sales tax forms.
-ALTER TABLE SndHoState ADD COLUMN STATE_SHORT TEXT;
-ALTER TABLE SndHoState ADD COLUMN USER_ID TEXT;
-ALTER TABLE SndHoState ADD COLUMN LOG_DATE DATETIME;
-ALTER TABLE SndHoState ADD COLUMN SYSTEM_IP TEXT;
-UPDATE SndHoState SET STATE_SHORT = 'MH' WHERE STATE_ID = 'MH';
+-- Masters: reasons, transporters, suppliers and sales tax forms. The states master works on
+-- 01_core's SndHoState (short name and audit columns there).
 
 -- Reasons (SOURCE_ID A write off/back, B batch transfer, C credit note, D debit note, R RGA,
 -- S scheme type, M manufacturing types) and receivers (SOURCE_ID I).
@@ -16,8 +11,7 @@ CREATE TABLE SndTransporter (TRANSPORTER_ID TEXT PRIMARY KEY, TRANSPORTER_NAME T
   CITY TEXT, PIN TEXT, STATE_ID TEXT, TEL_NO TEXT, FAX_NO TEXT, EMAIL_ID TEXT, URL TEXT, GST_NO TEXT,
   COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
 
--- Accounts (shared: customers ACC_TYPE 'D', suppliers 'C', general ledger 'G'); the columns the
--- supplier master and the account lists it calls need.
+-- Suppliers are rows of the shared account master SndAccounts (01_core.sql) with ACC_TYPE 'C'.
 
 -- Tax bases (L local, O outside the state, X exempt) and the sales tax forms of each location.
 CREATE TABLE SndTaxBase (TAX_BASE TEXT PRIMARY KEY, TAX_BASE_DESC TEXT);

@@ -2,7 +2,7 @@
 -- billing/delivery addresses, its credit terms per team, bank accounts, field officers, legal
 -- partners, hierarchy and MT margins, and the small lists the form's combos offer.
 
--- The account master that orders, invoices and receipts read (ACC_TYPE: D customer, G ledger, C supplier).
+-- The account master itself, SndAccounts (ACC_TYPE: D customer, G ledger, C supplier), is in 01_core.sql.
 
 -- Business (B) and delivery (D) address of an account.
 CREATE TABLE SndAccAddress (ACC_ID TEXT, ACC_ADDR_ID TEXT, COM_ID TEXT, PERSON TEXT, ADD1 TEXT, ADD2 TEXT, CITY TEXT,
@@ -45,7 +45,7 @@ INSERT INTO SndHoCustSTaxType VALUES ('1', 'VAT'), ('2', 'CST');
 INSERT INTO SndHoCity VALUES ('PUN', 'PUNE', 'MH'), ('MUM', 'MUMBAI', 'MH');
 INSERT OR IGNORE INTO SndHoState (STATE_ID, STATE_NAME, COM_ID, ZONE, STATE_SHORT) VALUES ('GJ', 'GUJARAT', 'C01', 'WEST', 'GJ');
 INSERT OR IGNORE INTO SndTransporter (TRANSPORTER_ID, TRANSPORTER_NAME, COM_ID, LOC_ID, CITY, STATE_ID)
-  VALUES ('TR01', 'SAFE EXPRESS', 'C01', 'HDOF', 'PUNE', 'MH'), ('TR02', 'VRL LOGISTICS', 'C01', 'HDOF', 'MUMBAI', 'MH');
+  VALUES ('TR0001', 'SAFE EXPRESS', 'C01', 'HDOF', 'PUNE', 'MH'), ('TR0002', 'VRL LOGISTICS', 'C01', 'HDOF', 'MUMBAI', 'MH');
 -- Territories (attribute TER, the last region attribute) and field officers under them (FSO).
 INSERT OR IGNORE INTO SndHoMkthAnalysis (MKTH_ANAL_ID, MKTH_ANAL_CODE, MKTH_ANAL_NAME, MKTH_ATTB_ID, MKTH_ANAL_PARENT, LOB_ID, COM_ID) VALUES
   ('T001', 'T001', 'PUNE CITY', 'TER', '', 'L01', 'C01'), ('T002', 'T002', 'MUMBAI WEST', 'TER', '', 'L01', 'C01'),

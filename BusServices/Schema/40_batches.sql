@@ -1,9 +1,9 @@
 -- Batches, batch rates, rate types, batch holds, stock opening balances (issue 8).
--- Shared masters (product, manufacturer accounts, reasons) are created only if another area's
--- file has not created them; the lead reconciles their columns.
+-- The product master is created only if another area's file has not created it; manufacturer
+-- accounts go in 01_core's SndAccounts, reasons in 10_masters' SndHoReason.
 CREATE TABLE IF NOT EXISTS SndHoProduct (COM_ID TEXT, LOB_ID TEXT, PROD_ID TEXT PRIMARY KEY, PROD_CODE TEXT,
   PROD_NAME TEXT, PACK TEXT, BATCH_ITEM TEXT DEFAULT 'Y', PROD_EXP_MONTH INTEGER, MFG_ID TEXT, ACTIVE TEXT DEFAULT 'Y');
-CREATE TABLE IF NOT EXISTS SndHoReason (REASON_ID TEXT PRIMARY KEY, REASON_NAME TEXT, SOURCE_ID TEXT, UPDATE_STOCK TEXT);
+-- SndHoReason (the manufacturing types below, SOURCE_ID 'M') is defined in 10_masters.sql.
 CREATE TABLE SndHoRateType (COM_ID TEXT, LOB_ID TEXT, ATTB_ID INTEGER, ATTB_NAME TEXT);
 CREATE TABLE SndBatch (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, BATCH_HOLD TEXT DEFAULT 'N',
   TAX_PAID TEXT, MFG_DATE DATETIME, EXP_DATE DATETIME, MFG_NAME TEXT, MFG_TYPE TEXT, ISUCP TEXT DEFAULT 'N',
