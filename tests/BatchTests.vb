@@ -69,8 +69,10 @@ Public Class BatchTests
         Assert.Equal("HDOF", dr("LOC_ID"))
         Assert.Equal("P0001", dr("PROD_ID"))
         Assert.Equal(New Date(2028, 12, 31), CDate(dr("EXP_DATE")))
-        Dim drRate As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102'")(0)
-        Assert.Equal("MH", drRate("STATE_ID"))     ' UCP (one price a state) is on by default
+        ' UCP (one price a state) is on by default and every state starts ticked: a rate row a state, none for ALL.
+        Assert.Equal(Rows("SELECT * FROM SndHoState").Count, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102'").Count)
+        Assert.Empty(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102' AND STATE_ID = 'ALL'"))
+        Dim drRate As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102' AND STATE_ID = 'MH'")(0)
         Assert.Equal(60.0, CDbl(drRate("MRP")))
         Assert.Equal(42.0, CDbl(drRate("RATE2")))
         ' The grid lists what was saved.
@@ -113,16 +115,22 @@ Public Class BatchTests
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
         frm.txtOldBatchNo.Text = "B101"
         frm.cmdView.PerformClick()
-        Assert.Equal(1, frm.dgRate.Rows.Count)
-        Assert.Equal("MAHARASHTRA", frm.dgRate.Rows(0).Cells("STATE_NAME").Value)
+        ' One row a state that B101 has a rate for; MAHARASHTRA's is edited.
+        Assert.Equal(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101'").Count, frm.dgRate.Rows.Count)
+        Dim intMh As Integer = -1
+        For i As Integer = 0 To frm.dgRate.Rows.Count - 1
+            If CStr(frm.dgRate.Rows(i).Cells("STATE_NAME").Value) = "MAHARASHTRA" Then intMh = i
+        Next
+        Assert.True(intMh >= 0)
         frm.CmdEdit.PerformClick()
-        frm.dgRate.Rows(0).Cells("MRP").Value = "55"
+        frm.dgRate.Rows(intMh).Cells("MRP").Value = "55"
         frm.txtBatchNo.Text = "B201"
         frm.dtpMfgDate.Value = New Date(2026, 2, 1)
         frm.dtpExpDate.Value = New Date(2028, 1, 1)
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'")(0)
+        Dim intSaved As Integer = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'").Count
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201' AND STATE_ID = 'MH'")(0)
         Assert.Equal(55.0, CDbl(dr("MRP")))
         Assert.Equal(40.0, CDbl(dr("NRP")))
         Assert.Equal(New Date(2028, 1, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE BATCH_ID = 'B201'")(0)(0)))
@@ -134,7 +142,8 @@ Public Class BatchTests
         Ui.Pump()
         Assert.Contains(Ui.Messages, Function(m) m.Contains("already exists"))
         Assert.Contains("Please Enter Batch", Ui.Messages)
-        Assert.Equal(1, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'").Count)
+        Assert.Equal(intSaved, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'").Count)
+        Assert.Equal(1, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201' AND STATE_ID = 'MH'").Count)
         frm.Close()
     End Sub
 
@@ -166,15 +175,17 @@ Public Class BatchTests
         frm.txttrf.Text = "35"
         frm.txtrate.Text = "45"
         frm.txtrate1.Text = "35"
-        frm.lstState.Items(0).Checked = True
+        For Each itm As ListViewItem In frm.lstState.Items
+            If itm.Text = "MAHARASHTRA" Then itm.Checked = True
+        Next
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Assert.Contains(Ui.Messages, Function(m) m.Contains("Updated Sucessfully"))
-        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101'")(0)
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101' AND STATE_ID = 'MH'")(0)
         Assert.Equal(70.0, CDbl(dr("MRP")))
         Assert.Equal(45.0, CDbl(dr("NRP")))
-        Assert.Equal(60.0, CDbl(Rows("SELECT MRP FROM SndBatchRate WHERE BATCH_ID = 'B102'")(0)(0)))
+        Assert.Equal(60.0, CDbl(Rows("SELECT MRP FROM SndBatchRate WHERE BATCH_ID = 'B102' AND STATE_ID = 'MH'")(0)(0)))
         frm.Close()
     End Sub
 

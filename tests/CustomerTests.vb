@@ -5,8 +5,16 @@ Imports CALDEMEX
 <Collection("UI")>
 Public Class CustomerTests
 
+    ''' <summary>The accounts that a new database holds (other areas' seed rows), which are not the test's.</summary>
+    Private ReadOnly mstrSeedIds As String
+
     Public Sub New()
         Ui.NewDatabase()
+        Dim lstIds As New List(Of String) From {"''"}
+        For Each dtr As DataRow In BusServices.Db.GetDataSet("A", "SELECT ACC_ID FROM SndAccounts").Tables(0).Rows
+            lstIds.Add("'" & CStr(dtr(0)) & "'")
+        Next
+        mstrSeedIds = String.Join(", ", lstIds)
     End Sub
 
     ''' <summary>Opens the form as FrmMDI's mnuCustomer handler does.</summary>
@@ -60,8 +68,9 @@ Public Class CustomerTests
         Ui.Pump()
     End Sub
 
+    ''' <summary>The accounts the test has made (strWhere narrows them).</summary>
     Private Function Accounts(Optional ByVal strWhere As String = "1 = 1") As DataTable
-        Return BusServices.Db.GetDataSet("A", "SELECT * FROM SndAccounts WHERE " & strWhere & " ORDER BY ACC_CODE").Tables(0)
+        Return BusServices.Db.GetDataSet("A", "SELECT * FROM SndAccounts WHERE (" & strWhere & ") AND ACC_ID NOT IN (" & mstrSeedIds & ") ORDER BY ACC_CODE").Tables(0)
     End Function
 
     Private Sub DoubleClickRow(ByVal frm As FrmCustomer, ByVal intRow As Integer)
@@ -73,6 +82,10 @@ Public Class CustomerTests
     <Fact>
     Public Sub AddFindViewAndEditCustomers()
         Dim frm As FrmCustomer = Open()
+        ' An account's code is its location's and the next number after the accounts the location has.
+        Dim intAtLoc As Integer = CInt(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndAccounts WHERE LOC_ID = 'HDOF'"))
+        Dim strId1 As String = "HDOF" & Format(intAtLoc + 1, "00000")
+        Dim strId2 As String = "HDOF" & Format(intAtLoc + 2, "00000")
         Fill(frm, "CUST01", "SHREE MEDICALS", "STOCKIST", "MAHARASHTRA", "Local")
         frm.tabCustomerDet.SelectedTab = frm.tpLegal
         Ui.Pump()
@@ -86,22 +99,22 @@ Public Class CustomerTests
         Dim dt As DataTable = Accounts()
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal("SHREE MEDICALS", dt.Rows(0)("ACC_NAME"))
-        Assert.Equal("HDOF00001", dt.Rows(0)("ACC_ID"))
+        Assert.Equal(strId1, dt.Rows(0)("ACC_ID"))
         Assert.Equal("D", dt.Rows(0)("ACC_TYPE"))
         Assert.Equal("L", dt.Rows(0)("TAX_BASE"))
         Assert.Equal(1L, dt.Rows(0)("CUST_TYPE_ID"))
         Assert.Equal("O", dt.Rows(1)("TAX_BASE"))
         Assert.Equal(2L, dt.Rows(1)("CUST_TYPE_ID"))
-        Dim dtLimit As DataTable = BusServices.Db.GetDataSet("L", "SELECT * FROM SndCustLimit WHERE ACC_ID = 'HDOF00001'").Tables(0)
+        Dim dtLimit As DataTable = BusServices.Db.GetDataSet("L", "SELECT * FROM SndCustLimit WHERE ACC_ID = ?", strId1).Tables(0)
         Assert.Equal(50000.0, dtLimit.Rows(0)("CUST_CREDIT_LIMIT"))
         Assert.Equal("T001", dtLimit.Rows(0)("CUST_MKTH_ANAL_ID"))
-        Assert.Equal("TR01", dtLimit.Rows(0)("TRANSPORTER_ID"))
-        Dim dtAddr As DataTable = BusServices.Db.GetDataSet("B", "SELECT * FROM SndAccAddress WHERE ACC_ID = 'HDOF00002' ORDER BY ACC_ADDR_ID").Tables(0)
+        Assert.Equal("TR0001", dtLimit.Rows(0)("TRANSPORTER_ID"))
+        Dim dtAddr As DataTable = BusServices.Db.GetDataSet("B", "SELECT * FROM SndAccAddress WHERE ACC_ID = ? ORDER BY ACC_ADDR_ID", strId2).Tables(0)
         Assert.Equal(2, dtAddr.Rows.Count)
         Assert.Equal("GJ", dtAddr.Rows(0)("STATE_ID"))
         Assert.Equal("R", dtAddr.Rows(0)("GST_TYPE"))
-        Assert.Equal("HDFC BANK", BusServices.Db.Scalar("SELECT BANK_NAME FROM SndAccBankDetails WHERE ACC_ID = 'HDOF00001'"))
-        Assert.Equal("RAMESH SHAH", BusServices.Db.Scalar("SELECT PARTNER_NAME FROM SndCustPartner WHERE ACC_ID = 'HDOF00001'"))
+        Assert.Equal("HDFC BANK", BusServices.Db.Scalar("SELECT BANK_NAME FROM SndAccBankDetails WHERE ACC_ID = ?", strId1))
+        Assert.Equal("RAMESH SHAH", BusServices.Db.Scalar("SELECT PARTNER_NAME FROM SndCustPartner WHERE ACC_ID = ?", strId1))
 
         ' Find the customers whose code starts with CUST and open the first.
         Ui.Pick(frm.icmbloc_id, "HEAD OFFICE")
@@ -113,7 +126,7 @@ Public Class CustomerTests
         Assert.Equal("Outside", frm.flxCustomerList.get_TextMatrix(1, 4))
         Assert.Equal("SHREE MEDICALS", frm.flxCustomerList.get_TextMatrix(2, 2))
         DoubleClickRow(frm, 2)
-        Assert.Equal("HDOF00001", frm.txtacc_id.Text)
+        Assert.Equal(strId1, frm.txtacc_id.Text)
         Assert.Equal("14 LAXMI ROAD", frm.txtbadd1.Text)
         Assert.Equal("MAHARASHTRA", frm.icmbbstate_id.Text)
         Assert.Equal("50000", frm.txtcust_credit_limit.Text)
@@ -127,8 +140,8 @@ Public Class CustomerTests
         frm.txtacc_name.Text = "SHREE MEDICALS AND GENERAL"
         frm.txtcust_credit_limit.Text = "75000"
         Save(frm)
-        Assert.Equal("SHREE MEDICALS AND GENERAL", Accounts("ACC_ID = 'HDOF00001'").Rows(0)("ACC_NAME"))
-        Assert.Equal(75000.0, BusServices.Db.Scalar("SELECT CUST_CREDIT_LIMIT FROM SndCustLimit WHERE ACC_ID = 'HDOF00001'"))
+        Assert.Equal("SHREE MEDICALS AND GENERAL", Accounts("ACC_ID = '" & strId1 & "'").Rows(0)("ACC_NAME"))
+        Assert.Equal(75000.0, BusServices.Db.Scalar("SELECT CUST_CREDIT_LIMIT FROM SndCustLimit WHERE ACC_ID = ?", strId1))
         Assert.Equal(2, Accounts().Rows.Count)
         frm.Close()
     End Sub

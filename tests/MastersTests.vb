@@ -39,37 +39,38 @@ Public Class MastersTests
     <Fact>
     Public Sub StatesAreAddedFoundEditedAndDeleted()
         Ui.Login()
+        Dim intBefore As Integer = Rows("SELECT * FROM SndHoState").Count
         Dim frm As FrmState = OpenState()
         Ui.Answer("Yes")
-        For Each strName As String In New String() {"KARNATAKA", "GUJARAT"}
+        For Each strName As String In New String() {"KARNATAKA", "RAJASTHAN"}
             frm.CmdAdd.PerformClick()
             frm.txtName.Text = strName
             frm.txtShortName.Text = strName.Substring(0, 2)
             frm.CmdSave.PerformClick()
         Next
-        Assert.Equal(3, Rows("SELECT * FROM SndHoState").Count)
-        Dim dtr As DataRow = Rows("SELECT * FROM SndHoState WHERE STATE_NAME = 'GUJARAT'")(0)
-        Assert.Equal("GU", dtr("STATE_SHORT"))
+        Assert.Equal(intBefore + 2, Rows("SELECT * FROM SndHoState").Count)
+        Dim dtr As DataRow = Rows("SELECT * FROM SndHoState WHERE STATE_NAME = 'RAJASTHAN'")(0)
+        Assert.Equal("RA", dtr("STATE_SHORT"))
         Assert.Equal("C01", dtr("COM_ID"))
 
         ' Find by the start of the name, pick the row in the grid, edit it.
-        frm.txtName.Text = "GUJ"
+        frm.txtName.Text = "RAJ"
         frm.CmdFind.PerformClick()
         Assert.Equal(2, frm.flxList.Rows)
         Assert.Same(frm.sstabList, frm.tabState.SelectedTab)
         frm.flxList.Row = 1
         DoubleClick(frm.flxList)
-        Assert.Equal("GUJARAT", frm.txtName.Text)
+        Assert.Equal("RAJASTHAN", frm.txtName.Text)
         Dim strId As String = frm.txtCode.Text
         frm.CmdEdit.PerformClick()
-        frm.txtShortName.Text = "GJ"
+        frm.txtShortName.Text = "RJ"
         frm.CmdSave.PerformClick()
-        Assert.Equal("GJ", Rows("SELECT STATE_SHORT FROM SndHoState WHERE STATE_ID = ?", strId)(0)(0))
+        Assert.Equal("RJ", Rows("SELECT STATE_SHORT FROM SndHoState WHERE STATE_ID = ?", strId)(0)(0))
 
-        ' All three listed with a blank filter. Add and Edit switch Delete off until the form is
+        ' All the states listed with a blank filter. Add and Edit switch Delete off until the form is
         ' opened again (BrowseState leaves it alone): delete in a fresh form.
         frm.CmdFind.PerformClick()
-        Assert.Equal(4, frm.flxList.Rows)
+        Assert.Equal(intBefore + 2 + 1, frm.flxList.Rows)
         Assert.False(frm.CmdDelete.Enabled)
         frm.Close()
         frm = OpenState()
@@ -79,13 +80,14 @@ Public Class MastersTests
         DoubleClick(frm.flxList)
         frm.CmdDelete.PerformClick()
         Assert.Empty(Rows("SELECT * FROM SndHoState WHERE STATE_NAME = 'KARNATAKA'"))
-        Assert.Equal(2, Rows("SELECT * FROM SndHoState").Count)
+        Assert.Equal(intBefore + 1, Rows("SELECT * FROM SndHoState").Count)
         frm.Close()
     End Sub
 
     <Fact>
     Public Sub AStateNeedsANameAndAnUnusedOne()
         Ui.Login()
+        Dim intBefore As Integer = Rows("SELECT * FROM SndHoState").Count
         Dim frm As FrmState = OpenState()
         Ui.Answer("Yes")
         frm.CmdAdd.PerformClick()
@@ -95,7 +97,7 @@ Public Class MastersTests
         frm.txtName.Text = "MAHARASHTRA"
         frm.CmdSave.PerformClick()
         Assert.Contains("State name entered is already exists.", Ui.Messages)
-        Assert.Equal(1, Rows("SELECT * FROM SndHoState").Count)
+        Assert.Equal(intBefore, Rows("SELECT * FROM SndHoState").Count)
         frm.Close()
 
         ' The head office's state can't be deleted.
@@ -106,7 +108,7 @@ Public Class MastersTests
         DoubleClick(frm.flxList)
         frm.CmdDelete.PerformClick()
         Assert.Contains(Ui.Messages, Function(m) m.Contains("State MH is used by a location and cannot be deleted."))
-        Assert.Equal(1, Rows("SELECT * FROM SndHoState").Count)
+        Assert.Equal(intBefore, Rows("SELECT * FROM SndHoState").Count)
         frm.Close()
     End Sub
 
@@ -123,6 +125,7 @@ Public Class MastersTests
     <Fact>
     Public Sub ReasonsAreAddedFoundAndEdited()
         Ui.Login()
+        Dim intBefore As Integer = Rows("SELECT * FROM SndHoReason").Count
         Dim frm As FrmReasonMaster = OpenReasons("REASON", "mnuReasonMaster")
         Ui.Answer("Yes")
         frm.CmdAdd.PerformClick()
@@ -163,7 +166,7 @@ Public Class MastersTests
         frm.txtReasonName.Text = ""
         frm.CmdSave.PerformClick()
         Assert.Contains("Enter Reason Name ", Ui.Messages)
-        Assert.Equal(2, Rows("SELECT * FROM SndHoReason").Count)
+        Assert.Equal(intBefore + 2, Rows("SELECT * FROM SndHoReason").Count)
         frm.Close()
     End Sub
 
@@ -184,10 +187,13 @@ Public Class MastersTests
         Assert.Equal("CENTRAL STORES", frm.flxReason.get_TextMatrix(1, 2))
         frm.Close()
 
-        ' The reason master does not list receivers.
+        ' The reason master does not list receivers: only the other reasons.
         frm = OpenReasons("REASON", "mnuReasonMaster")
         frm.CmdFind.PerformClick()
-        Assert.Equal(1, frm.flxReason.Rows)
+        Assert.Equal(Rows("SELECT * FROM SndHoReason WHERE SOURCE_ID <> 'I'").Count + 1, frm.flxReason.Rows)
+        For intRow As Integer = 1 To frm.flxReason.Rows - 1
+            Assert.DoesNotContain(frm.flxReason.get_TextMatrix(intRow, 2), New String() {"CENTRAL STORES", "QUALITY LAB"})
+        Next
         frm.Close()
     End Sub
 
@@ -203,30 +209,33 @@ Public Class MastersTests
     <Fact>
     Public Sub TransportersAreAddedFoundAndEdited()
         Ui.Login()
+        ' The code is the next after the transporters already there (TR0001 in an empty table).
+        Dim intBefore As Integer = Rows("SELECT * FROM SndTransporter").Count
+        Dim strId As String = "TR" & Format(intBefore + 1, "0000")
         Dim frm As FrmTransporter = OpenTransporter()
         Ui.Answer("Yes")
         frm.CmdAdd.PerformClick()
         frm.txtTransporter_Name.Text = "BLUE DART"
         frm.txtPerson.Text = "R. Kulkarni"
-        frm.txtCity.Text = "PUNE"
+        frm.txtCity.Text = "NASHIK"
         Ui.Pick(frm.icmbState_ID, "MAHARASHTRA")
         frm.TxtGSTNO.Text = "27AAACB0446L1ZS"
         frm.CmdSave.PerformClick()
         frm.CmdAdd.PerformClick()
-        frm.txtTransporter_Name.Text = "SAFE EXPRESS"
+        frm.txtTransporter_Name.Text = "GATI EXPRESS"
         frm.txtCity.Text = "MUMBAI"
         Ui.Pick(frm.icmbState_ID, "MAHARASHTRA")
         frm.TxtGSTNO.Text = "27AAFCS1234K1Z1"
         frm.CmdSave.PerformClick()
-        Assert.Contains("Transporter saved with code TR0001", Ui.Messages)
-        Dim dtr As DataRow = Rows("SELECT * FROM SndTransporter WHERE TRANSPORTER_ID = 'TR0001'")(0)
+        Assert.Contains("Transporter saved with code " & strId, Ui.Messages)
+        Dim dtr As DataRow = Rows("SELECT * FROM SndTransporter WHERE TRANSPORTER_ID = ?", strId)(0)
         Assert.Equal("BLUE DART", dtr("TRANSPORTER_NAME"))
         Assert.Equal("MH", dtr("STATE_ID"))
         Assert.Equal("HDOF", dtr("LOC_ID"))
         Assert.Equal("27AAACB0446L1ZS", dtr("GST_NO"))
 
         ' Find by city, load the row with its details, edit it.
-        frm.txtCity.Text = "PUN"
+        frm.txtCity.Text = "NAS"
         frm.CmdFind.PerformClick()
         Assert.Equal(2, frm.flxTransporter.Rows)
         Assert.Equal("MAHARASHTRA", frm.flxTransporter.get_TextMatrix(1, 3))
@@ -237,11 +246,11 @@ Public Class MastersTests
         frm.CmdEdit.PerformClick()
         frm.txtPerson.Text = "S. Joshi"
         frm.CmdSave.PerformClick()
-        Assert.Equal("S. Joshi", Rows("SELECT PERSON FROM SndTransporter WHERE TRANSPORTER_ID = 'TR0001'")(0)(0))
+        Assert.Equal("S. Joshi", Rows("SELECT PERSON FROM SndTransporter WHERE TRANSPORTER_ID = ?", strId)(0)(0))
 
         ' A transporter needs its state and GST number; a name already there is refused.
         frm.CmdAdd.PerformClick()
-        frm.txtTransporter_Name.Text = "VRL LOGISTICS"
+        frm.txtTransporter_Name.Text = "TCI FREIGHT"
         frm.CmdSave.PerformClick()
         Assert.Contains("Select Transporter's State  ", Ui.Messages)
         Ui.Pick(frm.icmbState_ID, "MAHARASHTRA")
@@ -251,7 +260,7 @@ Public Class MastersTests
         frm.TxtGSTNO.Text = "27X"
         frm.CmdSave.PerformClick()
         Assert.Contains("ERROR: Transporter Blue Dart already exists.", Ui.Messages)
-        Assert.Equal(2, Rows("SELECT * FROM SndTransporter").Count)
+        Assert.Equal(intBefore + 2, Rows("SELECT * FROM SndTransporter").Count)
         frm.Close()
     End Sub
 
@@ -266,7 +275,7 @@ Public Class MastersTests
 
     <Fact>
     Public Sub SuppliersAreAddedFoundAndEdited()
-        BusServices.Db.Execute("INSERT INTO SndHoState (STATE_ID, STATE_NAME, STATE_SHORT) VALUES ('GJ', 'GUJARAT', 'GJ')")
+        BusServices.Db.Execute("INSERT OR IGNORE INTO SndHoState (STATE_ID, STATE_NAME, COM_ID, STATE_SHORT) VALUES ('GJ', 'GUJARAT', 'C01', 'GJ')")
         Ui.Login()
         Dim frm As frmSupplier = OpenSupplier()
         Ui.Answer("Yes")
@@ -319,6 +328,7 @@ Public Class MastersTests
     <Fact>
     Public Sub ASupplierNeedsAFreshNameAndItsGstNumber()
         Ui.Login()
+        Dim intBefore As Integer = Rows("SELECT * FROM SndAccounts").Count
         Dim frm As frmSupplier = OpenSupplier()
         Ui.Answer("Yes")
         frm.CmdAdd.PerformClick()
@@ -338,7 +348,7 @@ Public Class MastersTests
         frm.txtACC_SHORT.Text = "CIPLA"
         frm.CmdSave.PerformClick()
         Assert.Contains("Entered Supplier Short A/c Name already exists.", Ui.Messages)
-        Assert.Equal(1, Rows("SELECT * FROM SndAccounts").Count)
+        Assert.Equal(intBefore + 1, Rows("SELECT * FROM SndAccounts").Count)
         frm.Close()
     End Sub
 

@@ -55,10 +55,10 @@ Public Class ReportTests
 
     <Fact>
     Public Sub TheQueryBuilderListsTheLocationsOfTheCheckedStates()
-        Db.Execute("INSERT INTO SndHoState VALUES ('GJ', 'GUJARAT', 'C01', 'WEST'), ('KA', 'KARNATAKA', 'C01', 'SOUTH')")
+        Db.Execute("INSERT OR IGNORE INTO SndHoState (STATE_ID, STATE_NAME, COM_ID, ZONE) VALUES ('GJ', 'GUJARAT', 'C01', 'WEST'), ('KA', 'KARNATAKA', 'C01', 'SOUTH')")
         Db.Execute("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_CITY) VALUES ('AHMD', 'AHMEDABAD DEPOT', 'C01', 'GJ', 'AHMEDABAD'), ('BLR1', 'BANGALORE DEPOT', 'C01', 'KA', 'BANGALORE'), ('SRT1', 'SURAT DEPOT', 'C01', 'GJ', 'SURAT')")
         Dim ofrm As frmQueryParameter = OpenQuery("Location List")
-        Assert.Equal(3, ofrm.lstCriteria1.Items.Count)
+        Assert.Equal(CInt(Db.Scalar("SELECT COUNT(*) FROM SndHoState WHERE COM_ID = 'C01'")), ofrm.lstCriteria1.Items.Count)
         Check(ofrm.lstCriteria1, "GUJARAT", "MAHARASHTRA")
         ofrm.cmdOk.PerformClick()
         Ui.Pump()
