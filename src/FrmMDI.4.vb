@@ -901,4 +901,1058 @@ Partial Public Class FrmMDI
     Private Sub mnuWindow_Select(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuWindow.Select
 
     End Sub
+    ''' <summary>
+    ''' Pushes this branch's data to head office through two web-service proxies. The whole handler
+    ''' runs only when the global location code is not "HDOF", so at head office the click does
+    ''' nothing. The user must also answer Yes, and any other answer leaves everything untouched. An
+    ''' exception from either proxy or from reading the dataset lands in the Catch, which restores
+    ''' the cursor and shows the exception text.
+    ''' </summary>
+    Private Sub mnuExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExport.Click
+        Try
+
+
+            If gStrLocCode <> "HDOF" Then
+                ' The prompt is modal and blocks until answered, so no service call starts without
+                ' an explicit Yes.
+                If MsgBox("Export Data????", vbYesNo + vbQuestion) = vbYes Then
+                    Dim lngEndId As Long, strMsg As String
+                    Dim dtsExport As New System.Data.DataSet
+                    ' The wait cursor is set before the proxies are created, so it also covers the
+                    ' time spent building the proxies, not only the remote calls.
+                    Me.Cursor = Cursors.AppStarting
+                    ' The two proxies play opposite roles here. The export proxy builds the data
+                    ' at this branch, while the import proxy supplies the end id and then receives
+                    ' the finished dataset.
+                    Dim wsObj As New BusServices.WsExport.WsExport
+                    Dim wsImport As New BusServices.WsImport.WsImport
+                    ' The end id is asked for "HDOF", not for this location, and is handed to
+                    ' ExportData, so the export is bounded by head office's end id.
+                    lngEndId = wsImport.GetEndID("HDOF")
+                    ' The returned string doubles as the error channel: an empty string means
+                    ' success, and anything else is shown as a critical message while the dataset
+                    ' is not sent. dtsExport is read right after this call, so ExportData is
+                    ' relied on to fill it.
+                    strMsg = wsObj.ExportData(gStrCompCode, gStrLocCode, dtsExport, lngEndId)
+                    If strMsg <> "" Then
+                        Me.Cursor = Cursors.Default
+                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
+                    Else
+                        ' Only a dataset with at least one table goes on to
+                        ' ExecuteExportedQueries. Whatever text that call returns is shown as an
+                        ' information message, and is not checked for failure.
+                        If dtsExport.Tables.Count > 0 Then
+                            strMsg = wsImport.ExecuteExportedQueries(dtsExport)
+                            Me.Cursor = Cursors.Default
+                            MsgBox(strMsg, MsgBoxStyle.Information, "Message")
+                        End If
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            ' The cursor is reset here as well, because an exception can interrupt the normal path
+            ' while the wait cursor is still set.
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Pulls head-office data into this branch. It mirrors the export handler, with the same "HDOF"
+    ''' guard and Yes/No prompt, but the two proxies swap roles.
+    ''' </summary>
+    Private Sub mnuImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImport.Click
+        Try
+            If gStrLocCode <> "HDOF" Then
+                If MsgBox("Import HO Data????", vbYesNo + vbQuestion) = vbYes Then
+                    Dim lngEndId As Long, strMsg As String, strRes As String
+                    Dim wsObj As New BusServices.WsExport.WsExport
+                    Dim wsImport As New BusServices.WsImport.WsImport
+                    Dim dtsExport As New System.Data.DataSet
+                    Me.Cursor = Cursors.AppStarting
+                    ' Here the end id comes from the export proxy and is asked for this branch's
+                    ' own location code. The export path, by contrast, asks the import proxy for
+                    ' "HDOF".
+                    lngEndId = wsObj.GetEndID(gStrLocCode)
+                    ' The third argument is passed as an empty string. strMsg is not treated as an
+                    ' error on its own; the outcome is decided by what came back in dtsExport.
+                    strMsg = wsImport.ImportData(gStrCompCode, gStrLocCode, "", dtsExport, lngEndId)
+                    ' There are three outcomes. If the first table has rows, they go to
+                    ' ExecuteImportedQueries and its text is shown as information. If the first
+                    ' table is empty, strMsg is shown as critical only when it is non-empty. If
+                    ' there are no tables at all, strMsg is shown as critical even when it is
+                    ' empty. Only the first table's row count is tested.
+                    If dtsExport.Tables.Count > 0 Then
+                        If dtsExport.Tables(0).Rows.Count > 0 Then
+                            ' The rows are handed back to the export proxy, the same service that
+                            ' produced the end id, not to the import proxy that fetched them.
+                            strRes = wsObj.ExecuteImportedQueries(dtsExport)
+                            Me.Cursor = Cursors.Default
+                            MsgBox(strRes, MsgBoxStyle.Information, "Message")
+                        Else
+                            If strMsg <> "" Then
+                                Me.Cursor = Cursors.Default
+                                MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
+                            End If
+                        End If
+                    Else
+                        Me.Cursor = Cursors.Default
+                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
+                    End If
+                End If
+            End If
+        Catch ex As Exception
+            ' This also catches failures of any of the three remote calls, so a service error
+            ' surfaces as its exception message, not as strMsg.
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+        End Try
+    End Sub
+    Private Sub mnuPerformance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPerformance.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmPerformance As FrmPerformance
+        objFrmPerformance = New FrmPerformance
+        With objFrmPerformance
+            .MdiParent = Me
+            .strMnuItem = "mnuDueDate"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Logging out closes every MDI child, then compares the database version reported by
+    ''' FrmLogin.GetDBVersion with this application's product version. On a mismatch the user gets a
+    ''' message and no login dialog appears. Otherwise the login dialog is shown modally. The main
+    ''' window's load handler runs again only if a company was selected in that dialog; otherwise
+    ''' the window stays with all children closed.
+    ''' </summary>
+    Private Sub lblLogOut_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Dim ChildForm As Form
+        ' Form.MdiChildren returns an array, so closing forms while looping over it does not
+        ' disturb the loop.
+        For Each ChildForm In Me.MdiChildren
+            ChildForm.Close()
+        Next
+        Dim frmObj As New FrmLogin
+        ' This is an exact string comparison, so any difference at all blocks the login, whether
+        ' the database version is newer or older.
+        If frmObj.GetDBVersion() <> Application.ProductVersion.ToString Then
+            MsgBox("This Application is of an older version. Please contact H.O")
+            frmObj = Nothing
+        Else
+
+            ' ShowDialog blocks until the login form closes, so the company check that follows
+            ' sees the user's final choice.
+            frmObj.ShowDialog()
+            If Not frmObj.CmbCompany.SelectedItem Is Nothing Then
+                ' The Load handler is called directly, with this link click's sender and arguments
+                ' passed through.
+                FrmMDI_Load(sender, e)
+            End If
+        End If
+    End Sub
+    Private Sub TableLayoutPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+
+    End Sub
+    ''' <summary>
+    ''' This handler uses the form's default instance through its class name, a Visual Basic
+    ''' feature. Repeated clicks therefore return the same window, and no menu key, cursor change or
+    ''' disableMenus call is applied.
+    ''' </summary>
+    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
+        FrmReportsRights.MdiParent = Me
+        FrmReportsRights.Show()
+    End Sub
+    ''' <summary>
+    ''' FrmHierarchy serves two hierarchies, picked by strType: "ATTB" here and "EMP" in the
+    ''' employee hierarchy handler. Each passes its own menu key.
+    ''' </summary>
+    Private Sub mnuMISAttributes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISAttributes.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmHierarchy As FrmHierarchy
+        objFrmHierarchy = New FrmHierarchy
+        With objFrmHierarchy
+            .MdiParent = Me
+            .strMnuItem = "mnuMISAttributes"
+            .strType = "ATTB"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' The sales target form is opened without changing the cursor, but disableMenus still runs.
+    ''' </summary>
+    Private Sub mnuMIASalesTarget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMIASalesTarget.Click
+        Dim FrmObj As FrmMISTarget
+        FrmObj = New FrmMISTarget
+
+        With FrmObj
+            .MdiParent = Me
+            .strMnuItem = "mnuMIASalesTarget"
+            .Text = "MIS Sales Target"
+            .Show()
+        End With
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuMISEmpHierarchy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISEmpHierarchy.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmHierarchy As FrmHierarchy
+        objFrmHierarchy = New FrmHierarchy
+        With objFrmHierarchy
+            .MdiParent = Me
+            .strMnuItem = "mnuMISEmpHierarchy"
+            .strType = "EMP"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDoctorFreeLimit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDoctorFreeLimit.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmCust As FrmDoctorFreeLimit
+        objFrmCust = New FrmDoctorFreeLimit
+        With objFrmCust
+            .MdiParent = Me
+            .strMnuItem = "mnuDoctorFreeLimit"
+            .Text = "Doctor Free Value Limit Master"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The MIS customer hierarchy has its own form class, unlike the attribute and employee
+    ''' hierarchies, which share FrmHierarchy.
+    ''' </summary>
+    Private Sub mnuMISCustomer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISCustomer.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmHierarchy As FrmMISCustomerHierarchy
+        objFrmHierarchy = New FrmMISCustomerHierarchy
+        With objFrmHierarchy
+            .MdiParent = Me
+            .strMnuItem = "mnuMISCustomer"
+            .Text = "MIS Customer Hierarchy"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuEmployee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEmployee.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfEmp As frmEmployee
+        objfEmp = New frmEmployee
+        With objfEmp
+            .MdiParent = Me
+            .strMnuItem = "mnuEmployee"
+            .Text = "Employee Master"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Cheque number update and cheque clearance are separate form classes, each opened with just
+    ''' its menu key.
+    ''' </summary>
+    Private Sub mnuChequeUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChequeUpdation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmChq As FrmChqNoUpdate
+        objFrmChq = New FrmChqNoUpdate
+        With objFrmChq
+            .MdiParent = Me
+            .strMnuItem = "mnuChequeUpdation"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuChqClearance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChqClearance.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmChq As FrmChqClearance
+        objFrmChq = New FrmChqClearance
+        With objFrmChq
+            .MdiParent = Me
+            .strMnuItem = "mnuChqClearance"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Month close is limited to head office. At any location other than "HDOF", a critical message
+    ''' is shown and no form opens. The cursor change and the disableMenus call happen only on the
+    ''' head-office path.
+    ''' </summary>
+    Private Sub mnuMonthCloseController_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthCloseController.Click
+        If gStrLocCode <> "HDOF" Then
+            MsgBox("You don't have rights to Close the Month.Please Contact HO", MsgBoxStyle.Critical, "Message")
+        Else
+            Me.Cursor = Cursors.AppStarting
+            Dim objFrmMonthClose As FrmMonthCloseController
+            objFrmMonthClose = New FrmMonthCloseController
+            With objFrmMonthClose
+                .MdiParent = Me
+                .strMnuItem = "mnuMonthCloseController"
+                .Text = "Month Close Controller"
+                .Show()
+            End With
+            Me.Cursor = Cursors.Default
+            disableMenus(sender, Me)
+        End If
+    End Sub
+    ''' <summary>
+    ''' Acts as the MDI container that turns each menu click into a child screen. Each handler
+    ''' creates a new form, makes this window its MDI parent, sets the public fields that tell a
+    ''' shared form which document, transaction or reason type to work on, gives it a title and
+    ''' shows it. Most handlers then pass the clicked item and this window to disableMenus, and many
+    ''' show an AppStarting cursor while the child is built. Stock adjustment entries first ask
+    ''' CheckApprovalRequiredForSam and refuse to open when it returns False, and global batch hold
+    ''' is limited to one location code. A status bar panel click closes every child, compares the
+    ''' database version with the application's, shows the login modally and, when a company is
+    ''' chosen, runs FrmMDI_Load again.
+    ''' </summary>
+    Private Sub mnuIbis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIbis.Click
+        ' The cursor belongs to this window and is set back to Default right after Show, so it
+        ' covers only the construction and first display of the child.
+        Cursor = Cursors.AppStarting
+        ' This screen gets no strMnuItem and no disableMenus call, unlike most handlers below.
+        Dim frm As New frmIBIS
+        frm.MdiParent = Me
+        frm.Show()
+        Cursor = Cursors.Default
+    End Sub
+    Private Sub mnuSam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSam.Click
+
+    End Sub
+    Private Sub mnuRptPayInSlip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRptPayInSlip.Click
+        ' The report screen opens with no menu name and no disableMenus call.
+        Dim frm As New Report
+        frm.MdiParent = Me
+        frm.Show()
+    End Sub
+    Private Sub mnuRoadPermit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRoadPermit.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New frmRoadPermit
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuRoadPermit"
+        frm.Text = "Road Permit Master"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuUserRights_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUserRights.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New frmUserRights
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuUserRights"
+        frm.Text = "User Rights Master"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuGroupRights_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGroupRights.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New frmGroupRights
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuGroupRights"
+        frm.Text = "Group Rights Master"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub ssbar_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ssbar.MouseDoubleClick
+
+    End Sub
+    Private Sub ssbar_PanelClick(ByVal sender As Object, ByVal e As System.Windows.Forms.StatusBarPanelClickEventArgs) Handles ssbar.PanelClick
+        ' Or evaluates all three comparisons, so the status bar must hold at least three panels or
+        ' Panels(2) fails. A click on any of the first three starts the re-login.
+        If e.StatusBarPanel.Name = ssbar.Panels(0).Name Or e.StatusBarPanel.Name = ssbar.Panels(1).Name Or e.StatusBarPanel.Name = ssbar.Panels(2).Name Then
+            Dim bln As Boolean
+            ' Only a Yes answer continues. No leaves every child open and does nothing else.
+            bln = MsgBox("All Masters/Transactions Screens. will be Closed", MsgBoxStyle.YesNo) = MsgBoxResult.Yes
+            If bln = True Then
+                ' MdiChildren returns an array of the children, so closing them inside the loop
+                ' does not disturb the iteration.
+                For Each frm As Form In MdiChildren
+                    frm.Close()
+                Next
+                Dim new_frmLogin As New FrmLogin
+                ' The database version is compared as an exact string with
+                ' Application.ProductVersion. Any difference in text counts as a mismatch.
+                If new_frmLogin.GetDBVersion <> Application.ProductVersion.ToString Then
+                    MsgBox("This Application is of an older version. Please contact H.O")
+                    ' On a mismatch the children are already closed and the login is never shown,
+                    ' so the main window is left with no screens open.
+                    new_frmLogin = Nothing
+                    Exit Sub
+                End If
+                ' ShowDialog blocks here until the login window closes.
+                new_frmLogin.ShowDialog()
+                ' A null SelectedItem means no company was chosen. In that case FrmMDI_Load is
+                ' skipped and the window stays empty.
+                If Not new_frmLogin.CmbCompany.SelectedItem Is Nothing Then
+                    ' FrmMDI_Load runs again with the panel click's sender and arguments rather
+                    ' than the original load event's.
+                    FrmMDI_Load(sender, e)
+                End If
+            End If
+        End If
+    End Sub
+    Private Sub mnuPDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPDC.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmPDCheques
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuPDC"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuChqDeposit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChqDeposit.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmPDCAdjustments
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuChqDeposit"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLocation.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmLocation
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuLocation"
+        frm.Show()
+        ' Here disableMenus runs before the cursor is reset, the reverse of most other handlers.
+        disableMenus(sender, Me)
+        Cursor = Cursors.Default
+    End Sub
+    Private Sub mnuIntransitChq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitChq.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmBlankCheques
+        frm.MdiParent = Me
+        ' strChequeType T marks this master as intransit cheques.
+        frm.strChequeType = "T"
+        frm.Text = "Intransit Cheques Master"
+        frm.strMnuItem = "mnuIntransitChq"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSalesTarget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesTarget.Click
+        ' The sales target screen gets a menu name and title only, with no type codes.
+        Dim frm As New FrmTarget
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuSalesTarget"
+        frm.Text = "Sales Target"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuBatchRate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchRate.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New frmBatchMaster
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuBatchRate"
+        frm.Text = "Batch Master"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub PicComLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+    End Sub
+    Private Sub MenuItem10_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+
+    End Sub
+    ''' <summary>
+    ''' Packs the session globals into one string of "Name = value" pairs, and puts the same
+    ''' separator string after every pair, so the string also ends with it. The keys and their order
+    ''' are fixed, and the last key keeps its gstr prefix. Values go in exactly as they are, without
+    ''' escaping, so a value that contains the separator splits into extra pairs for whatever parses
+    ''' this string. An empty global still yields its key, for example "LOBID = " followed by the
+    ''' separator.
+    ''' </summary>
+    Function BuildCommandLine() As String
+        Dim strValues As String
+        strValues = "CompanyID = " & gStrCompCode & "/*^"
+        strValues = strValues & "Mandatory = " & gstrMandatory & "/*^"
+        strValues = strValues & "LocationID = " & gStrLocCode & "/*^"
+        strValues = strValues & "LOBID = " & gStrLOBCode & "/*^"
+        strValues = strValues & "LocationName = " & gstrLocationName & "/*^"
+        strValues = strValues & "LOBName = " & gstrLOBName & "/*^"
+        strValues = strValues & "LoginDate = " & gStrLoginDate & "/*^"
+        strValues = strValues & "UserName = " & gstrUserId & "/*^"
+        strValues = strValues & "CompanyName = " & gstrISCompanyName & "/*^"
+        strValues = strValues & "CompAddress1 = " & gstrCompAddress1 & "/*^"
+        strValues = strValues & "CompAddress2 = " & gstrCompAddress2 & "/*^"
+        strValues = strValues & "ReportFolderPath = " & gstrReportsFolderPath & "/*^"
+        strValues = strValues & "ReportCaption = " & gstrReportCaption & "/*^"
+        strValues = strValues & "gstrReportDSNName = " & gstrReportDSNName & "/*^"
+
+        Return strValues
+    End Function
+    Private Sub mnuReports_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuReports.Click
+        ' Decides at click time how reports open, using the gstrReportApplicationType parameter
+        ' read from IbisParameters.xml for the current company, LOB and location. "OFFLINE" runs
+        ' the external program at mstrReportExePath and "ONLINE" shows the in-process report
+        ' screen. Any other value, including an empty one, opens nothing.
+        Try
+            Dim Ows As BusServices.bsMiscelleanous
+            Ows = New BusServices.bsMiscelleanous
+            Dim mstrReportApplicationType As String = Ows.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrReportApplicationType", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            If mstrReportApplicationType = "OFFLINE" Then
+                ' An unset path stops here with a message, before ShowEXE is reached.
+                If (mstrReportExePath = "") Then
+
+                    MsgBox("Report Exe Path not Set.", vbInformation, "Message")
+                    Exit Sub
+                End If
+                ShowEXE(mstrReportExePath)
+            ElseIf mstrReportApplicationType = "ONLINE" Then
+                ' FrmReports is used through its default instance rather than a new object, so the
+                ' module name and MDI parent are set again on that shared instance each time
+                ' before it is shown.
+                FrmReports.mstrModuleName = "SND"
+                FrmReports.MdiParent = Me
+                FrmReports.Show()
+            End If
+            ' Runs for every handled report type, so the layout panel behind the MDI children is
+            ' pushed back even when nothing was opened.
+            TableLayoutPanel1.SendToBack()
+
+            Ows = Nothing
+        Catch ex As Exception
+            ' Only an exception whose message names the report viewer assembly produces a prompt;
+            ' any other exception ends the handler without a message.
+            If ex.Message.Contains("Microsoft.ReportViewer.WinForms") Then
+                MsgBox("To view reports, you need to install Microsoft Report Viewer " & vbCrLf & " Please download and install from the below mention path." & vbCrLf & " http://download.microsoft.com/download/3/a/e/3aeb7a63-ade6-48c2-9b6a-d3b6bed17fe9/ReportViewer.exe")
+            End If
+        End Try
+
+    End Sub
+    ''' <summary>
+    ''' Every master-screen handler below follows this sequence: busy cursor, a fresh form instance
+    ''' parented to this window, the menu item name passed through strMnuItem, a non-modal Show,
+    ''' cursor reset, then disableMenus with the clicked item. Because Show returns at once, the
+    ''' cursor goes back to normal as soon as the form appears, not when it closes.
+    ''' </summary>
+    Private Sub mnuCustomer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCustomer.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmCustomer
+        Obj = New FrmCustomer
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuCustomer"
+        Obj.Text = "Customer Master"
+
+        Obj.Show()
+        Cursor = Cursors.Default
+        ' The sender is cast to the classic MenuItem type, so this handler relies on being raised
+        ' by a MenuItem; any other sender type raises InvalidCastException here.
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Same open sequence as the customer screen, applied to the transporter master.
+    ''' </summary>
+    Private Sub mnuTransporter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTransporter.Click
+        Cursor = Cursors.AppStarting
+        Dim obj As FrmTransporter
+        obj = New FrmTransporter
+        obj.MdiParent = Me
+        obj.strMnuItem = "mnuTransporter"
+        obj.Text = "Transporter Master"
+
+        obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Blank and post-dated cheques share FrmBlankCheques. The two handlers differ only in
+    ''' strChequeType ("B" here, "P" in the next handler), the caption and the menu item name.
+    ''' </summary>
+    Private Sub mnuBlankChq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBlankChq.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmBlankCheques
+
+        Obj = New FrmBlankCheques
+        Obj.MdiParent = Me
+        Obj.strChequeType = "B"
+        Obj.Text = "Blank Cheques Master"
+
+        Obj.strMnuItem = "mnuBlankChq"
+        Obj.Show()
+
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Post-dated variant of the cheque screen; it sets type "P" before Show, so the form has the
+    ''' value when it loads.
+    ''' </summary>
+    Private Sub mnuPostDtChq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPostDtChq.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmBlankCheques
+
+        Obj = New FrmBlankCheques
+        Obj.MdiParent = Me
+        Obj.strChequeType = "P"
+        Obj.Text = "Post Dated Cheques Master"
+        Obj.strMnuItem = "mnuPostDtChq"
+        Obj.Show()
+
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Runs the month close, or the year close when the close type says so, and then ends the whole
+    ''' process. The checks run in this order: view right on mnuMonthClose, parameters from
+    ''' IbisParameters.xml, login date equal to the period end, then the close type from the
+    ''' business layer. Each failed check resets the cursor and returns without changing anything.
+    ''' </summary>
+    Private Sub mnuMonthClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuMonthClose.Click
+        Try
+            Cursor = Cursors.AppStarting
+            Dim strCloseMonth As String
+            Dim VFlag As Boolean, AFlag As Boolean, DFlag As Boolean, PFlag As Boolean, CFlag As Boolean, EFlag As Boolean, PrFlag As Boolean
+            Dim strTags As String
+            Dim sMsg As String
+            Dim ownsCm As BusServices.bsMonthClose
+            Dim ownsMisc As BusServices.bsMiscelleanous
+            Dim strIsLRReqdMnthCls As String
+            Dim gstrMnthClsOrderCancellation As String
+            Dim strMnthLastName As String
+            strCloseMonth = ""
+
+            ownsCm = New BusServices.bsMonthClose
+            ownsMisc = New BusServices.bsMiscelleanous
+            sMsg = ""
+            Dim strxmlFile As String = gstrFilePath_IbisParameter & "IbisParameters.xml"
+            ' Only VFlag is consulted afterwards; the other rights flags are passed in but not
+            ' used in this handler.
+            SetRightsAndlabels1("mnuMonthClose", Me, VFlag, AFlag, PrFlag, DFlag, PFlag, EFlag, CFlag)
+
+            If VFlag = False Then
+                MsgBox("You don't have rights to Close the Month." & "Please Contact HO", vbCritical, "Message")
+                Cursor = Cursors.Default
+                Exit Sub
+            End If
+
+            ' CBool accepts parameter text such as "True" or "False". An empty or non-boolean
+            ' value raises InvalidCastException, which the Catch below reports, so the close never
+            ' starts.
+            mblnAutoMonthClose = CBool(ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAutoMonthClose", strxmlFile, ""))
+            strTags = ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gStrTags_Company", strxmlFile, "")
+            strIsLRReqdMnthCls = ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIsLRReqdMnthCls", strxmlFile, "")
+            gstrMnthClsOrderCancellation = ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMonClOrderCancellation", strxmlFile, "")
+            mblnAutoCustMonthClose = CBool(ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAutoCustMonthClose", strxmlFile, ""))
+
+
+            ' The dates are compared as strings, so both must have identical text. For example, a
+            ' login date of the 30th against an up-to date of the 31st blocks the close.
+            If gstrUpToDate <> gStrLoginDate Then
+                MsgBox("For Month Close Login Date Should Be MonthEnd Date.", vbInformation + vbOKOnly, "Sales & Distribution")
+                Cursor = Cursors.Default
+                Exit Sub
+            End If
+            ' The result selects the branch: "YEAR" asks for two confirmations, "MONTH" asks for
+            ' one, and an empty result leads to the error message. strMnthLastName supplies the
+            ' month shown in the monthly prompt.
+            strCloseMonth = ownsCm.CheckForMonthYearClose(gStrLocCode, gStrCompCode, gStrLoginDate, gStrLOBCode, strMnthLastName)
+            If strCloseMonth <> "" Then
+                If strCloseMonth = "YEAR" Then
+                    ' With automatic month close, the prompt says all divisions are closed;
+                    ' otherwise it names only the current LOB.
+                    If mblnAutoMonthClose Then
+                        sMsg = "THIS PROCESS WILL CLOSE THE CURRENT MONTH AND ALSO THE CURRENT YEAR FOR ALL THE DIVISIONS. " & vbCrLf
+                    Else
+                        sMsg = "THIS PROCESS WILL CLOSE THE CURRENT MONTH AND ALSO THE CURRENT YEAR FOR " & gstrLOBName & ". " & vbCrLf
+                    End If
+                    sMsg = sMsg + "INITIALIZE THE NEXT FINANCIAL YEAR. (Y/N) ? "
+                    ' vbOKOnly is zero, so the box shows only Yes and No. Answering No returns
+                    ' before any close runs.
+                    If MsgBox(sMsg, vbYesNo + vbOKOnly, "Confirmation") = MsgBoxResult.No Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
+                    sMsg = "CAUTION " & vbCrLf
+                    sMsg = "CLICK YES IF :       YOU ARE SURE THAT ALL THE TRANSACTIONS IN ALL THE " & vbCr & _
+                        Space(30) & " DIVISIONS FOR THE CURRENT YEAR ARE COMPLETED. " & vbCr & _
+                        Space(30) & " (CLOSING OF YEAR CANNOT BE UNDONE. RECOMMENDED TO TAKE " & _
+                        Space(38) & " BACKUP NOW.) " & vbCrLf & vbCrLf
+                    sMsg = sMsg & "CLICK NO  IF :       NOT SURE ABOUT CLOSING." & vbCrLf & vbCrLf
+                    ' The second, cautionary confirmation follows the first because a year close
+                    ' cannot be undone. Answering No here still returns with nothing changed.
+                    If MsgBox(sMsg, vbYesNo + vbOKOnly, "Caution") = MsgBoxResult.No Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
+                ElseIf strCloseMonth = "MONTH" Then
+                    If mblnAutoMonthClose Then
+                        sMsg = "This process will close the current month " & strMnthLastName & " Acrosss all divisions" & vbCrLf
+                    Else
+                        sMsg = "This process will close the current month " & strMnthLastName & vbCrLf
+                    End If
+                    sMsg = sMsg + "And initialise next month. (Y/N) ? "
+                    If MsgBox(sMsg, vbYesNo + vbOKOnly, "Sales & Distribution") = MsgBoxResult.No Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
+                End If
+                ' The automatic path clears strCloseMonth before calling UpdatedMonthClose. The
+                ' per-LOB path instead passes it to NextMonthClose, along with the user, the LR
+                ' setting and the order-cancellation setting read earlier.
+                If mblnAutoMonthClose = True Then
+                    strCloseMonth = ""
+                    ownsCm.UpdatedMonthClose(gStrLocCode, gStrCompCode, gStrLOBCode, gStrLOBYear, gStrLoginDate, gstFromDate, gstrUpToDate, strTags, strCloseMonth)
+                Else
+                    ownsCm.NextMonthClose(gStrLocCode, gStrCompCode, gStrLOBCode, gStrLOBYear, gstrUserId, gStrLoginDate, gstFromDate, gstrUpToDate, strTags, strIsLRReqdMnthCls, gstrMnthClsOrderCancellation, strCloseMonth)
+                End If
+            Else
+                ' After this message the handler does not return: the customer close, if enabled,
+                ' still runs, and the application still shuts down.
+                MsgBox("Fatal Error : Cannot perform the Month Closing operation.", vbCritical, "Message")
+            End If
+            ' Runs after whichever close path was taken, and passes strCloseMonth as it stands at
+            ' this point; the automatic path set it to empty.
+            If mblnAutoCustMonthClose = True Then
+                ownsCm.UpdatedCustomerMonthClose(gStrLocCode, gStrCompCode, gStrLOBCode, gStrLOBYear, gStrLoginDate, gstFromDate, gstrUpToDate, strTags, strCloseMonth)
+            End If
+            ownsCm = Nothing
+            ownsMisc = Nothing
+
+            ' After the cursor reset, Login.xml is deleted and End stops the process at once. End
+            ' skips form closing events, so other open screens get no chance to react. If an
+            ' exception occurs earlier, the Catch keeps the application running and Login.xml
+            ' stays in place.
+            Cursor = Cursors.Default
+            'Shutting-Down the Application as already informed.
+            System.IO.File.Delete(gstrFilePath_IbisParameter & "Login.xml")
+            End
+        Catch ex As Exception
+            ' Any failure, including a parameter conversion error or an error from the business
+            ' layer, is shown here and the application stays open. This handler does nothing to
+            ' reverse work that completed before the failure.
+            MsgBox(ex.Message, vbCritical, "Error")
+            Cursor = Cursors.Default
+        End Try
+    End Sub
+    Private Sub mnuBatchHold_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuBatchHold.Click
+
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to product analysis.
+    ''' </summary>
+    Private Sub mnuProdAnal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProdAnal.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmProductAnalysis
+
+        Obj = New FrmProductAnalysis
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProdAnal"
+        Obj.Text = "Product Analysis Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to the product master.
+    ''' </summary>
+    Private Sub mnuProduct_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProduct.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmProductMaster
+
+        Obj = New FrmProductMaster
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProduct"
+        Obj.Text = "Product Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Opens batch prices; batch price editing below uses a different form, FrmRateEdit.
+    ''' </summary>
+    Private Sub mnuBatchPrice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchPrice.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmBatchPrice
+
+        Obj = New FrmBatchPrice
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuBatchPrice"
+        Obj.Text = "Batch Price"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to product mapping.
+    ''' </summary>
+    Private Sub mnuProductMapping_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProductMapping.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmProductMapping
+
+        Obj = New frmProductMapping
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProductMapping"
+        Obj.Text = "Product Mapping Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Opens FrmRateEdit with its own menu item name, separate from the batch price entry above.
+    ''' </summary>
+    Private Sub mnuBatchPriceEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchPriceEdit.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmRateEdit
+
+        Obj = New FrmRateEdit
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuBatchPriceEdit"
+        Obj.Text = "Edit Batch Price Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Same sequence for the CST tax master, written without the blank-line spacing of its
+    ''' neighbours.
+    ''' </summary>
+    Private Sub mnuProductCST_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProductCST.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmProductCST
+        Obj = New frmProductCST
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProductCST"
+        Obj.Text = "Product Tax Master(CST)"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to the bank book.
+    ''' </summary>
+    Private Sub mnuBankBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBankBook.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmBankBook
+
+        Obj = New FrmBankBook
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuBankBook"
+        Obj.Text = "Bank Book Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to suppliers.
+    ''' </summary>
+    Private Sub mnuSupplier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSupplier.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmSupplier
+
+        Obj = New frmSupplier
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuSupplier"
+        Obj.Text = "Supplier Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to sales tax forms.
+    ''' </summary>
+    Private Sub mnuSalesTaxForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesTaxForm.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmSalesTaxMaster
+
+        Obj = New frmSalesTaxMaster
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuSalesTaxForm"
+        Obj.Text = "Sales Tax Form Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to states.
+    ''' </summary>
+    Private Sub mnuState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuState.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmState
+
+        Obj = New FrmState
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuState"
+        Obj.Text = "States Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' FrmReasonMaster serves two menu entries, and FrmType selects between them: "REASON" here,
+    ''' "RECEIV" in the receiver handler.
+    ''' </summary>
+    Private Sub mnuReasonMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuReasonMaster.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmReasonMaster
+
+        Obj = New FrmReasonMaster
+        Obj.MdiParent = Me
+        Obj.FrmType = "REASON"
+        Obj.strMnuItem = "mnuReasonMaster"
+        Obj.Text = "Reason Master"
+
+        Obj.Show()
+
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' frmMkthHierarchy serves both hierarchies. The only data difference is gstrstrAttributeId,
+    ''' "M" here and "D" for the sales hierarchy, besides the caption and menu name.
+    ''' </summary>
+    Private Sub mnuFieldHeirarchy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFieldHeirarchy.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmMkthHierarchy
+
+        Obj = New frmMkthHierarchy
+        Obj.MdiParent = Me
+        Obj.gstrstrAttributeId = "M"
+        Obj.Text = "Field Hierarchy"
+        Obj.strMnuItem = "mnuFieldHeirarchy"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Sales hierarchy variant of frmMkthHierarchy, with attribute "D".
+    ''' </summary>
+    Private Sub mnuSalesHeirarchy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesHeirarchy.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmMkthHierarchy
+
+        Obj = New frmMkthHierarchy
+        Obj.MdiParent = Me
+        Obj.gstrstrAttributeId = "D"
+        Obj.Text = "Sales Hierarchy"
+        Obj.strMnuItem = "mnuSalesHeirarchy"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Receiver variant of FrmReasonMaster. No caption is assigned here, so the form keeps whatever
+    ''' Text it sets for itself.
+    ''' </summary>
+    Private Sub mnuReceiverMst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuReceiverMst.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmReasonMaster
+
+        Obj = New FrmReasonMaster
+        Obj.MdiParent = Me
+        Obj.FrmType = "RECEIV"
+        Obj.strMnuItem = "mnuReceiverMst"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to product octroi.
+    ''' </summary>
+    Private Sub mnuProductOctroi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProductOctroi.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmProductOctroi
+        Obj = New frmProductOctroi
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProductOctroi"
+        Obj.Text = "Product Octroi Master"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Standard master-screen sequence, applied to the doctor master.
+    ''' </summary>
+    Private Sub mnuDoctor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDoctor.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmDoctor
+        Obj = New frmDoctor
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuDoctor"
+        Obj.Text = "Doctor Master"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    Private Sub mnuTools_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTools.Click
+
+    End Sub
+    Private Sub QueryBuilder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QueryBuilder.Click
+
+        ' When the stored path equals this exact marker text, the parameter form opens instead of
+        ' any program being launched. Unlike the other menu handlers, this handler never calls
+        ' disableMenus.
+        If mstrQueryBuilderExePath = "Parameter Not Found" Then
+            ' No MdiParent is set, so the parameter form opens as a separate top-level window.
+            Dim ofrm As New frmQueryParameter
+            ofrm.Show()
+            ' This moves TableLayoutPanel1 behind its sibling controls.
+            Me.TableLayoutPanel1.SendToBack()
+        Else
+            ' Any other stored value is treated as the path of the program to start.
+            ShowEXE(mstrQueryBuilderExePath)
+        End If
+
+    End Sub
+    ''' <summary>
+    ''' Checks that the program file exists, then starts it with the arguments from
+    ''' BuildCommandLine. It records the result of Shell in mDblStatus and does not wait for the
+    ''' program to finish.
+    ''' </summary>
+    Private Sub ShowEXE(ByVal pstrFileSpec As String)
+
+        'Initialize
+        mDblStatus = 0
+
+        'Check for existence of Report Application
+        If Dir(pstrFileSpec) = "" Then
+            ' Dir returns an empty string when nothing matches the path. In that case the user is
+            ' told, and mDblStatus keeps the 0 it was reset to, so a status of 0 means nothing was
+            ' started.
+            MsgBox("Report Application not found", MsgBoxStyle.Information, "Message")
+            ' Leaving here skips the Shell call. With Wait False, Shell returns at once with the
+            ' started process ID, which is stored in mDblStatus.
+            Exit Sub
+        End If
+
+        'Run report application
+        mDblStatus = Shell(pstrFileSpec & " " & BuildCommandLine(), AppWinStyle.NormalFocus, False, -1)
+
+    End Sub
 End Class

@@ -262,49 +262,7 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub QueryBuilder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QueryBuilder.Click
 
-        ' When the stored path equals this exact marker text, the parameter form opens instead of
-        ' any program being launched. Unlike the other menu handlers, this handler never calls
-        ' disableMenus.
-        If mstrQueryBuilderExePath = "Parameter Not Found" Then
-            ' No MdiParent is set, so the parameter form opens as a separate top-level window.
-            Dim ofrm As New frmQueryParameter
-            ofrm.Show()
-            ' This moves TableLayoutPanel1 behind its sibling controls.
-            Me.TableLayoutPanel1.SendToBack()
-        Else
-            ' Any other stored value is treated as the path of the program to start.
-            ShowEXE(mstrQueryBuilderExePath)
-        End If
-
-    End Sub
-
-    ''' <summary>
-    ''' Checks that the program file exists, then starts it with the arguments from
-    ''' BuildCommandLine. It records the result of Shell in mDblStatus and does not wait for the
-    ''' program to finish.
-    ''' </summary>
-    Private Sub ShowEXE(ByVal pstrFileSpec As String)
-
-        'Initialize
-        mDblStatus = 0
-
-        'Check for existence of Report Application
-        If Dir(pstrFileSpec) = "" Then
-            ' Dir returns an empty string when nothing matches the path. In that case the user is
-            ' told, and mDblStatus keeps the 0 it was reset to, so a status of 0 means nothing was
-            ' started.
-            MsgBox("Report Application not found", MsgBoxStyle.Information, "Message")
-            ' Leaving here skips the Shell call. With Wait False, Shell returns at once with the
-            ' started process ID, which is stored in mDblStatus.
-            Exit Sub
-        End If
-
-        'Run report application
-        mDblStatus = Shell(pstrFileSpec & " " & BuildCommandLine(), AppWinStyle.NormalFocus, False, -1)
-
-    End Sub
 
 #End Region
 

@@ -3,31 +3,7 @@ Partial Public Class FrmMDI
     Inherits System.Windows.Forms.Form
 
 #Region "Event Declarations"
-    ''' <summary>
-    ''' Acts as the MDI container that turns each menu click into a child screen. Each handler
-    ''' creates a new form, makes this window its MDI parent, sets the public fields that tell a
-    ''' shared form which document, transaction or reason type to work on, gives it a title and
-    ''' shows it. Most handlers then pass the clicked item and this window to disableMenus, and many
-    ''' show an AppStarting cursor while the child is built. Stock adjustment entries first ask
-    ''' CheckApprovalRequiredForSam and refuse to open when it returns False, and global batch hold
-    ''' is limited to one location code. A status bar panel click closes every child, compares the
-    ''' database version with the application's, shows the login modally and, when a company is
-    ''' chosen, runs FrmMDI_Load again.
-    ''' </summary>
-    Private Sub mnuIbis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIbis.Click
-        ' The cursor belongs to this window and is set back to Default right after Show, so it
-        ' covers only the construction and first display of the child.
-        Cursor = Cursors.AppStarting
-        ' This screen gets no strMnuItem and no disableMenus call, unlike most handlers below.
-        Dim frm As New frmIBIS
-        frm.MdiParent = Me
-        frm.Show()
-        Cursor = Cursors.Default
-    End Sub
 
-    Private Sub mnuSam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSam.Click
-
-    End Sub
 
 #Region "Sales"
 #Region "Sam Entry"
@@ -184,12 +160,6 @@ Partial Public Class FrmMDI
 #End Region
 
 
-    Private Sub mnuRptPayInSlip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRptPayInSlip.Click
-        ' The report screen opens with no menu name and no disableMenus call.
-        Dim frm As New Report
-        frm.MdiParent = Me
-        frm.Show()
-    End Sub
 
     Private Sub mnuIssueToScrap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueToScrap.Click
         Dim frm As New frmIssueToScrap
@@ -272,38 +242,8 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    Private Sub mnuRoadPermit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRoadPermit.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New frmRoadPermit
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuRoadPermit"
-        frm.Text = "Road Permit Master"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuUserRights_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUserRights.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New frmUserRights
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuUserRights"
-        frm.Text = "User Rights Master"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuGroupRights_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGroupRights.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New frmGroupRights
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuGroupRights"
-        frm.Text = "Group Rights Master"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuBankReco_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBankReco.Click
         Cursor = Cursors.AppStarting
@@ -331,45 +271,7 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub ssbar_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ssbar.MouseDoubleClick
 
-    End Sub
-
-    Private Sub ssbar_PanelClick(ByVal sender As Object, ByVal e As System.Windows.Forms.StatusBarPanelClickEventArgs) Handles ssbar.PanelClick
-        ' Or evaluates all three comparisons, so the status bar must hold at least three panels or
-        ' Panels(2) fails. A click on any of the first three starts the re-login.
-        If e.StatusBarPanel.Name = ssbar.Panels(0).Name Or e.StatusBarPanel.Name = ssbar.Panels(1).Name Or e.StatusBarPanel.Name = ssbar.Panels(2).Name Then
-            Dim bln As Boolean
-            ' Only a Yes answer continues. No leaves every child open and does nothing else.
-            bln = MsgBox("All Masters/Transactions Screens. will be Closed", MsgBoxStyle.YesNo) = MsgBoxResult.Yes
-            If bln = True Then
-                ' MdiChildren returns an array of the children, so closing them inside the loop
-                ' does not disturb the iteration.
-                For Each frm As Form In MdiChildren
-                    frm.Close()
-                Next
-                Dim new_frmLogin As New FrmLogin
-                ' The database version is compared as an exact string with
-                ' Application.ProductVersion. Any difference in text counts as a mismatch.
-                If new_frmLogin.GetDBVersion <> Application.ProductVersion.ToString Then
-                    MsgBox("This Application is of an older version. Please contact H.O")
-                    ' On a mismatch the children are already closed and the login is never shown,
-                    ' so the main window is left with no screens open.
-                    new_frmLogin = Nothing
-                    Exit Sub
-                End If
-                ' ShowDialog blocks here until the login window closes.
-                new_frmLogin.ShowDialog()
-                ' A null SelectedItem means no company was chosen. In that case FrmMDI_Load is
-                ' skipped and the window stays empty.
-                If Not new_frmLogin.CmbCompany.SelectedItem Is Nothing Then
-                    ' FrmMDI_Load runs again with the panel click's sender and arguments rather
-                    ' than the original load event's.
-                    FrmMDI_Load(sender, e)
-                End If
-            End If
-        End If
-    End Sub
     Private Sub mnuJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJV.Click
         Cursor = Cursors.AppStarting
         ' The journal entry screen keeps its own title, since no Text is set here. The pay-in
@@ -392,35 +294,7 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuPDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPDC.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmPDCheques
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuPDC"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuChqDeposit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChqDeposit.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmPDCAdjustments
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuChqDeposit"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLocation.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmLocation
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuLocation"
-        frm.Show()
-        ' Here disableMenus runs before the cursor is reset, the reverse of most other handlers.
-        disableMenus(sender, Me)
-        Cursor = Cursors.Default
-    End Sub
 #Region "Cash Memo"
     Private Sub mnuCMOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderEntry.Click
         Cursor = Cursors.AppStarting
@@ -534,18 +408,6 @@ Partial Public Class FrmMDI
         frm.Text = "Stock Opening balance"
         frm.Show()
     End Sub
-    Private Sub mnuIntransitChq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitChq.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmBlankCheques
-        frm.MdiParent = Me
-        ' strChequeType T marks this master as intransit cheques.
-        frm.strChequeType = "T"
-        frm.Text = "Intransit Cheques Master"
-        frm.strMnuItem = "mnuIntransitChq"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
     Private Sub mnuIntransitCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitCheques.Click
         Cursor = Cursors.AppStarting
         Dim frm As New FrmBankReceipts
@@ -627,15 +489,6 @@ Partial Public Class FrmMDI
         frm.Show()
         disableMenus(sender, Me)
     End Sub
-    Private Sub mnuSalesTarget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesTarget.Click
-        ' The sales target screen gets a menu name and title only, with no type codes.
-        Dim frm As New FrmTarget
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuSalesTarget"
-        frm.Text = "Sales Target"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #Region "Retail Sale"
     Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Cursor = Cursors.AppStarting
@@ -662,20 +515,7 @@ Partial Public Class FrmMDI
     End Sub
 #End Region
 
-    Private Sub mnuBatchRate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchRate.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New frmBatchMaster
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuBatchRate"
-        frm.Text = "Batch Master"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub PicComLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
-    End Sub
 
     Private Sub MnuMultipleScheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMultipleScheme.Click
         Cursor = Cursors.AppStarting
@@ -700,9 +540,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub MenuItem10_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
-
-    End Sub
 
     Private Sub mnuBatchHoldQtyWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldQtyWise.Click
         Cursor = Cursors.AppStarting

@@ -8,112 +8,6 @@ Partial Public Class FrmMDI
 #Region " Windows Form Designer generated code "
 
     ''' <summary>
-    ''' Pushes this branch's data to head office through two web-service proxies. The whole handler
-    ''' runs only when the global location code is not "HDOF", so at head office the click does
-    ''' nothing. The user must also answer Yes, and any other answer leaves everything untouched. An
-    ''' exception from either proxy or from reading the dataset lands in the Catch, which restores
-    ''' the cursor and shows the exception text.
-    ''' </summary>
-    Private Sub mnuExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExport.Click
-        Try
-
-
-            If gStrLocCode <> "HDOF" Then
-                ' The prompt is modal and blocks until answered, so no service call starts without
-                ' an explicit Yes.
-                If MsgBox("Export Data????", vbYesNo + vbQuestion) = vbYes Then
-                    Dim lngEndId As Long, strMsg As String
-                    Dim dtsExport As New System.Data.DataSet
-                    ' The wait cursor is set before the proxies are created, so it also covers the
-                    ' time spent building the proxies, not only the remote calls.
-                    Me.Cursor = Cursors.AppStarting
-                    ' The two proxies play opposite roles here. The export proxy builds the data
-                    ' at this branch, while the import proxy supplies the end id and then receives
-                    ' the finished dataset.
-                    Dim wsObj As New BusServices.WsExport.WsExport
-                    Dim wsImport As New BusServices.WsImport.WsImport
-                    ' The end id is asked for "HDOF", not for this location, and is handed to
-                    ' ExportData, so the export is bounded by head office's end id.
-                    lngEndId = wsImport.GetEndID("HDOF")
-                    ' The returned string doubles as the error channel: an empty string means
-                    ' success, and anything else is shown as a critical message while the dataset
-                    ' is not sent. dtsExport is read right after this call, so ExportData is
-                    ' relied on to fill it.
-                    strMsg = wsObj.ExportData(gStrCompCode, gStrLocCode, dtsExport, lngEndId)
-                    If strMsg <> "" Then
-                        Me.Cursor = Cursors.Default
-                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
-                    Else
-                        ' Only a dataset with at least one table goes on to
-                        ' ExecuteExportedQueries. Whatever text that call returns is shown as an
-                        ' information message, and is not checked for failure.
-                        If dtsExport.Tables.Count > 0 Then
-                            strMsg = wsImport.ExecuteExportedQueries(dtsExport)
-                            Me.Cursor = Cursors.Default
-                            MsgBox(strMsg, MsgBoxStyle.Information, "Message")
-                        End If
-                    End If
-                End If
-            End If
-        Catch ex As Exception
-            ' The cursor is reset here as well, because an exception can interrupt the normal path
-            ' while the wait cursor is still set.
-            Me.Cursor = Cursors.Default
-            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
-        End Try
-    End Sub
-    ''' <summary>
-    ''' Pulls head-office data into this branch. It mirrors the export handler, with the same "HDOF"
-    ''' guard and Yes/No prompt, but the two proxies swap roles.
-    ''' </summary>
-    Private Sub mnuImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuImport.Click
-        Try
-            If gStrLocCode <> "HDOF" Then
-                If MsgBox("Import HO Data????", vbYesNo + vbQuestion) = vbYes Then
-                    Dim lngEndId As Long, strMsg As String, strRes As String
-                    Dim wsObj As New BusServices.WsExport.WsExport
-                    Dim wsImport As New BusServices.WsImport.WsImport
-                    Dim dtsExport As New System.Data.DataSet
-                    Me.Cursor = Cursors.AppStarting
-                    ' Here the end id comes from the export proxy and is asked for this branch's
-                    ' own location code. The export path, by contrast, asks the import proxy for
-                    ' "HDOF".
-                    lngEndId = wsObj.GetEndID(gStrLocCode)
-                    ' The third argument is passed as an empty string. strMsg is not treated as an
-                    ' error on its own; the outcome is decided by what came back in dtsExport.
-                    strMsg = wsImport.ImportData(gStrCompCode, gStrLocCode, "", dtsExport, lngEndId)
-                    ' There are three outcomes. If the first table has rows, they go to
-                    ' ExecuteImportedQueries and its text is shown as information. If the first
-                    ' table is empty, strMsg is shown as critical only when it is non-empty. If
-                    ' there are no tables at all, strMsg is shown as critical even when it is
-                    ' empty. Only the first table's row count is tested.
-                    If dtsExport.Tables.Count > 0 Then
-                        If dtsExport.Tables(0).Rows.Count > 0 Then
-                            ' The rows are handed back to the export proxy, the same service that
-                            ' produced the end id, not to the import proxy that fetched them.
-                            strRes = wsObj.ExecuteImportedQueries(dtsExport)
-                            Me.Cursor = Cursors.Default
-                            MsgBox(strRes, MsgBoxStyle.Information, "Message")
-                        Else
-                            If strMsg <> "" Then
-                                Me.Cursor = Cursors.Default
-                                MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
-                            End If
-                        End If
-                    Else
-                        Me.Cursor = Cursors.Default
-                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
-                    End If
-                End If
-            End If
-        Catch ex As Exception
-            ' This also catches failures of any of the three remote calls, so a service error
-            ' surfaces as its exception message, not as strMsg.
-            Me.Cursor = Cursors.Default
-            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
-        End Try
-    End Sub
-    ''' <summary>
     ''' Most handlers below follow one pattern: set the wait cursor, create a new child form and
     ''' make this window its MDI parent. They then pass a menu-item key and any mode flags, show the
     ''' form, restore the cursor and call disableMenus with the clicked item. A new instance is
@@ -155,18 +49,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuPerformance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPerformance.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmPerformance As FrmPerformance
-        objFrmPerformance = New FrmPerformance
-        With objFrmPerformance
-            .MdiParent = Me
-            .strMnuItem = "mnuDueDate"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
     ''' <summary>
     ''' The batch manufacture/expiry update form gets only its menu key and designer caption.
     ''' </summary>
@@ -441,105 +323,15 @@ Partial Public Class FrmMDI
         Me.Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
-    ''' <summary>
-    ''' Logging out closes every MDI child, then compares the database version reported by
-    ''' FrmLogin.GetDBVersion with this application's product version. On a mismatch the user gets a
-    ''' message and no login dialog appears. Otherwise the login dialog is shown modally. The main
-    ''' window's load handler runs again only if a company was selected in that dialog; otherwise
-    ''' the window stays with all children closed.
-    ''' </summary>
-    Private Sub lblLogOut_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
-        Dim ChildForm As Form
-        ' Form.MdiChildren returns an array, so closing forms while looping over it does not
-        ' disturb the loop.
-        For Each ChildForm In Me.MdiChildren
-            ChildForm.Close()
-        Next
-        Dim frmObj As New FrmLogin
-        ' This is an exact string comparison, so any difference at all blocks the login, whether
-        ' the database version is newer or older.
-        If frmObj.GetDBVersion() <> Application.ProductVersion.ToString Then
-            MsgBox("This Application is of an older version. Please contact H.O")
-            frmObj = Nothing
-        Else
-
-            ' ShowDialog blocks until the login form closes, so the company check that follows
-            ' sees the user's final choice.
-            frmObj.ShowDialog()
-            If Not frmObj.CmbCompany.SelectedItem Is Nothing Then
-                ' The Load handler is called directly, with this link click's sender and arguments
-                ' passed through.
-                FrmMDI_Load(sender, e)
-            End If
-        End If
-    End Sub
-    Private Sub TableLayoutPanel1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-
-    End Sub
 
 
 
 
 
 
-    ''' <summary>
-    ''' This handler uses the form's default instance through its class name, a Visual Basic
-    ''' feature. Repeated clicks therefore return the same window, and no menu key, cursor change or
-    ''' disableMenus call is applied.
-    ''' </summary>
-    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
-        FrmReportsRights.MdiParent = Me
-        FrmReportsRights.Show()
-    End Sub
 
-    ''' <summary>
-    ''' FrmHierarchy serves two hierarchies, picked by strType: "ATTB" here and "EMP" in the
-    ''' employee hierarchy handler. Each passes its own menu key.
-    ''' </summary>
-    Private Sub mnuMISAttributes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISAttributes.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmHierarchy As FrmHierarchy
-        objFrmHierarchy = New FrmHierarchy
-        With objFrmHierarchy
-            .MdiParent = Me
-            .strMnuItem = "mnuMISAttributes"
-            .strType = "ATTB"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
 
-    End Sub
 
-    ''' <summary>
-    ''' The sales target form is opened without changing the cursor, but disableMenus still runs.
-    ''' </summary>
-    Private Sub mnuMIASalesTarget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMIASalesTarget.Click
-        Dim FrmObj As FrmMISTarget
-        FrmObj = New FrmMISTarget
-
-        With FrmObj
-            .MdiParent = Me
-            .strMnuItem = "mnuMIASalesTarget"
-            .Text = "MIS Sales Target"
-            .Show()
-        End With
-        disableMenus(sender, Me)
-    End Sub
-
-    Private Sub mnuMISEmpHierarchy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISEmpHierarchy.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmHierarchy As FrmHierarchy
-        objFrmHierarchy = New FrmHierarchy
-        With objFrmHierarchy
-            .MdiParent = Me
-            .strMnuItem = "mnuMISEmpHierarchy"
-            .strType = "EMP"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
     ''' <summary>
     ''' The bank receipts form is opened for RTGS/NEFT cheques. Three values configure it:
     ''' gstrBankRP "BR", gstrBC_PC_DD "C" and strChequeType "RTGS". The form then shows the caption
@@ -614,19 +406,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuDoctorFreeLimit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDoctorFreeLimit.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmCust As FrmDoctorFreeLimit
-        objFrmCust = New FrmDoctorFreeLimit
-        With objFrmCust
-            .MdiParent = Me
-            .strMnuItem = "mnuDoctorFreeLimit"
-            .Text = "Doctor Free Value Limit Master"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' FrmFForm handles both F and C forms. strFormType ("F_Form" or "C_Form") picks which one, and
@@ -662,23 +441,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    ''' <summary>
-    ''' The MIS customer hierarchy has its own form class, unlike the attribute and employee
-    ''' hierarchies, which share FrmHierarchy.
-    ''' </summary>
-    Private Sub mnuMISCustomer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMISCustomer.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmHierarchy As FrmMISCustomerHierarchy
-        objFrmHierarchy = New FrmMISCustomerHierarchy
-        With objFrmHierarchy
-            .MdiParent = Me
-            .strMnuItem = "mnuMISCustomer"
-            .Text = "MIS Customer Hierarchy"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuOpenNClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenNClose.Click
         Me.Cursor = Cursors.AppStarting
@@ -694,19 +456,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuEmployee_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEmployee.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objfEmp As frmEmployee
-        objfEmp = New frmEmployee
-        With objfEmp
-            .MdiParent = Me
-            .strMnuItem = "mnuEmployee"
-            .Text = "Employee Master"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' FrmCRDENew is opened with reason code "C000017" and gblnCN True. This handler leaves
@@ -756,34 +505,6 @@ Partial Public Class FrmMDI
         End With
     End Sub
 
-    ''' <summary>
-    ''' Cheque number update and cheque clearance are separate form classes, each opened with just
-    ''' its menu key.
-    ''' </summary>
-    Private Sub mnuChequeUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChequeUpdation.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmChq As FrmChqNoUpdate
-        objFrmChq = New FrmChqNoUpdate
-        With objFrmChq
-            .MdiParent = Me
-            .strMnuItem = "mnuChequeUpdation"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuChqClearance_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuChqClearance.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmChq As FrmChqClearance
-        objFrmChq = New FrmChqClearance
-        With objFrmChq
-            .MdiParent = Me
-            .strMnuItem = "mnuChqClearance"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfirmation.Click
         Me.Cursor = Cursors.AppStarting
@@ -831,28 +552,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    ''' <summary>
-    ''' Month close is limited to head office. At any location other than "HDOF", a critical message
-    ''' is shown and no form opens. The cursor change and the disableMenus call happen only on the
-    ''' head-office path.
-    ''' </summary>
-    Private Sub mnuMonthCloseController_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonthCloseController.Click
-        If gStrLocCode <> "HDOF" Then
-            MsgBox("You don't have rights to Close the Month.Please Contact HO", MsgBoxStyle.Critical, "Message")
-        Else
-            Me.Cursor = Cursors.AppStarting
-            Dim objFrmMonthClose As FrmMonthCloseController
-            objFrmMonthClose = New FrmMonthCloseController
-            With objFrmMonthClose
-                .MdiParent = Me
-                .strMnuItem = "mnuMonthCloseController"
-                .Text = "Month Close Controller"
-                .Show()
-            End With
-            Me.Cursor = Cursors.Default
-            disableMenus(sender, Me)
-        End If
-    End Sub
 
     Private Sub mnuLRUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLRUpdate.Click
         If gStrLocCode <> "HDOF" And gstrUserId = "Administrator" Then
