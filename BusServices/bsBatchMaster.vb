@@ -12,7 +12,7 @@ Partial Public Class bsBatchMaster
     ''' <summary>Products for the product pickers: PROD_NAME, PROD_ID, PROD_CODE, BATCH_ITEM, PROD_EXP_MONTH.</summary>
     Public Function FillComboData() As DataSet
         Try
-            Return Db.GetDataSet("SndHoProduct", "SELECT PROD_NAME, PROD_ID, PROD_CODE, IFNULL(BATCH_ITEM, 'Y') AS BATCH_ITEM, IFNULL(PROD_EXP_MONTH, '') AS PROD_EXP_MONTH, PACK FROM SndHoProduct WHERE IFNULL(ACTIVE, 'Y') <> 'N' ORDER BY PROD_NAME")
+            Return Db.GetDataSet("SndHoProduct", "SELECT PROD_NAME, PROD_ID, PROD_CODE, IFNULL(BATCH_ITEM, 'Y') AS BATCH_ITEM, IFNULL(PROD_EXP_MONTH, '') AS PROD_EXP_MONTH, PACK FROM SndHoProduct WHERE IFNULL(ISACTIVE, 'Y') <> 'N' ORDER BY PROD_NAME")
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try
