@@ -1,0 +1,12 @@
+-- Batch holds, stock opening balances, institutional (special) prices, due dates and the batch and
+-- in-transit imports (issue 8, second part). SndBatch, SndBatchRate (40_batches), SndStockLedger
+-- (30_products) and SndDocument (60_cheques) are shared; columns added here.
+-- Hold and release history of the batch hold screen (Q quantity-wise, G global, L location-wise);
+-- the latest remark of a product is shown again.
+CREATE TABLE SndBatchHold (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, HOLD_TYPE TEXT,
+  ACTION TEXT, QTY REAL DEFAULT 0, RATE REAL DEFAULT 0, REMARKS TEXT, CURRENCY TEXT, EXCHANGE_RATE TEXT,
+  USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT, SYSTEM_NAME TEXT);
+ALTER TABLE SndStockLedger ADD COLUMN DOC_TYPE TEXT;
+ALTER TABLE SndStockLedger ADD COLUMN USER_ID TEXT;
+ALTER TABLE SndStockLedger ADD COLUMN LOG_DATE DATETIME;
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gStrBatchHoldRate', 'NRP');

@@ -1,0 +1,132 @@
+Imports CALDEMEX
+
+''' <summary>Batch holds, stock opening balances, special prices, mfg/expiry dates, due dates and the imports (issue 8).</summary>
+<Collection("UI")>
+Public Class Batch2Tests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.Execute(strSql, objValues)
+    End Sub
+
+    ''' <summary>A product of its own (ZB2 TEST TAB, PB2) and a branch BR02; batches X1 and X2 at HDOF and X1 at BR02, with stock.</summary>
+    Private Shared Sub SeedBatches()
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, BATCH_ITEM, UCP) VALUES ('C01', 'L01', 'PB2', 'ZB2', 'ZB2 TEST TAB', 'Y', 'N')")
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('BR02', 'ZB2 BRANCH', 'C01', 'MH')")
+        For Each strRow As String() In New String()() {New String() {"HDOF", "X1", "100"}, New String() {"HDOF", "X2", "50"}, New String() {"BR02", "X1", "40"}}
+            Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, BATCH_HOLD, MFG_DATE, EXP_DATE, ISUCP, HOLD_QTY) VALUES ('C01', 'L01', ?, 'PB2', ?, 'N', '2026-01-01 00:00:00', '2028-12-31 00:00:00', 'N', 0)", strRow(0), strRow(1))
+            Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', ?, 'PB2', ?, 'ALL', 50, 40, 35)", strRow(0), strRow(1))
+            Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', ?, 'GRN1', '2026-04-01 00:00:00', 'PB2', ?, ?)", strRow(0), strRow(1), CDbl(strRow(2)))
+        Next
+    End Sub
+
+    Private Shared Function OpenBatchHold(ByVal strType As String) As FrmBatchHold
+        Dim frm As New FrmBatchHold
+        frm.strMnuItem = "mnuBatchHold"
+        frm.batchhold_type = strType
+        frm.Text = "Batch Hold"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbprod_code, "ZB2 TEST TAB")
+        Return frm
+    End Function
+
+    Private Shared Function GridRow(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal strBatch As String) As Integer
+        For i As Integer = 1 To grd.Rows - 1
+            If grd.get_TextMatrix(i, 1) = strBatch Then Return i
+        Next
+        Return -1
+    End Function
+
+    <Fact>
+    Public Sub BatchHoldQtyWiseHoldsAndReleasesQuantities()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchHold = OpenBatchHold("Q")
+        frm.CmdView.PerformClick()
+        Assert.Equal("100", frm.flxHold.get_TextMatrix(GridRow(frm.flxHold, "X1"), 2))
+        frm.flxHold.set_TextMatrix(GridRow(frm.flxHold, "X1"), 3, "30")
+        frm.TxtRemarks.Text = "QC SAMPLE"
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Sucessfully"))
+        Assert.Equal(30.0, CDbl(Rows("SELECT HOLD_QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0)))
+        ' The reload shows 70 free, 30 held and the remark.
+        Assert.Equal("70", frm.flxHold.get_TextMatrix(GridRow(frm.flxHold, "X1"), 2))
+        Assert.Equal("30", frm.flxRelease.get_TextMatrix(GridRow(frm.flxRelease, "X1"), 2))
+        Assert.Equal("QC SAMPLE", frm.TxtRemarks.Text)
+        frm.flxRelease.set_TextMatrix(GridRow(frm.flxRelease, "X1"), 3, "10")
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Equal(20.0, CDbl(Rows("SELECT HOLD_QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0)))
+        Assert.Equal(2, Rows("SELECT * FROM SndBatchHold WHERE PROD_ID = 'PB2' AND HOLD_TYPE = 'Q'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchHoldQtyWiseRefusesMoreThanTheAvailableQty()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchHold = OpenBatchHold("Q")
+        frm.CmdView.PerformClick()
+        frm.flxHold.set_TextMatrix(GridRow(frm.flxHold, "X2"), 3, "60")
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Hold Qty cannot be greater than Available Qty", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndBatchHold WHERE PROD_ID = 'PB2'").Count)
+        Assert.Equal(0.0, CDbl(Rows("SELECT HOLD_QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X2'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchHoldGlobalHoldsABatchEverywhereAndReleasesIt()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchHold = OpenBatchHold("G")
+        frm.CmdView.PerformClick()
+        Assert.Equal(3, frm.flxHold.Rows)
+        frm.flxHold.Row = GridRow(frm.flxHold, "X1")
+        frm.flxHold.set_TextMatrix(frm.flxHold.Row, 4, "Y")
+        frm.TxtRemarks.Text = "RECALL"
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, Rows("SELECT * FROM SndBatch WHERE PROD_ID = 'PB2' AND BATCH_ID = 'X1' AND BATCH_HOLD = 'Y'").Count)
+        Assert.Equal(1, GridRow(frm.flxRelease, "X1"))
+        Assert.Equal("RECALL", frm.TxtRemarks.Text)
+        frm.flxRelease.set_TextMatrix(1, 4, "Y")
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Equal(0, Rows("SELECT * FROM SndBatch WHERE PROD_ID = 'PB2' AND BATCH_HOLD = 'Y'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchHoldLocwiseHoldsABatchAtTheChosenLocation()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchHold = OpenBatchHold("L")
+        Assert.True(frm.cmbLocation.Visible)
+        frm.cmbLocation.SelectedValue = "BR02"
+        frm.CmdView.PerformClick()
+        Assert.Equal(2, frm.flxHold.Rows)
+        frm.flxHold.set_TextMatrix(1, 4, "Y")
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Equal("Y", Rows("SELECT BATCH_HOLD FROM SndBatch WHERE LOC_ID = 'BR02' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0))
+        Assert.Equal("N", Rows("SELECT BATCH_HOLD FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0))
+        ' Nothing marked: the service says so and saves nothing.
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select atleast one batch to Hold or Release.", Ui.Messages)
+        Assert.Equal(1, Rows("SELECT * FROM SndBatchHold WHERE PROD_ID = 'PB2'").Count)
+        frm.Close()
+    End Sub
+
+End Class
