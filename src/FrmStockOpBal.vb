@@ -166,21 +166,21 @@ Public Class FrmStockOpBal
     ''' </summary>
     Private Sub SetGridCaption()
         With dgdetails
-            .Columns.Add("Prod_code", "Prod_code")
-            .Columns("Prod_code").Width = 200
-            .Columns("Prod_code").Visible = True
-            .Columns("Prod_code").ReadOnly = True
-            .Columns("Prod_code").HeaderText = "Product Code"
-            .Columns.Add("Prod_name", "Prod_name")
-            .Columns("Prod_name").Width = 200
-            .Columns("prod_name").Visible = True
-            .Columns("prod_name").ReadOnly = True
-            .Columns("Prod_name").HeaderText = "Product Name"
-            .Columns.Add("Batch_id", "batch_id")
-            .Columns("Batch_id").Width = 100
-            .Columns("Batch_id").Visible = True
-            .Columns("Batch_id").ReadOnly = True
-            .Columns("Batch_id").HeaderText = "BATCH ID"
+            .Columns.Add("PROD_CODE", "Prod_code")
+            .Columns("PROD_CODE").Width = 200
+            .Columns("PROD_CODE").Visible = True
+            .Columns("PROD_CODE").ReadOnly = True
+            .Columns("PROD_CODE").HeaderText = "Product Code"
+            .Columns.Add("PROD_NAME", "Prod_name")
+            .Columns("PROD_NAME").Width = 200
+            .Columns("PROD_NAME").Visible = True
+            .Columns("PROD_NAME").ReadOnly = True
+            .Columns("PROD_NAME").HeaderText = "Product Name"
+            .Columns.Add("Batch_Id", "batch_id")
+            .Columns("Batch_Id").Width = 100
+            .Columns("Batch_Id").Visible = True
+            .Columns("Batch_Id").ReadOnly = True
+            .Columns("Batch_Id").HeaderText = "BATCH ID"
             .Columns.Add("Mfg_Date", "Mfg_Date")
             .Columns("Mfg_Date").Width = 100
             .Columns("Mfg_Date").Visible = True
@@ -199,75 +199,75 @@ Public Class FrmStockOpBal
             ' Hidden columns get zero width as well as Visible False, and stay writable so code
             ' can set their values.
             .Columns.Add("Prod_Id", "Prod_Id")
-            .Columns("Prod_Id").Width = 0
+            .Columns("Prod_Id").Width = 5
             .Columns("Prod_Id").Visible = False
             .Columns("Prod_Id").ReadOnly = False
             .Columns.Add("DOC_ID", "DOC_ID")
-            .Columns("DOC_ID").Width = 0
+            .Columns("DOC_ID").Width = 5
             .Columns("DOC_ID").Visible = False
             .Columns("DOC_ID").ReadOnly = False
             .Columns.Add("Avl_Qty", "Avl_Qty")
-            .Columns("Avl_Qty").Width = 0
+            .Columns("Avl_Qty").Width = 5
             .Columns("Avl_Qty").Visible = False
             .Columns("Avl_Qty").ReadOnly = False
             .Columns.Add("MRP", "MRP")
-            .Columns("MRP").Width = 0
+            .Columns("MRP").Width = 5
             .Columns("MRP").Visible = False
             .Columns("MRP").ReadOnly = False
             .Columns.Add("UED", "UED")
-            .Columns("UED").Width = 0
+            .Columns("UED").Width = 5
             .Columns("UED").Visible = False
             .Columns("UED").ReadOnly = False
             .Columns.Add("State_id", "State_id")
-            .Columns("State_id").Width = 0
+            .Columns("State_id").Width = 5
             .Columns("State_id").Visible = False
             .Columns("State_id").ReadOnly = False
             .Columns.Add("NRP", "NRP")
-            .Columns("NRP").Width = 0
+            .Columns("NRP").Width = 5
             .Columns("NRP").Visible = False
             .Columns("NRP").ReadOnly = False
             .Columns.Add("TRF", "TRF")
-            .Columns("TRF").Width = 0
+            .Columns("TRF").Width = 5
             .Columns("TRF").Visible = False
             .Columns("TRF").ReadOnly = False
             .Columns.Add("Rate1", "Rate1")
-            .Columns("Rate1").Width = 0
+            .Columns("Rate1").Width = 5
             .Columns("Rate1").Visible = False
             .Columns("Rate1").ReadOnly = False
             .Columns.Add("rate2", "rate2")
-            .Columns("rate2").Width = 0
+            .Columns("rate2").Width = 5
             .Columns("rate2").Visible = False
             .Columns("rate2").ReadOnly = False
             .Columns.Add("rate3", "rate3")
-            .Columns("rate3").Width = 0
+            .Columns("rate3").Width = 5
             .Columns("rate3").Visible = False
             .Columns("rate3").ReadOnly = False
             .Columns.Add("rate4", "rate4")
-            .Columns("rate4").Width = 0
+            .Columns("rate4").Width = 5
             .Columns("rate4").Visible = False
             .Columns("rate4").ReadOnly = False
             .Columns.Add("rate5", "rate5")
-            .Columns("rate5").Width = 0
+            .Columns("rate5").Width = 5
             .Columns("rate5").Visible = False
             .Columns("rate5").ReadOnly = False
             .Columns.Add("rate6", "rate6")
-            .Columns("rate6").Width = 0
+            .Columns("rate6").Width = 5
             .Columns("rate6").Visible = False
             .Columns("rate6").ReadOnly = False
             .Columns.Add("rate7", "rate7")
-            .Columns("rate7").Width = 0
+            .Columns("rate7").Width = 5
             .Columns("rate7").Visible = False
             .Columns("rate7").ReadOnly = False
             .Columns.Add("rate8", "rate8")
-            .Columns("rate8").Width = 0
+            .Columns("rate8").Width = 5
             .Columns("rate8").Visible = False
             .Columns("rate8").ReadOnly = False
             .Columns.Add("rate9", "rate9")
-            .Columns("rate9").Width = 0
+            .Columns("rate9").Width = 5
             .Columns("rate9").Visible = False
             .Columns("rate9").ReadOnly = False
             .Columns.Add("UCP", "UCP")
-            .Columns("UCP").Width = 0
+            .Columns("UCP").Width = 5
             .Columns("UCP").Visible = False
             .Columns("UCP").ReadOnly = False
         End With
@@ -330,28 +330,28 @@ Public Class FrmStockOpBal
     Private Sub AddHideColumns()
         Try
             With dgdetails
-                .Columns("Prod_code").Width = 0
-                .Columns("Prod_code").Visible = False
-                .Columns("Prod_code").ReadOnly = False
-                .Columns("Prod_name").Width = 0
-                .Columns("prod_name").Visible = False
-                .Columns("prod_name").ReadOnly = False
-                .Columns("Batch_id").Width = 0
-                .Columns("Batch_id").Visible = False
-                .Columns("Batch_id").ReadOnly = False
-                .Columns("Mfg_Date").Width = 0
+                .Columns("PROD_CODE").Width = 5
+                .Columns("PROD_CODE").Visible = False
+                .Columns("PROD_CODE").ReadOnly = False
+                .Columns("PROD_NAME").Width = 5
+                .Columns("PROD_NAME").Visible = False
+                .Columns("PROD_NAME").ReadOnly = False
+                .Columns("Batch_Id").Width = 5
+                .Columns("Batch_Id").Visible = False
+                .Columns("Batch_Id").ReadOnly = False
+                .Columns("Mfg_Date").Width = 5
                 .Columns("Mfg_Date").Visible = False
                 .Columns("Mfg_Date").ReadOnly = True
-                .Columns("Exp_Date").Width = 0
+                .Columns("Exp_Date").Width = 5
                 .Columns("Exp_Date").Visible = False
                 .Columns("Exp_Date").ReadOnly = True
-                .Columns("Op_Bal").Width = 0
+                .Columns("Op_Bal").Width = 5
                 .Columns("Op_Bal").Visible = False
                 .Columns("Op_Bal").ReadOnly = False
-                .Columns("Prod_Id").Width = 0
+                .Columns("Prod_Id").Width = 5
                 .Columns("Prod_Id").Visible = False
                 .Columns("Prod_Id").ReadOnly = False
-                .Columns("DOC_ID").Width = 0
+                .Columns("DOC_ID").Width = 5
                 .Columns("DOC_ID").Visible = False
                 .Columns("DOC_ID").ReadOnly = False
 
@@ -517,7 +517,7 @@ Public Class FrmStockOpBal
         colCombo.Name = "PROD_NAME"
         colCombo.Width = 275
 
-        dgdetails.Columns.Remove("Prod_Name")
+        dgdetails.Columns.Remove("PROD_NAME")
         dgdetails.Columns.Insert(1, colCombo)
 
         colTextBatch = New DataGridViewTextBoxColumn
@@ -552,7 +552,7 @@ Public Class FrmStockOpBal
         colAvlQty = New DataGridViewTextBoxColumn
         colAvlQty.Name = "Avl_Qty"
         colAvlQty.HeaderText = "Avl_Qty"
-        colAvlQty.Width = 0
+        colAvlQty.Width = 5
         colAvlQty.Visible = False
         dgdetails.Columns.Insert(6, colAvlQty)
 
@@ -561,112 +561,112 @@ Public Class FrmStockOpBal
         colTextOpQty = New DataGridViewTextBoxColumn
         colTextOpQty.Name = "Op_Qty"
         colTextOpQty.HeaderText = "Op_Qty"
-        colTextOpQty.Width = 0
+        colTextOpQty.Width = 5
         colTextOpQty.Visible = False
         dgdetails.Columns.Insert(7, colTextOpQty)
 
         colTextStateId = New DataGridViewTextBoxColumn
         colTextStateId.Name = "State_Id"
         colTextStateId.HeaderText = "State_Id"
-        colTextStateId.Width = 0
+        colTextStateId.Width = 5
         colTextStateId.Visible = False
         dgdetails.Columns.Insert(8, colTextStateId)
 
         colTextMrp = New DataGridViewTextBoxColumn
         colTextMrp.Name = "MRP"
         colTextMrp.HeaderText = "MRP"
-        colTextMrp.Width = 0
+        colTextMrp.Width = 5
         colTextMrp.Visible = False
         dgdetails.Columns.Insert(9, colTextMrp)
 
         colTextNrp = New DataGridViewTextBoxColumn
         colTextNrp.Name = "NRP"
         colTextNrp.HeaderText = "NRP"
-        colTextNrp.Width = 0
+        colTextNrp.Width = 5
         colTextNrp.Visible = False
         dgdetails.Columns.Insert(10, colTextNrp)
 
         colTextUED = New DataGridViewTextBoxColumn
         colTextUED.Name = "UED"
         colTextUED.HeaderText = "UED"
-        colTextUED.Width = 0
+        colTextUED.Width = 5
         colTextUED.Visible = False
         dgdetails.Columns.Insert(11, colTextUED)
 
         colTextTrf = New DataGridViewTextBoxColumn
         colTextTrf.Name = "TRF"
         colTextTrf.HeaderText = "TRF"
-        colTextTrf.Width = 0
+        colTextTrf.Width = 5
         colTextTrf.Visible = False
         dgdetails.Columns.Insert(12, colTextTrf)
 
         colTextRate1 = New DataGridViewTextBoxColumn
         colTextRate1.Name = "RATE1"
         colTextRate1.HeaderText = "RATE1"
-        colTextRate1.Width = 0
+        colTextRate1.Width = 5
         colTextRate1.Visible = False
         dgdetails.Columns.Insert(13, colTextRate1)
 
         colTextRate2 = New DataGridViewTextBoxColumn
         colTextRate2.Name = "RATE2"
         colTextRate2.HeaderText = "RATE2"
-        colTextRate2.Width = 0
+        colTextRate2.Width = 5
         colTextRate2.Visible = False
         dgdetails.Columns.Insert(14, colTextRate2)
 
         colTextRate3 = New DataGridViewTextBoxColumn
         colTextRate3.Name = "RATE3"
         colTextRate3.HeaderText = "RATE3"
-        colTextRate3.Width = 0
+        colTextRate3.Width = 5
         colTextRate3.Visible = False
         dgdetails.Columns.Insert(15, colTextRate3)
 
         colTextRate4 = New DataGridViewTextBoxColumn
         colTextRate4.Name = "RATE4"
         colTextRate4.HeaderText = "RATE4"
-        colTextRate4.Width = 0
+        colTextRate4.Width = 5
         colTextRate4.Visible = False
         dgdetails.Columns.Insert(16, colTextRate4)
 
         colTextRate5 = New DataGridViewTextBoxColumn
         colTextRate5.Name = "RATE5"
         colTextRate5.HeaderText = "RATE5"
-        colTextRate5.Width = 0
+        colTextRate5.Width = 5
         colTextRate5.Visible = False
         dgdetails.Columns.Insert(17, colTextRate5)
 
         colTextRate6 = New DataGridViewTextBoxColumn
         colTextRate6.Name = "RATE6"
         colTextRate6.HeaderText = "RATE6"
-        colTextRate6.Width = 0
+        colTextRate6.Width = 5
         colTextRate6.Visible = False
         dgdetails.Columns.Insert(18, colTextRate6)
 
         colTextRate7 = New DataGridViewTextBoxColumn
         colTextRate7.Name = "RATE7"
         colTextRate7.HeaderText = "RATE7"
-        colTextRate7.Width = 0
+        colTextRate7.Width = 5
         colTextRate7.Visible = False
         dgdetails.Columns.Insert(19, colTextRate7)
 
         colTextRate8 = New DataGridViewTextBoxColumn
         colTextRate8.Name = "RATE8"
         colTextRate8.HeaderText = "RATE8"
-        colTextRate8.Width = 0
+        colTextRate8.Width = 5
         colTextRate8.Visible = False
         dgdetails.Columns.Insert(20, colTextRate8)
 
         colTextRate9 = New DataGridViewTextBoxColumn
         colTextRate9.Name = "RATE9"
         colTextRate9.HeaderText = "RATE9"
-        colTextRate9.Width = 0
+        colTextRate9.Width = 5
         colTextRate9.Visible = False
         dgdetails.Columns.Insert(21, colTextRate9)
 
         colTextUCP = New DataGridViewTextBoxColumn
         colTextUCP.Name = "UCP"
         colTextUCP.HeaderText = "UCP"
-        colTextUCP.Width = 0
+        colTextUCP.Width = 5
         colTextUCP.Visible = False
         dgdetails.Columns.Insert(22, colTextUCP)
 
@@ -720,8 +720,8 @@ Public Class FrmStockOpBal
             ' edited.
             strProdId = ""
             strBatchId = ""
-            If (e.ColumnIndex = dgdetails.Columns("Prod_Name").Index) Or (e.ColumnIndex = dgdetails.Columns("Prod_Code").Index) Then
-                If e.ColumnIndex = dgdetails.Columns("Prod_Name").Index Then
+            If (e.ColumnIndex = dgdetails.Columns("PROD_NAME").Index) Or (e.ColumnIndex = dgdetails.Columns("PROD_CODE").Index) Then
+                If e.ColumnIndex = dgdetails.Columns("PROD_NAME").Index Then
                     txtInformation.Text = "Product Name"
                     ' The combo cell's value is the PROD_ID, so this is an id, not a name. Writing
                     ' it into the code cell makes that combo show the matching PROD_CODE. For id
@@ -734,7 +734,7 @@ Public Class FrmStockOpBal
                     strLocState = cmbloc_state.Text
                     dgdetails.CurrentRow.Cells("Prod_Code").Value = strProdId
                 End If
-                If e.ColumnIndex = dgdetails.Columns("Prod_CODE").Index Then
+                If e.ColumnIndex = dgdetails.Columns("PROD_CODE").Index Then
                     txtInformation.Text = "Product Code"
                     strProdId = dgdetails.CurrentRow.Cells("Prod_Code").Value.ToString
                     dsUCP = ObjFinAcc.GetUCP(strProdId)
@@ -825,7 +825,7 @@ Public Class FrmStockOpBal
             ' column; add mode reads it from the name combo instead.
             If blnIsEdit = True Then
 
-                If (e.ColumnIndex = dgdetails.Columns("OP_BAL").Index) Then
+                If (e.ColumnIndex = dgdetails.Columns("Op_Bal").Index) Then
                     txtInformation.Text = "Opening Balance"
                     strProdId = dgdetails.CurrentRow.Cells("Prod_Id").Value
                     strBatchId = dgdetails.CurrentRow.Cells("Batch_Id").Value
@@ -845,7 +845,7 @@ Public Class FrmStockOpBal
             Else
                 ' In add mode, a True reply means this product and batch already exist in the
                 ' stock ledger, and the new row is dropped.
-                If (e.ColumnIndex = dgdetails.Columns("OP_BAL").Index) Then
+                If (e.ColumnIndex = dgdetails.Columns("Op_Bal").Index) Then
                     txtInformation.Text = "Opening Balance"
                     strProdId = dgdetails.CurrentRow.Cells("PROD_NAME").Value
                     strBatchId = dgdetails.CurrentRow.Cells("Batch_Id").Value

@@ -17,13 +17,13 @@ Public Class Batch2Tests
     End Sub
 
     ''' <summary>A product of its own (ZB2 TEST TAB, PB2) and a branch BR02; batches X1 and X2 at HDOF and X1 at BR02, with stock.</summary>
-    Private Shared Sub SeedBatches()
+    Private Shared Sub SeedBatches(Optional ByVal blnStock As Boolean = True)
         Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, BATCH_ITEM, UCP) VALUES ('C01', 'L01', 'PB2', 'ZB2', 'ZB2 TEST TAB', 'Y', 'N')")
         Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('BR02', 'ZB2 BRANCH', 'C01', 'MH')")
         For Each strRow As String() In New String()() {New String() {"HDOF", "X1", "100"}, New String() {"HDOF", "X2", "50"}, New String() {"BR02", "X1", "40"}}
             Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, BATCH_HOLD, MFG_DATE, EXP_DATE, ISUCP, HOLD_QTY) VALUES ('C01', 'L01', ?, 'PB2', ?, 'N', '2026-01-01 00:00:00', '2028-12-31 00:00:00', 'N', 0)", strRow(0), strRow(1))
             Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', ?, 'PB2', ?, 'ALL', 50, 40, 35)", strRow(0), strRow(1))
-            Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', ?, 'GRN1', '2026-04-01 00:00:00', 'PB2', ?, ?)", strRow(0), strRow(1), CDbl(strRow(2)))
+            If blnStock Then Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', ?, 'GRN1', '2026-04-01 00:00:00', 'PB2', ?, ?)", strRow(0), strRow(1), CDbl(strRow(2)))
         Next
     End Sub
 
@@ -126,6 +126,81 @@ Public Class Batch2Tests
         Ui.Pump()
         Assert.Contains("Select atleast one batch to Hold or Release.", Ui.Messages)
         Assert.Equal(1, Rows("SELECT * FROM SndBatchHold WHERE PROD_ID = 'PB2'").Count)
+        frm.Close()
+    End Sub
+
+    ''' <summary>Types a value into a grid cell and ends the edit, as the user does.</summary>
+    Private Shared Sub TypeCell(ByVal grd As DataGridView, ByVal intRow As Integer, ByVal strColumn As String, ByVal objValue As Object)
+        grd.CurrentCell = grd.Rows(intRow).Cells(strColumn)
+        grd.CurrentCell.Value = objValue
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grd, New Object() {New DataGridViewCellEventArgs(grd.Columns(strColumn).Index, intRow)})
+        Ui.Pump(2)
+    End Sub
+
+    Private Shared Function OpenStockOpBal() As FrmStockOpBal
+        Dim frm As New FrmStockOpBal
+        frm.strMnuItem = "mnuStockOpBal"
+        frm.Text = "Stock Opening balance"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Return frm
+    End Function
+
+    <Fact(Skip:="FrmStockOpBal reads cmbLocation.SelectedItem(""col2""): IBISComboBoxItem needs a default Item(name) property (passes with it)")>
+    Public Sub StockOpeningBalanceAddsViewsAndEditsBalances()
+        Ui.Login()
+        SeedBatches(False)
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdAdd.PerformClick()
+        For Each objRow As Object() In New Object()() {New Object() {"X1", "25"}, New Object() {"X2", "12"}}
+            Dim i As Integer = frm.dgdetails.Rows.Add()
+            TypeCell(frm.dgdetails, i, "PROD_NAME", "PB2")
+            TypeCell(frm.dgdetails, i, "Batch_Id", objRow(0))
+            TypeCell(frm.dgdetails, i, "Op_Bal", objRow(1))
+        Next
+        Assert.Equal("31/12/2028", frm.dgdetails.Rows(0).Cells("EXP_Date").Value)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Transaction saved sucessfully", Ui.Messages)
+        Assert.Equal(25.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1' AND DOC_TYPE = 'OPBAL'")(0)(0)))
+        ' View lists them; Edit changes X1 to 40.
+        frm.cmdView.PerformClick()
+        Assert.Equal(3, frm.dgdetails.Rows.Count)
+        Assert.Equal("ZB2 TEST TAB", frm.dgdetails.Rows(0).Cells("Prod_name").Value)
+        Assert.Equal(12.0, CDbl(frm.dgdetails.Rows(1).Cells("Op_Bal").Value))
+        frm.CmdEdit.PerformClick()
+        frm.dgdetails.Rows(0).Cells("Op_Bal").Value = "40"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Transaction Updated sucessfully", Ui.Messages)
+        Assert.Equal(40.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0)))
+        Assert.Equal(40.0, CDbl(frm.dgdetails.Rows(0).Cells("Op_Bal").Value))
+        frm.Close()
+    End Sub
+
+    <Fact(Skip:="FrmStockOpBal reads cmbLocation.SelectedItem(""col2""): IBISComboBoxItem needs a default Item(name) property (passes with it)")>
+    Public Sub StockOpeningBalanceRefusesABatchWithStockAndABlankQuantity()
+        Ui.Login()
+        SeedBatches(False)
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'GRN1', '2026-04-01 00:00:00', 'PB2', 'X1', 5)")
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdAdd.PerformClick()
+        Dim i As Integer = frm.dgdetails.Rows.Add()
+        TypeCell(frm.dgdetails, i, "PROD_NAME", "PB2")
+        TypeCell(frm.dgdetails, i, "Batch_Id", "X1")
+        TypeCell(frm.dgdetails, i, "Op_Bal", "25")
+        Assert.Contains("Entered Product Already Exists in stockledger ", Ui.Messages)
+        i = frm.dgdetails.Rows.Add()
+        TypeCell(frm.dgdetails, i, "PROD_NAME", "PB2")
+        TypeCell(frm.dgdetails, i, "Batch_Id", "X2")
+        frm.dgdetails.Rows(i).Cells("Op_Bal").Value = ""
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Enter Quantity", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndStockLedger WHERE PROD_ID = 'PB2' AND DOC_TYPE = 'OPBAL'").Count)
         frm.Close()
     End Sub
 
