@@ -64,12 +64,12 @@ Partial Public Class bsBatchMaster
 
     ''' <summary>
     ''' The batches of a product at a location (a blank batch gives all of them), with the
-    ''' manufacturer's name (ACC_NAME) and manufacturing type (REASON_NAME). Location and team may
+    ''' manufacturer's name (ACC_NAME), manufacturing type (REASON_NAME) and the dates as they stand (OLD_MFG_DATE, OLD_EXP_DATE). Location and team may
     ''' be patterns (%).
     ''' </summary>
     Public Function OpenBatches(ByVal strLocId As String, ByVal strProdId As String, ByVal strBatchId As String, ByVal strCompId As String, ByVal strLobId As String) As DataSet
         Try
-            Return Db.GetDataSet("SndBatch", "SELECT B.*, P.PROD_NAME, P.PROD_CODE, A.ACC_NAME, R.REASON_NAME FROM SndBatch B " & _
+            Return Db.GetDataSet("SndBatch", "SELECT B.*, B.MFG_DATE AS OLD_MFG_DATE, B.EXP_DATE AS OLD_EXP_DATE, P.PROD_NAME, P.PROD_CODE, A.ACC_NAME, R.REASON_NAME FROM SndBatch B " & _
                 "LEFT JOIN SndHoProduct P ON P.PROD_ID = B.PROD_ID LEFT JOIN SndAccounts A ON A.ACC_ID = B.MFG_NAME " & _
                 "LEFT JOIN SndHoReason R ON R.REASON_ID = B.MFG_TYPE " & _
                 "WHERE B.LOC_ID LIKE ? AND B.PROD_ID = ? AND (? = '' OR B.BATCH_ID = ?) AND B.COM_ID = ? AND B.LOB_ID LIKE ? ORDER BY B.BATCH_ID", _

@@ -202,7 +202,7 @@ Public Class FrmDueDate
 
             ' Column and cell names are matched without regard to case, so Due date, Due Date and
             ' DUE DATE all find the same column.
-            If e.ColumnIndex = dgView.Columns("Due date").Index Then
+            If e.ColumnIndex = dgView.Columns("Due Date").Index Then
                 mskDueDate.Text = "__/__/____"
                 mskDueDate.Visible = False
                 ' Both controls sit in Panel2, so the cell rectangle is shifted by dgView's

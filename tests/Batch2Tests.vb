@@ -204,4 +204,93 @@ Public Class Batch2Tests
         frm.Close()
     End Sub
 
+    Private Shared Function OpenMfgExpUpdate() As FrmBatchMfgExpUpdate
+        Dim frm As New FrmBatchMfgExpUpdate
+        frm.strMnuItem = "mnuMfgExpDateUpdation"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbLOC, "HEAD OFFICE")
+        Ui.Pick(frm.cmbprod_name, "ZB2 TEST TAB")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub MfgExpUpdateChangesTheDatesOfABatch()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchMfgExpUpdate = OpenMfgExpUpdate()
+        Assert.Equal("X1", frm.dgView.Rows(0).Cells("BATCH_ID").Value)
+        frm.dgView.Rows(0).Cells("MFG_DATE").Value = New Date(2026, 2, 1)
+        frm.dgView.Rows(0).Cells("EXP_DATE").Value = New Date(2029, 6, 30)
+        frm.btnUpdate.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Updated Sucessfully"))
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)
+        Assert.Equal(New Date(2029, 6, 30), CDate(dr("EXP_DATE")))
+        Assert.Equal(New Date(2026, 2, 1), CDate(dr("MFG_DATE")))
+        Assert.Equal(New Date(2028, 12, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X2'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MfgExpUpdateRefusesAnExpiryBeforeTheMfgDate()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchMfgExpUpdate = OpenMfgExpUpdate()
+        frm.dgView.Rows(1).Cells("EXP_DATE").Value = New Date(2025, 6, 30)
+        frm.btnUpdate.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Manufacturing Date can't be more than Expiry Date For Batch X2", Ui.Messages)
+        Assert.Equal(New Date(2028, 12, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X2'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    Private Shared Function OpenDueDate() As FrmDueDate
+        Exec("INSERT INTO SndAccounts (COM_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'HDOF', 'DB2', 'ZB2C', 'ZB2 CHEMISTS', 'D')")
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE) VALUES ('INB2-1', 'C01', 'HDOF', 'L01', 'IN', 1, 'INV/1', '2026-05-10 00:00:00', 'DB2', 1000, '2026-06-09 00:00:00')")
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'INB2-1', '2026-05-10 00:00:00', 'PB2', 'X1', -10)")
+        Dim frm As New FrmDueDate
+        frm.strMnuItem = "mnuDueDate"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbLOB, "PHARMA")
+        Ui.Pick(frm.cmbLOC, "HEAD OFFICE")
+        frm.dtpFromDate.Value = New Date(2026, 5, 1)
+        frm.dtpToDate.Value = New Date(2026, 5, 31)
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub DueDateChangesTheDueDateOfAnInvoice()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmDueDate = OpenDueDate()
+        Assert.Equal(2, frm.dgView.Rows.Count)
+        Assert.Equal("ZB2 CHEMISTS", frm.dgView.Rows(0).Cells("Customer Name").Value)
+        Assert.Equal(30, CInt(frm.dgView.Rows(0).Cells("Credit Days").Value))
+        frm.dgView.Rows(0).Cells("Due Date").Value = New Date(2026, 6, 30)
+        frm.btnUpdate.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Due Date Updated Sucessfully"))
+        Assert.Equal(New Date(2026, 6, 30), CDate(Rows("SELECT DUE_DATE FROM SndDocument WHERE DOC_ID = 'INB2-1'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DueDateRefusesADueDateBeforeTheInvoice()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmDueDate = OpenDueDate()
+        frm.dgView.Rows(0).Cells("Due Date").Value = New Date(2026, 5, 1)
+        frm.btnUpdate.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Due date Should Not be less than Invoice Date / LR Date", Ui.Messages)
+        Assert.Equal(New Date(2026, 6, 9), CDate(Rows("SELECT DUE_DATE FROM SndDocument WHERE DOC_ID = 'INB2-1'")(0)(0)))
+        frm.Close()
+    End Sub
+
 End Class
