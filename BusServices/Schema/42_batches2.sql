@@ -1,6 +1,6 @@
--- Batch holds, stock opening balances, institutional (special) prices, due dates and the batch and
--- in-transit imports (issue 8, second part). SndBatch, SndBatchRate (40_batches), SndStockLedger
--- (30_products) and SndDocument (60_cheques) are shared; columns added here.
+-- Batch holds and stock opening balances (issue 8, second part). SndBatch, SndBatchRate (40_batches)
+-- and SndStockLedger (30_products) are shared: opening balances are SndStockLedger rows with
+-- DOC_TYPE OPBAL (DOC_ID OPBAL/<location>); stock is the sum of a batch's SndStockLedger QTY.
 -- Hold and release history of the batch hold screen (Q quantity-wise, G global, L location-wise);
 -- the latest remark of a product is shown again.
 CREATE TABLE SndBatchHold (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, HOLD_TYPE TEXT,
