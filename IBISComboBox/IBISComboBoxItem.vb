@@ -16,6 +16,13 @@ Namespace IBISComboBox
             mstrCols = strCols
         End Sub
 
+        ''' <summary>A column by its name, as some forms read it: Item("col2").</summary>
+        Default Public ReadOnly Property Item(ByVal strName As String) As String
+            Get
+                Return GetCol(CInt(Val(Mid(strName, 4))) - 1)
+            End Get
+        End Property
+
         Public ReadOnly Property Col1() As String
             Get
                 Return GetCol(0)
