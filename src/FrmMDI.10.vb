@@ -570,33 +570,6 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    ''' <summary>
-    ''' The location check runs before any cursor change or form creation. When gStrLocCode is HDOF,
-    ''' the form opens. Any other value, for example BR01, shows a critical message box and leaves
-    ''' the sub, so no form is created and disableMenus is not called for that click.
-    ''' </summary>
-    Private Sub mnuBatchHoldLocwise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldLocwise.Click
-        'Only HDOF has rights for Batch Hold
-        If gStrLocCode <> "HDOF" Then
-            MsgBox("You don't have rights to Hold the Batches.Please Contact HO", MsgBoxStyle.Critical, "Message")
-            ' The cursor is reset on the denied path as well, so that click always leaves the
-            ' default cursor.
-            Me.Cursor = Cursors.Default
-            Exit Sub
-        End If
-        Me.Cursor = Cursors.AppStarting
-        Dim frmBtchHold As New FrmBatchHold
-        frmBtchHold.MdiParent = Me
-        frmBtchHold.strMnuItem = "mnuBatchHold"
-        ' batchhold_type L is assigned before Show. The key is mnuBatchHold, the declared item's
-        ' name, while the item handled here is mnuBatchHoldLocwise.
-        frmBtchHold.batchhold_type = "L"
-        frmBtchHold.Text = "Batch Hold"
-        frmBtchHold.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-
-    End Sub
 
     ''' <summary>
     ''' Job work service invoice reuses the credit and debit note form with the D-prefixed reason

@@ -1955,4 +1955,102 @@ Partial Public Class FrmMDI
         mDblStatus = Shell(pstrFileSpec & " " & BuildCommandLine(), AppWinStyle.NormalFocus, False, -1)
 
     End Sub
+    ''' <summary>
+    ''' The location check runs before any cursor change or form creation. When gStrLocCode is HDOF,
+    ''' the form opens. Any other value, for example BR01, shows a critical message box and leaves
+    ''' the sub, so no form is created and disableMenus is not called for that click.
+    ''' </summary>
+    Private Sub mnuBatchHoldLocwise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldLocwise.Click
+        'Only HDOF has rights for Batch Hold
+        If gStrLocCode <> "HDOF" Then
+            MsgBox("You don't have rights to Hold the Batches.Please Contact HO", MsgBoxStyle.Critical, "Message")
+            ' The cursor is reset on the denied path as well, so that click always leaves the
+            ' default cursor.
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
+        Me.Cursor = Cursors.AppStarting
+        Dim frmBtchHold As New FrmBatchHold
+        frmBtchHold.MdiParent = Me
+        frmBtchHold.strMnuItem = "mnuBatchHold"
+        ' batchhold_type L is assigned before Show. The key is mnuBatchHold, the declared item's
+        ' name, while the item handled here is mnuBatchHoldLocwise.
+        frmBtchHold.batchhold_type = "L"
+        frmBtchHold.Text = "Batch Hold"
+        frmBtchHold.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' FrmDueDate needs only its menu key and keeps its designer caption, since no Text is set.
+    ''' </summary>
+    Private Sub mnuDueDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDueDate.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmDueDate As FrmDueDate
+        objFrmDueDate = New FrmDueDate
+        With objFrmDueDate
+            .MdiParent = Me
+            .strMnuItem = "mnuDueDate"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The batch manufacture/expiry update form gets only its menu key and designer caption.
+    ''' </summary>
+    Private Sub mnuMfgExpDateUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMfgExpDateUpdation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmBatchMfgExpUpdate As FrmBatchMfgExpUpdate
+        objFrmBatchMfgExpUpdate = New FrmBatchMfgExpUpdate
+        With objFrmBatchMfgExpUpdate
+            .MdiParent = Me
+            .strMnuItem = "mnuMfgExpDateUpdation"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuStockOpBal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStockOpBal.Click
+        ' Stock opening balance is shown without a disableMenus call and without the cursor
+        ' change.
+        Dim frm As New FrmStockOpBal
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuStockOpBal"
+        frm.Text = "Stock Opening balance"
+        frm.Show()
+    End Sub
+    Private Sub mnuBatchHoldQtyWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldQtyWise.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmBatchHold
+        frm.MdiParent = Me
+        ' Both batch hold menus pass the same strMnuItem, mnuBatchHold. Only batchhold_type, Q
+        ' here and G for global, tells the child which mode to run.
+        frm.strMnuItem = "mnuBatchHold"
+        frm.batchhold_type = "Q"
+        frm.Text = "Batch Hold"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuBatchHoldGlobal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldGlobal.Click
+        ' The location check runs before the cursor changes or any form is created. Any location
+        ' code other than HDOF gets a critical message and no screen, while the quantity-wise
+        ' handler has no such check.
+        If gStrLocCode <> "HDOF" Then 'HD OFFICE
+            MsgBox("Permission denied for location to Hold/Release complete Batch ...", MsgBoxStyle.Critical, "Message")
+            Exit Sub
+        End If
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmBatchHold
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuBatchHold"
+        ' Type G opens FrmBatchHold in global mode for whole-batch hold and release.
+        frm.batchhold_type = "G"
+        frm.Text = "Batch Hold"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

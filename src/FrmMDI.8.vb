@@ -399,15 +399,6 @@ Partial Public Class FrmMDI
     End Sub
 #End Region
 
-    Private Sub mnuStockOpBal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStockOpBal.Click
-        ' Stock opening balance is shown without a disableMenus call and without the cursor
-        ' change.
-        Dim frm As New FrmStockOpBal
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuStockOpBal"
-        frm.Text = "Stock Opening balance"
-        frm.Show()
-    End Sub
     Private Sub mnuIntransitCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitCheques.Click
         Cursor = Cursors.AppStarting
         Dim frm As New FrmBankReceipts
@@ -541,39 +532,7 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    Private Sub mnuBatchHoldQtyWise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldQtyWise.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmBatchHold
-        frm.MdiParent = Me
-        ' Both batch hold menus pass the same strMnuItem, mnuBatchHold. Only batchhold_type, Q
-        ' here and G for global, tells the child which mode to run.
-        frm.strMnuItem = "mnuBatchHold"
-        frm.batchhold_type = "Q"
-        frm.Text = "Batch Hold"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuBatchHoldGlobal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchHoldGlobal.Click
-        ' The location check runs before the cursor changes or any form is created. Any location
-        ' code other than HDOF gets a critical message and no screen, while the quantity-wise
-        ' handler has no such check.
-        If gStrLocCode <> "HDOF" Then 'HD OFFICE
-            MsgBox("Permission denied for location to Hold/Release complete Batch ...", MsgBoxStyle.Critical, "Message")
-            Exit Sub
-        End If
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmBatchHold
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuBatchHold"
-        ' Type G opens FrmBatchHold in global mode for whole-batch hold and release.
-        frm.batchhold_type = "G"
-        frm.Text = "Batch Hold"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 
 End Class

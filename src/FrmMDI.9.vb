@@ -33,37 +33,7 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    ''' <summary>
-    ''' FrmDueDate needs only its menu key and keeps its designer caption, since no Text is set.
-    ''' </summary>
-    Private Sub mnuDueDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDueDate.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmDueDate As FrmDueDate
-        objFrmDueDate = New FrmDueDate
-        With objFrmDueDate
-            .MdiParent = Me
-            .strMnuItem = "mnuDueDate"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    ''' <summary>
-    ''' The batch manufacture/expiry update form gets only its menu key and designer caption.
-    ''' </summary>
-    Private Sub mnuMfgExpDateUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMfgExpDateUpdation.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmBatchMfgExpUpdate As FrmBatchMfgExpUpdate
-        objFrmBatchMfgExpUpdate = New FrmBatchMfgExpUpdate
-        With objFrmBatchMfgExpUpdate
-            .MdiParent = Me
-            .strMnuItem = "mnuMfgExpDateUpdation"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
     ''' <summary>
     ''' The shared packing-list form is opened for invoices. The document type "ININ" and the
     ''' sub-transaction type "IN" select what it handles. The menu key passed is "mnuSalePacklist",
