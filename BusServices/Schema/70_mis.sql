@@ -5,22 +5,8 @@
 -- Levels of the two hierarchies (ATTRIBUTE_ID M field / D sales), LEVEL_NO orders them from the root.
 CREATE TABLE SndHoMkthAttribute (MKTH_ATTB_ID TEXT PRIMARY KEY, MKTH_ATTB_NAME TEXT, MKTH_ATTB_PARENT TEXT,
   ATTRIBUTE_ID TEXT, LEVEL_NO INTEGER, LOB_ID TEXT, COM_ID TEXT);
--- The entries of each level (zones, DM areas, territories; managers, field officers). Shared with the
--- customer master, which may have made it with the first eight columns: the rest are added here.
-CREATE TABLE IF NOT EXISTS SndHoMkthAnalysis (MKTH_ANAL_ID TEXT PRIMARY KEY, MKTH_ANAL_CODE TEXT, MKTH_ANAL_NAME TEXT,
-  MKTH_ANAL_SHORT TEXT, MKTH_ATTB_ID TEXT, MKTH_ANAL_PARENT TEXT, LOB_ID TEXT, COM_ID TEXT);
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN SMAN_POOL TEXT;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN NO_OF_SMAN INTEGER;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN IS_ACTIVE TEXT DEFAULT 'Y';
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN PHONE_NO TEXT;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN EMAIL_ID TEXT;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN HQ_ID TEXT;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN FREE_LIMIT REAL DEFAULT 0;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN FREE_LIMIT_PER REAL DEFAULT 0;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN LOC_ID TEXT;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN USER_ID TEXT;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN LOG_DATE DATETIME;
-ALTER TABLE SndHoMkthAnalysis ADD COLUMN SYSTEM_IP TEXT;
+-- The entries of each level (zones, DM areas, territories; managers, field officers) are
+-- SndHoMkthAnalysis, defined once in 20_customer.sql with the columns the MIS forms use.
 
 -- MIS designation levels (FrmHierarchy ATTB) and the employee hierarchy of a month (EMP).
 CREATE TABLE SndMISAttribute (MKTH_ATTB_ID TEXT PRIMARY KEY, MKTH_ATTB_NAME TEXT, MKTH_ATTB_PARENT TEXT,
@@ -61,7 +47,6 @@ INSERT OR IGNORE INTO SndHoMkthAnalysis (MKTH_ANAL_ID, MKTH_ANAL_CODE, MKTH_ANAL
   ('Z01', 'Z01', 'WEST ZONE', 'ZON', NULL, 'L01', 'C01'), ('D01', 'D01', 'PUNE DM', '08', 'Z01', 'L01', 'C01'),
   ('T001', 'T001', 'PUNE CITY', 'TER', 'D01', 'L01', 'C01'), ('T002', 'T002', 'MUMBAI WEST', 'TER', 'D01', 'L01', 'C01');
 UPDATE SndHoMkthAnalysis SET MKTH_ANAL_PARENT = 'D01' WHERE MKTH_ANAL_ID IN ('T001', 'T002') AND IFNULL(MKTH_ANAL_PARENT, '') = '';
-UPDATE SndHoMkthAnalysis SET IS_ACTIVE = 'Y' WHERE IS_ACTIVE IS NULL;
 INSERT INTO SndMISAttribute VALUES ('E1', 'ZONAL MANAGER', NULL, 1, 'L01', 'C01'), ('E2', 'AREA MANAGER', 'E1', 2, 'L01', 'C01'),
   ('E3', 'MEDICAL REPRESENTATIVE', 'E2', 0, 'L01', 'C01');
 INSERT INTO SndHoUserRole VALUES ('MGR', 'MANAGER'), ('REP', 'REPRESENTATIVE'), ('TRN', 'TRAINEE');
