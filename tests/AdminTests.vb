@@ -301,13 +301,13 @@ Public Class AdminTests
         frm.Show()
         Ui.Pump()
         frm.rdNonQuery.Checked = True
-        frm.txtQuery.Text = "INSERT INTO SndHoState (STATE_ID, STATE_NAME, COM_ID, ZONE) VALUES ('KA', 'KARNATAKA', 'C01', 'SOUTH')"
+        frm.txtQuery.Text = "INSERT INTO SndHoState (STATE_ID, STATE_NAME, COM_ID, ZONE) VALUES ('TN', 'TAMIL NADU', 'C01', 'SOUTH')"
         frm.cmdExecute.PerformClick()
         Assert.Equal("1 row(s) affected", frm.txtResult.Text)
         frm.rdGrid.Checked = True
-        frm.txtQuery.Text = "SELECT STATE_ID, STATE_NAME FROM SndHoState WHERE STATE_ID = 'KA'"
+        frm.txtQuery.Text = "SELECT STATE_ID, STATE_NAME FROM SndHoState WHERE STATE_ID = 'TN'"
         frm.cmdExecute.PerformClick()
-        Assert.Equal("KARNATAKA", CType(frm.grdResult.DataSource, DataTable).Rows(0)("STATE_NAME"))
+        Assert.Equal("TAMIL NADU", CType(frm.grdResult.DataSource, DataTable).Rows(0)("STATE_NAME"))
         frm.rdSchema.Checked = True
         frm.txtQuery.Text = "CREATE TABLE SndScratch (A TEXT); CREATE INDEX IX_SndScratch ON SndScratch (A)"
         frm.cmdExecute.PerformClick()

@@ -67,10 +67,11 @@ Public Class BatchTests
         Assert.Contains(Ui.Messages, Function(m) m.Contains("Saved Sucessfully"))
         Dim dr As DataRow = Rows("SELECT * FROM SndBatch WHERE BATCH_ID = 'B101'")(0)
         Assert.Equal("HDOF", dr("LOC_ID"))
-        Assert.Equal("P0001", dr("PROD_ID"))
+        Assert.Equal("P00001", dr("PROD_ID"))
         Assert.Equal(New Date(2028, 12, 31), CDate(dr("EXP_DATE")))
-        ' UCP (one price a state) is on by default and every state starts ticked: a rate row a state, none for ALL.
-        Assert.Equal(Rows("SELECT * FROM SndHoState").Count, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102'").Count)
+        ' UCP (one price a state) is on by default and every state starts ticked: a rate row a state at
+        ' head office (every location is ticked too, so other locations get theirs), none for ALL.
+        Assert.Equal(Rows("SELECT * FROM SndHoState").Count, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102' AND LOC_ID = 'HDOF'").Count)
         Assert.Empty(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102' AND STATE_ID = 'ALL'"))
         Dim drRate As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B102' AND STATE_ID = 'MH'")(0)
         Assert.Equal(60.0, CDbl(drRate("MRP")))
@@ -115,8 +116,8 @@ Public Class BatchTests
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
         frm.txtOldBatchNo.Text = "B101"
         frm.cmdView.PerformClick()
-        ' One row a state that B101 has a rate for; MAHARASHTRA's is edited.
-        Assert.Equal(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101'").Count, frm.dgRate.Rows.Count)
+        ' One row a state that B101 has a rate for at the location picked; MAHARASHTRA's is edited.
+        Assert.Equal(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101' AND LOC_ID = 'HDOF'").Count, frm.dgRate.Rows.Count)
         Dim intMh As Integer = -1
         For i As Integer = 0 To frm.dgRate.Rows.Count - 1
             If CStr(frm.dgRate.Rows(i).Cells("STATE_NAME").Value) = "MAHARASHTRA" Then intMh = i

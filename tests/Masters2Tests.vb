@@ -258,8 +258,13 @@ Public Class Masters2Tests
         ' Find by name, open it, change the city.
         frm.txtLoc_Name.Text = "PUNE"
         frm.cmdFind.PerformClick()
-        Assert.Equal("PUN1", frm.dglist.Rows(0).Cells("txtLocId").Value)
-        frm.dglist.CurrentCell = frm.dglist.Rows(0).Cells("txtLocName")
+        Dim intRow As Integer = -1     ' other locations named PUNE… may be listed too
+        For i As Integer = 0 To frm.dglist.Rows.Count - 1
+            If CStr(frm.dglist.Rows(i).Cells("txtLocId").Value & "") = "PUN1" Then intRow = i
+        Next
+        Assert.True(intRow >= 0)
+        Assert.DoesNotContain(frm.dglist.Rows.Cast(Of DataGridViewRow)(), Function(r) CStr(r.Cells("txtLocId").Value & "") = "NSK1")
+        frm.dglist.CurrentCell = frm.dglist.Rows(intRow).Cells("txtLocName")
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dglist, New Object() {EventArgs.Empty})
         Assert.Equal("PUNE DEPOT", frm.txtLoc_Name.Text)
         Assert.Equal("Godown 7, MIDC", frm.txtLOC_ADD1_D.Text)
@@ -277,6 +282,7 @@ Public Class Masters2Tests
     <Fact>
     Public Sub LocationWithoutANameOrAFourCharacterIdOrWithAUsedIdIsNotSaved()
         Dim frm As FrmLocation = OpenLocation()
+        Dim intBefore As Integer = Q("SELECT * FROM SndHoLocation").Rows.Count
         FillLocation(frm, "PUN1", "", "PUNE")
         frm.CmdSave.PerformClick()
         Assert.Contains("Enter Location Name.", Ui.Messages)
@@ -288,7 +294,7 @@ Public Class Masters2Tests
         frm.CmdSave.PerformClick()
         Assert.Contains("Location Code HDOF already exists.", Ui.Messages)
         Assert.Equal("HEAD OFFICE", Q("SELECT LOC_NAME FROM SndHoLocation WHERE LOC_ID = 'HDOF'").Rows(0)(0))
-        Assert.Equal(1, Q("SELECT * FROM SndHoLocation").Rows.Count)
+        Assert.Equal(intBefore, Q("SELECT * FROM SndHoLocation").Rows.Count)
         frm.Close()
     End Sub
 
@@ -316,7 +322,7 @@ Public Class Masters2Tests
 
     <Fact>
     Public Sub RoadPermitMasterAddsFindsEditsAndDeletesPermits()
-        BusServices.Db.Execute("INSERT INTO SndHoState (STATE_ID, STATE_NAME, COM_ID) VALUES ('KA', 'KARNATAKA', 'C01')")
+        BusServices.Db.Execute("INSERT OR IGNORE INTO SndHoState (STATE_ID, STATE_NAME, COM_ID) VALUES ('KA', 'KARNATAKA', 'C01')")
         Dim frm As frmRoadPermit = OpenRoadPermit()
         AddRoadPermit(frm, "RP-1001", "MAHARASHTRA")
         AddRoadPermit(frm, "RP-1002", "KARNATAKA")

@@ -42,7 +42,7 @@ Public Class MastersTests
         Dim intBefore As Integer = Rows("SELECT * FROM SndHoState").Count
         Dim frm As FrmState = OpenState()
         Ui.Answer("Yes")
-        For Each strName As String In New String() {"KARNATAKA", "RAJASTHAN"}
+        For Each strName As String In New String() {"KERALA", "RAJASTHAN"}
             frm.CmdAdd.PerformClick()
             frm.txtName.Text = strName
             frm.txtShortName.Text = strName.Substring(0, 2)
@@ -74,12 +74,12 @@ Public Class MastersTests
         Assert.False(frm.CmdDelete.Enabled)
         frm.Close()
         frm = OpenState()
-        frm.txtName.Text = "KARN"
+        frm.txtName.Text = "KERA"
         frm.CmdFind.PerformClick()
         frm.flxList.Row = 1
         DoubleClick(frm.flxList)
         frm.CmdDelete.PerformClick()
-        Assert.Empty(Rows("SELECT * FROM SndHoState WHERE STATE_NAME = 'KARNATAKA'"))
+        Assert.Empty(Rows("SELECT * FROM SndHoState WHERE STATE_NAME = 'KERALA'"))
         Assert.Equal(intBefore + 1, Rows("SELECT * FROM SndHoState").Count)
         frm.Close()
     End Sub

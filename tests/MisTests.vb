@@ -30,6 +30,11 @@ Public Class MisTests
         BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME) VALUES ('C01', 'L01', 'P1', 'AMX', 'AMOXY 500'), ('C01', 'L01', 'P2', 'PCM', 'PARACET 650')")
     End Sub
 
+    ''' <summary>The grid row of the product named (other areas' products are listed too).</summary>
+    Private Shared Function RowOf(ByVal dg As DataGridView, ByVal strProdName As String) As DataGridViewRow
+        Return dg.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells("PROD_NAME").Value & "") = strProdName)
+    End Function
+
     Private Shared Function OpenMkth(ByVal strAttributeId As String, ByVal strCaption As String, ByVal strMnuItem As String) As frmMkthHierarchy
         Dim frm As New frmMkthHierarchy
         frm.gstrstrAttributeId = strAttributeId
@@ -154,12 +159,13 @@ Public Class MisTests
         Ui.Pick(frm.icmbYear, "2026-2027")
         frm.btnView.PerformClick()
         Ui.Pump()
-        Assert.Equal(2, frm.dgList.Rows.Count)
+        ' Every active product of the team, by name.
+        Assert.Equal(Q("SELECT * FROM SndHoProduct WHERE LOB_ID = 'L01' AND IFNULL(ISACTIVE, 'Y') = 'Y'").Rows.Count, frm.dgList.Rows.Count)
         Assert.Equal("AMOXY 500", frm.dgList.Rows(0).Cells("PROD_NAME").Value)
         frm.CmdEdit.PerformClick()
-        frm.dgList.Rows(0).Cells("APR").Value = 100
-        frm.dgList.Rows(0).Cells("MAR").Value = 120
-        frm.dgList.Rows(1).Cells("MAY").Value = 40
+        RowOf(frm.dgList, "AMOXY 500").Cells("APR").Value = 100
+        RowOf(frm.dgList, "AMOXY 500").Cells("MAR").Value = 120
+        RowOf(frm.dgList, "PARACET 650").Cells("MAY").Value = 40
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Assert.Contains("Target Saved Successfully", Ui.Messages)
@@ -172,7 +178,7 @@ Public Class MisTests
         Ui.Pick(frm.icmbYear, "2026-2027")
         frm.btnView.PerformClick()
         Ui.Pump()
-        Assert.Equal(40.0, CDbl(frm.dgList.Rows(1).Cells("MAY").Value))
+        Assert.Equal(40.0, CDbl(RowOf(frm.dgList, "PARACET 650").Cells("MAY").Value))
         frm.Close()
     End Sub
 
@@ -194,8 +200,8 @@ Public Class MisTests
         frm.btnView.PerformClick()
         Ui.Pump()
         frm.CmdEdit.PerformClick()
-        frm.dgList.Rows(1).Cells("RATE").Value = 12.5
-        frm.dgList.Rows(1).Cells("JAN").Value = 200
+        RowOf(frm.dgList, "PARACET 650").Cells("RATE").Value = 12.5
+        RowOf(frm.dgList, "PARACET 650").Cells("JAN").Value = 200
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Dim dtb As DataTable = Q("SELECT RATE, M10 FROM SndMISTarget WHERE TERRITORY_ID = 'T002' AND TYPE_ID = 'S' AND PROD_ID = 'P2'")

@@ -19,6 +19,19 @@ Public Class ProductTests
         Return frm
     End Function
 
+    ''' <summary>The grid row whose column intCol holds strText (other areas' products are listed too), -1 if none.</summary>
+    Private Shared Function RowOf(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intCol As Integer, ByVal strText As String) As Integer
+        For i As Integer = 1 To flx.Rows - 1
+            If flx.get_TextMatrix(i, intCol) = strText Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>The active products of the team, which the product grids list.</summary>
+    Private Shared Function ProductCount() As Integer
+        Return CInt(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoProduct WHERE LOB_ID = 'L01' AND IFNULL(ISACTIVE, 'Y') = 'Y'"))
+    End Function
+
     Private Sub AddProduct(ByVal frm As FrmProductMaster, ByVal strCode As String, ByVal strName As String, ByVal strHsn As String)
         frm.cmdAdd.PerformClick()
         frm.txtprod_short_name.Text = strCode
@@ -45,26 +58,34 @@ Public Class ProductTests
     <Fact>
     Public Sub ProductMasterAddsFindsAndEditsProducts()
         Dim frm As FrmProductMaster = OpenProductMaster()
-        AddProduct(frm, "PARA500", "PARACETAMOL 500 TAB", "3004")
-        AddProduct(frm, "AMOX250", "AMOXYCILLIN 250 CAP", "3004.10")
-        Dim ds As DataSet = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoProduct ORDER BY PROD_ID")
+        ' The ids go on from the highest product id there (P00001 …).
+        Dim intLast As Integer = 0
+        For Each dr As DataRow In BusServices.Db.GetDataSet("P", "SELECT PROD_ID FROM SndHoProduct").Tables(0).Rows
+            intLast = Math.Max(intLast, CInt(CStr(dr(0)).Substring(1)))
+        Next
+        Dim strFirstId As String = "P" & Format(intLast + 1, "00000"), strSecondId As String = "P" & Format(intLast + 2, "00000")
+        AddProduct(frm, "CET10", "CETIRIZINE 10 TAB", "3004")
+        AddProduct(frm, "AZI500", "AZITHROMYCIN 500 TAB", "3004.10")
+        Dim ds As DataSet = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoProduct WHERE PROD_CODE IN ('CET10', 'AZI500') ORDER BY PROD_ID")
         Assert.Equal(2, ds.Tables(0).Rows.Count)
-        Assert.Equal("P00001", ds.Tables(0).Rows(0)("PROD_ID"))
-        Assert.Equal("PARACETAMOL 500 TAB", ds.Tables(0).Rows(0)("PROD_NAME"))
+        Assert.Equal(strFirstId, ds.Tables(0).Rows(0)("PROD_ID"))
+        Assert.Equal("CETIRIZINE 10 TAB", ds.Tables(0).Rows(0)("PROD_NAME"))
         Assert.Equal("STRIP", ds.Tables(0).Rows(0)("UOM"))
         Assert.Equal("F", ds.Tables(0).Rows(0)("PROD_IDENTITY"))
         Assert.Equal("3004.10", ds.Tables(0).Rows(1)("HSNCODE"))
 
-        frm.txtprod_name.Text = "AMOX"
+        frm.txtprod_name.Text = "AZI"
         frm.cmdFind.PerformClick()
-        Assert.Equal("AMOX250", frm.txtprod_short_name.Text)
-        Assert.Equal("P00002", frm.txtProductID.Text)
+        Assert.Equal("AZI500", frm.txtprod_short_name.Text)
+        Assert.Equal(strSecondId, frm.txtProductID.Text)
 
         frm.CmdCancel.PerformClick()
         frm.cmdFind.PerformClick()
-        Assert.Equal(3, frm.flxProductList.Rows)
-        DoubleClickCell(frm.flxProductList, 2, 2)
-        Assert.Equal("PARACETAMOL 500 TAB", frm.txtprod_name.Text)
+        Assert.Equal(1 + CInt(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoProduct WHERE LOB_ID = 'L01'")), frm.flxProductList.Rows)
+        Dim intRow As Integer = RowOf(frm.flxProductList, 2, "CETIRIZINE 10 TAB")
+        Assert.True(intRow > 0)
+        DoubleClickCell(frm.flxProductList, intRow, 2)
+        Assert.Equal("CETIRIZINE 10 TAB", frm.txtprod_name.Text)
         Assert.True(frm.CmdEdit.Enabled)
         frm.CmdEdit.PerformClick()
         frm.txtHSNCode.Text = "30049099"
@@ -72,7 +93,7 @@ Public Class ProductTests
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        ds = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoProduct WHERE PROD_ID = 'P00001'")
+        ds = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoProduct WHERE PROD_ID = ?", strFirstId)
         Assert.Equal("30049099", ds.Tables(0).Rows(0)("HSNCODE"))
         Assert.Equal(12.5, CDbl(ds.Tables(0).Rows(0)("STCK_MARGIN")))
         frm.Close()
@@ -81,13 +102,13 @@ Public Class ProductTests
     <Fact>
     Public Sub ProductMasterRefusesABlankHsnCodeAndARepeatedCode()
         Dim frm As FrmProductMaster = OpenProductMaster()
-        AddProduct(frm, "PARA500", "PARACETAMOL 500 TAB", "")
+        AddProduct(frm, "CET10", "CETIRIZINE 10 TAB", "")
         Assert.Contains("Enter Product HSN Code", Ui.Messages)
         frm.CmdCancel.PerformClick()
-        AddProduct(frm, "PARA500", "PARACETAMOL 500 TAB", "3004")
-        AddProduct(frm, "PARA500", "PARACETAMOL 650 TAB", "3004")
+        AddProduct(frm, "CET10", "CETIRIZINE 10 TAB", "3004")
+        AddProduct(frm, "CET10", "CETIRIZINE 5 TAB", "3004")
         Assert.Contains("Entered Product Code already exists.", Ui.Messages)
-        Assert.Equal(1L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoProduct"))
+        Assert.Equal(1L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoProduct WHERE PROD_CODE = 'CET10'"))
         frm.Close()
     End Sub
 
@@ -144,7 +165,7 @@ Public Class ProductTests
 
     Private Sub SeedProductsAndCustomer()
         BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, UOM, ISACTIVE) VALUES " &
-            "('C01', 'L01', 'P00001', 'PARA500', 'PARACETAMOL 500 TAB', 'STRIP', 'Y'), ('C01', 'L01', 'P00002', 'AMOX250', 'AMOXYCILLIN 250 CAP', 'STRIP', 'Y')")
+            "('C01', 'L01', 'P00011', 'CET10', 'CETIRIZINE 10 TAB', 'STRIP', 'Y'), ('C01', 'L01', 'P00012', 'AZI500', 'AZITHROMYCIN 500 TAB', 'STRIP', 'Y')")
         BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOB_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'L01', 'HDOF', 'D0001', 'ABC01', 'ABC CHEMISTS', 'D')")
     End Sub
 
@@ -164,25 +185,26 @@ Public Class ProductTests
         frm.cmdGetCustomers.PerformClick()
         Ui.Pick(frm.CmbCustomer, "ABC CHEMISTS")
         frm.CmdView.PerformClick()
-        Assert.Equal(3, frm.Flx.Rows)
+        Assert.Equal(1 + ProductCount(), frm.Flx.Rows)
         frm.CmdEdit.PerformClick()
         frm.txtOctroiPer.Text = "2.5"
         Ui.Answer("Yes")
         frm.CmdView.PerformClick()
-        Assert.Equal("2.5", frm.Flx.TextMatrix(1, 4))
+        Assert.Equal("2.5", frm.Flx.TextMatrix(RowOf(frm.Flx, 2, "P00012"), 4))
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Assert.Contains("Octroi Updates Sucessfully", Ui.Messages)
-        Dim ds As DataSet = BusServices.Db.GetDataSet("O", "SELECT * FROM SndHoProductOctroi ORDER BY PROD_ID")
-        Assert.Equal(2, ds.Tables(0).Rows.Count)
-        Assert.Equal(2.5, CDbl(ds.Tables(0).Rows(1)("OCTROI")))
-        Assert.Equal("D0001", ds.Tables(0).Rows(1)("ACC_ID"))
+        Assert.Equal(ProductCount(), BusServices.Db.GetDataSet("O", "SELECT * FROM SndHoProductOctroi").Tables(0).Rows.Count)
+        Dim ds As DataSet = BusServices.Db.GetDataSet("O", "SELECT * FROM SndHoProductOctroi WHERE PROD_ID = 'P00012'")
+        Assert.Equal(1, ds.Tables(0).Rows.Count)
+        Assert.Equal(2.5, CDbl(ds.Tables(0).Rows(0)("OCTROI")))
+        Assert.Equal("D0001", ds.Tables(0).Rows(0)("ACC_ID"))
 
         Ui.Pick(frm.CmbLocation, "HEAD OFFICE")
         frm.cmdGetCustomers.PerformClick()
         Ui.Pick(frm.CmbCustomer, "ABC CHEMISTS")
         frm.CmdView.PerformClick()
-        Assert.Equal("2.5", frm.Flx.TextMatrix(2, 4))
+        Assert.Equal("2.5", frm.Flx.TextMatrix(RowOf(frm.Flx, 2, "P00011"), 4))
         frm.Close()
     End Sub
 
@@ -196,16 +218,20 @@ Public Class ProductTests
         frm.Show()
         Ui.Pump()
         Assert.Equal("PHARMA", frm.cmbTeam.Text)
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")     ' one of several locations
         frm.cmdView.PerformClick()
-        Assert.Equal(3, frm.flx.Rows)
-        Assert.Equal("AMOXYCILLIN 250 CAP", frm.flx.TextMatrix(1, 9))
+        Assert.Equal(1 + ProductCount(), frm.flx.Rows)
+        Assert.Equal("AMOXYCILLIN 250MG CAP", frm.flx.TextMatrix(1, 9))     ' by name
+        Dim intRow As Integer = RowOf(frm.flx, 10, "P00012")
+        Assert.Equal("AZITHROMYCIN 500 TAB", frm.flx.TextMatrix(intRow, 9))
         frm.CmdEdit.PerformClick()
-        DoubleClickCell(frm.flx, 1, 11)
-        Assert.Equal("Y", frm.flx.TextMatrix(1, 11))
+        DoubleClickCell(frm.flx, intRow, 11)
+        Assert.Equal("Y", frm.flx.TextMatrix(intRow, 11))
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        Dim ds As DataSet = BusServices.Db.GetDataSet("R", "SELECT * FROM SndHoProductRights ORDER BY PROD_ID")
+        Assert.Equal(ProductCount(), BusServices.Db.GetDataSet("R", "SELECT * FROM SndHoProductRights").Tables(0).Rows.Count)
+        Dim ds As DataSet = BusServices.Db.GetDataSet("R", "SELECT * FROM SndHoProductRights WHERE PROD_ID IN ('P00011', 'P00012') ORDER BY PROD_ID")
         Assert.Equal(2, ds.Tables(0).Rows.Count)
         Assert.Equal("N", ds.Tables(0).Rows(0)("INV"))
         Assert.Equal("Y", ds.Tables(0).Rows(1)("INV"))
@@ -214,7 +240,7 @@ Public Class ProductTests
         frm.cmbViewType.Text = "YES"
         frm.cmdView.PerformClick()
         Assert.Equal(2, frm.flx.Rows)
-        Assert.Equal("P00002", frm.flx.TextMatrix(1, 10))
+        Assert.Equal("P00012", frm.flx.TextMatrix(1, 10))
         frm.Close()
     End Sub
 
@@ -235,15 +261,16 @@ Public Class ProductTests
 
         Ui.Pick(frm.cmbState, "GUJARAT")
         frm.CmdApplyToAll.PerformClick()
-        Assert.Equal(3, frm.flxTax.Rows)
+        Assert.Equal(1 + ProductCount(), frm.flxTax.Rows)
         frm.CmdEdit.PerformClick()
         frm.txtCST.Text = "2"
         Ui.Answer("Yes")
         frm.cmdApply.PerformClick()
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        Dim ds As DataSet = BusServices.Db.GetDataSet("C", "SELECT * FROM SndHoProductCST ORDER BY PROD_ID")
-        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal(ProductCount(), BusServices.Db.GetDataSet("C", "SELECT * FROM SndHoProductCST").Tables(0).Rows.Count)
+        Dim ds As DataSet = BusServices.Db.GetDataSet("C", "SELECT * FROM SndHoProductCST WHERE PROD_ID = 'P00011'")
+        Assert.Equal(1, ds.Tables(0).Rows.Count)
         Assert.Equal(2.0, CDbl(ds.Tables(0).Rows(0)("CST_RATE")))
         Assert.Equal("GJ", ds.Tables(0).Rows(0)("STATE_ID"))
 
@@ -251,7 +278,7 @@ Public Class ProductTests
         Ui.Pick(frm.cmbState, "GUJARAT")
         Ui.Pick(frm.cmbDivision, "PHARMA")
         frm.CmdApplyToAll.PerformClick()
-        Assert.Equal("2", frm.flxTax.TextMatrix(1, 4))
+        Assert.Equal("2", frm.flxTax.TextMatrix(RowOf(frm.flxTax, 2, "P00011"), 4))
         frm.Close()
     End Sub
 

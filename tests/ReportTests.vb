@@ -67,8 +67,14 @@ Public Class ReportTests
         Assert.NotNull(frm)
         Assert.Equal("LOCATION LIST", frm.lblReportTitle.Text.ToUpper())
         Assert.Equal("CODE", frm.flxResult.TextMatrix(0, 0))
-        Assert.Equal(New String() {"AHMD", "HDOF", "SRT1"}, Column(frm, 0).ToArray())
-        Assert.Equal("3 Record(s)", frm.lblRecords.Text)
+        ' Every location of the two states (other areas seed locations too), by code; none of Karnataka.
+        Dim lstExpected As New List(Of String)
+        For Each dr As DataRow In Db.GetDataSet("L", "SELECT LOC_ID FROM SndHoLocation WHERE LOC_STATE IN ('GJ', 'MH') ORDER BY LOC_ID").Tables(0).Rows
+            lstExpected.Add(CStr(dr(0)))
+        Next
+        Assert.Subset(New HashSet(Of String)(lstExpected), New HashSet(Of String)({"AHMD", "HDOF", "SRT1"}))
+        Assert.Equal(lstExpected.ToArray(), Column(frm, 0).ToArray())
+        Assert.Equal(lstExpected.Count & " Record(s)", frm.lblRecords.Text)
         Assert.False(ofrm.GrpButtons.Visible)
 
         Dim strFolder As String = IO.Path.Combine(gstrFilePath_IbisParameter.Replace("\"c, IO.Path.DirectorySeparatorChar), "Print")
