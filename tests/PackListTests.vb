@@ -1,0 +1,62 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Pack lists (issue 11): the billing dialog, the free-product dialog, FrmPackList and frmPacklistNew.</summary>
+<Collection("UI")>
+Public Class PackListTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.Execute(strSql, objValues)
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>A customer, two batches with stock (100 and 50), and a sales order of both products for the customer.</summary>
+    Private Shared Sub SeedOrder()
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, TRADE_DISC) VALUES ('C0101', 'C01', 'HDOF', 'L01', 'CUS101', 'WELLNESS CHEMISTS', 'D', 'PUNE', 'L', 'MH', 0)")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P0001', 'B101', '2028-12-01 00:00:00', 100)")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P0002', 'B202', '2028-12-01 00:00:00', 50)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P0001', 'B101', 'MH', 25, 20, 18)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P0002', 'B202', 'MH', 60, 50, 45)")
+        Exec("INSERT INTO SndOrder (SO_ID, COM_ID, LOB_ID, LOC_ID, ORDER_NO, ORDER_DT, ACC_ID, DOC_TYPE, DOC_SUB_TYPE, SO_STATUS) VALUES ('HDOF/SO/000101', 'C01', 'L01', 'HDOF', '101', ?, 'C0101', 'SOIN', 'SI', 'O')", gStrLoginDate)
+        Exec("INSERT INTO SndOrderDetail (SO_ID, PROD_ID, QTY, FREEQTY, RATE) VALUES ('HDOF/SO/000101', 'P0001', 10, 0, 20)")
+        Exec("INSERT INTO SndOrderDetail (SO_ID, PROD_ID, QTY, FREEQTY, RATE) VALUES ('HDOF/SO/000101', 'P0002', 4, 0, 50)")
+    End Sub
+
+    ''' <summary>The billing dialog in pack-list mode: it draws the elements of the pack list and OK posts the invoice.</summary>
+    <Fact>
+    Public Sub Billing_PackList_PostsInvoiceAndStock()
+        Ui.Login()
+        SeedOrder()
+        Exec("INSERT INTO SndPackList (PKL_ID, COM_ID, LOB_ID, LOC_ID, PKL_NO, PKL_DATE, ACC_ID, SO_ID, TRAN_TYPE, STATUS) VALUES ('HDOFPKL-L01-000001', 'C01', 'L01', 'HDOF', 1, ?, 'C0101', 'HDOF/SO/000101', 'INV', 'P')", gStrLoginDate)
+        Exec("INSERT INTO SndPackListDetail (PKL_ID, LINE_NO, SO_ID, PROD_ID, BATCH_ID, QTY, RATE, TAX_PER) VALUES ('HDOFPKL-L01-000001', 1, 'HDOF/SO/000101', 'P0001', 'B101', 10, 20, 12)")
+        Exec("INSERT INTO SndPackListDetail (PKL_ID, LINE_NO, SO_ID, PROD_ID, BATCH_ID, QTY, RATE, TAX_PER) VALUES ('HDOFPKL-L01-000001', 2, 'HDOF/SO/000101', 'P0002', 'B202', 4, 50, 5)")
+        IO.File.WriteAllText(gstrFilePath_IbisParameter & "Invoice.xml", "<Invoice><Invoice StrPklCustID=""C0101"" StrPklID=""HDOFPKL-L01-000001"" StrPklCustBillBase=""L"" strPklCustName=""WELLNESS CHEMISTS"" StrPklLOBID=""L01"" CONST_DOCTYPE_SALESINVOICE=""SOIN"" TRANSTYPE=""INV"" SUBTRANSTYPE=""IN"" TotalAmt=""400"" gstrLocState=""24"" /></Invoice>")
+        pstrDocID = "HDOFPKL-L01-000001" : pstrBillBase = "L" : pstrACC_ID = "C0101" : pstrDocNo = "1" : pstrDocType = "PLIN" : pstrDocDesc = "WELLNESS CHEMISTS"
+        gstrBillingElementsFor = "PackList"
+        Dim frm As New FrmBilling
+        frm.TranType = "INV"
+        frm.Show()
+        Ui.Pump()
+        ' 200 + 200 = 400 gross, tax 24 + 10 = 34, net 434
+        Assert.Equal("434.00", frm.FgrEle.get_TextMatrix(frm.FgrEle.Rows - 1, frm.pintColNetVal))
+        frm.CmdOK.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT DOC_ID, DOC_TYPE, DOC_SUB_TYPE, ACC_ID, DOC_AMT, ORDER_NO FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'C0101'")
+        Assert.Equal(1, dr.Count)
+        Assert.Equal(434.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal("HDOF/SO/000101", dr(0)("ORDER_NO"))
+        Assert.Contains(Ui.Messages, Function(s) s.StartsWith("Invoice No. "))
+        Assert.Equal(2, Rows("SELECT * FROM SndDocDetail WHERE DOC_ID = ?", dr(0)("DOC_ID")).Count)
+        Assert.Equal(90.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'B101'")(0)(0)))
+        Assert.Equal(-4.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE BATCH_ID = 'B202'")(0)(0)))
+        Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE PKL_ID = 'HDOFPKL-L01-000001'")(0)(0))
+    End Sub
+
+End Class
