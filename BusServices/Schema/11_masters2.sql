@@ -1,0 +1,65 @@
+-- Masters II: doctors (institutions) and their customers, bank books, road permits and the
+-- location master's extra columns.
+
+-- Accounts (shared: customers ACC_TYPE 'D', suppliers 'C', ledgers 'G', banks 'B'); only if no
+-- earlier file made it. The doctor master lists a location's customers from it; the bank book
+-- master lists the ledger accounts.
+
+-- Doctors / institutions of a location (STATUS Y active, N deleted), with one customer (CUST_ID)
+-- or, with gstrMultipleCustomersInDoctorMstr TRUE, several (SndInstitutionCustomer).
+CREATE TABLE SndInstitution (ACC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOC_ID TEXT, ACC_CODE TEXT, ACC_NAME TEXT,
+  ADDRESS1 TEXT, ADDRESS2 TEXT, PHONE TEXT, CITY TEXT, PIN TEXT, STATE_ID TEXT, E_MAIL TEXT, FAX TEXT,
+  CUST_ID TEXT, STATUS TEXT DEFAULT 'Y', USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
+CREATE TABLE SndInstitutionCustomer (ACC_ID TEXT, CUST_ID TEXT, COM_ID TEXT, LOC_ID TEXT);
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gstrMultipleCustomersInDoctorMstr', 'FALSE');
+
+-- Bank books (CASHBANK B) of a location: BANKCODE the key, BANK_ACC the code the user gives,
+-- ACC_ID the ledger account the bank posts to.
+CREATE TABLE SndCashBank (BANKCODE TEXT PRIMARY KEY, COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, ACC_ID TEXT, BANKNAME TEXT,
+  BANK_ACC TEXT, CASHBANK TEXT DEFAULT 'B', BANKADD1 TEXT, BANKADD2 TEXT, BANKACCOUNT TEXT, BANKACCOUNTTYPE TEXT,
+  USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnCMSAccType', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrISCompanyName', 'CALDEMEX');
+
+-- Location master: the columns FrmLocation saves and reads beyond 01_core's SndHoLocation;
+-- location types; the companies a location serves; its business (B) and godown (D) addresses,
+-- kept under the location's account id (LOC_ACC_ID) by the head office (LOC_ID HDOF); its
+-- commission slabs.
+ALTER TABLE SndHoLocation ADD COLUMN LOC_START_DT DATETIME;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_DLN1 TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_DLN2 TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_DLN3 TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_EX_RANGE TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_EX_DIVISION TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_TAX_REFUND_PERIOD TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_TAX_HOLIDAY TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN DEPOSIT_SLIP_NO_FROM TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN DEPOSIT_SLIP_NO_TO TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOADING_RATE TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN UNLOADING_RATE TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN PAN_NO TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_STATE_PREFIX TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN REMARKS TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN INSURANCE_NO TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN INSURANCE_VALUE TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN INS_DATE DATETIME;
+ALTER TABLE SndHoLocation ADD COLUMN VALID_UPTO DATETIME;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_GST_NO TEXT;
+ALTER TABLE SndHoLocation ADD COLUMN LOC_ACC_ID TEXT;
+CREATE TABLE SndHoLocType (LOC_TYPE_ID TEXT PRIMARY KEY, LOC_TYPE_NAME TEXT, LOC_TYPE_CODE TEXT);
+CREATE TABLE SndHoLocCompany (LOC_ID TEXT, COM_ID TEXT, LOC_ACTIVE TEXT DEFAULT 'Y', PRIMARY KEY (LOC_ID, COM_ID));
+CREATE TABLE SndHoLocAddress (ACC_ID TEXT, LOC_ID TEXT, ACC_ADDR_ID TEXT, PERSON TEXT, ADD1 TEXT, ADD2 TEXT, CITY TEXT,
+  PIN TEXT, STATE_ID TEXT, TEL_NO TEXT, FAX_NO TEXT, EMAIL_ID TEXT, PRIMARY KEY (ACC_ID, ACC_ADDR_ID));
+CREATE TABLE SndHoLocCommission (LOC_ID TEXT, FROM_SLAB REAL, TO_SLAB REAL, COMMISSION_PC REAL);
+INSERT INTO SndHoLocType VALUES ('H', 'HEAD OFFICE', 'HO'), ('D', 'DEPOT', 'DP'), ('C', 'C AND F AGENT', 'CF');
+UPDATE SndHoLocation SET LOC_START_DT = '2026-04-01 00:00:00', LOC_ACC_ID = 'LHDOF', LOC_LST = 'MH-LST-1', LOC_CST = 'MH-CST-1',
+  LOC_DLN1 = 'MH-DL-1', INSURANCE_NO = 'INS-1', INSURANCE_VALUE = '1000000', INS_DATE = '2026-04-01 00:00:00',
+  VALID_UPTO = '2027-03-31 00:00:00' WHERE LOC_ID = 'HDOF';
+INSERT INTO SndHoLocCompany VALUES ('HDOF', 'C01', 'Y');
+INSERT INTO SndHoLocAddress (ACC_ID, LOC_ID, ACC_ADDR_ID, PERSON, ADD1, CITY, PIN, STATE_ID) VALUES
+  ('LHDOF', 'HDOF', 'B', 'ADMIN', '12 Market Road', 'PUNE', '411001', 'MH'),
+  ('LHDOF', 'HDOF', 'D', 'ADMIN', '12 Market Road', 'PUNE', '411001', 'MH');
+
+-- Road permits of a location, each for a state; the order process lists PermitNumber.
+CREATE TABLE SndRoadPermit (PERMIT_ID INTEGER PRIMARY KEY AUTOINCREMENT, COM_ID TEXT, LOC_ID TEXT, PermitNumber TEXT,
+  STATE_ID TEXT, IS_ACTIVE TEXT DEFAULT 'Y', USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
