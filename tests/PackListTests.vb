@@ -59,4 +59,46 @@ Public Class PackListTests
         Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE PKL_ID = 'HDOFPKL-L01-000001'")(0)(0))
     End Sub
 
+    ''' <summary>The free-product dialog with one free product batch row (ordered free 5, available 8), as FrmPackList fills it.</summary>
+    Private Shared Function OpenFreeProduct(ByVal strAlloc As String) As FrmInvoiceFreeProduct
+        Dim frm As New FrmInvoiceFreeProduct
+        frm.flxSettingLoad()
+        frm.Show()
+        Ui.Pump()
+        With frm.FlxDetails
+            .Rows = 2
+            .TextMatrix(1, 1) = "L01" : .TextMatrix(1, 2) = "PHARMA" : .TextMatrix(1, 3) = "P0001" : .TextMatrix(1, 4) = "P0002"
+            .TextMatrix(1, 5) = "AMOX250" : .TextMatrix(1, 6) = "AMOXYCILLIN 250MG CAP" : .TextMatrix(1, 7) = "B202" : .TextMatrix(1, 10) = "01/12/2028"
+            .TextMatrix(1, 11) = "50" : .TextMatrix(1, 12) = "5" : .TextMatrix(1, 13) = "8"
+            .Row = 1
+        End With
+        frm.txtStkAllocate.Text = strAlloc
+        frm.FlxDetails.TextMatrix(1, 14) = strAlloc
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub FreeProduct_AllocatesBatchQuantity()
+        Ui.Login()
+        Dim frm As FrmInvoiceFreeProduct = OpenFreeProduct("5")
+        Ui.Answer("Yes")
+        frm.cmdAllocate.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.blnConvertToPacklist)
+        Assert.Equal(1, frm.dsFreeProductDetails.Tables(0).Rows.Count)
+        Assert.Equal("B202", frm.dsFreeProductDetails.Tables(0).Rows(0)("BatchID"))
+        Assert.Equal(5.0, Val(frm.dsFreeProductDetails.Tables(0).Rows(0)("FreeQty")))
+    End Sub
+
+    <Fact>
+    Public Sub FreeProduct_MoreThanAvailableIsRefused()
+        Ui.Login()
+        Dim frm As FrmInvoiceFreeProduct = OpenFreeProduct("9")
+        Ui.Answer("Yes")
+        frm.cmdAllocate.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Cannot Allocate Qty More Than Available Qty", Ui.Messages)
+        Assert.Null(frm.dsFreeProductDetails)
+    End Sub
+
 End Class

@@ -27,3 +27,5 @@ CREATE TABLE IF NOT EXISTS SndHoProductTax (COM_ID TEXT, PROD_ID TEXT, TAX_BASE 
 INSERT INTO SndHoProductTax VALUES ('C01', 'P0001', '', 12), ('C01', 'P0002', '', 5);
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gstrValidateChequeAmount', 'FALSE');
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnIsChequeMandatoryForOrder', 'FALSE');
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gstrAllowFreeProductsAllocationEdit', 'TRUE');
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gstrFreeAllocationWithLessQty', 'TRUE');
