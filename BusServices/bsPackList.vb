@@ -52,9 +52,7 @@ Partial Public Class bsPackList
                     Dim dblAmt As Double = Math.Round(dblQty * dblRate * (1 - dblDisc / 100), 2)
                     Db.Execute(cn, "INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER, TAX_AMT, AMOUNT) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
                         strDocId, intLine, dr("PROD_ID"), dr("BATCH_ID"), dblQty, dblFree, dblRate, dblDisc, dblTax, Math.Round(dblAmt * dblTax / 100, 2), dblAmt)
-                    Db.Execute(cn, "INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", _
-                        objLogin.CompCode, objLogin.LOB, objLogin.LocCode, strDocId, dtDate, dr("PROD_ID"), dr("BATCH_ID"), -(dblQty + dblFree))
-                    Db.Execute(cn, "UPDATE SndBatch SET QTY = IFNULL(QTY, 0) - ? WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", dblQty + dblFree, objLogin.LocCode, dr("PROD_ID"), dr("BATCH_ID"))
+                    StockOut(cn, objLogin.CompCode, objLogin.LOB, objLogin.LocCode, strDocId, dtDate, CStr(dr("PROD_ID")), CStr(dr("BATCH_ID")), dblQty + dblFree)
                 Next
                 bsBilling.SaveElements(cn, strDocId, dsElement, dsTax, dsProductTax)
                 If strPklId <> "" Then
@@ -99,5 +97,19 @@ Partial Public Class bsPackList
             Return ""
         End Try
     End Function
+
+    ''' <summary>
+    ''' Takes a quantity of a batch out of stock: a movement in SndStockLedger (an opening movement of
+    ''' the batch's quantity first, when the batch has none yet, so that the ledger's sum stays its
+    ''' stock) and the batch's QTY reduced.
+    ''' </summary>
+    Public Shared Sub StockOut(ByVal cn As Object, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strDocId As String, ByVal dtDate As Date, ByVal strProdId As String, ByVal strBatchId As String, ByVal dblQty As Double)
+        If CInt(Db.Scalar(cn, "SELECT COUNT(*) FROM SndStockLedger WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", strLocId, strProdId, strBatchId)) = 0 Then
+            Db.Execute(cn, "INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) SELECT ?, ?, LOC_ID, 'OPENING', ?, PROD_ID, BATCH_ID, IFNULL(QTY, 0) FROM SndBatch WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", _
+                strCompId, strLobId, dtDate, strLocId, strProdId, strBatchId)
+        End If
+        Db.Execute(cn, "INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", strCompId, strLobId, strLocId, strDocId, dtDate, strProdId, strBatchId, -dblQty)
+        Db.Execute(cn, "UPDATE SndBatch SET QTY = IFNULL(QTY, 0) - ? WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", dblQty, strLocId, strProdId, strBatchId)
+    End Sub
 
 End Class

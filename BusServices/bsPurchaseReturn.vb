@@ -38,9 +38,7 @@ Partial Public Class bsPurchaseReturn
                             Db.Execute(cn, "INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER, AMOUNT) VALUES (?, ?, ?, ?, ?, ?, ?, 0, ?, ?)", _
                                 strDocId, intLine, dr("PROD_ID"), strBatch, dblQty, dblFree, dblRate, dblTax, Math.Round(dblQty * dblRate, 2))
                             If Not blnRequest Then
-                                Db.Execute(cn, "INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", _
-                                    objLogin.CompCode, objLogin.LOB, objLogin.LocCode, strDocId, dtDate, dr("PROD_ID"), strBatch, -(dblQty + dblFree))
-                                Db.Execute(cn, "UPDATE SndBatch SET QTY = IFNULL(QTY, 0) - ? WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ?", dblQty + dblFree, objLogin.LocCode, dr("PROD_ID"), strBatch)
+                                bsPackList.StockOut(cn, objLogin.CompCode, objLogin.LOB, objLogin.LocCode, strDocId, dtDate, CStr(dr("PROD_ID")), strBatch, dblQty + dblFree)
                             End If
                         Next
                     End If

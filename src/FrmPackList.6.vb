@@ -4,7 +4,6 @@ Imports Utilities
 Partial Public Class FrmPackList
     Inherits System.Windows.Forms.Form
 
-    Public Property TranType As String
 
     Private Sub CmdAllocate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAllocate.Click
         ' Checks the system date format before anything else, so that no grid or combo values are

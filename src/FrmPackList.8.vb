@@ -402,22 +402,5 @@ Partial Public Class FrmPackList
 
     End Sub
 
-#Region " Properties "
-
-    Private TranTypeValue As String
-    ''' <summary>
-    ''' Expected to be "INV" or "STN". It selects the licence check, the document type and which
-    ''' posting path CmdInvoice_Click takes, and it is passed on to FrmBilling and the pack-list
-    ''' services.
-    ''' </summary>
-    Public Property TranType() As String
-        Get
-            Return TranTypeValue
-        End Get
-        Set(ByVal Value As String)
-            TranTypeValue = Value
-        End Set
-    End Property
-#End Region
 
 End Class

@@ -190,10 +190,6 @@ Partial Public Class FrmPackList
         DiscPerc
         LastCol
     End Enum
-    ''' <summary>
-    ''' Decides which packing-list documents are fetched: "STN" or "INV".
-    ''' </summary>
-    Public Property TranType As String
 
     Private Sub cmbOrdCustCode_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles cmbOrdCustCode.KeyDown
         ' Delete clears both text and selection. With no selected item, the selection handler's

@@ -24,9 +24,9 @@ Public Class PackListTests
         Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P0002', 'B202', '2028-12-01 00:00:00', 50)")
         Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P0001', 'B101', 'MH', 25, 20, 18)")
         Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P0002', 'B202', 'MH', 60, 50, 45)")
-        Exec("INSERT INTO SndOrder (SO_ID, COM_ID, LOB_ID, LOC_ID, ORDER_NO, ORDER_DT, ACC_ID, DOC_TYPE, DOC_SUB_TYPE, SO_STATUS) VALUES ('HDOF/SO/000101', 'C01', 'L01', 'HDOF', '101', ?, 'C0101', 'SOIN', 'SI', 'O')", gStrLoginDate)
-        Exec("INSERT INTO SndOrderDetail (SO_ID, PROD_ID, QTY, FREEQTY, RATE) VALUES ('HDOF/SO/000101', 'P0001', 10, 0, 20)")
-        Exec("INSERT INTO SndOrderDetail (SO_ID, PROD_ID, QTY, FREEQTY, RATE) VALUES ('HDOF/SO/000101', 'P0002', 4, 0, 50)")
+        Exec("INSERT INTO SndSalesOrder (COMP_DOC_ID, COM_ID, LOB_ID, LOC_ID, TRAN_TYPE, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, DOC_DATE, ACC_ID, SO_STATUS) VALUES ('HDOF/SO/000101', 'C01', 'L01', 'HDOF', 'INV', 'SOIN', 'SI', '101', ?, 'C0101', 'P')", gStrLoginDate)
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000101', 1, 'P0001', 'L01', 10, 0, 20)")
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000101', 2, 'P0002', 'L01', 4, 0, 50)")
     End Sub
 
     ''' <summary>The billing dialog in pack-list mode: it draws the elements of the pack list and OK posts the invoice.</summary>
@@ -55,7 +55,8 @@ Public Class PackListTests
         Assert.Contains(Ui.Messages, Function(s) s.StartsWith("Invoice No. "))
         Assert.Equal(2, Rows("SELECT * FROM SndDocDetail WHERE DOC_ID = ?", dr(0)("DOC_ID")).Count)
         Assert.Equal(90.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'B101'")(0)(0)))
-        Assert.Equal(-4.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE BATCH_ID = 'B202'")(0)(0)))
+        Assert.Equal(-4.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE BATCH_ID = 'B202' AND DOC_ID = ?", dr(0)("DOC_ID"))(0)(0)))
+        Assert.Equal(46.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE BATCH_ID = 'B202'")(0)(0)))
         Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE PKL_ID = 'HDOFPKL-L01-000001'")(0)(0))
     End Sub
 
@@ -99,6 +100,77 @@ Public Class PackListTests
         Ui.Pump()
         Assert.Contains("Cannot Allocate Qty More Than Available Qty", Ui.Messages)
         Assert.Null(frm.dsFreeProductDetails)
+    End Sub
+
+    ''' <summary>Presses OK in the billing dialog once it is shown (modally, by the pack list's Invoice button).</summary>
+    Private Shared Sub OkBillingWhenShown()
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is FrmBilling AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         CType(frm, FrmBilling).CmdOK.PerformClick()
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    Private Shared Function OpenPackList(ByVal strTranType As String, ByVal strSub As String, ByVal strDocType As String, ByVal strMnu As String, ByVal strText As String) As FrmPackList
+        Dim frm As New FrmPackList
+        frm.TranType = strTranType
+        frm.gstrSubTranType = strSub
+        frm.gstrDocType = strDocType
+        frm.strMnuItem = strMnu
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Allocates the customer's pending order into a pack list.</summary>
+    Private Shared Sub Allocate(ByVal frm As FrmPackList, ByVal strCustomer As String, ByVal strOrderNo As String)
+        frm.sstab.SelectedTab = frm.OrderPackList
+        Ui.Pump()
+        Ui.Pick(frm.CmbOrdCustName, strCustomer)
+        Ui.Pump()
+        Ui.Pick(frm.CmbOrderNo, strOrderNo)
+        frm.cmdViewOrder.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdAllocate.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub SalePackList_AllocateThenInvoice()
+        Ui.Login()
+        SeedOrder()
+        Dim frm As FrmPackList = OpenPackList("INV", "SI", "SOIN", "mnuSalePacklist", "Packlist (Invoice)")
+        Allocate(frm, "WELLNESS CHEMISTS", "101")
+        Dim drP As DataRowCollection = Rows("SELECT PKL_ID, STATUS, PKL_DOC_TYPE FROM SndPackList WHERE ACC_ID = 'C0101'")
+        Assert.True(drP.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal("PLIN", drP(0)("PKL_DOC_TYPE"))
+        Assert.Equal(2, Rows("SELECT * FROM SndPackListDetail WHERE PKL_ID = ?", drP(0)("PKL_ID")).Count)
+        Assert.Equal("E", Rows("SELECT SO_STATUS FROM SndSalesOrder WHERE COMP_DOC_ID = 'HDOF/SO/000101'")(0)(0))
+
+        frm.sstab.SelectedTab = frm.PackListInvoice
+        Ui.Pump()
+        Ui.Pick(frm.cmbPklCustName, "WELLNESS CHEMISTS")
+        Ui.Pump()
+        Ui.Pick(frm.CmbPklNo, "1")
+        frm.CmdViewPkl.PerformClick()
+        Ui.Pump()
+        Assert.Equal(3, frm.flxPendingOrders.Rows)
+        OkBillingWhenShown()
+        frm.CmdInvoice.PerformClick()
+        Ui.Pump()
+        Dim drI As DataRowCollection = Rows("SELECT DOC_ID, DOC_AMT, DOC_SUB_TYPE FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'C0101'")
+        Assert.True(drI.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(434.0, CDbl(drI(0)("DOC_AMT")))
+        Assert.Equal(90.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'B101'")(0)(0)))
+        Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE ACC_ID = 'C0101'")(0)(0))
     End Sub
 
 End Class
