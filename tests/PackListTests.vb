@@ -173,4 +173,67 @@ Public Class PackListTests
         Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE ACC_ID = 'C0101'")(0)(0))
     End Sub
 
+    <Fact>
+    Public Sub TransferPackList_AllocateThenStn()
+        Ui.Login()
+        SeedOrder()
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('NS01', 'NASIK DEPOT', 'C01', 'MH')")
+        Exec("INSERT INTO SndSalesOrder (COMP_DOC_ID, COM_ID, LOB_ID, LOC_ID, TRAN_TYPE, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, DOC_DATE, ACC_ID, SO_STATUS) VALUES ('HDOF/ST/000201', 'C01', 'L01', 'HDOF', 'STN', 'SOST', 'ST', '201', ?, 'NS01', 'P')", gStrLoginDate)
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/ST/000201', 1, 'P0002', 'L01', 20, 0, 0)")
+        Dim frm As FrmPackList = OpenPackList("STN", "ST", "SOST", "mnuTrfPackList", "Packlist (Stock Transfer)")
+        Allocate(frm, "NASIK DEPOT", "201")
+        Assert.Equal("PLST", Rows("SELECT PKL_DOC_TYPE FROM SndPackList WHERE ACC_ID = 'NS01'")(0)(0))
+        frm.sstab.SelectedTab = frm.PackListInvoice
+        Ui.Pump()
+        Ui.Pick(frm.cmbPklCustName, "NASIK DEPOT")
+        Ui.Pump()
+        Ui.Pick(frm.CmbPklNo, "1")
+        frm.CmdViewPkl.PerformClick()
+        Ui.Pump()
+        frm.CmdInvoice.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT DOC_ID, DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'ST' AND ACC_ID = 'NS01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(20 * 45 * 1.05, CDbl(dr(0)("DOC_AMT")))      ' transfer rate TRF 45, tax 5%
+        Assert.Equal(30.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'B202'")(0)(0)))
+        Assert.Contains(Ui.Messages, Function(s) s.StartsWith("STN No. "))
+    End Sub
+
+    <Fact>
+    Public Sub PackList_OrderNotPickedSavesNothing()
+        Ui.Login()
+        SeedOrder()
+        Dim frm As FrmPackList = OpenPackList("INV", "SI", "SOIN", "mnuSalePacklist", "Packlist (Invoice)")
+        frm.sstab.SelectedTab = frm.OrderPackList
+        Ui.Pump()
+        Ui.Pick(frm.CmbOrdCustName, "WELLNESS CHEMISTS")
+        Ui.Pump()
+        frm.cmdViewOrder.Enabled = True
+        frm.cmdViewOrder.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Order No Does Not Exsit In The List", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndPackList").Count)
+    End Sub
+
+    <Fact>
+    Public Sub PackList_ReverseGivesTheOrderBack()
+        Ui.Login()
+        SeedOrder()
+        Dim frm As FrmPackList = OpenPackList("INV", "SI", "SOIN", "mnuSalePacklist", "Packlist (Invoice)")
+        Allocate(frm, "WELLNESS CHEMISTS", "101")
+        frm.sstab.SelectedTab = frm.PackListInvoice
+        Ui.Pump()
+        Ui.Pick(frm.cmbPklCustName, "WELLNESS CHEMISTS")
+        Ui.Pump()
+        Ui.Pick(frm.CmbPklNo, "1")
+        frm.CmdViewPkl.PerformClick()
+        Ui.Pump()
+        frm.CmdCancelPkL.PerformClick()
+        Ui.Pump()
+        Assert.Contains("PackList Reversed", Ui.Messages)
+        Assert.Equal("C", Rows("SELECT STATUS FROM SndPackList WHERE ACC_ID = 'C0101'")(0)(0))
+        Assert.Equal("P", Rows("SELECT SO_STATUS FROM SndSalesOrder WHERE COMP_DOC_ID = 'HDOF/SO/000101'")(0)(0))
+        Assert.Equal(0.0, CDbl(Rows("SELECT SUM(ALLOCATED_QTY) FROM SndSOD WHERE COMP_DOC_ID = 'HDOF/SO/000101'")(0)(0)))
+    End Sub
+
 End Class
