@@ -1,7 +1,6 @@
 -- Batches, batch rates, rate types, batch holds, stock opening balances (issue 8).
--- Shared masters (product, manufacturer accounts, reasons) are created only if another area's
--- file has not created them; the lead reconciles their columns.
-CREATE TABLE IF NOT EXISTS SndHoReason (REASON_ID TEXT PRIMARY KEY, REASON_NAME TEXT, SOURCE_ID TEXT, UPDATE_STOCK TEXT);
+-- The product master is 30_products.sql's SndHoProduct; manufacturer accounts go in 01_core's
+-- SndAccounts, reasons (the manufacturing types below, SOURCE_ID 'M') in 10_masters' SndHoReason.
 CREATE TABLE SndHoRateType (COM_ID TEXT, LOB_ID TEXT, ATTB_ID INTEGER, ATTB_NAME TEXT);
 CREATE TABLE SndBatch (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, BATCH_HOLD TEXT DEFAULT 'N',
   TAX_PAID TEXT, MFG_DATE DATETIME, EXP_DATE DATETIME, MFG_NAME TEXT, MFG_TYPE TEXT, ISUCP TEXT DEFAULT 'N',
