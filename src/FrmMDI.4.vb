@@ -2053,4 +2053,59 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    Private Sub mnuCMPackList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMPackList.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmPackList
+        frm.MdiParent = Me
+        frm.TranType = "INV"
+        frm.gstrSubTranType = "CM"
+        frm.gstrDocType = "SOCM"
+        frm.strMnuItem = "mnuCMPackList"
+        frm.Text = "Packlist (Invoice-CashMemo)"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Each click builds a new FrmPackList, so several can be open at once as MDI children; all
+    ''' properties are set before Show so they are in place when the child's Load runs.
+    ''' </summary>
+    Private Sub mnuTrfPackList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTrfPackList.Click
+        ' The AppStarting cursor covers only the child's construction and first display and is
+        ' reset right after Show.
+        Me.Cursor = Cursors.AppStarting
+        Dim TrfPackList As New FrmPackList
+        TrfPackList.MdiParent = Me
+        ' mnuTrfOrder_Click passes the same three type codes, so the stock transfer order and pack
+        ' list screens open with identical values.
+        TrfPackList.TranType = "STN"
+        TrfPackList.gstrSubTranType = "ST"
+        TrfPackList.gstrDocType = "SOST"
+        ' strMnuItem is the name of the clicked item, the same item that is passed as sender to
+        ' disableMenus below.
+        TrfPackList.strMnuItem = "mnuTrfPackList"
+        TrfPackList.Text = "Packlist (Stock Transfer)"
+        TrfPackList.Show()
+        Me.Cursor = Cursors.Default
+        ' Runs only after the child is visible, with the clicked item and this window as
+        ' arguments.
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Opens the invoice pack list; the variable name TrfPackList is reused from the stock transfer
+    ''' handler.
+    ''' </summary>
+    Private Sub mnuSalePacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalePacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim TrfPackList As New FrmPackList
+        TrfPackList.MdiParent = Me
+        TrfPackList.TranType = "INV"
+        TrfPackList.gstrSubTranType = "SI"
+        TrfPackList.gstrDocType = "SOIN"
+        TrfPackList.strMnuItem = "mnuSalePacklist"
+        TrfPackList.Text = "Packlist (Invoice)"
+        TrfPackList.Show()
+        Me.Cursor = Cursors.Default
+        Call Main.disableMenus(sender, Me)
+    End Sub
 End Class

@@ -311,19 +311,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuCMPackList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMPackList.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmPackList
-        frm.MdiParent = Me
-        frm.TranType = "INV"
-        frm.gstrSubTranType = "CM"
-        frm.gstrDocType = "SOCM"
-        frm.strMnuItem = "mnuCMPackList"
-        frm.Text = "Packlist (Invoice-CashMemo)"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuCMOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderProcess.Click
         Cursor = Cursors.AppStarting
