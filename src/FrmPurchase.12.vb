@@ -245,22 +245,22 @@ Partial Public Class FrmPurchase
         Try
             If blnIsInEnterCell = True Then
                 blnIsInEnterCell = False
-                SetControl(cmbProduct, iRow, FrmPurchase.EnumProductDetails.Product, grdGrn)
+                SetControl(cmbProduct, iRow, FrmPurchase.EnumProductDetails.Prod_Name, grdGrn)
                 SetControl(txtRecQty, iRow, FrmPurchase.EnumProductDetails.Rec_Qty, grdGrn)
                 SetControl(txtBillQty, iRow, FrmPurchase.EnumProductDetails.BILL_QTY, grdGrn)
                 ' Uses literal columns: a "Y" in column 32, or an empty column 10, gets the batch
                 ' textbox.
                 If grdGrn.get_TextMatrix(iRow, 32) = "Y" Or grdGrn.get_TextMatrix(iRow, 10) = "" Then
-                    SetControl(txtBatchId, iRow, FrmPurchase.EnumProductDetails.BatchID, grdGrn)
+                    SetControl(txtBatchId, iRow, FrmPurchase.EnumProductDetails.Batch_No, grdGrn)
                 Else
                     txtBatchId.Visible = False
                 End If
                 SetControl(txtDcQty, iRow, FrmPurchase.EnumProductDetails.DC_QTY, grdGrn)
-                SetControl(txtFreeQty, iRow, FrmPurchase.EnumProductDetails.FreeQty, grdGrn)
-                SetControl(txtDiscRate, iRow, FrmPurchase.EnumProductDetails.DiscRate, grdGrn)
+                SetControl(txtFreeQty, iRow, FrmPurchase.EnumProductDetails.Free_Qty, grdGrn)
+                SetControl(txtDiscRate, iRow, FrmPurchase.EnumProductDetails.DISC_RATE, grdGrn)
                 ' Rows that are not date-controlled get both pickers unchecked and hidden, so no
                 ' month and year is written for them.
-                If grdGrn.get_TextMatrix(iRow, FrmPurchase.EnumProductDetails.Date_Control) = "Y" Then
+                If grdGrn.get_TextMatrix(iRow, FrmPurchase.EnumProductDetails.BatchCntl) = "Y" Then
                     SetControl(dtpExpDate, iRow, FrmPurchase.EnumProductDetails.Exp_Date, grdGrn)
                     dtpExpDate.Visible = True
                     SetControl(dtpMfgDate, iRow, FrmPurchase.EnumProductDetails.MFG_DATE, grdGrn)
@@ -272,8 +272,8 @@ Partial Public Class FrmPurchase
                     dtpExpDate.Visible = False
                 End If
                 If UCase(gstrCartonsInGRN) = "TRUE" Then
-                    SetControl(txtCartons, iRow, EnumProductDetails.iStrsPacking, grdGrn)
-                    SetControl(txtLooses, iRow, EnumProductDetails.iLoosePacking, grdGrn)
+                    SetControl(txtCartons, iRow, EnumProductDetails.Cartons, grdGrn)
+                    SetControl(txtLooses, iRow, EnumProductDetails.Looses, grdGrn)
                 Else
                     txtCartons.Visible = False
                     txtLooses.Visible = False
@@ -281,11 +281,11 @@ Partial Public Class FrmPurchase
                 ' Runs after the textbox step above, so for mode "P" it overrides it and the combo
                 ' takes the batch cell.
                 If UCase(gstrBatchesFromPO) = "TRUE" And gstrTransferMode = "P" Then
-                    SetControl(cmbBatch, iRow, EnumProductDetails.BatchID, grdGrn)
+                    SetControl(cmbBatch, iRow, EnumProductDetails.Batch_No, grdGrn)
                     txtBatchId.Visible = False
                 End If
                 If mblnAddFlag = False Then
-                    SetControl(cmdViewProductwiseTax, iRow, EnumProductDetails.ViewTax, grdGrn)
+                    SetControl(cmdViewProductwiseTax, iRow, EnumProductDetails.ViewProductTax, grdGrn)
                 End If
                 ' Restored only here, after all SetControl calls succeed; an exception in between
                 ' leaves the gate False.

@@ -330,7 +330,7 @@ Partial Public Class FrmPurchase
                     Exit Sub
                 Case MsgBoxResult.Yes
                     Me.Cursor = Cursors.AppStarting
-                    Dim objSndGrn As New WsPurchaseGrn.WsPurchaseGrn
+                    Dim objSndGrn As New BusServices.WsPurchaseGrn.WsPurchaseGrn
                     Me.Cursor = Cursors.Default
             End Select
         Catch ex As Exception

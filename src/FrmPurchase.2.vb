@@ -29,7 +29,7 @@ Partial Public Class FrmPurchase
             gstrPONoInGRN = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPONoInGRN", gstrxmlfilepath, "")
             gstrGRNAcrossTeam = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrGRNAcrossTeam", gstrxmlfilepath, "")
             gstrBatchesFromPO = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrBatchesFromPO", gstrxmlfilepath, "")
-            gstrMasterAsPerADGEL = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMasterAsPerADGEL", gstrxmlfilepath, "")
+            gstrMasterAsPerSYTENIA = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMasterAsPerADGEL", gstrxmlfilepath, "")
             gstrAllowDecimalInQty = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", gstrxmlfilepath, "")
             gstrAllowhundredPercentInFreeQty = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowhundredPercentInFreeQty", gstrxmlfilepath, "")
             gblnRecQtyEditableInGRN = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnRecQtyEditableInGRN", gstrxmlfilepath, "")
@@ -611,7 +611,7 @@ Partial Public Class FrmPurchase
             .set_ColWidth(12, 1000)
             ' The ADGEL master setting shows column 15 at 800 and hides columns 13 and 14.
             ' Otherwise the reverse holds: 13 and 14 at 800, 15 hidden.
-            If UCase(gstrMasterAsPerADGEL) = "TRUE" Then
+            If UCase(gstrMasterAsPerSYTENIA) = "TRUE" Then
                 .set_ColWidth(15, 800)
                 .set_ColWidth(13, 0)
                 .set_ColWidth(14, 0)
@@ -641,7 +641,7 @@ Partial Public Class FrmPurchase
                 .set_ColWidth(17, 0)
                 .set_ColWidth(19, 965)
                 .set_ColWidth(22, 965)
-                If UCase(gstrMasterAsPerADGEL) = "TRUE" Then
+                If UCase(gstrMasterAsPerSYTENIA) = "TRUE" Then
                     .set_ColWidth(15, 950)
                 Else
                     .set_ColWidth(13, 950)
