@@ -80,6 +80,7 @@ Partial Public Class FrmPurchase
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        grdGrn.Cols = EnumProductDetails.LastColumn ' the grid's columns from the designer state (OcxState), which the grid stand-in ignores
     End Sub
 
     ''' <summary>

@@ -56,7 +56,7 @@ INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, P.PARAM_ID, P.PARAM_
    UNION ALL SELECT 'gstrAllowhundredPercentInFreeQty', 'FALSE' UNION ALL SELECT 'gblnRecQtyEditableInGRN', 'TRUE'
    UNION ALL SELECT 'gstrSTNOrderToPackListLobWise', 'FALSE' UNION ALL SELECT 'gblnPurchasegrnviewenableforSapImport', 'FALSE'
    UNION ALL SELECT 'gstrShowInvoiceRefCheckbox', 'FALSE' UNION ALL SELECT 'gstrAllowExpiredBatchesInFGRN', 'FALSE'
-   UNION ALL SELECT 'gblnGRNDateValidaiton', 'TRUE' UNION ALL SELECT 'gstrPrintingCompCode', 'C01') P
+   UNION ALL SELECT 'gblnGRNDateValidaiton', 'FALSE' UNION ALL SELECT 'gstrPrintingCompCode', 'C01') P
   WHERE L.LOC_ID IN ('HDOF', 'PNDP')
     AND NOT EXISTS (SELECT 1 FROM SndIbisParameter X WHERE X.LOC_ID = L.LOC_ID AND X.PARAM_ID = P.PARAM_ID);
 INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'PNDP', PARAM_ID, PARAM_VALUE FROM SndIbisParameter H

@@ -1,0 +1,170 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Goods receipt notes (issue 16): purchase, non-saleable purchase, factory and inter-depot receipts.</summary>
+<Collection("UI")>
+Public Class PurchaseTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Raises a control's protected On… event method, as the user's typing or moving on does.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
+    End Sub
+
+    ''' <summary>The row of the grid whose cell in the column holds the text.</summary>
+    Private Shared Function FindRow(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intCol As Integer, ByVal strText As String) As Integer
+        For i As Integer = 0 To grd.Rows - 1
+            If grd.get_TextMatrix(i, intCol) = strText Then Return i
+        Next
+        Throw New Xunit.Sdk.XunitException(strText & " is not listed")
+    End Function
+
+    ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
+    Private Shared Sub ClickCell(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        Dim typ As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
+        typ.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intRow)
+        typ.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intCol)
+        grd.Row = intRow
+        grd.Col = intCol
+        Raise(grd, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
+    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is T AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         act(CType(frm, T))
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>GRNs are refused at the head office: the depot user logs in at the seeded depot.</summary>
+    Private Shared Sub LoginAtDepot()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    Private Shared Function OpenGrn(ByVal strMode As String, ByVal strDocType As String, ByVal strMenu As String, ByVal strText As String) As FrmPurchase
+        Dim frm As New FrmPurchase
+        frm.gstrTransferMode = strMode
+        frm.gblnLocalsap = (strMode = "T")
+        frm.gDocType = strDocType
+        frm.strMnuItem = strMenu
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Add, then the header as the user types it (all dates the login date).</summary>
+    Private Shared Sub AddHeader(ByVal frm As FrmPurchase, ByVal strSource As String, ByVal strRefNo As String, ByVal strStnValue As String)
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbSource, strSource)
+        frm.txtRefNo.Text = strRefNo
+        For Each dtp As DateTimePicker In New DateTimePicker() {frm.dtpRefDte, frm.dtpGpDte, frm.dtpLrDte}
+            dtp.Value = ModGlobal.gStrLoginDate
+            dtp.Checked = True
+        Next
+        frm.txtGpNo.Text = "GP-" & strRefNo
+        frm.txtLrNo.Text = "LR-" & strRefNo
+        frm.txtTransporter.Text = "SAFE CARRIERS"
+        frm.txtShippers.Text = "2"
+        frm.txtStnValue.Text = strStnValue
+        ClickCell(frm.grdGrn, 1, 8)
+    End Sub
+
+    ''' <summary>One grid line: product, batch (Enter on the batch looks it up), quantities; Enter on the free quantity moves to a new row.</summary>
+    Private Shared Sub AddLine(ByVal frm As FrmPurchase, ByVal strProduct As String, ByVal strBatch As String, ByVal strQty As String, ByVal strFree As String)
+        Ui.Pick(frm.cmbProduct, strProduct)
+        Raise(frm.cmbProduct, "OnValidated", EventArgs.Empty)
+        frm.txtBatchId.Text = strBatch
+        Raise(frm.txtBatchId, "OnKeyDown", New KeyEventArgs(Keys.Return))
+        Ui.Pump()
+        frm.txtDcQty.Text = strQty
+        Raise(frm.txtDcQty, "OnValidating", New ComponentModel.CancelEventArgs())
+        frm.txtRecQty.Text = strQty
+        Raise(frm.txtRecQty, "OnValidating", New ComponentModel.CancelEventArgs())
+        frm.txtFreeQty.Text = strFree
+        Raise(frm.txtFreeQty, "OnValidating", New ComponentModel.CancelEventArgs())
+        Raise(frm.txtFreeQty, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>Tax details, then OK in the dialog (which saves the GRN).</summary>
+    Private Shared Sub SaveThroughTaxDetails(ByVal frm As FrmPurchase)
+        WhenShown(Of FrmTaxDetails)(Sub(dlg) dlg.cmdOk.PerformClick())
+        Ui.Answer("Yes")
+        frm.cmdTaxDetails.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseGrnSavesLinesBatchesStockAndTaxesAndIsFoundAgain()
+        LoginAtDepot()
+        Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
+        AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-101", "1000")
+        AddLine(frm, "PARACETAMOL 500MG TAB", "PB001", "20", "2")
+        ' A batch the depot has not had yet: the form offers to create it (dates in the dialog).
+        WhenShown(Of FrmNewBatchEntry)(Sub(dlg)
+                                          dlg.dtpMfgDate.Value = New Date(2026, 3, 1)
+                                          dlg.dtpExpDate.Value = New Date(2028, 2, 1)
+                                          dlg.btnOk.PerformClick()
+                                      End Sub)
+        Ui.Answer("Yes")
+        AddLine(frm, "PARACETAMOL 500MG TAB", "PB777", "10", "0")
+        SaveThroughTaxDetails(frm)
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("GRN No. 1 Saved Successfully"))
+
+        Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'PGRN' AND LOC_ID = 'PNDP'")(0)
+        Assert.Equal("S0001", drDoc("ACC_ID"))
+        ' (20 - 2) x 35 + 10 x 35 = 980, input tax 12 % = 117.60, round off 0.40.
+        Assert.Equal(1098.0, CDbl(drDoc("DOC_AMT")))
+        Assert.Equal("INV-101", Rows("SELECT REF_NO FROM SndFGRN WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0))
+        Assert.Equal(2, Rows("SELECT * FROM SndFGRNDetail WHERE DOC_ID = ?", drDoc("DOC_ID")).Count)
+        Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        Dim drNew As DataRow = Rows("SELECT * FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB777'")(0)
+        Assert.Equal(New Date(2028, 2, 29), CDate(drNew("EXP_DATE")))
+        Assert.Equal(35.0, CDbl(Rows("SELECT TRF FROM SndBatchRate WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB777'")(0)(0)))
+        Assert.Equal(30.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0)))
+        Assert.Equal(117.6, CDbl(Rows("SELECT ELE_VALUE FROM SndGrnTaxData WHERE DOC_ID = ? AND PROD_ID = '' AND ELE_ID = '05'", drDoc("DOC_ID"))(0)(0)), 2)
+
+        ' Find lists it; a double click shows its lines again.
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Dim intRow As Integer = FindRow(frm.grdFind, 5, "INV-101")
+        frm.grdFind.Row = intRow
+        frm.grdFind.RowSel = intRow
+        Raise(frm.grdFind, "OnDoubleClick", EventArgs.Empty)
+        Ui.Pump()
+        Assert.Equal("1", frm.txtGrnNo.Text)
+        Assert.Equal("PB777", frm.grdGrn.get_TextMatrix(FindRow(frm.grdGrn, 10, "PB777"), 10))
+        Assert.Equal("SAFE CARRIERS", frm.txtTransporter.Text)
+    End Sub
+
+End Class
+
