@@ -166,5 +166,53 @@ Public Class PurchaseTests
         Assert.Equal("SAFE CARRIERS", frm.txtTransporter.Text)
     End Sub
 
-End Class
+    <Fact>
+    Public Sub PurchaseGrnWithoutTransporterShowsTheFormsMessageAndSavesNothing()
+        LoginAtDepot()
+        Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
+        AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-102", "700")
+        frm.txtTransporter.Text = ""
+        AddLine(frm, "PARACETAMOL 500MG TAB", "PB001", "20", "0")
+        frm.cmdTaxDetails.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Enter Transporter.", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'PGRN'").Count)
+    End Sub
 
+    <Fact>
+    Public Sub NonSaleablePurchaseNeedsAReasonAndPostsStockButNotToTheSaleableBatch()
+        LoginAtDepot()
+        BusServices.Db.Execute("INSERT INTO SndHoReason (REASON_ID, REASON_NAME, SOURCE_ID) VALUES ('N901', 'DAMAGED IN TRANSIT', 'N')")
+        Dim frm As FrmPurchase = OpenGrn("N", "NGRN", "mnuNonSaleablePurchase", "Goods Reciept Note(NonSaleable Purchase)")
+        AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-201", "560")
+        AddLine(frm, "AMOXYCILLIN 250MG CAP", "AB001", "10", "0")
+        frm.cmdTaxDetails.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Enter Reason Name for Non-Saleable Purchase", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'NGRN'").Count)
+
+        frm.cmbReason.SelectedValue = "N901"
+        SaveThroughTaxDetails(frm)
+        Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'NGRN'")(0)
+        Assert.Equal("N901", Rows("SELECT REASON_ID FROM SndFGRN WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0))
+        Assert.Equal(10.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0)))
+        Assert.Equal(0.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'AB001'")(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub FactoryGrnIsSavedWithSaveFromTheManufacturer()
+        LoginAtDepot()
+        Dim frm As FrmPurchase = OpenGrn("F", "FGRN", "mnuFactory", "Goods Reciept Note(Factory)")
+        AddHeader(frm, "CALDEMEX LABORATORIES", "FTN-301", "1120")
+        AddLine(frm, "AMOXYCILLIN 250MG CAP", "AB001", "20", "0")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("GRN No. 1 Saved Successfully"))
+        Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'FGRN'")(0)
+        Assert.Equal("M0001", drDoc("ACC_ID"))
+        Assert.Equal(1120.0, CDbl(drDoc("DOC_AMT")))
+        Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'AB001'")(0)(0)))
+    End Sub
+
+End Class
