@@ -34,23 +34,6 @@ Namespace WsBatch
             End Try
         End Function
 
-        ''' <summary>
-        ''' The batches of a product at the location with their stock and the prices for the state
-        ''' (table Batch: BATCH_ID, PROD_ID, MFG_DATE, EXP_DATE, QTY, MRP, NRP, TRF, RATE1…); held
-        ''' batches only when blnHold, batches without stock only when blnZeroStock.
-        ''' </summary>
-        Public Function GetBatchesQtyRate(ByVal strLocId As String, ByVal strLobId As String, ByVal strCompId As String, ByVal strProdId As String, ByVal strBatchId As String, ByVal strUCP As String, ByVal strStateId As String, ByVal blnHold As Boolean, ByVal blnZeroStock As Boolean) As DataSet
-            Try
-                Return Db.GetDataSet("Batch", "SELECT B.BATCH_ID, B.PROD_ID, B.MFG_DATE, B.EXP_DATE, IFNULL(B.QTY, 0) AS QTY, IFNULL(B.BATCH_HOLD, 'N') AS BATCH_HOLD, " & _
-                    "R.MRP, R.UED, R.NRP, R.TRF, R.RATE1, R.RATE2, R.RATE3, R.RATE4, R.RATE5, R.RATE6, R.RATE7, R.RATE8, R.RATE9 FROM SndBatch B " & _
-                    "LEFT JOIN SndBatchRate R ON R.LOC_ID = B.LOC_ID AND R.PROD_ID = B.PROD_ID AND R.BATCH_ID = B.BATCH_ID AND R.STATE_ID = ? " & _
-                    "WHERE B.LOC_ID = ? AND B.PROD_ID = ? AND B.BATCH_ID LIKE ? AND (? OR IFNULL(B.BATCH_HOLD, 'N') <> 'Y') AND (? OR IFNULL(B.QTY, 0) > 0) ORDER BY B.EXP_DATE", _
-                    strStateId, strLocId, strProdId, strBatchId, If(blnHold, 1, 0), If(blnZeroStock, 1, 0))
-            Catch ex As Exception
-                Throw New ApplicationException(ex.Message)
-            End Try
-        End Function
-
     End Class
 
 End Namespace

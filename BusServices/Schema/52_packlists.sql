@@ -26,9 +26,11 @@ CREATE TABLE IF NOT EXISTS SndDocElement (DOC_ID TEXT, EL_ID TEXT, EL_DESC TEXT,
   EL_VAL REAL, EFFECT TEXT, NET_VAL REAL);
 CREATE TABLE IF NOT EXISTS SndDocTax (DOC_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, EL_ID TEXT, BASE_VAL REAL, PC REAL,
   EL_VAL REAL, EL_TYPE TEXT);
--- A product's sales tax rate by bill base (TAX_BASE '' for any).
-CREATE TABLE IF NOT EXISTS SndHoProductTax (COM_ID TEXT, PROD_ID TEXT, TAX_BASE TEXT, TAX_PER REAL DEFAULT 0);
-INSERT INTO SndHoProductTax VALUES ('C01', 'P0001', '', 12), ('C01', 'P0002', '', 5);
+-- A product's tax at a location: its sales tax rate by bill base (TAX_PER, TAX_BASE '' for any),
+-- and the local (LTAX_RATE) and central (CST_RATE) rates a GRN line needs.
+CREATE TABLE SndHoProductTax (COM_ID TEXT, LOC_ID TEXT, PROD_ID TEXT, TAX_BASE TEXT DEFAULT '', TAX_PER REAL DEFAULT 0,
+  LTAX_RATE REAL DEFAULT 0, CST_RATE REAL DEFAULT 0);
+INSERT INTO SndHoProductTax (COM_ID, LOC_ID, PROD_ID, TAX_PER, LTAX_RATE, CST_RATE) VALUES ('C01', 'HDOF', 'P00001', 12, 12, 2), ('C01', 'HDOF', 'P00002', 5, 5, 2);
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gstrValidateChequeAmount', 'FALSE');
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnIsChequeMandatoryForOrder', 'FALSE');
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gstrAllowFreeProductsAllocationEdit', 'TRUE');

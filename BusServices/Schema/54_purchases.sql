@@ -31,8 +31,6 @@ CREATE TABLE SndGrnTaxData (DOC_ID TEXT, PROD_ID TEXT DEFAULT '', BATCH_ID TEXT 
 -- Billing elements of a purchase: effect A adds, D deducts; 01 is the goods value, 98 the round off.
 CREATE TABLE SndHoElement (ELE_ID TEXT PRIMARY KEY, ELE_NAME TEXT, ELE_POSITION INTEGER, EFFECT TEXT, BASIS4CAL TEXT,
   ACC_ID TEXT, IS_EDITABLE TEXT DEFAULT 'N');
--- Local (LTAX_RATE) and central (CST_RATE) tax of a product at a location; a GRN line needs one.
-CREATE TABLE IF NOT EXISTS SndHoProductTax (COM_ID TEXT, LOC_ID TEXT, PROD_ID TEXT, LTAX_RATE REAL, CST_RATE REAL DEFAULT 0);
 
 INSERT INTO SndHoElement VALUES ('01', 'GOODS VALUE', 1, 'A', 'V', '', 'N'), ('02', 'TRADE DISCOUNT', 2, 'D', 'P', '', 'N'),
   ('05', 'INPUT TAX', 5, 'A', 'P', '', 'N'), ('06', 'FREIGHT', 6, 'A', 'V', '', 'Y'), ('98', 'ROUND OFF', 98, 'A', 'V', '', 'N');
@@ -65,9 +63,8 @@ INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'PNDP', PARAM_ID, PARAM_VALU
 -- A supplier and a batch with its prices for each seeded product at the depot.
 INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, ACTIVE)
   VALUES ('S0001', 'C01', 'PNDP', 'L01', 'SUP01', 'MEDILINK PHARMA SUPPLIERS', 'C', 'MUMBAI', 'MH', 'Y');
-INSERT INTO SndHoProductTax VALUES ('C01', 'PNDP', 'P0001', 12, 2), ('C01', 'PNDP', 'P0002', 5, 2),
-  ('C01', 'HDOF', 'P0001', 12, 2), ('C01', 'HDOF', 'P0002', 5, 2);
+INSERT INTO SndHoProductTax (COM_ID, LOC_ID, PROD_ID, TAX_PER, LTAX_RATE, CST_RATE) VALUES ('C01', 'PNDP', 'P00001', 12, 12, 2), ('C01', 'PNDP', 'P00002', 5, 5, 2);
 INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY)
-  VALUES ('C01', 'L01', 'PNDP', 'P0001', 'PB001', '2026-01-01', '2028-12-31', 0), ('C01', 'L01', 'PNDP', 'P0002', 'AB001', '2026-02-01', '2027-12-31', 0);
+  VALUES ('C01', 'L01', 'PNDP', 'P00001', 'PB001', '2026-01-01', '2028-12-31', 0), ('C01', 'L01', 'PNDP', 'P00002', 'AB001', '2026-02-01', '2027-12-31', 0);
 INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2)
-  VALUES ('C01', 'L01', 'PNDP', 'P0001', 'PB001', 'MH', 50, 45, 40, 35, 38, 36), ('C01', 'L01', 'PNDP', 'P0002', 'AB001', 'MH', 80, 72, 64, 56, 60, 58);
+  VALUES ('C01', 'L01', 'PNDP', 'P00001', 'PB001', 'MH', 50, 45, 40, 35, 38, 36), ('C01', 'L01', 'PNDP', 'P00002', 'AB001', 'MH', 80, 72, 64, 56, 60, 58);
