@@ -168,6 +168,8 @@ Namespace AxMSFlexGridLib
                 If m_rows.Count > value Then m_rows.RemoveRange(value, m_rows.Count - value)
                 If m_fixedRows > value Then m_fixedRows = value
                 ClampCurrent()
+                ' Once there is a row below the fixed rows, the current row is never a fixed one.
+                If m_rows.Count > m_fixedRows AndAlso m_row < m_fixedRows Then m_row = m_fixedRows : m_rowSel = m_fixedRows
                 Relayout()
             End Set
         End Property
