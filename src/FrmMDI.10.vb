@@ -590,21 +590,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    ''' <summary>
-    ''' Non-saleable goods receipt sets transfer mode N, gblnLocalsap False and document type NGRN,
-    ''' all before Show, so the purchase form has them when it loads.
-    ''' </summary>
-    Private Sub mnuNonSaleablePurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleablePurchase.Click
-        Dim frmGRN As New FrmPurchase
-        frmGRN.MdiParent = Me
-        frmGRN.gstrTransferMode = "N"
-        frmGRN.gblnLocalsap = False
-        frmGRN.gDocType = "NGRN"
-        frmGRN.strMnuItem = "mnuNonSaleablePurchase"
-        frmGRN.Text = "Goods Reciept Note(NonSaleable Purchase)"
-        frmGRN.Show()
-        Call disableMenus(sender, Me)
-    End Sub
 
 
     ''' <summary>

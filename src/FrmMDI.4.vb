@@ -2108,4 +2108,304 @@ Partial Public Class FrmMDI
         Me.Cursor = Cursors.Default
         Call Main.disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' Non-saleable goods receipt sets transfer mode N, gblnLocalsap False and document type NGRN,
+    ''' all before Show, so the purchase form has them when it loads.
+    ''' </summary>
+    Private Sub mnuNonSaleablePurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleablePurchase.Click
+        Dim frmGRN As New FrmPurchase
+        frmGRN.MdiParent = Me
+        frmGRN.gstrTransferMode = "N"
+        frmGRN.gblnLocalsap = False
+        frmGRN.gDocType = "NGRN"
+        frmGRN.strMnuItem = "mnuNonSaleablePurchase"
+        frmGRN.Text = "Goods Reciept Note(NonSaleable Purchase)"
+        frmGRN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSamEntryExpiry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryExpiry.Click
+        ' CheckApprovalRequiredForSam is asked with a plain key for each adjustment kind. On False
+        ' the handler stops before any form exists and directs the user to the document screens
+        ' instead.
+        If CheckApprovalRequiredForSam("Expiry") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        ' The same FrmSam class serves every adjustment entry menu. Only the document type,
+        ' adjustment type, optional reason code, menu name and title set here tell one instance
+        ' from another.
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        ' No mstrSamReason is set for this kind, so the form keeps its own starting value for it.
+        ' Batch transfer and stand alone entries below do the same.
+        frm.mstrdoctype = "SAME"
+        frm.mstrSamType = "E"
+        ' Both approval flags are True on every handler guarded by the approval check. The
+        ' return-to-replacement handler further down opens FrmSam with both set to False.
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        ' strMnuItem hands the child the name of the menu item that opened it.
+        frm.strMnuItem = "mnuSamEntryExpiry"
+        frm.Text = "Stock Adjustment Entry(Expiry)"
+        frm.Show()
+        ' disableMenus receives the clicked item as sender together with this window, and runs
+        ' only after Show has returned.
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSamEntryShortage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryShortage.Click
+        If CheckApprovalRequiredForSam("Shortage") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMH"
+        ' Shortage, excess, sample and breakage all use adjustment type A. They are told apart by
+        ' document type and reason code: SAMH with A000002 here, SAMX with A000003 for excess,
+        ' SAMS with A000001 for sample, SAMD with A000005 for breakage.
+        frm.mstrSamReason = "A000002"
+        frm.mstrSamType = "A"
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        frm.strMnuItem = "mnuSamEntryShortage"
+        frm.Text = "Stock Adjustment Entry(Shortage)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSamEntryExcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryExcess.Click
+        If CheckApprovalRequiredForSam("Excess") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMX"
+        frm.mstrSamType = "A"
+        frm.mstrSamReason = "A000003"
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        frm.strMnuItem = "mnuSamEntryExcess"
+        frm.Text = "Stock Adjustment Entry(Excess)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSamEntrySample_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntrySample.Click
+        If CheckApprovalRequiredForSam("Sample") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMS"
+        frm.mstrSamType = "A"
+        frm.mstrSamReason = "A000001"
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        frm.strMnuItem = "mnuSamEntrySample"
+        frm.Text = "Stock Adjustment Entry(Sample)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSamEntryBreakage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryBreakage.Click
+        If CheckApprovalRequiredForSam("Breakage") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMD"
+        frm.mstrSamType = "A"
+        frm.mstrSamReason = "A000005"
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        frm.strMnuItem = "mnuSamEntryBreakage"
+        frm.Text = "Stock Adjustment Entry(Breakage)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSamEntryBatchTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryBatchTransfer.Click
+        If CheckApprovalRequiredForSam("BatchTransfer") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMB"
+        ' Batch transfer uses its own adjustment type B and no reason code.
+        frm.mstrSamType = "B"
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        frm.strMnuItem = "mnuSamEntryBatchTransfer"
+        frm.Text = "Stock Adjustment Entry(Batch Transfer)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuFrcEntrySA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrcEntrySA.Click
+        If CheckApprovalRequiredForSam("StandAloneFRC") = False Then
+            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
+            Exit Sub
+        End If
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMF"
+        ' Stand alone entry uses adjustment type F, document type SAMF and no reason code.
+        frm.mstrSamType = "F"
+        frm.mblnApprovalEntry = True
+        frm.mblnApprovalRequiredForSam = True
+        frm.strMnuItem = "mnuFrcEntrySA"
+        frm.Text = "Stock Adjustment Entry(Stand Alone FRC)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuRGAFrc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGAFrc.Click
+        ' This FrmSam entry skips CheckApprovalRequiredForSam entirely. It sets both approval
+        ' flags False, with document type SAMR and adjustment type G.
+        Dim frm As New FrmSam
+        frm.MdiParent = Me
+        frm.mstrdoctype = "SAMR"
+        frm.mstrSamType = "G"
+        frm.mblnApprovalEntry = False
+        frm.mblnApprovalRequiredForSam = False
+        frm.strMnuItem = "mnuRGAFrc"
+        frm.Text = "Sales Return To Free Replacement"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuBatchTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentBatchTransfer.Click
+        Dim frmForm = New FrmSam
+        frmForm.MdiParent = Me
+        ' mstrdoctype and mstrSamType together select the batch-transfer kind of stock adjustment.
+        frmForm.mstrdoctype = "SAMB"
+        frmForm.mstrSamType = "B"
+        ' Whether approval is required is worked out each time the form opens, using the key
+        ' passed here.
+        frmForm.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("BatchTransfer")
+        frmForm.strMnuItem = "mnuSamDocumentBatchTransfer"
+        frmForm.Text = "Stock Adjustment Document(BatchTransfer)"
+        frmForm.Show()
+
+        disableMenus(sender, Me)
+
+    End Sub
+    Private Sub mnuSaFrc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFRCDocumentSa.Click
+        Dim frmForm = New FrmSam
+        ' This is assigned before MdiParent, unlike the batch-transfer handler. The order does not
+        ' matter as long as everything is set before Show.
+        frmForm.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("StandAloneFRC")
+        frmForm.MdiParent = Me
+        frmForm.mstrdoctype = "SAMF"
+        frmForm.mstrSamType = "F"
+        frmForm.strMnuItem = "mnuFRCDocumentSa"
+        frmForm.Text = "Stand Alone FRC"
+        frmForm.Show()
+
+        disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' The three goods receipt handlers leave the cursor unchanged while the child loads, unlike
+    ''' the order and pack list handlers.
+    ''' </summary>
+    Private Sub mnuPurchase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPurchase.Click
+        Dim GRNEntry As New FrmPurchase
+        GRNEntry.MdiParent = Me
+        GRNEntry.gstrTransferMode = "P" ' P Purchase, F factory, T Interdepot transfer
+        ' gblnLocalsap is False for purchase and factory receipts and True only for the
+        ' inter-depot receipt.
+        GRNEntry.gblnLocalsap = False
+        GRNEntry.gDocType = "PGRN"
+        GRNEntry.strMnuItem = "mnuPurchase"
+        GRNEntry.Text = "Goods Reciept Note(Purchase)"
+        GRNEntry.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuInterDepot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInterDepot.Click
+        Dim GRNEntry As New FrmPurchase
+        GRNEntry.MdiParent = Me
+        GRNEntry.gstrTransferMode = "T" ' P Purchase, F factory, T Interdepot transfer
+        GRNEntry.gDocType = "TGRN"
+        GRNEntry.gblnLocalsap = True
+        GRNEntry.strMnuItem = "mnuInterDepot"
+        GRNEntry.Text = "Goods Reciept Note(Inter Depot)"
+        GRNEntry.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuFactory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFactory.Click
+        Dim GRNEntry As New FrmPurchase
+        GRNEntry.MdiParent = Me
+        GRNEntry.gstrTransferMode = "F" ' P Purchase, F factory, T Interdepot transfer
+        GRNEntry.gblnLocalsap = False
+        GRNEntry.gDocType = "FGRN"
+        GRNEntry.strMnuItem = "mnuFactory"
+        GRNEntry.Text = "Goods Reciept Note(Factory)"
+        GRNEntry.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Each stock adjustment handler opens a new FrmSam; its approval flag is reread from
+    ''' IbisParameters.xml on every click, while menu visibility was fixed once at load.
+    ''' </summary>
+    Private Sub mnuShortage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentShortage.Click
+        Dim StockAdjustment As New FrmSam
+        StockAdjustment.MdiParent = Me
+        ' Each adjustment kind passes its own document type, reason and type codes; keep these in
+        ' step with the matching ApprovalRequiredForSam key.
+        StockAdjustment.mstrdoctype = "SAMH"
+        StockAdjustment.mstrSamReason = "A000002"
+        StockAdjustment.mstrSamType = "A"
+        StockAdjustment.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("Shortage")
+        StockAdjustment.strMnuItem = "mnuSamDocumentShortage"
+        StockAdjustment.Text = "Stock Adjustment Document(Shortage)"
+        StockAdjustment.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuExcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentExcess.Click
+        Dim StockAdjustment As New FrmSam
+        StockAdjustment.MdiParent = Me
+        StockAdjustment.mstrdoctype = "SAMX"
+        StockAdjustment.mstrSamType = "A"
+        StockAdjustment.mstrSamReason = "A000003"
+        StockAdjustment.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("Excess")
+        StockAdjustment.strMnuItem = "mnuSamDocumentExcess"
+        StockAdjustment.Text = "Stock Adjustment Document(Excess)"
+        StockAdjustment.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuBreakage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentBreakage.Click
+        Dim StockAdjustment As New FrmSam
+        StockAdjustment.MdiParent = Me
+        StockAdjustment.mstrdoctype = "SAMD"
+        StockAdjustment.mstrSamType = "A"
+        StockAdjustment.mstrSamReason = "A000005"
+        StockAdjustment.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("Breakage")
+        StockAdjustment.strMnuItem = "mnuSamDocumentBreakage"
+        StockAdjustment.Text = "Stock Adjustment Document(Breakage)"
+        StockAdjustment.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSample_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentSample.Click
+        Dim StockAdjustment As New FrmSam
+        StockAdjustment.MdiParent = Me
+        StockAdjustment.mstrdoctype = "SAMS"
+        StockAdjustment.mstrSamType = "A"
+        StockAdjustment.mstrSamReason = "A000001"
+        StockAdjustment.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("Sample")
+        StockAdjustment.strMnuItem = "mnuSamDocumentSample"
+        StockAdjustment.Text = "Stock Adjustment Document(Sample)"
+        StockAdjustment.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuExpiry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentExpiry.Click
+        Dim StockAdjustment As New FrmSam
+        StockAdjustment.MdiParent = Me
+        ' Expiry is the only kind with type E and no mstrSamReason assigned, so FrmSam keeps
+        ' whatever value that field already holds.
+        StockAdjustment.mstrdoctype = "SAME"
+        StockAdjustment.mstrSamType = "E"
+        StockAdjustment.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("Expiry")
+        StockAdjustment.strMnuItem = "mnuSamDocumentExpiry"
+        StockAdjustment.Text = "Stock Adjustment Document(Expiry)"
+        StockAdjustment.Show()
+        Call Main.disableMenus(sender, Me)
+    End Sub
 End Class

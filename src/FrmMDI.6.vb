@@ -92,38 +92,7 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuBatchTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamDocumentBatchTransfer.Click
-        Dim frmForm = New FrmSam
-        frmForm.MdiParent = Me
-        ' mstrdoctype and mstrSamType together select the batch-transfer kind of stock adjustment.
-        frmForm.mstrdoctype = "SAMB"
-        frmForm.mstrSamType = "B"
-        ' Whether approval is required is worked out each time the form opens, using the key
-        ' passed here.
-        frmForm.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("BatchTransfer")
-        frmForm.strMnuItem = "mnuSamDocumentBatchTransfer"
-        frmForm.Text = "Stock Adjustment Document(BatchTransfer)"
-        frmForm.Show()
 
-        disableMenus(sender, Me)
-
-    End Sub
-
-    Private Sub mnuSaFrc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFRCDocumentSa.Click
-        Dim frmForm = New FrmSam
-        ' This is assigned before MdiParent, unlike the batch-transfer handler. The order does not
-        ' matter as long as everything is set before Show.
-        frmForm.mblnApprovalRequiredForSam = CheckApprovalRequiredForSam("StandAloneFRC")
-        frmForm.MdiParent = Me
-        frmForm.mstrdoctype = "SAMF"
-        frmForm.mstrSamType = "F"
-        frmForm.strMnuItem = "mnuFRCDocumentSa"
-        frmForm.Text = "Stand Alone FRC"
-        frmForm.Show()
-
-        disableMenus(sender, Me)
-
-    End Sub
 
     Private Sub mnuMiscellaneousC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNMiscellaneous.Click
 

@@ -9,153 +9,19 @@ Partial Public Class FrmMDI
 #Region "Sam Entry"
 
 #Region "Expiry"
-    Private Sub mnuSamEntryExpiry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryExpiry.Click
-        ' CheckApprovalRequiredForSam is asked with a plain key for each adjustment kind. On False
-        ' the handler stops before any form exists and directs the user to the document screens
-        ' instead.
-        If CheckApprovalRequiredForSam("Expiry") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        ' The same FrmSam class serves every adjustment entry menu. Only the document type,
-        ' adjustment type, optional reason code, menu name and title set here tell one instance
-        ' from another.
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        ' No mstrSamReason is set for this kind, so the form keeps its own starting value for it.
-        ' Batch transfer and stand alone entries below do the same.
-        frm.mstrdoctype = "SAME"
-        frm.mstrSamType = "E"
-        ' Both approval flags are True on every handler guarded by the approval check. The
-        ' return-to-replacement handler further down opens FrmSam with both set to False.
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        ' strMnuItem hands the child the name of the menu item that opened it.
-        frm.strMnuItem = "mnuSamEntryExpiry"
-        frm.Text = "Stock Adjustment Entry(Expiry)"
-        frm.Show()
-        ' disableMenus receives the clicked item as sender together with this window, and runs
-        ' only after Show has returned.
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 #Region "Shortage"
-    Private Sub mnuSamEntryShortage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryShortage.Click
-        If CheckApprovalRequiredForSam("Shortage") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMH"
-        ' Shortage, excess, sample and breakage all use adjustment type A. They are told apart by
-        ' document type and reason code: SAMH with A000002 here, SAMX with A000003 for excess,
-        ' SAMS with A000001 for sample, SAMD with A000005 for breakage.
-        frm.mstrSamReason = "A000002"
-        frm.mstrSamType = "A"
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        frm.strMnuItem = "mnuSamEntryShortage"
-        frm.Text = "Stock Adjustment Entry(Shortage)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 #Region "Excess"
-    Private Sub mnuSamEntryExcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryExcess.Click
-        If CheckApprovalRequiredForSam("Excess") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMX"
-        frm.mstrSamType = "A"
-        frm.mstrSamReason = "A000003"
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        frm.strMnuItem = "mnuSamEntryExcess"
-        frm.Text = "Stock Adjustment Entry(Excess)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 #Region "Sample"
-    Private Sub mnuSamEntrySample_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntrySample.Click
-        If CheckApprovalRequiredForSam("Sample") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMS"
-        frm.mstrSamType = "A"
-        frm.mstrSamReason = "A000001"
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        frm.strMnuItem = "mnuSamEntrySample"
-        frm.Text = "Stock Adjustment Entry(Sample)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 #Region "Breakage"
-    Private Sub mnuSamEntryBreakage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryBreakage.Click
-        If CheckApprovalRequiredForSam("Breakage") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMD"
-        frm.mstrSamType = "A"
-        frm.mstrSamReason = "A000005"
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        frm.strMnuItem = "mnuSamEntryBreakage"
-        frm.Text = "Stock Adjustment Entry(Breakage)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 
 #Region "Batch Transfer"
-    Private Sub mnuSamEntryBatchTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSamEntryBatchTransfer.Click
-        If CheckApprovalRequiredForSam("BatchTransfer") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMB"
-        ' Batch transfer uses its own adjustment type B and no reason code.
-        frm.mstrSamType = "B"
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        frm.strMnuItem = "mnuSamEntryBatchTransfer"
-        frm.Text = "Stock Adjustment Entry(Batch Transfer)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 #Region "Stand Alone FRC Entry"
-    Private Sub mnuFrcEntrySA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFrcEntrySA.Click
-        If CheckApprovalRequiredForSam("StandAloneFRC") = False Then
-            MsgBox("Cannot Load Entry Form as this SAM does not require approval. Please use Sam Documents Instead")
-            Exit Sub
-        End If
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMF"
-        ' Stand alone entry uses adjustment type F, document type SAMF and no reason code.
-        frm.mstrSamType = "F"
-        frm.mblnApprovalEntry = True
-        frm.mblnApprovalRequiredForSam = True
-        frm.strMnuItem = "mnuFrcEntrySA"
-        frm.Text = "Stock Adjustment Entry(Stand Alone FRC)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 #End Region
 
@@ -171,20 +37,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuRGAFrc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGAFrc.Click
-        ' This FrmSam entry skips CheckApprovalRequiredForSam entirely. It sets both approval
-        ' flags False, with document type SAMR and adjustment type G.
-        Dim frm As New FrmSam
-        frm.MdiParent = Me
-        frm.mstrdoctype = "SAMR"
-        frm.mstrSamType = "G"
-        frm.mblnApprovalEntry = False
-        frm.mblnApprovalRequiredForSam = False
-        frm.strMnuItem = "mnuRGAFrc"
-        frm.Text = "Sales Return To Free Replacement"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub MnuPurchaseReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturn.Click
         Cursor = Cursors.AppStarting
