@@ -254,18 +254,18 @@ Partial Public Class FrmOrderEntry
     ''' </summary>
     Private Sub VerticallyAlignAllControlsonGrid()
         Try
-            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.ProdName, CmbProduct)
-            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.FREE_QTY, TxtFreeQty)
+            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.Prod_name, CmbProduct)
+            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.FreeQty, TxtFreeQty)
             VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.QTY, TxtQty)
-            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.DEL_DT, DtpDelDate)
-            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.SPL_PRICE, TxtSpPrice)
-            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.ProdCode, cmbProdCode)
+            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.Deli_Date, DtpDelDate)
+            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.SpecialPrice, TxtSpPrice)
+            VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.Prod_Code, cmbProdCode)
 
             ' The doctor picker is aligned only when the doctor-list setting is True and the
             ' sub-type has no "G". The non-short-circuit "And" evaluates both sides, so
             ' gstrSubTranType must not be Nothing.
             If gstrDoctorListOnOrderDetails And Not gstrSubTranType.Contains("G") Then
-                VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.Doctor, cmbDoctorList)
+                VerticallyAlignControlOnGrid(grdOrder, EnumOrderDetails.DoctorList, cmbDoctorList)
             End If
 
         Catch ex As Exception

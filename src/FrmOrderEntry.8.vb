@@ -276,7 +276,110 @@ Partial Public Class FrmOrderEntry
 
     End Sub
 #End Region
+#Region "Save Helpers"
+    ''' <summary>
+    ''' Lays out the order's DataSet: table SOD for the lines (first, so Tables(0) is the lines) and
+    ''' table SO with one row for the header fields taken from the controls.
+    ''' </summary>
+    Private Sub GetGridDataSet(ByVal ds As DataSet)
+        Dim dtLines As DataTable = ds.Tables.Add("SOD")
+        For Each strCol As String In New String() {"PROD_ID", "LOB_ID", "QTY", "FREE_QTY", "RATE", "DISCOUNT", "OCTROI", "NEAR_EXPIRY", "DOCTOR_ID"}
+            dtLines.Columns.Add(strCol)
+        Next
+        dtLines.Columns.Add("DELI_DATE", GetType(Date))
+        Dim dtHead As DataTable = ds.Tables.Add("SO")
+        For Each strCol As String In New String() {"ORDER_NO", "REMARKS", "IF_OCTROI", "IF_SP_PRICE", "TAX_FORM_ID", "CHQ_NO", "CHQ_AMT", "IF_INST_VIA_STK", "INST_ID", "PF_ACC_ID", _
+                                                   "SMAN_ID", "IF_CASHDISC", "CASH_DISCPER", "SP_DISCPER", "BULK_PURCHASE_DISCPER", "TRADE_DISCPER", "CREDIT_DAYS", "IS_BILLTOAGENCY"}
+            dtHead.Columns.Add(strCol)
+        Next
+        dtHead.Columns.Add("ORDER_DT", GetType(Date))
+        Dim drHead As DataRow = dtHead.NewRow()
+        drHead("ORDER_NO") = Trim(txtRefNo.Text)
+        If DtpRefDate.Checked Then drHead("ORDER_DT") = DtpRefDate.Value.Date
+        drHead("REMARKS") = Trim(txtRemarks.Text)
+        drHead("IF_OCTROI") = If(chkOctroi.Checked, "Y", "N")
+        drHead("IF_SP_PRICE") = If(chkSpecialPrice.Checked, "Y", "N")
+        If CmbTaxForm.SelectedItem IsNot Nothing Then drHead("TAX_FORM_ID") = CmbTaxForm.SelectedItem.col2
+        drHead("CHQ_NO") = Trim(TxtChqNo.Text)
+        drHead("CHQ_AMT") = Val(txtchqAmt.Text)
+        drHead("IF_INST_VIA_STK") = If(chkInst.Checked, "Y", "N")
+        If cmbDoctor.SelectedItem IsNot Nothing Then drHead("INST_ID") = cmbDoctor.SelectedItem.col3
+        If cmbPfCustName.SelectedItem IsNot Nothing Then drHead("PF_ACC_ID") = cmbPfCustName.SelectedItem.col3
+        If cmbFSO.SelectedItem IsNot Nothing Then drHead("SMAN_ID") = cmbFSO.SelectedItem.col3
+        drHead("IF_CASHDISC") = If(chkCashDisc.Checked, "Y", "N")
+        drHead("CASH_DISCPER") = Val(txtCashDisc.Text)
+        If Trim(txtSpDisc.Text) <> "" Then drHead("SP_DISCPER") = Val(txtSpDisc.Text)
+        If Trim(txtBulkPurchDisc.Text) <> "" Then drHead("BULK_PURCHASE_DISCPER") = Val(txtBulkPurchDisc.Text)
+        If Trim(txtTradeDisc.Text) <> "" Then drHead("TRADE_DISCPER") = Val(txtTradeDisc.Text)
+        If Trim(TxtCreditDays.Text) <> "" Then drHead("CREDIT_DAYS") = Val(TxtCreditDays.Text)
+        drHead("IS_BILLTOAGENCY") = If(chkBilltoAgency.Checked, "Y", "N")
+        dtHead.Rows.Add(drHead)
+    End Sub
+
+    ''' <summary>Adds every grid row with a product and a quantity to table SOD; the special price (or the rate shown) is the line's rate.</summary>
+    Private Function AddGrdToDataSet(ByVal ds As DataSet) As DataSet
+        Dim objUtil As New Utilities.Utilities
+        For intRow As Integer = 1 To grdOrder.Rows - 1
+            If Trim(grdOrder.get_TextMatrix(intRow, 2)) <> "" And Val(grdOrder.get_TextMatrix(intRow, 9)) > 0 Then
+                Dim dr As DataRow = ds.Tables("SOD").NewRow()
+                dr("PROD_ID") = grdOrder.get_TextMatrix(intRow, 2)
+                dr("LOB_ID") = grdOrder.get_TextMatrix(intRow, 18)
+                dr("QTY") = Val(grdOrder.get_TextMatrix(intRow, 9))
+                dr("FREE_QTY") = Val(grdOrder.get_TextMatrix(intRow, 8))
+                dr("DELI_DATE") = objUtil.returnAsDateType(grdOrder.get_TextMatrix(intRow, 12))
+                dr("RATE") = If(Val(grdOrder.get_TextMatrix(intRow, 21)) > 0, Val(grdOrder.get_TextMatrix(intRow, 21)), Val(grdOrder.get_TextMatrix(intRow, 19)))
+                dr("DISCOUNT") = Val(grdOrder.get_TextMatrix(intRow, 15))
+                dr("OCTROI") = Val(grdOrder.get_TextMatrix(intRow, 14))
+                dr("NEAR_EXPIRY") = If(grdOrder.get_TextMatrix(intRow, 20) = "Y", "Y", "N")
+                dr("DOCTOR_ID") = grdOrder.get_TextMatrix(intRow, 23)
+                ds.Tables("SOD").Rows.Add(dr)
+            End If
+        Next
+        Return ds
+    End Function
+
+    ''' <summary>The order's account (customer, or receiving location), category, kind and id for the service.</summary>
+    Private Function setBsProperties() As BusServices.WsOrderEntry.SndOrderEntry
+        Dim objOrder As New BusServices.WsOrderEntry.SndOrderEntry
+        objOrder.AccId = cmbCustCode.SelectedItem.col3
+        If CmbProdCategory.SelectedItem IsNot Nothing Then objOrder.ProdCat = CmbProdCategory.SelectedItem.col2
+        objOrder.TranType = TranType
+        objOrder.SubTranType = gstrSubTranType
+        objOrder.DocType = gstrDocType
+        objOrder.COM_DOC_ID = CStr(txtOrderNo.Tag & "")
+        Return objOrder
+    End Function
+
+    ''' <summary>The login the order is saved under.</summary>
+    Private Function setLoginProperties() As BusServices.WsOrderEntry.fnaLogData
+        Dim objLog As New BusServices.WsOrderEntry.fnaLogData
+        objLog.CompCode = gStrCompCode
+        objLog.LOB = gStrLOBCode
+        objLog.LocCode = gStrLocCode
+        Return objLog
+    End Function
+#End Region
 #Region "Key Down Event"
+    ''' <summary>
+    ''' Enter on the special price ends the line: the line is checked and written into the grid, and
+    ''' the editors move to the next row, starting again at the product.
+    ''' </summary>
+    Private Sub TxtSpPrice_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtSpPrice.KeyDown
+        Try
+            If e.KeyCode = Keys.Enter Then
+                If ValidateGridRow() = False Then Exit Sub
+                If FillRowDetails() = False Then Exit Sub
+                HorizontallyAlignAllControlsOnGrid()
+                CmbProduct.SelectedIndex = -1
+                cmbProdCode.SelectedIndex = -1
+                DisplayNoOFProducts()
+                CmbProduct.Focus()
+            End If
+        Catch ex As Exception
+            txtInformation.Text = "ERROR : " & ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+        End Try
+    End Sub
     ''' <summary>
     ''' Enter moves on to free quantity; the Delete branch does nothing.
     ''' </summary>

@@ -1,0 +1,107 @@
+-- Sales and transfer orders (issue 10): order header and lines, the branch where orders are entered
+-- (order entry refuses the head office), and the parameters the order forms read.
+
+-- One row an order. COMP_DOC_ID = company, team, location, year (12 characters) + DOC_TYPE + number,
+-- as FrmOrderApproval reads it (substring(SND_DOC_ID,13,4) = 'SOIN'). TRAN_TYPE INV/STN, DOC_TYPE
+-- SOIN/SOST/SOCM, DOC_SUB_TYPE SI/01/02/GS/G1/GN/ST/CM/NT. ACC_ID: the customer, or the receiving
+-- location for transfers. SO_STATUS: P pending, E executed, C cancelled.
+CREATE TABLE SndSalesOrder (COMP_DOC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, YEAR_ID TEXT,
+  TRAN_TYPE TEXT, DOC_TYPE TEXT, DOC_SUB_TYPE TEXT, COMP_DOC_NO INTEGER, DOC_NO TEXT, DOC_DATE DATETIME,
+  ORDER_NO TEXT, ORDER_DT DATETIME, ACC_ID TEXT, PROD_ANAL_ID TEXT, SO_VALUE REAL DEFAULT 0, SO_STATUS TEXT DEFAULT 'P',
+  REMARKS TEXT, IF_OCTROI TEXT DEFAULT 'N', IF_SP_PRICE TEXT DEFAULT 'N', TAX_FORM_ID TEXT, CHQ_NO TEXT,
+  CHQ_AMT REAL DEFAULT 0, IF_INST_VIA_STK TEXT DEFAULT 'N', INST_ID TEXT, PF_ACC_ID TEXT, SMAN_ID TEXT,
+  IF_CASHDISC TEXT DEFAULT 'N', CASH_DISCPER REAL DEFAULT 0, SP_DISCPER REAL, BULK_PURCHASE_DISCPER REAL,
+  TRADE_DISCPER REAL, CREDIT_DAYS REAL, IS_SERVICE_STN TEXT DEFAULT '-', IS_BILLTOAGENCY TEXT DEFAULT 'N',
+  CURRENCY TEXT, EXCHANGE_RATE REAL DEFAULT 1, CREATED_BY TEXT, CREATED_DATE DATETIME, MODIFIED_BY TEXT,
+  MODIFIED_DATE DATETIME);
+-- The lines of an order (DataSet table SOD). ALLOCATED_QTY: what pack lists have taken so far.
+CREATE TABLE SndSOD (COMP_DOC_ID TEXT, SEQ_NO INTEGER, PROD_ID TEXT, LOB_ID TEXT, BATCH_ID TEXT, QTY REAL DEFAULT 0,
+  FREE_QTY REAL DEFAULT 0, ALLOCATED_QTY REAL DEFAULT 0, DELI_DATE DATETIME, RATE REAL DEFAULT 0, DISCOUNT REAL DEFAULT 0,
+  OCTROI REAL DEFAULT 0, NEAR_EXPIRY TEXT DEFAULT 'N', DOCTOR_ID TEXT, PRIMARY KEY (COMP_DOC_ID, SEQ_NO));
+
+-- Schemes (the scheme area owns this master; created here only with the columns order entry reads).
+CREATE TABLE IF NOT EXISTS SndHoScheme (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, SCHEME_NO TEXT, SCHEME_TYPE TEXT,
+  SCHEME_DESC TEXT, PROD_ID TEXT, ACC_ID TEXT, INST_ID TEXT, CUST_TYPE_ID TEXT, TAX_BASE TEXT, STATE_ID TEXT,
+  FROM_DT DATETIME, UPTO_DT DATETIME, FROM_SLAB REAL DEFAULT 0, UPTO_SLAB REAL DEFAULT 999999999,
+  BASE_VALUE REAL DEFAULT 0, FREE_VALUE REAL DEFAULT 0, IS_EXCLUSIVE TEXT DEFAULT 'N', ISACTIVE TEXT DEFAULT 'Y');
+CREATE TABLE IF NOT EXISTS SndHoSchemeType (SCHEME_TYPE TEXT PRIMARY KEY, SCHEME_TYPE_NAME TEXT);
+INSERT OR IGNORE INTO SndHoSchemeType VALUES ('S000001', 'QUANTITY SCHEME'), ('S000002', 'QUANTITY SCHEME (SLAB)'),
+  ('S000003', 'OCTROI'), ('S000005', 'DISCOUNT %'), ('S000006', 'VALUE DISCOUNT');
+
+-- Doctors / institutions (the doctor master's tables; created here only if that area's file has not).
+CREATE TABLE IF NOT EXISTS SndInstitution (ACC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOC_ID TEXT, ACC_CODE TEXT, ACC_NAME TEXT,
+  ADDRESS1 TEXT, ADDRESS2 TEXT, PHONE TEXT, CITY TEXT, PIN TEXT, STATE_ID TEXT, E_MAIL TEXT, FAX TEXT,
+  CUST_ID TEXT, STATUS TEXT DEFAULT 'Y', USER_ID TEXT, LOG_DATE DATETIME, SYSTEM_IP TEXT);
+CREATE TABLE IF NOT EXISTS SndInstitutionCustomer (ACC_ID TEXT, CUST_ID TEXT, COM_ID TEXT, LOC_ID TEXT);
+-- Special (institution) prices of a location (rate master's table; created here only if absent).
+CREATE TABLE IF NOT EXISTS SndHoInstPrice (COM_ID TEXT, LOC_ID TEXT, INST_ID TEXT, ACC_ID TEXT, PROD_ID TEXT,
+  INST_PRICE REAL DEFAULT 0, FROM_DATE DATETIME, UPTO_DATE DATETIME, REF_NO TEXT);
+
+-- The branch: order entry says "Transaction entries are not allowed at Head Office", so orders are
+-- entered at PUNE BRANCH, user BRANCH ADMIN (BRA) / admin123, with the head office's rights,
+-- period and parameters (parameters inserted for HDOF by later schema files are copied too).
+INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_ADD1, LOC_CITY, LOC_PIN)
+  VALUES ('BR01', 'PUNE BRANCH', 'C01', 'MH', 'B', '4 Station Road', 'PUNE', '411002');
+INSERT INTO SndHoUser VALUES ('BRA', 'BRANCH ADMIN', 'admin123', 'BR01', 'C01', 'ADMIN', 'Y');
+INSERT INTO SndHoAccPeriod (COM_ID, LOB_ID, LOC_ID, YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE)
+  SELECT COM_ID, LOB_ID, 'BR01', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF';
+INSERT INTO SndHoUserRights SELECT COM_ID, 'BR01', LOB_ID, 'BRA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM';
+
+INSERT INTO SndIbisParameter VALUES
+  ('C01', 'L01', 'HDOF', 'gstrIsProformaInvoice', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnInvProdCategoryRequired', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrCashTradeDiscCustwise', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrTerritoryMandatory', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrFSOInOrderEntry', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrPacklistAcrossLOB', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrChqAmtInOrderEntry', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnIsChequeNoVisible', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrCategoryType', 'A02'),
+  ('C01', 'L01', 'HDOF', 'gstrInvProdCategory', 'A02'),
+  ('C01', 'L01', 'HDOF', 'gstrTaxOnProductCategory', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrCashDiscAtOrderEntry', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrValidateDispatchLimit', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnIsShowSTNTypeInOrderEntry', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrAllowDecimalInQty', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrAllowhundredpercentInFreeQty', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrDisplayOrderValue', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gblnBlockOrderIfLRPending', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrInstitutionLobs', 'L01'),
+  ('C01', 'L01', 'HDOF', 'gblnPopupforDD', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrApprovalMandatoryFreeLimit', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrBillToAgency', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnIsChequeMandatoryForOrder', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrCustomerBasedDoctor', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrAdditionalDisc', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrCreditDays', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblncheckDLNoExpired', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnCashDiscEditableAtOrderEntry', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrDoctorListOnOrderDetails', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrLastDayOfMonthCheckServerDateORLoginDate', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrLastDayOfMonth', '2099-12-31'),
+  ('C01', 'L01', 'HDOF', 'gstrFillAlllocationInSTN', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gstrFreeQtyforStn', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gstrFreeQtyforInv', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrSpPriceEditableForSpProdOnlyElder', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrISSpPriceEditable', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrISSpPriceMandatory', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrSpecialPriceforStn', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrSTNRate', 'TRF'),
+  ('C01', 'L01', 'HDOF', 'gstrTotOn', 'PTR'),
+  ('C01', 'L01', 'HDOF', 'gstrDiscSchemeOnQty', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnSchemeSlabOrdQtyWise', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'ValidateCustActiveForProdDivision', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnLSTaxonFreePTS', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnSTaxonFreeMrpUCP', 'FALSE');
+
+INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'BR01', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF';
+CREATE TRIGGER trgBranchParameters AFTER INSERT ON SndIbisParameter WHEN NEW.LOC_ID = 'HDOF'
+BEGIN
+  INSERT INTO SndIbisParameter VALUES (NEW.COM_ID, NEW.LOB_ID, 'BR01', NEW.PARAM_ID, NEW.PARAM_VALUE);
+END;
+
+-- Billing elements whose names order entry shows as its discount labels (94, 95, 96).
+CREATE TABLE IF NOT EXISTS SndHoElement (ELE_ID TEXT PRIMARY KEY, ELE_NAME TEXT, LOC_ID TEXT);
+INSERT OR IGNORE INTO SndHoElement (ELE_ID, ELE_NAME) VALUES ('94', 'TRADE DISCOUNT %'), ('95', 'SPECIAL DISCOUNT %'),
+  ('96', 'BULK PURCHASE DISCOUNT %');

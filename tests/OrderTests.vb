@@ -1,0 +1,108 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Sales and stock transfer orders (issue 10): order entry, scheme and stock status.</summary>
+<Collection("UI")>
+Public Class OrderTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Logs in at the branch (order entry refuses the head office) as its user.</summary>
+    Private Shared Sub LoginAtBranch()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE BRANCH")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "BRANCH ADMIN")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "admin123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>Two customers of the branch and a batch of each seeded product with stock and rates.</summary>
+    Private Shared Sub Seed()
+        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, CUST_TYPE_ID, TAX_BASE) VALUES " & _
+            "('DT001', 'C01', 'BR01', 'L01', 'C001', 'SHAH MEDICALS', 'D', 'PUNE', 'MH', 1, 'L'), ('DT002', 'C01', 'BR01', 'L01', 'C002', 'CITY CHEMISTS', 'D', 'PUNE', 'MH', 2, 'L')")
+        For Each strProd As String In New String() {"P0001", "P0002"}
+            BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'BR01', ?, 'B1', '2028-12-01', 500)", strProd)
+            BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF, RATE1, RATE2) VALUES ('C01', 'L01', 'BR01', ?, 'B1', 'MH', 20, 15, 12, 16, 14)", strProd)
+        Next
+    End Sub
+
+    ''' <summary>Opens order entry as FrmMDI's mnuSaleOrder handler does.</summary>
+    Private Shared Function OpenSaleOrder() As FrmOrderEntry
+        Dim frm As New FrmOrderEntry
+        frm.TranType = "INV"
+        frm.gstrSubTranType = "SI"
+        frm.gstrDocType = "SOIN"
+        frm.strMnuItem = "mnuSaleOrder"
+        frm.Text = "Order Entry(Invoice)"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Picks a product, types the quantities and presses Enter through to the next line.</summary>
+    Private Shared Sub AddLine(ByVal frm As FrmOrderEntry, ByVal strProduct As String, ByVal strQty As String)
+        Ui.Pick(frm.CmbProduct, strProduct)
+        frm.TxtQty.Text = strQty
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.TxtSpPrice, New Object() {New KeyEventArgs(Keys.Enter)})
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub SaleOrderIsSavedAndFoundAgain()
+        LoginAtBranch()
+        Seed()
+        Dim frm As FrmOrderEntry = OpenSaleOrder()
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCustName, "SHAH MEDICALS")
+        frm.txtRefNo.Text = "PO-77"
+        frm.txtRemarks.Text = "urgent"
+        AddLine(frm, "PARACETAMOL 500MG TAB", "100")
+        AddLine(frm, "AMOXYCILLIN 250MG CAP", "40")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+
+        Dim rowsHead As DataRowCollection = Rows("SELECT * FROM SndSalesOrder WHERE ACC_ID = 'DT001'")
+        Assert.True(1 = rowsHead.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal("SOIN", rowsHead(0)("DOC_TYPE"))
+        Assert.Equal("SI", rowsHead(0)("DOC_SUB_TYPE"))
+        Assert.Equal("PO-77", rowsHead(0)("ORDER_NO"))
+        Assert.Equal("P", rowsHead(0)("SO_STATUS"))
+        Assert.Equal(2240.0, CDbl(rowsHead(0)("SO_VALUE")))      ' 100 x 16 + 40 x 16 (rate 1)
+        Dim rowsLine As DataRowCollection = Rows("SELECT PROD_ID, QTY, RATE FROM SndSOD WHERE COMP_DOC_ID = ? ORDER BY SEQ_NO", rowsHead(0)("COMP_DOC_ID"))
+        Assert.Equal(2, rowsLine.Count)
+        Assert.Equal("P0001", rowsLine(0)("PROD_ID"))
+        Assert.Equal(100.0, CDbl(rowsLine(0)("QTY")))
+
+        ' Find it again by customer and open it.
+        Ui.Pick(frm.CmbCustName, "SHAH MEDICALS")
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, frm.flxFind.Rows)
+        Assert.Equal("SHAH MEDICALS", frm.flxFind.TextMatrix(1, 9))
+        Assert.Equal("Pending", frm.flxFind.TextMatrix(1, 13))
+        frm.flxFind.Row = 1
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.flxFind, New Object() {EventArgs.Empty})
+        Ui.Pump()
+        Assert.Equal("PO-77", frm.txtRefNo.Text)
+        Assert.Equal("AMOXYCILLIN 250MG CAP", frm.grdOrder.TextMatrix(2, 4))
+        Assert.Equal("40", frm.grdOrder.TextMatrix(2, 9))
+        frm.Close()
+    End Sub
+
+End Class
