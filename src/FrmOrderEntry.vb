@@ -69,10 +69,10 @@ Partial Public Class FrmOrderEntry
     ''' </summary>
     Dim IntGrdCol As Integer = 0
     ''' <summary>
-    ''' BlnFreeQty is typed String despite its prefix, so any test against it compares text, not
-    ''' True or False.
+    ''' BlnFreeQty holds True or False (Not BlnFreeQty negates it; as text "True" Not would fail),
+    ''' so it is typed Boolean despite the String-typed BlnSTNFreeQty below.
     ''' </summary>
-    Dim BlnFreeQty As String
+    Dim BlnFreeQty As Boolean
     Dim gStrLoc As String
     Dim gstrLastDayofMonth As String
     ''' <summary>

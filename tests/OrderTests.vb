@@ -69,6 +69,9 @@ Public Class OrderTests
         frm.CmdAdd.PerformClick()
         Ui.Pump()
         Ui.Pick(frm.CmbCustName, "SHAH MEDICALS")
+        frm.grdOrder.Row = 1                  ' the user clicks the first line
+        frm.grdOrder.Col = 4
+        Ui.Pump()
         frm.txtRefNo.Text = "PO-77"
         frm.txtRemarks.Text = "urgent"
         AddLine(frm, "PARACETAMOL 500MG TAB", "100")
@@ -102,6 +105,48 @@ Public Class OrderTests
         Assert.Equal("PO-77", frm.txtRefNo.Text)
         Assert.Equal("AMOXYCILLIN 250MG CAP", frm.grdOrder.TextMatrix(2, 4))
         Assert.Equal("40", frm.grdOrder.TextMatrix(2, 9))
+        Assert.Contains("Order Saved Successfully. Order No : 1", Ui.Messages)
+
+        ' Cancel it: the order found is pending with nothing allocated.
+        frm.CmdDelete.PerformClick()
+        Ui.Pump()
+        Assert.Equal("C", Rows("SELECT SO_STATUS FROM SndSalesOrder WHERE ACC_ID = 'DT001'")(0)("SO_STATUS"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OrderWithoutCustomerIsRefused()
+        LoginAtBranch()
+        Seed()
+        Dim frm As FrmOrderEntry = OpenSaleOrder()
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        frm.grdOrder.Row = 1
+        frm.grdOrder.Col = 4
+        Ui.Pump()
+        AddLine(frm, "PARACETAMOL 500MG TAB", "10")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Customer Does Not Exist In the List", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndSalesOrder").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SchemeStatusListsTheCustomersSchemes()
+        LoginAtBranch()
+        Seed()
+        BusServices.Db.Execute("INSERT INTO SndHoScheme (COM_ID, LOB_ID, SCHEME_NO, SCHEME_TYPE, SCHEME_DESC, PROD_ID, ACC_ID, FROM_DT, UPTO_DT, BASE_VALUE, FREE_VALUE) VALUES " & _
+            "('C01', 'L01', 'SC1', 'S000001', '10+1', 'P0001', 'DT001', '2020-01-01', '2099-12-31', 10, 1), ('C01', 'L01', 'SC2', 'S000001', '5+1', 'P0002', 'DT002', '2020-01-01', '2099-12-31', 5, 1)")
+        Dim frm As New FrmSchemeStatus
+        frm.Customer_ID = "DT001"
+        frm.Customer_Type = "1"
+        frm.Show()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgvScheme.Rows.Count)
+        Assert.Equal("SC1", CStr(frm.dgvScheme.Rows(0).Cells(0).Value))
+        Assert.Equal("PARACETAMOL 500MG TAB", CStr(frm.dgvScheme.Rows(0).Cells(2).Value))
         frm.Close()
     End Sub
 
