@@ -13,13 +13,21 @@ Public Class OrderTests
         Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
     End Function
 
-    ''' <summary>Logs in at the branch (order entry refuses the head office) as its user.</summary>
+    ''' <summary>
+    ''' Makes a branch (order entry refuses the head office) with its period, a user with the head
+    ''' office's rights and the head office's parameters, and logs in there.
+    ''' </summary>
     Private Shared Sub LoginAtBranch()
+        BusServices.Db.Execute("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('SAT1', 'SATARA BRANCH', 'C01', 'MH')")
+        BusServices.Db.Execute("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'SAT1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
+        BusServices.Db.Execute("INSERT INTO SndHoUser VALUES ('BRA', 'BRANCH ADMIN', 'admin123', 'SAT1', 'C01', 'ADMIN', 'Y')")
+        BusServices.Db.Execute("INSERT INTO SndHoUserRights SELECT COM_ID, 'SAT1', LOB_ID, 'BRA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
+        BusServices.Db.Execute("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'SAT1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
         Dim frm As New FrmLogin()
         frm.Show()
         Ui.Pump()
         Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE BRANCH")
+        Ui.Pick(frm.CmbLocation, "SATARA BRANCH")
         Ui.Commit(frm.CmbLocation)
         Ui.Pick(frm.CmbTeam, "PHARMA")
         Ui.Commit(frm.CmbTeam)
@@ -33,10 +41,10 @@ Public Class OrderTests
     ''' <summary>Two customers of the branch and a batch of each seeded product with stock and rates.</summary>
     Private Shared Sub Seed()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, CUST_TYPE_ID, TAX_BASE) VALUES " & _
-            "('DT001', 'C01', 'BR01', 'L01', 'C001', 'SHAH MEDICALS', 'D', 'PUNE', 'MH', 1, 'L'), ('DT002', 'C01', 'BR01', 'L01', 'C002', 'CITY CHEMISTS', 'D', 'PUNE', 'MH', 2, 'L')")
+            "('DT001', 'C01', 'SAT1', 'L01', 'C001', 'SHAH MEDICALS', 'D', 'PUNE', 'MH', 1, 'L'), ('DT002', 'C01', 'SAT1', 'L01', 'C002', 'CITY CHEMISTS', 'D', 'PUNE', 'MH', 2, 'L')")
         For Each strProd As String In New String() {"P0001", "P0002"}
-            BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'BR01', ?, 'B1', '2028-12-01', 500)", strProd)
-            BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF, RATE1, RATE2) VALUES ('C01', 'L01', 'BR01', ?, 'B1', 'MH', 20, 15, 12, 16, 14)", strProd)
+            BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'SAT1', ?, 'B1', '2028-12-01', 500)", strProd)
+            BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF, RATE1, RATE2) VALUES ('C01', 'L01', 'SAT1', ?, 'B1', 'MH', 20, 15, 12, 16, 14)", strProd)
         Next
     End Sub
 

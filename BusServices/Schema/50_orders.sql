@@ -37,17 +37,8 @@ CREATE TABLE IF NOT EXISTS SndInstitutionCustomer (ACC_ID TEXT, CUST_ID TEXT, CO
 CREATE TABLE IF NOT EXISTS SndHoInstPrice (COM_ID TEXT, LOC_ID TEXT, INST_ID TEXT, ACC_ID TEXT, PROD_ID TEXT,
   INST_PRICE REAL DEFAULT 0, FROM_DATE DATETIME, UPTO_DATE DATETIME, REF_NO TEXT);
 
--- The branch: order entry says "Transaction entries are not allowed at Head Office", so orders are
--- entered at PUNE BRANCH, user BRANCH ADMIN (BRA) / admin123, with the head office's rights,
--- period and parameters (parameters inserted for HDOF by later schema files are copied too).
-INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_ADD1, LOC_CITY, LOC_PIN)
-  VALUES ('BR01', 'PUNE BRANCH', 'C01', 'MH', 'B', '4 Station Road', 'PUNE', '411002');
-INSERT INTO SndHoUser VALUES ('BRA', 'BRANCH ADMIN', 'admin123', 'BR01', 'C01', 'ADMIN', 'Y');
-INSERT INTO SndHoAccPeriod (COM_ID, LOB_ID, LOC_ID, YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE)
-  SELECT COM_ID, LOB_ID, 'BR01', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF';
-INSERT INTO SndHoUserRights SELECT COM_ID, 'BR01', LOB_ID, 'BRA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
-  FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM';
-
+-- Order entry refuses the head office ("Transaction entries are not allowed at Head Office"): orders
+-- are entered at a branch, which takes these parameters from the head office's rows (see README).
 INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gstrIsProformaInvoice', 'FALSE'),
   ('C01', 'L01', 'HDOF', 'gblnInvProdCategoryRequired', 'FALSE'),
@@ -95,11 +86,6 @@ INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gblnLSTaxonFreePTS', 'FALSE'),
   ('C01', 'L01', 'HDOF', 'gblnSTaxonFreeMrpUCP', 'FALSE');
 
-INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'BR01', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF';
-CREATE TRIGGER trgBranchParameters AFTER INSERT ON SndIbisParameter WHEN NEW.LOC_ID = 'HDOF'
-BEGIN
-  INSERT INTO SndIbisParameter VALUES (NEW.COM_ID, NEW.LOB_ID, 'BR01', NEW.PARAM_ID, NEW.PARAM_VALUE);
-END;
 
 -- Billing elements whose names order entry shows as its discount labels (94, 95, 96).
 CREATE TABLE IF NOT EXISTS SndHoElement (ELE_ID TEXT PRIMARY KEY, ELE_NAME TEXT, LOC_ID TEXT);
