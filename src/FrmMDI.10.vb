@@ -92,24 +92,6 @@ Partial Public Class FrmMDI
         FrmCRDENEW.Show()
     End Sub
 
-    ''' <summary>
-    ''' Stock transfer order entry uses TranType INV, sub-type GS and document type SOIN.
-    ''' mnuSTNGSOrderEntry_Click sets exactly the same values, including the key mnuSTNOrder, so
-    ''' both menu items open an identically configured screen.
-    ''' </summary>
-    Private Sub mnuSTNOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNOrder.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "GS"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSTNOrder"
-        frmEntry.Text = "Order Entry(New Stock Transfer Note)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' The key passed here is mnuSalePacklist, the same key used by the invoice, stockist and
@@ -150,73 +132,8 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    ''' <summary>
-    ''' Stockist and retailer order entry differ only by gstrSubTranType and caption: 02 is paired
-    ''' with the stockist caption and 01 with the retailer caption. Both pass mnuSaleOrder as the
-    ''' key.
-    ''' </summary>
-    Private Sub mnuOrderEntryForStockist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderEntryForStockist.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "02"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSaleOrder"
-        frmEntry.Text = "Order Entry For Stockist (Invoice)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuOrderEntryForRetailer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderEntryForRetailer.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "01"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSaleOrder"
-        frmEntry.Text = "Order Entry For Retailor (Invoice)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
-    ''' <summary>
-    ''' This sets the same values as the stockist handler above, sub-type 02 and key mnuSaleOrder,
-    ''' with only the caption spelled differently.
-    ''' </summary>
-    Private Sub mnuOrderEntryForDistributor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "02"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSaleOrder"
-        frmEntry.Text = "Order Entry For Stocktist (Invoice)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
-    ''' <summary>
-    ''' The values are identical to mnusi_Click: sub-type SI, document type SOIN and key
-    ''' mnuSaleOrder.
-    ''' </summary>
-    Private Sub mnuOrderEntryForAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "SI"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSaleOrder"
-        frmEntry.Text = "Order Entry(Invoice)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
     ''' <summary>
     ''' Packlist sub-types repeat the entry codes, 02 here and 01 in the retailer handler below, so
     ''' a stockist order and its packlist are given the same code.
@@ -276,25 +193,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
 
     End Sub
-    ''' <summary>
-    ''' General invoice entry uses sub-type SI, while the packlist and process handlers that follow
-    ''' pass IN. The entry screen and the later screens in this group therefore receive different
-    ''' codes.
-    ''' </summary>
-    Private Sub mnusi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnusi.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "SI"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSaleOrder"
-        frmEntry.Text = "Order Entry(Invoice)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-
-    End Sub
 
     ''' <summary>
     ''' The sub-type here is IN, not the SI passed by mnusi_Click.
@@ -329,41 +227,7 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    ''' <summary>
-    ''' The values are identical to mnuSTNOrder_Click, including the key mnuSTNOrder and sub-type
-    ''' GS.
-    ''' </summary>
-    Private Sub mnuSTNGSOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSOrderEntry.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "GS"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSTNOrder"
-        frmEntry.Text = "Order Entry(New Stock Transfer Note)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
-    ''' <summary>
-    ''' Non-scheduled STN uses sub-type G1 across entry, packlist and process, where the other STN
-    ''' handlers use GS. The entry key mnuSTNOrder stays the same for both kinds.
-    ''' </summary>
-    Private Sub mnuSTN01OrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01OrderEntry.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "G1"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuSTNOrder"
-        frmEntry.Text = "Order Entry(Non-Scheduled Stock Transfer Note)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
     ''' <summary>
@@ -524,23 +388,6 @@ Partial Public Class FrmMDI
         frmIncent.strMnuItem = "mnuIncentive"
         frmIncent.Text = "Incentive"
         frmIncent.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
-    ''' <summary>
-    ''' Non-saleable STN uses sub-type GN through entry, packlist and process, and each of the three
-    ''' passes its own key instead of the shared ones.
-    ''' </summary>
-    Private Sub mnuNSOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderEntry.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New FrmOrderEntry
-        frmEntry.MdiParent = Me
-        frmEntry.TranType = "INV"
-        frmEntry.gstrSubTranType = "GN"
-        frmEntry.gstrDocType = "SOIN"
-        frmEntry.strMnuItem = "mnuNSSaleOrder"
-        frmEntry.Text = "Order Entry(Non Salebale STN)"
-        frmEntry.Show()
         Me.Cursor = Cursors.Default
         Call disableMenus(sender, Me)
     End Sub

@@ -2408,4 +2408,205 @@ Partial Public Class FrmMDI
         StockAdjustment.Show()
         Call Main.disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' Stock transfer order entry uses TranType INV, sub-type GS and document type SOIN.
+    ''' mnuSTNGSOrderEntry_Click sets exactly the same values, including the key mnuSTNOrder, so
+    ''' both menu items open an identically configured screen.
+    ''' </summary>
+    Private Sub mnuSTNOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNOrder.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "GS"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSTNOrder"
+        frmEntry.Text = "Order Entry(New Stock Transfer Note)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Stockist and retailer order entry differ only by gstrSubTranType and caption: 02 is paired
+    ''' with the stockist caption and 01 with the retailer caption. Both pass mnuSaleOrder as the
+    ''' key.
+    ''' </summary>
+    Private Sub mnuOrderEntryForStockist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderEntryForStockist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "02"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry For Stockist (Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuOrderEntryForRetailer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderEntryForRetailer.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "01"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry For Retailor (Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' This sets the same values as the stockist handler above, sub-type 02 and key mnuSaleOrder,
+    ''' with only the caption spelled differently.
+    ''' </summary>
+    Private Sub mnuOrderEntryForDistributor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "02"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry For Stocktist (Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The values are identical to mnusi_Click: sub-type SI, document type SOIN and key
+    ''' mnuSaleOrder.
+    ''' </summary>
+    Private Sub mnuOrderEntryForAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "SI"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry(Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' General invoice entry uses sub-type SI, while the packlist and process handlers that follow
+    ''' pass IN. The entry screen and the later screens in this group therefore receive different
+    ''' codes.
+    ''' </summary>
+    Private Sub mnusi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnusi.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "SI"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSaleOrder"
+        frmEntry.Text = "Order Entry(Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' The values are identical to mnuSTNOrder_Click, including the key mnuSTNOrder and sub-type
+    ''' GS.
+    ''' </summary>
+    Private Sub mnuSTNGSOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSOrderEntry.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "GS"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSTNOrder"
+        frmEntry.Text = "Order Entry(New Stock Transfer Note)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Non-scheduled STN uses sub-type G1 across entry, packlist and process, where the other STN
+    ''' handlers use GS. The entry key mnuSTNOrder stays the same for both kinds.
+    ''' </summary>
+    Private Sub mnuSTN01OrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01OrderEntry.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "G1"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuSTNOrder"
+        frmEntry.Text = "Order Entry(Non-Scheduled Stock Transfer Note)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Non-saleable STN uses sub-type GN through entry, packlist and process, and each of the three
+    ''' passes its own key instead of the shared ones.
+    ''' </summary>
+    Private Sub mnuNSOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderEntry.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New FrmOrderEntry
+        frmEntry.MdiParent = Me
+        frmEntry.TranType = "INV"
+        frmEntry.gstrSubTranType = "GN"
+        frmEntry.gstrDocType = "SOIN"
+        frmEntry.strMnuItem = "mnuNSSaleOrder"
+        frmEntry.Text = "Order Entry(Non Salebale STN)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCMOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderEntry.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmOrderEntry
+        frm.MdiParent = Me
+        frm.TranType = "INV"
+        ' Order entry and pack list both use sub type CM and document type SOCM for cash memos.
+        frm.gstrSubTranType = "CM"
+        frm.gstrDocType = "SOCM"
+        frm.strMnuItem = "mnuCMOrderEntry"
+        frm.Text = "Order Entry(Invoice-CashMemo)"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Same flow as the pack list handlers, with FrmOrderEntry as the child and the stock transfer
+    ''' codes.
+    ''' </summary>
+    Private Sub mnuTrfOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTrfOrder.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim OrderEntry As New FrmOrderEntry
+        OrderEntry.MdiParent = Me
+        OrderEntry.TranType = "STN"
+        OrderEntry.gstrSubTranType = "ST"
+        OrderEntry.gstrDocType = "SOST"
+        OrderEntry.strMnuItem = "mnuTrfOrder"
+        OrderEntry.Text = "Order Entry(Stock Transfer)"
+        OrderEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call Main.disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Uses the invoice codes INV, SI and SOIN, which mnuSalePacklist_Click also passes to its pack
+    ''' list screen.
+    ''' </summary>
+    Private Sub mnuSaleOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaleOrder.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim OrderEntry As New FrmOrderEntry
+        OrderEntry.MdiParent = Me
+        OrderEntry.TranType = "INV"
+        OrderEntry.gstrSubTranType = "SI"
+        OrderEntry.gstrDocType = "SOIN"
+        OrderEntry.strMnuItem = "mnuSaleOrder"
+        OrderEntry.Text = "Order Entry(Invoice)"
+        OrderEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call Main.disableMenus(sender, Me)
+    End Sub
 End Class

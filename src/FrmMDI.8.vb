@@ -148,20 +148,6 @@ Partial Public Class FrmMDI
 
 
 #Region "Cash Memo"
-    Private Sub mnuCMOrderEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderEntry.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmOrderEntry
-        frm.MdiParent = Me
-        frm.TranType = "INV"
-        ' Order entry and pack list both use sub type CM and document type SOCM for cash memos.
-        frm.gstrSubTranType = "CM"
-        frm.gstrDocType = "SOCM"
-        frm.strMnuItem = "mnuCMOrderEntry"
-        frm.Text = "Order Entry(Invoice-CashMemo)"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
     Private Sub mnuCMOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderProcess.Click
