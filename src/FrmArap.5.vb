@@ -97,7 +97,7 @@ Partial Public Class FrmArap
                                     ' 600.00, which is added to txtTotDebitBal. Otherwise column
                                     ' 14 is 0 and the full debit is the balance. The subtraction
                                     ' works on cell text that VB converts to numbers implicitly.
-                                    If Trim(flxArap.TextMatrix(flxArap.Rows - 1, 12)) <> "" And ds.Tables(0).Rows(IntRows).Item("ArapCreditAmt") <> 0 Then
+                                    If Strings.Trim(flxArap.TextMatrix(flxArap.Rows - 1, 12)) <> "" And ds.Tables(0).Rows(IntRows).Item("ArapCreditAmt") <> 0 Then
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = Format(ds.Tables(0).Rows(IntRows).Item("ArapCreditAmt"), "0.00")
                                         flxArap.TextMatrix(flxArap.Rows - 1, 16) = Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
                                         flxArap.TextMatrix(flxArap.Rows - 1, 18) = Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
@@ -163,16 +163,16 @@ Partial Public Class FrmArap
                                     ' For example, a credit of 500 with ArapDebitAmt 200 gives
                                     ' 200.00 in column 14, 300.00 in columns 15 and 18, and adds
                                     ' 300.00 to txtTotCreditBal.
-                                    If Trim(flxArap.TextMatrix(flxArap.Rows - 1, 13)) <> "" And ds.Tables(0).Rows(IntRows).Item("ArapDebitAmt") <> 0 Then
+                                    If Strings.Trim(flxArap.TextMatrix(flxArap.Rows - 1, 13)) <> "" And ds.Tables(0).Rows(IntRows).Item("ArapDebitAmt") <> 0 Then
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = Strings.Replace(Format(ds.Tables(0).Rows(IntRows).Item("ArapDebitAmt"), "0.00"), ",", "")
-                                        flxArap.TextMatrix(flxArap.Rows - 1, 15) = Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00"), ",", "")
+                                        flxArap.TextMatrix(flxArap.Rows - 1, 15) = Strings.Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00"), ",", "")
                                         flxArap.TextMatrix(flxArap.Rows - 1, 18) = Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
-                                        txtTotCreditBal.Text = Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
+                                        txtTotCreditBal.Text = Strings.Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
                                     Else
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = 0
                                         flxArap.TextMatrix(flxArap.Rows - 1, 15) = flxArap.TextMatrix(flxArap.Rows - 1, 13)
                                         flxArap.TextMatrix(flxArap.Rows - 1, 18) = flxArap.TextMatrix(flxArap.Rows - 1, 13)
-                                        txtTotCreditBal.Text = Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
+                                        txtTotCreditBal.Text = Strings.Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
                                     End If
                                     flxArap.TextMatrix(flxArap.Rows - 1, 10) = flxArap.TextMatrix(flxArap.Rows - 1, 13)
                                     flxArap.TextMatrix(flxArap.Rows - 1, 11) = "Cr"

@@ -1,0 +1,52 @@
+-- Receipts: bank receipts (SndDocument DOC_TYPE 'BR', the cheque line in SndPayInSlipData, as the
+-- cheque area's PDC deposit writes them), the account lines of every receipt (SndAccTrans: one
+-- row an account, the bank book's row included), the adjustments between documents that FrmArap
+-- makes (SndArap), bounced-cheque invoices (SndBounceInv) and confirmation letters (SndBounceChq).
+-- Dr/Cr of a document of another area that has no SndAccTrans rows: DR_CR if set, else by type.
+ALTER TABLE SndDocument ADD COLUMN DR_CR TEXT;
+ALTER TABLE SndDocument ADD COLUMN RECEIVED_FROM TEXT;
+ALTER TABLE SndDocument ADD COLUMN IS_RTGS TEXT;
+ALTER TABLE SndDocument ADD COLUMN REVERSAL_DATE DATETIME;
+ALTER TABLE SndDocument ADD COLUMN MODIFIED_BY TEXT;
+ALTER TABLE SndDocument ADD COLUMN MODIFIED_DATE DATETIME;
+-- One row a line of a receipt/payment: DR_AMT debits the account, CR_AMT credits it.
+CREATE TABLE SndAccTrans (TRANSACT_ID TEXT, SEQ_ID INTEGER, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT,
+  DOC_DATE DATETIME, DR_AMT REAL DEFAULT 0, CR_AMT REAL DEFAULT 0, NARRATION TEXT, INV_NO TEXT, ARAP TEXT);
+-- One row a matching: AMOUNT of the credit entry (CR_ID, CR_SEQ) set against the debit entry
+-- (DR_ID, DR_SEQ); TRANSACT_ID is the document whose save made it.
+CREATE TABLE SndArap (TRANSACT_ID TEXT, SEQ_ID INTEGER, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT,
+  DR_ID TEXT, DR_SEQ INTEGER, CR_ID TEXT, CR_SEQ INTEGER, AMOUNT REAL, DISCOUNT REAL DEFAULT 0, ADJ_DATE DATETIME,
+  CREATED_BY TEXT, CREATED_DATE DATETIME);
+-- The customer ledger FrmArap lists: the account lines of receipts/payments, and the documents of
+-- other areas (invoices, notes) that have none.
+CREATE VIEW SndArapLedger AS
+  SELECT t.TRANSACT_ID, t.SEQ_ID, t.COM_ID, t.LOC_ID, t.LOB_ID, t.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO,
+    d.DOC_DATE, d.DUE_DATE, IFNULL(t.DR_AMT, 0) AS DR_AMT, IFNULL(t.CR_AMT, 0) AS CR_AMT, IFNULL(d.STATUS, 'N') AS STATUS
+  FROM SndAccTrans t JOIN SndDocument d ON d.DOC_ID = t.TRANSACT_ID
+  UNION ALL
+  SELECT d.DOC_ID, 1, d.COM_ID, d.LOC_ID, d.LOB_ID, d.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO, d.DOC_DATE, d.DUE_DATE,
+    CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'D' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
+    CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'C' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
+    IFNULL(d.STATUS, 'N')
+  FROM SndDocument d WHERE d.DOC_TYPE NOT IN ('BR', 'BP', 'CR') AND d.ACC_ID IS NOT NULL
+    AND NOT EXISTS (SELECT 1 FROM SndAccTrans t WHERE t.TRANSACT_ID = d.DOC_ID);
+
+INSERT INTO SndIbisParameter VALUES
+  ('C01', 'L01', 'HDOF', 'gBlnSystemDocDate', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gblnAttachorAdjust', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnCashDiscPerForARAP', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnCashDiscountForARAP', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnDBInterestOnOverDueAdjust', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnDirectClearance', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnPayinslipSyatemGenerated', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnReversalDBNote', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gblnSingleInvoice', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gdblReversalValue', '0'),
+  ('C01', 'L01', 'HDOF', 'gstrAllRecieptsForSearch', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gstrAutoAdustmentsofReceipts', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrCashDiscountGL', ''),
+  ('C01', 'L01', 'HDOF', 'gstrCheckDivisionforChequeBounce', 'FALSE'),
+  ('C01', 'L01', 'HDOF', 'gstrChequeReversalReason', ''),
+  ('C01', 'L01', 'HDOF', 'gstrEnableDocDateForUsers', ''),
+  ('C01', 'L01', 'HDOF', 'gstrGLAccountsInReceipts', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gstrIntDBNTOnChqDt', 'FALSE');
