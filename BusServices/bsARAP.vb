@@ -2,7 +2,7 @@ Imports Mono.Data.Sqlite
 
 ''' <summary>
 ''' The account receivable/payable matching behind FrmArap. The ledger is the view SndArapLedger
-''' (receipt/payment lines of SndAccTrans and the other areas' documents of SndDocument); a
+''' (receipt/payment lines of SndTransact and the other areas' documents of SndDocument); a
 ''' matching (SndArap) sets an amount of a credit entry against a debit entry.
 ''' </summary>
 Partial Public Class bsARAP

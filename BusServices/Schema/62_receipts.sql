@@ -1,8 +1,8 @@
 -- Receipts: bank receipts (SndDocument DOC_TYPE 'BR', the cheque line in SndPayInSlipData, as the
--- cheque area's PDC deposit writes them), the account lines of every receipt (SndAccTrans: one
+-- cheque area's PDC deposit writes them), the account lines of every receipt (SndTransact: one
 -- row an account, the bank book's row included), the adjustments between documents that FrmArap
 -- makes (SndArap), bounced-cheque invoices (SndBounceInv) and confirmation letters (SndBounceChq).
--- Dr/Cr of a document of another area that has no SndAccTrans rows: DR_CR if set, else by type.
+-- Dr/Cr of a document of another area that has no SndTransact rows: DR_CR if set, else by type.
 ALTER TABLE SndDocument ADD COLUMN DR_CR TEXT;
 ALTER TABLE SndDocument ADD COLUMN RECEIVED_FROM TEXT;
 ALTER TABLE SndDocument ADD COLUMN IS_RTGS TEXT;
@@ -10,7 +10,7 @@ ALTER TABLE SndDocument ADD COLUMN REVERSAL_DATE DATETIME;
 ALTER TABLE SndDocument ADD COLUMN MODIFIED_BY TEXT;
 ALTER TABLE SndDocument ADD COLUMN MODIFIED_DATE DATETIME;
 -- One row a line of a receipt/payment: DR_AMT debits the account, CR_AMT credits it.
-CREATE TABLE SndAccTrans (TRANSACT_ID TEXT, SEQ_ID INTEGER, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT,
+CREATE TABLE SndTransact (TRANSACT_ID TEXT, SEQ_ID INTEGER, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT,
   DOC_DATE DATETIME, DR_AMT REAL DEFAULT 0, CR_AMT REAL DEFAULT 0, NARRATION TEXT, INV_NO TEXT, ARAP TEXT);
 -- One row a matching: AMOUNT of the credit entry (CR_ID, CR_SEQ) set against the debit entry
 -- (DR_ID, DR_SEQ); TRANSACT_ID is the document whose save made it.
@@ -22,14 +22,14 @@ CREATE TABLE SndArap (TRANSACT_ID TEXT, SEQ_ID INTEGER, COM_ID TEXT, LOC_ID TEXT
 CREATE VIEW SndArapLedger AS
   SELECT t.TRANSACT_ID, t.SEQ_ID, t.COM_ID, t.LOC_ID, t.LOB_ID, t.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO,
     d.DOC_DATE, d.DUE_DATE, IFNULL(t.DR_AMT, 0) AS DR_AMT, IFNULL(t.CR_AMT, 0) AS CR_AMT, IFNULL(d.STATUS, 'N') AS STATUS
-  FROM SndAccTrans t JOIN SndDocument d ON d.DOC_ID = t.TRANSACT_ID
+  FROM SndTransact t JOIN SndDocument d ON d.DOC_ID = t.TRANSACT_ID
   UNION ALL
   SELECT d.DOC_ID, 1, d.COM_ID, d.LOC_ID, d.LOB_ID, d.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO, d.DOC_DATE, d.DUE_DATE,
     CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'D' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
     CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'C' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
     IFNULL(d.STATUS, 'N')
   FROM SndDocument d WHERE d.DOC_TYPE NOT IN ('BR', 'BP', 'CR') AND d.ACC_ID IS NOT NULL
-    AND NOT EXISTS (SELECT 1 FROM SndAccTrans t WHERE t.TRANSACT_ID = d.DOC_ID);
+    AND NOT EXISTS (SELECT 1 FROM SndTransact t WHERE t.TRANSACT_ID = d.DOC_ID);
 
 INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gBlnSystemDocDate', 'TRUE'),
@@ -50,3 +50,22 @@ INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gstrEnableDocDateForUsers', ''),
   ('C01', 'L01', 'HDOF', 'gstrGLAccountsInReceipts', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gstrIntDBNTOnChqDt', 'FALSE');
+
+-- The branch: bank receipts say "Transaction entries are not allowed at Head Office", so receipts
+-- are entered at PUNE BRANCH, user BRANCH ADMIN (BRA) / admin123, with the head office's rights,
+-- period and parameters (the same branch that order entry seeds; each row only if missing).
+INSERT OR IGNORE INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_ADD1, LOC_CITY, LOC_PIN)
+  VALUES ('BR01', 'PUNE BRANCH', 'C01', 'MH', 'B', '4 Station Road', 'PUNE', '411002');
+INSERT OR IGNORE INTO SndHoUser VALUES ('BRA', 'BRANCH ADMIN', 'admin123', 'BR01', 'C01', 'ADMIN', 'Y');
+INSERT INTO SndHoAccPeriod (COM_ID, LOB_ID, LOC_ID, YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE)
+  SELECT COM_ID, LOB_ID, 'BR01', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE FROM SndHoAccPeriod p WHERE LOC_ID = 'HDOF'
+  AND NOT EXISTS (SELECT 1 FROM SndHoAccPeriod b WHERE b.LOC_ID = 'BR01' AND b.COM_ID = p.COM_ID AND b.LOB_ID = p.LOB_ID AND b.PERIOD_ID = p.PERIOD_ID);
+INSERT INTO SndHoUserRights SELECT COM_ID, 'BR01', LOB_ID, 'BRA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights r WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'
+  AND NOT EXISTS (SELECT 1 FROM SndHoUserRights b WHERE b.LOC_ID = 'BR01' AND b.USER_ID = 'BRA' AND b.MENU_ITEM = r.MENU_ITEM AND b.LOB_ID = r.LOB_ID);
+INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'BR01', PARAM_ID, PARAM_VALUE FROM SndIbisParameter p WHERE LOC_ID = 'HDOF'
+  AND NOT EXISTS (SELECT 1 FROM SndIbisParameter b WHERE b.LOC_ID = 'BR01' AND b.COM_ID = p.COM_ID AND b.LOB_ID = p.LOB_ID AND b.PARAM_ID = p.PARAM_ID);
+CREATE TRIGGER IF NOT EXISTS trgBranchParameters AFTER INSERT ON SndIbisParameter WHEN NEW.LOC_ID = 'HDOF'
+BEGIN
+  INSERT INTO SndIbisParameter VALUES (NEW.COM_ID, NEW.LOB_ID, 'BR01', NEW.PARAM_ID, NEW.PARAM_VALUE);
+END;
