@@ -62,7 +62,9 @@ Public Class ReceiptTests
         frm.txtDeductions.Text = strAmount
         If frm.txtChequeNo.Enabled Then frm.txtChequeNo.Text = strChqNo
         frm.txtDrawnonBank.Text = "HDFC BANK"
+        frm.txtRemarks.Text = "Against invoice 901"
         frm.txtBranchName.Text = "FC ROAD"
+        If frm.txtTotalAmount.Enabled Then frm.txtTotalAmount.Text = strAmount
         If frm.cmbPayInSlip.SelectedItem Is Nothing Then Ui.Pick(frm.cmbPayInSlip, "Local")
     End Sub
 
