@@ -138,7 +138,7 @@ Partial Public Class bsBankReceipt
                 "l.DR_AMT AS DebitAmount, l.CR_AMT AS CreditAmount, CASE WHEN a.CR_ID = l.TRANSACT_ID THEN a.AMOUNT ELSE 0 END AS damount, " & _
                 "CASE WHEN a.DR_ID = l.TRANSACT_ID THEN a.AMOUNT ELSE 0 END AS camount, IFNULL(a.DISCOUNT, 0) AS Discount, 0 AS Discount_PER " & _
                 "FROM SndArap a JOIN SndArapLedger l ON (a.CR_ID = ? AND l.TRANSACT_ID = a.DR_ID AND l.SEQ_ID = a.DR_SEQ) OR (a.DR_ID = ? AND l.TRANSACT_ID = a.CR_ID AND l.SEQ_ID = a.CR_SEQ) " & _
-                "WHERE a.ACC_ID LIKE ? ORDER BY l.DOC_DATE", strDocId, strDocId, IIf(Trim(strAccId & "") = "", "%", strAccId))
+                "WHERE IFNULL(a.REVERSED, 'N') = 'N' AND a.ACC_ID LIKE ? ORDER BY l.DOC_DATE", strDocId, strDocId, IIf(Trim(strAccId & "") = "", "%", strAccId))
             Return ds
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
@@ -159,7 +159,7 @@ Partial Public Class bsBankReceipt
     ''' <summary>The earliest date another document was set against the receipt; Date.MaxValue when none was.</summary>
     Public Function GetLeastAdjustmentDate(ByVal strDocId As String) As Date
         Try
-            Dim obj As Object = Db.Scalar("SELECT MIN(ADJ_DATE) FROM SndArap WHERE TRANSACT_ID <> ? AND (DR_ID = ? OR CR_ID = ?)", strDocId, strDocId, strDocId)
+            Dim obj As Object = Db.Scalar("SELECT MIN(ADJ_DATE) FROM SndArap WHERE IFNULL(REVERSED, 'N') = 'N' AND TRANSACT_ID <> ? AND (DR_ID = ? OR CR_ID = ?)", strDocId, strDocId, strDocId)
             If obj Is Nothing OrElse IsDBNull(obj) Then Return Date.MaxValue
             Return CDate(obj)
         Catch ex As Exception
@@ -342,7 +342,7 @@ Partial Public Class bsBankReceipt
 
     ''' <summary>
     ''' Cancels a receipt/payment whose cheque bounced: STATUS C with the reversal date and reason,
-    ''' its adjustments undone; a blank/post-dated cheque it used returns to the register as unused.
+    ''' its adjustments marked reversed (kept, so bounced-cheque receipts and letters find what it had settled); a blank/post-dated cheque it used returns to the register as unused.
     ''' "" when done, else the reason.
     ''' </summary>
     Public Function Reversal(ByVal strDocId As String, ByVal dtReversal As Date, ByVal strBankRP As String, ByVal objBR As WsBankReceipt.BankReceipt, ByVal objLog As WsBankReceipt.LogData, _
@@ -356,7 +356,7 @@ Partial Public Class bsBankReceipt
                 Using tx = cn.BeginTransaction()
                     Db.Execute(cn, "UPDATE SndDocument SET STATUS = 'C', REVERSAL_DATE = ?, REMARKS = TRIM(IFNULL(REMARKS, '') || ' ' || ?), MODIFIED_BY = ?, MODIFIED_DATE = ? WHERE DOC_ID = ?", _
                         dtReversal.Date, strRemarks, strUserId, Now, strDocId)
-                    Db.Execute(cn, "DELETE FROM SndArap WHERE TRANSACT_ID = ? OR DR_ID = ? OR CR_ID = ?", strDocId, strDocId, strDocId)
+                    Db.Execute(cn, "UPDATE SndArap SET REVERSED = 'Y' WHERE TRANSACT_ID = ? OR DR_ID = ? OR CR_ID = ?", strDocId, strDocId, strDocId)
                     Dim strPdc As String = CStr(Db.Scalar(cn, "SELECT PDC_DOC_ID FROM SndPayInSlipData WHERE DOC_ID = ?", strDocId) & "")
                     If strPdc <> "" Then
                         Db.Execute(cn, "UPDATE SndBlankcheque SET STATUS = 'N', MODIFIED_BY = ?, MODIFIED_DATE = ? WHERE DOC_ID = ?", strUserId, Now, strPdc)
