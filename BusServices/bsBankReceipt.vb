@@ -247,7 +247,8 @@ Partial Public Class bsBankReceipt
                     Db.Execute(cn, "INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, BANK_ID, REMARKS, STATUS, " & _
                         "RECEIVED_FROM, IS_RTGS, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, 'N', ?, ?, ?, ?)", strDocId, objLog.CompCode, objLog.LocCode, objLog.LOB, _
                         strType, strKind, intNo, strUserNo, dtDoc.Date, objBR.ReceivedFrom, dblAmt, strBankAccId, objBR.Remarks, objBR.ReceivedFromName, IIf(objBR.IS_RTGS = "Y", "Y", "N"), strUserId, Now)
-                    Dim objSlipNo As Object = IIf(Trim(objBR.PayInSlipNo & "") = "", Nothing, Trim(objBR.PayInSlipNo & ""))
+                    ' "<new>" (numbers given later by the pay-in slip screen) is kept as no number.
+                    Dim objSlipNo As Object = IIf(Val(objBR.PayInSlipNo & "") = 0, Nothing, Trim(objBR.PayInSlipNo & ""))
                     Dim objSlipDate As Object = IIf(objSlipNo Is Nothing, Nothing, objBR.PayInSlipDate.Date)
                     Db.Execute(cn, "INSERT INTO SndPayInSlipData (DOC_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, BC_PD_DD, CHQ_NO, CHQ_DT, CHQ_AMT, BANK_NAME, BANK_BRANCH, BANK_ID, PAYINSLIPID, " & _
                         "PAY_IN_SLIP_NO, PAY_IN_SLIP_DATE, CLEARING_DATE, PDC_DOC_ID) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", strDocId, objLog.CompCode, objLog.LocCode, objLog.LOB, _
@@ -327,7 +328,7 @@ Partial Public Class bsBankReceipt
             Using cn = Db.Open()
                 Using tx = cn.BeginTransaction()
                     Db.Execute(cn, "UPDATE SndDocument SET REMARKS = ?, MODIFIED_BY = ?, MODIFIED_DATE = ? WHERE DOC_ID = ?", objBR.Remarks, objLog.UserId, Now, strDocId)
-                    Dim objSlipNo As Object = IIf(Trim(objBR.PayInSlipNo & "") = "", Nothing, Trim(objBR.PayInSlipNo & ""))
+                    Dim objSlipNo As Object = IIf(Val(objBR.PayInSlipNo & "") = 0, Nothing, Trim(objBR.PayInSlipNo & ""))
                     Db.Execute(cn, "UPDATE SndPayInSlipData SET CHQ_NO = ?, CHQ_DT = ?, BANK_NAME = ?, BANK_BRANCH = ?, PAYINSLIPID = ?, PAY_IN_SLIP_NO = IFNULL(?, PAY_IN_SLIP_NO), " & _
                         "PAY_IN_SLIP_DATE = IFNULL(?, PAY_IN_SLIP_DATE), MODIFIED_BY = ?, MODIFIED_DATE = ? WHERE DOC_ID = ?", Trim(objBR.ChequeNo & ""), objBR.ChequeDate.Date, objBR.DrawnOnBank, _
                         objBR.BranchName, objBR.PayInSlip, objSlipNo, IIf(objSlipNo Is Nothing, Nothing, objBR.PayInSlipDate.Date), objLog.UserId, Now, strDocId)
@@ -377,7 +378,7 @@ Partial Public Class bsBankReceipt
 
     ''' <summary>
     ''' The receipts of the location whose cheque has no pay-in slip number yet (strAccId,
-    ''' strBankAccId, strSlipId: "%" for any): ACC_CODE, FAVOURING, ACC_NAME_CITY, DOC_ID, ACC_ID,
+    ''' strBankCode: the bank book's code, strSlipId: "%" for any): ACC_CODE, FAVOURING, ACC_NAME_CITY, DOC_ID, ACC_ID,
     ''' BC_PD_DD, User_Doc_No, Doc_Date, CHQ_NO, CHQ_DT, Doc_Amt.
     ''' </summary>
     Public Function GetBRDocumentsForPayinSlip(ByVal strCompId As String, ByVal strLocId As String, ByVal strAccId As String, ByVal strBankAccId As String, ByVal strSlipId As String) As DataSet
@@ -385,8 +386,9 @@ Partial Public Class bsBankReceipt
             Return Db.GetDataSet("Receipts", "SELECT IFNULL(a.ACC_CODE, d.ACC_ID) AS ACC_CODE, IFNULL(a.ACC_NAME, '') AS FAVOURING, IFNULL(a.ACC_NAME, '') || ' - ' || IFNULL(a.CITY, '') AS ACC_NAME_CITY, " & _
                 "d.DOC_ID, d.ACC_ID, IFNULL(p.BC_PD_DD, '') AS BC_PD_DD, d.USER_DOC_NO AS User_Doc_No, strftime('%d/%m/%Y', d.DOC_DATE) AS Doc_Date, IFNULL(p.CHQ_NO, '') AS CHQ_NO, " & _
                 "IFNULL(strftime('%d/%m/%Y', p.CHQ_DT), '') AS CHQ_DT, IFNULL(d.DOC_AMT, 0) AS Doc_Amt FROM SndDocument d JOIN SndPayInSlipData p ON p.DOC_ID = d.DOC_ID " & _
-                "LEFT JOIN SndAccounts a ON a.ACC_ID = d.ACC_ID WHERE d.COM_ID = ? AND d.LOC_ID = ? AND d.DOC_TYPE = 'BR' AND IFNULL(d.STATUS, 'N') <> 'C' " & _
-                "AND IFNULL(p.PAY_IN_SLIP_NO, '') IN ('', '0') AND d.ACC_ID LIKE ? AND IFNULL(d.BANK_ID, '') LIKE ? AND IFNULL(CAST(p.PAYINSLIPID AS TEXT), '') LIKE ? ORDER BY d.DOC_NO", _
+                "LEFT JOIN SndAccounts a ON a.ACC_ID = d.ACC_ID LEFT JOIN SndCashBank cb ON cb.ACC_ID = d.BANK_ID AND cb.LOC_ID = d.LOC_ID " & _
+                "WHERE d.COM_ID = ? AND d.LOC_ID = ? AND d.DOC_TYPE = 'BR' AND IFNULL(d.STATUS, 'N') <> 'C' " & _
+                "AND IFNULL(CAST(p.PAY_IN_SLIP_NO AS INTEGER), 0) = 0 AND d.ACC_ID LIKE ? AND IFNULL(cb.BANKCODE, '') LIKE ? AND IFNULL(CAST(p.PAYINSLIPID AS TEXT), '') LIKE ? ORDER BY d.DOC_NO", _
                 strCompId, strLocId, strAccId, strBankAccId, strSlipId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
