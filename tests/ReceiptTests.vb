@@ -9,24 +9,29 @@ Public Class ReceiptTests
         Ui.NewDatabase()
     End Sub
 
-    ''' <summary>Logs in at the branch (receipts are not entered at head office) and seeds a customer, a bank book and an invoice of 1500.</summary>
+    ''' <summary>Makes a branch with the head office's period, rights and parameters and logs in there (receipts are not entered at head office) and seeds a customer, a bank book and an invoice of 1500.</summary>
     Private Sub LoginAtBranch()
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('KTH1', 'KOTHRUD BRANCH', 'C01', 'MH')")
+        Exec("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'KTH1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
+        Exec("INSERT INTO SndHoUser VALUES ('RCA', 'RECEIPTS CLERK', 'admin123', 'KTH1', 'C01', 'ADMIN', 'Y')")
+        Exec("INSERT INTO SndHoUserRights SELECT COM_ID, 'KTH1', LOB_ID, 'RCA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
+        Exec("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'KTH1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
         Dim frm As New FrmLogin()
         frm.Show()
         Ui.Pump()
         Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE BRANCH")
+        Ui.Pick(frm.CmbLocation, "KOTHRUD BRANCH")
         Ui.Commit(frm.CmbLocation)
         Ui.Pick(frm.CmbTeam, "PHARMA")
         Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "BRANCH ADMIN")
+        Ui.Pick(frm.CmbUserName, "RECEIPTS CLERK")
         Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
         frm.TxtPwd.Text = "admin123"
         frm.CmdLogin.PerformClick()
         Ui.Pump()
-        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('RC001', 'C01', 'BR01', 'L01', 'RCUS01', 'NOBLE CHEMISTS', 'D', 'PUNE', 'L')")
-        Exec("INSERT INTO SndCashBank (BANKCODE, COM_ID, LOC_ID, ACC_ID, BANKNAME, BANK_ACC, CASHBANK) VALUES ('RB1', 'C01', 'BR01', 'RG100', 'SBI RECEIPTS A/C', '0099', 'B')")
-        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE) VALUES ('BR01/IN/000901', 'C01', 'BR01', 'L01', 'IN', 901, '901', ?, 'RC001', 1500, ?)", gStrLoginDate.Date, gStrLoginDate.Date.AddDays(30))
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('RC001', 'C01', 'KTH1', 'L01', 'RCUS01', 'NOBLE CHEMISTS', 'D', 'PUNE', 'L')")
+        Exec("INSERT INTO SndCashBank (BANKCODE, COM_ID, LOC_ID, ACC_ID, BANKNAME, BANK_ACC, CASHBANK) VALUES ('RB1', 'C01', 'KTH1', 'RG100', 'SBI RECEIPTS A/C', '0099', 'B')")
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE) VALUES ('KTH1/IN/000901', 'C01', 'KTH1', 'L01', 'IN', 901, '901', ?, 'RC001', 1500, ?)", gStrLoginDate.Date, gStrLoginDate.Date.AddDays(30))
     End Sub
 
     Private Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
@@ -77,7 +82,7 @@ Public Class ReceiptTests
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        Dim r As DataRowCollection = Rows("SELECT d.DOC_SUB_TYPE, d.DOC_AMT, d.ACC_ID, d.BANK_ID, p.CHQ_NO, p.BC_PD_DD, p.BANK_NAME FROM SndDocument d JOIN SndPayInSlipData p ON p.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'BR' AND d.LOC_ID = 'BR01'")
+        Dim r As DataRowCollection = Rows("SELECT d.DOC_SUB_TYPE, d.DOC_AMT, d.ACC_ID, d.BANK_ID, p.CHQ_NO, p.BC_PD_DD, p.BANK_NAME FROM SndDocument d JOIN SndPayInSlipData p ON p.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'BR' AND d.LOC_ID = 'KTH1'")
         Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
         Assert.Equal("C", r(0)("BC_PD_DD"))
         Assert.Equal(1200.0, CDbl(r(0)("DOC_AMT")))
@@ -100,7 +105,7 @@ Public Class ReceiptTests
     ''' <summary>Seeds a cheque of the register (BC blank, PD post-dated, TC intransit) for the customer.</summary>
     Private Sub SeedRegisterCheque(ByVal strDocId As String, ByVal strSubType As String, ByVal strChqNo As String, ByVal dblAmt As Double)
         Exec("INSERT INTO SndBlankcheque (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, CHQ_NO, CHQ_DT, CHQ_AMT, BANK_NAME, BANK_BRANCH, PAYINSLIPID, ACTIVE, STATUS) " & _
-            "VALUES (?, 'C01', 'BR01', 'L01', 'BC', ?, 1, '1', ?, 'RC001', ?, ?, ?, 'AXIS BANK', 'CAMP', 1, 'Y', 'N')", strDocId, strSubType, gStrLoginDate.Date, strChqNo, gStrLoginDate.Date, dblAmt)
+            "VALUES (?, 'C01', 'KTH1', 'L01', 'BC', ?, 1, '1', ?, 'RC001', ?, ?, ?, 'AXIS BANK', 'CAMP', 1, 'Y', 'N')", strDocId, strSubType, gStrLoginDate.Date, strChqNo, gStrLoginDate.Date, dblAmt)
     End Sub
 
     ''' <summary>Picks the register's cheque in the list the form shows and closes the list.</summary>
@@ -114,7 +119,7 @@ Public Class ReceiptTests
     End Sub
 
     Private Function ReceiptRows() As DataRowCollection
-        Return Rows("SELECT d.DOC_ID, d.USER_DOC_NO, d.DOC_SUB_TYPE, d.DOC_AMT, d.STATUS, d.IS_RTGS, p.CHQ_NO, p.BC_PD_DD, p.PDC_DOC_ID, p.PAY_IN_SLIP_NO FROM SndDocument d JOIN SndPayInSlipData p ON p.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'BR' AND d.LOC_ID = 'BR01' ORDER BY d.DOC_NO")
+        Return Rows("SELECT d.DOC_ID, d.USER_DOC_NO, d.DOC_SUB_TYPE, d.DOC_AMT, d.STATUS, d.IS_RTGS, p.CHQ_NO, p.BC_PD_DD, p.PDC_DOC_ID, p.PAY_IN_SLIP_NO FROM SndDocument d JOIN SndPayInSlipData p ON p.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'BR' AND d.LOC_ID = 'KTH1' ORDER BY d.DOC_NO")
     End Function
 
     Private Shared Sub DoubleClick(ByVal ctl As Control)
@@ -180,9 +185,9 @@ Public Class ReceiptTests
     <Fact>
     Public Sub BlankPostDatedAndIntransitChequesBecomeReceipts()
         LoginAtBranch()
-        SeedRegisterCheque("BR01/BC/000001", "BC", "400111", 0)
-        SeedRegisterCheque("BR01/PD/000001", "PD", "400222", 650)
-        SeedRegisterCheque("BR01/TC/000001", "TC", "400333", 800)
+        SeedRegisterCheque("KTH1/BC/000001", "BC", "400111", 0)
+        SeedRegisterCheque("KTH1/PD/000001", "PD", "400222", 650)
+        SeedRegisterCheque("KTH1/TC/000001", "TC", "400333", 800)
         Dim frm As FrmBankReceipts = OpenReceipts("B", "mnuBlankCheques", "Bank Reciepts(Blank Cheque)")
         FillReceipt(frm, "", "300")
         PickRegisterCheque(frm)
@@ -202,7 +207,7 @@ Public Class ReceiptTests
         Dim r As DataRowCollection = ReceiptRows()
         Assert.True(3 = r.Count, String.Join(" | ", Ui.Messages))
         Assert.Equal("400111", r(0)("CHQ_NO"))
-        Assert.Equal("BR01/BC/000001", r(0)("PDC_DOC_ID"))
+        Assert.Equal("KTH1/BC/000001", r(0)("PDC_DOC_ID"))
         Assert.Equal("P", r(1)("BC_PD_DD"))
         Assert.Equal(650.0, CDbl(r(1)("DOC_AMT")))
         Assert.Equal("T", r(2)("BC_PD_DD"))
@@ -243,10 +248,10 @@ Public Class ReceiptTests
         frm.Close()
         Dim r As DataRowCollection = Rows("SELECT DR_ID, AMOUNT FROM SndArap WHERE ACC_ID = 'RC001'")
         Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
-        Assert.Equal("BR01/IN/000901", r(0)("DR_ID"))
+        Assert.Equal("KTH1/IN/000901", r(0)("DR_ID"))
         Assert.Equal(1000.0, CDbl(r(0)("AMOUNT")))
-        Dim ds As DataSet = New BusServices.bsARAP().GetArapDocuments("L01", "RC001", "", "BR", "C01", "BR01", gStrLoginDate)
-        Assert.Equal(1000.0, CDbl(ds.Tables(0).Select("Doc_ID = 'BR01/IN/000901'")(0)("ArapCreditAmt")))
+        Dim ds As DataSet = New BusServices.bsARAP().GetArapDocuments("L01", "RC001", "", "BR", "C01", "KTH1", gStrLoginDate)
+        Assert.Equal(1000.0, CDbl(ds.Tables(0).Select("Doc_ID = 'KTH1/IN/000901'")(0)("ArapCreditAmt")))
     End Sub
 
     <Fact>
@@ -282,8 +287,8 @@ Public Class ReceiptTests
         Save(frm)
         frm.Close()
         Dim strDocId As String = CStr(ReceiptRows()(0)("DOC_ID"))
-        Dim objLog As New BusServices.WsBankReceipt.LogData With {.CompCode = "C01", .LocCode = "BR01", .LOB = "L01", .LogDate = gStrLoginDate, .UserId = "BRA"}
-        Assert.Equal("", New BusServices.bsBankReceipt().Reversal(strDocId, gStrLoginDate, "BR", New BusServices.WsBankReceipt.BankReceipt, objLog, "INR", "1", "Funds insufficient", "BRA"))
+        Dim objLog As New BusServices.WsBankReceipt.LogData With {.CompCode = "C01", .LocCode = "KTH1", .LOB = "L01", .LogDate = gStrLoginDate, .UserId = "RCA"}
+        Assert.Equal("", New BusServices.bsBankReceipt().Reversal(strDocId, gStrLoginDate, "BR", New BusServices.WsBankReceipt.BankReceipt, objLog, "INR", "1", "Funds insufficient", "RCA"))
         Return strDocId
     End Function
 
@@ -297,7 +302,7 @@ Public Class ReceiptTests
         frm.Show()
         Ui.Pump()
         frm.cmdAdd.PerformClick()
-        frm.CmbLoc.SelectedValue = "BR01"
+        frm.CmbLoc.SelectedValue = "KTH1"
         frm.CmbLob.SelectedValue = "L01"
         frm.txtInvNo.Text = "901"
         frm.DtpInvDate.Checked = True
@@ -315,9 +320,9 @@ Public Class ReceiptTests
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Ui.Answer("OK")
-        Dim r As DataRowCollection = Rows("SELECT INV_ID, BOUNCE_DOC_ID, CHQ_NO, BOUNCE_CHRG FROM SndBounceInv WHERE LOC_ID = 'BR01'")
+        Dim r As DataRowCollection = Rows("SELECT INV_ID, BOUNCE_DOC_ID, CHQ_NO, BOUNCE_CHRG FROM SndBounceInv WHERE LOC_ID = 'KTH1'")
         Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
-        Assert.Equal("BR01/IN/000901", r(0)("INV_ID"))
+        Assert.Equal("KTH1/IN/000901", r(0)("INV_ID"))
         Assert.Equal(strBounced, r(0)("BOUNCE_DOC_ID"))
         Assert.Equal(150.0, CDbl(r(0)("BOUNCE_CHRG")))
         frm.Close()
@@ -334,7 +339,7 @@ Public Class ReceiptTests
         Ui.Pump()
         frm.cmdAdd.PerformClick()
         Ui.Pump()
-        frm.CmbLoc.SelectedValue = "BR01"
+        frm.CmbLoc.SelectedValue = "KTH1"
         frm.txtBounceChqNo.Text = "100601"
         frm.DtpBounceChqDate.Checked = True
         frm.DtpBounceChqDate.Value = gStrLoginDate
@@ -345,7 +350,7 @@ Public Class ReceiptTests
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Ui.Answer("OK")
-        Dim r As DataRowCollection = Rows("SELECT LETTER_NO, BOUNCE_DOC_ID FROM BOUNCE_LETTER WHERE LOC_ID = 'BR01'")
+        Dim r As DataRowCollection = Rows("SELECT LETTER_NO, BOUNCE_DOC_ID FROM BOUNCE_LETTER WHERE LOC_ID = 'KTH1'")
         Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
         Assert.Equal(strBounced, r(0)("BOUNCE_DOC_ID"))
         frm.Close()

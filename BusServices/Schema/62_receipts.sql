@@ -59,21 +59,3 @@ INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gstrGLAccountsInReceipts', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gstrIntDBNTOnChqDt', 'FALSE');
 
--- The branch: bank receipts say "Transaction entries are not allowed at Head Office", so receipts
--- are entered at PUNE BRANCH, user BRANCH ADMIN (BRA) / admin123, with the head office's rights,
--- period and parameters (the same branch that order entry seeds; each row only if missing).
-INSERT OR IGNORE INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_ADD1, LOC_CITY, LOC_PIN)
-  VALUES ('BR01', 'PUNE BRANCH', 'C01', 'MH', 'B', '4 Station Road', 'PUNE', '411002');
-INSERT OR IGNORE INTO SndHoUser VALUES ('BRA', 'BRANCH ADMIN', 'admin123', 'BR01', 'C01', 'ADMIN', 'Y');
-INSERT INTO SndHoAccPeriod (COM_ID, LOB_ID, LOC_ID, YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE)
-  SELECT COM_ID, LOB_ID, 'BR01', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE FROM SndHoAccPeriod p WHERE LOC_ID = 'HDOF'
-  AND NOT EXISTS (SELECT 1 FROM SndHoAccPeriod b WHERE b.LOC_ID = 'BR01' AND b.COM_ID = p.COM_ID AND b.LOB_ID = p.LOB_ID AND b.PERIOD_ID = p.PERIOD_ID);
-INSERT INTO SndHoUserRights SELECT COM_ID, 'BR01', LOB_ID, 'BRA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
-  FROM SndHoUserRights r WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'
-  AND NOT EXISTS (SELECT 1 FROM SndHoUserRights b WHERE b.LOC_ID = 'BR01' AND b.USER_ID = 'BRA' AND b.MENU_ITEM = r.MENU_ITEM AND b.LOB_ID = r.LOB_ID);
-INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'BR01', PARAM_ID, PARAM_VALUE FROM SndIbisParameter p WHERE LOC_ID = 'HDOF'
-  AND NOT EXISTS (SELECT 1 FROM SndIbisParameter b WHERE b.LOC_ID = 'BR01' AND b.COM_ID = p.COM_ID AND b.LOB_ID = p.LOB_ID AND b.PARAM_ID = p.PARAM_ID);
-CREATE TRIGGER IF NOT EXISTS trgBranchParameters AFTER INSERT ON SndIbisParameter WHEN NEW.LOC_ID = 'HDOF'
-BEGIN
-  INSERT INTO SndIbisParameter VALUES (NEW.COM_ID, NEW.LOB_ID, 'BR01', NEW.PARAM_ID, NEW.PARAM_VALUE);
-END;
