@@ -2609,4 +2609,140 @@ Partial Public Class FrmMDI
         Me.Cursor = Cursors.Default
         Call Main.disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' The bank receipts form is opened for RTGS/NEFT cheques. Three values configure it:
+    ''' gstrBankRP "BR", gstrBC_PC_DD "C" and strChequeType "RTGS". The form then shows the caption
+    ''' set here instead of its designer caption.
+    ''' </summary>
+    Private Sub mnuRTGSCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRTGSCheques.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmBankReceip As FrmBankReceipts
+        objFrmBankReceip = New FrmBankReceipts
+        With objFrmBankReceip
+            .MdiParent = Me
+            .gstrBankRP = "BR"
+            .gstrBC_PC_DD = "C"
+            .strMnuItem = "mnuRTGSCheques"
+            .strChequeType = "RTGS"
+            .Text = "Bank Reciepts(RTGS / NEFT Cheque)"
+            .Show()
+
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfirmation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRbc As FrmConfirmationLetter
+        objFrmRbc = New FrmConfirmationLetter
+        With objFrmRbc
+            .MdiParent = Me
+            .strMnuItem = "mnuConfirmation"
+            .Text = "Confirmation Letter"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Bounce receipts use FrmReceipts, not FrmBankReceipts, with their own menu key and caption.
+    ''' </summary>
+    Private Sub mnuBounceReceipts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBounceReceipts.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRec As FrmReceipts
+        objFrmRec = New FrmReceipts
+        With objFrmRec
+            .MdiParent = Me
+            .strMnuItem = "mnuBounceReceipts"
+            .Text = "Bounce Receipts"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuPayinSlip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPayinSlip.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmGeneratePayinslipNo
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuPayinSlip"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuIntransitCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitCheques.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmBankReceipts
+        frm.MdiParent = Me
+        frm.gstrBankRP = "BR"
+        ' The same T code selects intransit cheques in FrmBankReceipts, with BR as the receipt
+        ' side.
+        frm.gstrBC_PC_DD = "T"
+        frm.strMnuItem = "mnuIntransitCheques"
+        frm.Text = "Bank Reciepts(Intransit Cheques)"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuPostDated_Click(sender As Object, e As EventArgs) Handles mnuPostDated.Click
+        ' The busy cursor covers form construction and Show, and it is reset before disableMenus
+        ' runs.
+        Cursor = Cursors.AppStarting
+        Dim frmForm = New FrmBankReceipts
+        ' MdiParent must be set before Show so the form opens as a child inside this window.
+        frmForm.MdiParent = Me
+        ' The four bank receipt handlers differ only in the gstrBC_PC_DD letter (P, B, C or D),
+        ' strMnuItem and the caption. Because these values are assigned before Show, they are
+        ' already set when the form's Load event runs.
+        frmForm.gstrBankRP = "BR"
+        frmForm.gstrBC_PC_DD = "P"
+        frmForm.strMnuItem = "mnuPostDated"
+        frmForm.Text = "Bank Reciepts(Post Dated Cheques)"
+        frmForm.Show()
+        Cursor = Cursors.Default
+        ' disableMenus receives the clicked menu item as sender, after the child form is on
+        ' screen.
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuBlankCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBlankCheques.Click
+        Cursor = Cursors.AppStarting
+        Dim frmForm = New FrmBankReceipts
+        frmForm.MdiParent = Me
+        frmForm.gstrBankRP = "BR"
+        frmForm.gstrBC_PC_DD = "B"
+        ' B selects the blank-cheque variant of the same bank receipt form.
+        frmForm.strMnuItem = "mnuBlankCheques"
+        frmForm.Text = "Bank Reciepts(Blank Cheque)"
+        frmForm.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuProperCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProperCheques.Click
+        Cursor = Cursors.AppStarting
+        Dim frmForm = New FrmBankReceipts
+        frmForm.MdiParent = Me
+        frmForm.gstrBankRP = "BR"
+        frmForm.gstrBC_PC_DD = "C"
+        ' C selects the proper-cheque variant.
+        frmForm.strMnuItem = "mnuProperCheques"
+        frmForm.Text = "Bank Reciepts(Proper Cheque)"
+        frmForm.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDemandDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDemandDraft.Click
+        Cursor = Cursors.AppStarting
+        Dim frmForm = New FrmBankReceipts
+        frmForm.MdiParent = Me
+        frmForm.gstrBankRP = "BR"
+        ' D selects the demand-draft variant.
+        frmForm.gstrBC_PC_DD = "D"
+        frmForm.strMnuItem = "mnuDemandDraft"
+        frmForm.Text = "Bank Reciepts(Demand Draft)"
+        frmForm.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

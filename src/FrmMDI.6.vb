@@ -21,76 +21,14 @@ Partial Public Class FrmMDI
     '(Post Dated Cheque)
 
 
-    Private Sub mnuPostDated_Click(sender As Object, e As EventArgs) Handles mnuPostDated.Click
-        ' The busy cursor covers form construction and Show, and it is reset before disableMenus
-        ' runs.
-        Cursor = Cursors.AppStarting
-        Dim frmForm = New FrmBankReceipts
-        ' MdiParent must be set before Show so the form opens as a child inside this window.
-        frmForm.MdiParent = Me
-        ' The four bank receipt handlers differ only in the gstrBC_PC_DD letter (P, B, C or D),
-        ' strMnuItem and the caption. Because these values are assigned before Show, they are
-        ' already set when the form's Load event runs.
-        frmForm.gstrBankRP = "BR"
-        frmForm.gstrBC_PC_DD = "P"
-        frmForm.strMnuItem = "mnuPostDated"
-        frmForm.Text = "Bank Reciepts(Post Dated Cheques)"
-        frmForm.Show()
-        Cursor = Cursors.Default
-        ' disableMenus receives the clicked menu item as sender, after the child form is on
-        ' screen.
-        disableMenus(sender, Me)
-    End Sub
 
     '(Blank Cheque)
 
-    Private Sub mnuBlankCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBlankCheques.Click
-        Cursor = Cursors.AppStarting
-        Dim frmForm = New FrmBankReceipts
-        frmForm.MdiParent = Me
-        frmForm.gstrBankRP = "BR"
-        frmForm.gstrBC_PC_DD = "B"
-        ' B selects the blank-cheque variant of the same bank receipt form.
-        frmForm.strMnuItem = "mnuBlankCheques"
-        frmForm.Text = "Bank Reciepts(Blank Cheque)"
-        frmForm.Show()
-
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     '(Proper Cheque) 
 
-    Private Sub mnuProperCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProperCheques.Click
-        Cursor = Cursors.AppStarting
-        Dim frmForm = New FrmBankReceipts
-        frmForm.MdiParent = Me
-        frmForm.gstrBankRP = "BR"
-        frmForm.gstrBC_PC_DD = "C"
-        ' C selects the proper-cheque variant.
-        frmForm.strMnuItem = "mnuProperCheques"
-        frmForm.Text = "Bank Reciepts(Proper Cheque)"
-        frmForm.Show()
-
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     'Demand Draft
-    Private Sub mnuDemandDraft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDemandDraft.Click
-        Cursor = Cursors.AppStarting
-        Dim frmForm = New FrmBankReceipts
-        frmForm.MdiParent = Me
-        frmForm.gstrBankRP = "BR"
-        ' D selects the demand-draft variant.
-        frmForm.gstrBC_PC_DD = "D"
-        frmForm.strMnuItem = "mnuDemandDraft"
-        frmForm.Text = "Bank Reciepts(Demand Draft)"
-        frmForm.Show()
-
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
 

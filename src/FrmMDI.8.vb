@@ -136,15 +136,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuPayinSlip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPayinSlip.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmGeneratePayinslipNo
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuPayinSlip"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
 #Region "Cash Memo"
@@ -224,20 +215,6 @@ Partial Public Class FrmMDI
     End Sub
 #End Region
 
-    Private Sub mnuIntransitCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitCheques.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmBankReceipts
-        frm.MdiParent = Me
-        frm.gstrBankRP = "BR"
-        ' The same T code selects intransit cheques in FrmBankReceipts, with BR as the receipt
-        ' side.
-        frm.gstrBC_PC_DD = "T"
-        frm.strMnuItem = "mnuIntransitCheques"
-        frm.Text = "Bank Reciepts(Intransit Cheques)"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuCNDNApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNDNApproval.Click
         Cursor = Cursors.AppStarting

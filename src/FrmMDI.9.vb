@@ -303,28 +303,6 @@ Partial Public Class FrmMDI
 
 
     ''' <summary>
-    ''' The bank receipts form is opened for RTGS/NEFT cheques. Three values configure it:
-    ''' gstrBankRP "BR", gstrBC_PC_DD "C" and strChequeType "RTGS". The form then shows the caption
-    ''' set here instead of its designer caption.
-    ''' </summary>
-    Private Sub mnuRTGSCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRTGSCheques.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmBankReceip As FrmBankReceipts
-        objFrmBankReceip = New FrmBankReceipts
-        With objFrmBankReceip
-            .MdiParent = Me
-            .gstrBankRP = "BR"
-            .gstrBC_PC_DD = "C"
-            .strMnuItem = "mnuRTGSCheques"
-            .strChequeType = "RTGS"
-            .Text = "Bank Reciepts(RTGS / NEFT Cheque)"
-            .Show()
-
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    ''' <summary>
     ''' The journal voucher form gets only its menu key and keeps its designer caption.
     ''' </summary>
     Private Sub mnuRAJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRAJV.Click
@@ -476,36 +454,7 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    Private Sub mnuConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfirmation.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmRbc As FrmConfirmationLetter
-        objFrmRbc = New FrmConfirmationLetter
-        With objFrmRbc
-            .MdiParent = Me
-            .strMnuItem = "mnuConfirmation"
-            .Text = "Confirmation Letter"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    ''' <summary>
-    ''' Bounce receipts use FrmReceipts, not FrmBankReceipts, with their own menu key and caption.
-    ''' </summary>
-    Private Sub mnuBounceReceipts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBounceReceipts.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmRec As FrmReceipts
-        objFrmRec = New FrmReceipts
-        With objFrmRec
-            .MdiParent = Me
-            .strMnuItem = "mnuBounceReceipts"
-            .Text = "Bounce Receipts"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuDispatchConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDispatchConfirmation.Click
         Me.Cursor = Cursors.AppStarting
