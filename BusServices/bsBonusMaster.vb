@@ -11,16 +11,17 @@ Imports Mono.Data.Sqlite
 ''' </summary>
 Partial Public Class bsBonusMaster
 
-    ''' <summary>The scheme columns the forms list and show (table BonusInfo).</summary>
+    ''' <summary>The scheme columns the forms list and show (table BonusInfo); a few are named in the case the multiple scheme
+    ''' master's grid looks them up in (Mono's grid finds its columns by exact name).</summary>
     Private Const CONST_SCHEME_COLUMNS As String = "SndHoScheme.SCHEME_NO, IFNULL(SndHoScheme.SCHEME_TYPE, '') AS SCHEME_TYPE, " & _
         "IFNULL(R.REASON_NAME, '') AS SCHEME_NAME, IFNULL(SndHoScheme.SCHEME_DESC, '') AS SCHEME_DESC, SndHoScheme.FROM_DT, SndHoScheme.UPTO_DT, " & _
         "SndHoScheme.TO_DT, IFNULL(SndHoScheme.PROD_ID, '') AS PROD_ID, IFNULL(P.PROD_CODE, '') AS PROD_CODE, IFNULL(P.PROD_NAME, '') AS PROD_NAME, " & _
         "SndHoScheme.FREE_PROD_ID, FP.PROD_CODE AS FREE_PROD_CODE, FP.PROD_NAME AS FREE_PROD_NAME, IFNULL(SndHoScheme.SCHEME_MULTIPLE, 'N') AS SCHEME_MULTIPLE, " & _
-        "IFNULL(SndHoScheme.SCHEME_BASE_DT, 'D') AS SCHEME_BASE_DT, IFNULL(SndHoScheme.ISACTIVE, 'Y') AS ISACTIVE, " & _
-        "IFNULL(SndHoScheme.IS_EXCLUSIVE, 'N') AS IS_EXCLUSIVE, IFNULL(SndHoScheme.ISORDERBASED, 'N') AS ISORDERBASED, " & _
-        "IFNULL(SndHoScheme.UED_DISC, 'N') AS UED_DISC, SndHoScheme.DEACTIVATEDFROM, SndHoScheme.DEACTIVATEDON, SndHoScheme.LOC_ID, L.LOC_NAME, " & _
-        "SndHoScheme.CUST_TYPE_ID, CT.CUST_TYPE, SndHoScheme.TAX_BASE, SndHoScheme.ACC_ID, A.ACC_CODE, A.ACC_NAME, SndHoScheme.INST_ID, " & _
-        "I.ACC_NAME AS INST_NAME, IFNULL(SndHoScheme.INV_VALUE, 0) AS INV_VALUE, IFNULL(SndHoScheme.IS_MULTI, 'N') AS IS_MULTI "
+        "IFNULL(SndHoScheme.SCHEME_BASE_DT, 'D') AS SCHEME_BASE_DT, IFNULL(SndHoScheme.ISACTIVE, 'Y') AS IsActive, " & _
+        "IFNULL(SndHoScheme.IS_EXCLUSIVE, 'N') AS IS_Exclusive, IFNULL(SndHoScheme.ISORDERBASED, 'N') AS IsOrderBased, " & _
+        "IFNULL(SndHoScheme.UED_DISC, 'N') AS UED_DISC, SndHoScheme.DEACTIVATEDFROM AS DeactivatedFrom, SndHoScheme.DEACTIVATEDON, SndHoScheme.LOC_ID, L.LOC_NAME, " & _
+        "SndHoScheme.CUST_TYPE_ID, CT.CUST_TYPE, SndHoScheme.TAX_BASE, SndHoScheme.ACC_ID, A.ACC_CODE, A.ACC_NAME, SndHoScheme.INST_ID AS inst_id, " & _
+        "I.ACC_NAME AS Inst_name, IFNULL(SndHoScheme.INV_VALUE, 0) AS INV_VALUE, IFNULL(SndHoScheme.IS_MULTI, 'N') AS IS_MULTI "
 
     ''' <summary>SndHoScheme (under its own name, which the forms' filters use) with the names it points to.</summary>
     Private Const CONST_SCHEME_FROM As String = " FROM SndHoScheme LEFT JOIN SndHoReason R ON R.REASON_ID = SndHoScheme.SCHEME_TYPE " & _
