@@ -210,14 +210,17 @@ Public Class SchemeTests
         Assert.Contains("2 Schemes saved: Scheme No SC000001 to SC000002", Ui.Messages)
 
         ' The view tab lists them; deactivate the syrup's scheme.
+        frm.TabControl1.SelectedTab = frm.TabPage2
+        Ui.Pump()
         Ui.Pick(frm.icmbSchemeType, "BONUS - ADD ON")
         frm.dtpFromDate.Value = #5/1/2026#
         frm.dtpUptoDate.Value = #5/31/2026#
         frm.cmdView.PerformClick()
         Assert.True(2 = frm.LstDetails.Items.Count, frm.LstDetails.Items.Count & " " & frm.dtpFromDate.Checked & frm.dtpUptoDate.Checked & " " & String.Join(" | ", Ui.Messages))
-        Assert.Equal("SCHEME SYRUP 100ML", frm.LstDetails.Items(1).SubItems(8).Text)
-        Assert.Equal("SCHEME MEDICALS", frm.LstDetails.Items(1).SubItems(16).Text)
-        frm.LstDetails.Items(1).Checked = True
+        Assert.Equal("SCHEME SYRUP 100ML", frm.LstDetails.Items(0).SubItems(8).Text)
+        Assert.Equal("SCHEME MEDICALS", frm.LstDetails.Items(0).SubItems(16).Text)
+        Assert.Equal("99", frm.LstDetails.Items(0).SubItems(10).Text)
+        frm.LstDetails.Items(0).Checked = True
         Ui.Answer("Yes")
         frm.cmdUpdate.PerformClick()
         Ui.Pump()
