@@ -233,7 +233,7 @@ Partial Public Class bsPackList
                 dr("FREEPRODID") = dr("ProdId")
                 dr("FREEProdQty") = 0
                 If Not blnTable OrElse Val(dr("AlocQty").ToString) <= 0 Then Continue For
-                Dim ds As DataSet = Db.GetDataSet("Scheme", "SELECT BASE_VALUE, FREE_VALUE FROM SndHoScheme WHERE PROD_ID = ? AND SCHEME_TYPE = 'S000001' AND IFNULL(ISACTIVE, 'Y') = 'Y' AND IFNULL(BASE_VALUE, 0) > 0 AND (IFNULL(ACC_ID, '') = '' OR ACC_ID = ?) LIMIT 1", dr("ProdId"), If(objPackList.ACC_ID, ""))
+                Dim ds As DataSet = Db.GetDataSet("Scheme", "SELECT BASE_VALUE, FREE_VALUE FROM SndHoSchemeFlat WHERE PROD_ID = ? AND SCHEME_TYPE = 'S000001' AND IFNULL(ISACTIVE, 'Y') = 'Y' AND IFNULL(BASE_VALUE, 0) > 0 AND (IFNULL(ACC_ID, '') = '' OR ACC_ID = ?) LIMIT 1", dr("ProdId"), If(objPackList.ACC_ID, ""))
                 If ds.Tables(0).Rows.Count = 0 Then Continue For
                 dr("FREEProdQty") = CInt(Math.Floor(Val(dr("AlocQty").ToString) / CDbl(ds.Tables(0).Rows(0)("BASE_VALUE"))) * CDbl(ds.Tables(0).Rows(0)("FREE_VALUE")))
             Next

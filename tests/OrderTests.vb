@@ -145,8 +145,9 @@ Public Class OrderTests
     Public Sub SchemeStatusListsTheCustomersSchemes()
         LoginAtBranch()
         Seed()
-        BusServices.Db.Execute("INSERT INTO SndHoScheme (COM_ID, LOB_ID, SCHEME_NO, SCHEME_TYPE, SCHEME_DESC, PROD_ID, ACC_ID, FROM_DT, UPTO_DT, BASE_VALUE, FREE_VALUE) VALUES " & _
-            "('C01', 'L01', 'SC1', 'S000001', '10+1', 'P0001', 'DT001', '2020-01-01', '2099-12-31', 10, 1), ('C01', 'L01', 'SC2', 'S000001', '5+1', 'P0002', 'DT002', '2020-01-01', '2099-12-31', 5, 1)")
+        BusServices.Db.Execute("INSERT INTO SndHoScheme (COM_ID, LOB_ID, SCHEME_NO, SCHEME_TYPE, SCHEME_DESC, PROD_ID, ACC_ID, FROM_DT, UPTO_DT) VALUES " & _
+            "('C01', 'L01', 'SC1', 'S000001', '10+1', 'P0001', 'DT001', '2020-01-01', '2099-12-31'), ('C01', 'L01', 'SC2', 'S000001', '5+1', 'P0002', 'DT002', '2020-01-01', '2099-12-31')")
+        BusServices.Db.Execute("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE) VALUES ('SC1', 1, 0, 999999999, 10, 1), ('SC2', 1, 0, 999999999, 5, 1)")
         Dim frm As New FrmSchemeStatus
         frm.Customer_ID = "DT001"
         frm.Customer_Type = "1"
