@@ -2745,4 +2745,41 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    Private Sub mnuSchemeEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSchemeEntry.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmSchemeMaster
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuSchemeEntry"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub MnuMultipleScheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMultipleScheme.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmMultiSchemeMaster
+        frm.MdiParent = Me
+        frm.strMnuItem = "MnuMultipleScheme"
+        frm.Text = "Multiple Scheme Master"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The product scheme menu opens frmBonusMaster; only the caption and menu name tie it to this
+    ''' entry.
+    ''' </summary>
+    Private Sub mnuProductScheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProductScheme.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmBonusMaster
+
+        Obj = New frmBonusMaster
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProductScheme"
+        Obj.Text = "Product Scheme Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
 End Class

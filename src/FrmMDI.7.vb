@@ -79,24 +79,6 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' The product scheme menu opens frmBonusMaster; only the caption and menu name tie it to this
-    ''' entry.
-    ''' </summary>
-    Private Sub mnuProductScheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProductScheme.Click
-        Cursor = Cursors.AppStarting
-        Dim Obj As frmBonusMaster
-
-        Obj = New frmBonusMaster
-        Obj.MdiParent = Me
-        Obj.strMnuItem = "mnuProductScheme"
-        Obj.Text = "Product Scheme Master"
-
-        Obj.Show()
-
-        Cursor = Cursors.Default
-        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
-    End Sub
 
 
 

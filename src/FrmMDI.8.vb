@@ -156,15 +156,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 #End Region
-    Private Sub mnuSchemeEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSchemeEntry.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmSchemeMaster
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuSchemeEntry"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
     Private Sub mnuDivisionTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDivisionTransfer.Click
         Cursor = Cursors.AppStarting
         Dim frm As New FrmDivisionTransfer
@@ -310,16 +301,6 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub MnuMultipleScheme_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuMultipleScheme.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmMultiSchemeMaster
-        frm.MdiParent = Me
-        frm.strMnuItem = "MnuMultipleScheme"
-        frm.Text = "Multiple Scheme Master"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuQuickSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuickSales.Click
         Cursor = Cursors.AppStarting
