@@ -33,6 +33,7 @@ Partial Public Class bsRGA
                     Dim strDocId As String = bsBilling.NewDocument(cn, objLogin.CompCode, objLogin.LocCode, objLogin.LOB, strDocType, objRGA.CONST_SUBDOCTYPE_CREDIT_NOTE, _
                         bsBilling.LoginDate(objLogin.LogDate), objRGA.AccId, objRGA.CrNoteValue, objRGA.astrDoc_ID, objRGA.Remarks, objLogin.UserId, strDocNo)
                     bsBilling.SaveElements(cn, strDocId, dsElement, dsTax, dsTaxProdWise)
+                    Db.Execute(cn, "UPDATE SndRGA SET CN_DOC_ID = ?, ADJ_STATUS = 'Y', IS_CONVERTED = 'Y' WHERE DOC_ID = ?", strDocId, If(objRGA.astrDoc_ID, ""))
                     tx.Commit()
                 End Using
             End Using

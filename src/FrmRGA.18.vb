@@ -225,7 +225,7 @@ Partial Public Class FrmRGA
                 ' printing ticked rows from the list.
                 objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                 "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere, _
-                Format(DtpRGADate.Value, "MM/dd/yyyy"), Format(DtpRGADate.Value, "MM/dd/yyyy"))
+                VB.Format(DtpRGADate.Value, "MM/dd/yyyy"), VB.Format(DtpRGADate.Value, "MM/dd/yyyy"))
                 objRGA = Nothing
             ElseIf gstrPrintingCompCode = "TBHP" Then
 
@@ -233,7 +233,7 @@ Partial Public Class FrmRGA
                 ' printing follows the user's dates.
                 objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                 "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere, _
-                Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 objRGA = Nothing
             ElseIf gstrPrintingCompCode = "ELDP" Then
                 ' ELDP passes the picker range only for requests; its document print takes no
@@ -241,7 +241,7 @@ Partial Public Class FrmRGA
                 If blnRGARequest Then
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 630, _
                     "B", "D", "Dos Print Doc", "SndRptRGARequestDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                    VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 Else
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                     "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere)
@@ -260,13 +260,13 @@ Partial Public Class FrmRGA
                 If blnRGARequest Then
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 630, _
                     "B", "D", "Dos Print Doc", "SndRptRGARequestDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                    VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 Else
                     ' WNPL documents, like TBLT, always pass the open document's date, while WNPL
                     ' requests use the picker range.
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                     "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(DtpRGADate.Value, "MM/dd/yyyy"), Format(DtpRGADate.Value, "MM/dd/yyyy"))
+                    VB.Format(DtpRGADate.Value, "MM/dd/yyyy"), VB.Format(DtpRGADate.Value, "MM/dd/yyyy"))
                 End If
                 objRGA = Nothing
             ElseIf gstrPrintingCompCode = "BESN" Then
@@ -292,18 +292,18 @@ Partial Public Class FrmRGA
                     ' differing only in the layout value and report name.
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 630, _
                     "B", "D", "Dos Print Doc", "SndRptRGARequestDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                    VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 Else
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                     "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                    VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 End If
             ElseIf gstrPrintingCompCode = "HEXN" Then
                 ' HEXN makes the same document-report call whether the object built above was
                 ' bsRGARequest or bsRGAHexagon.
                 objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                 "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere, _
-                Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 objRGA = Nothing
             ElseIf gstrPrintingCompCode = "NORNEREN" Then
 
@@ -319,11 +319,11 @@ Partial Public Class FrmRGA
                 If blnRGARequest Then
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 630, _
                     "B", "D", "Dos Print Doc", "SndRptRGARequestDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                    VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 Else
                     objRGA.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, strDosWhere, 66, 624, _
                     "B", "D", "Dos Print Doc", "SndRptRgaDocument", gstrFilePath_IbisParameter, strWhere, _
-                    Format(dtpFromDate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+                    VB.Format(dtpFromDate.Value, "MM/dd/yyyy"), VB.Format(dtpToDate.Value, "MM/dd/yyyy"))
                 End If
 
             Else

@@ -3,7 +3,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports System.Data.OleDb
 Imports BusServices
-Imports Interop.Excel
+Imports Microsoft.Office.Interop.Excel
 
 Partial Public Class FrmRGA
     Inherits System.Windows.Forms.Form

@@ -20,7 +20,7 @@ Partial Public Class FrmRGA
             Me.Cursor = Cursors.AppStarting
             Dim DelRow As Integer
             Dim objRGA As New bsRGA
-            Dim ObjWsRGA As New WsRetGoodAdv.WsRetGoodAdv
+            Dim ObjWsRGA As New BusServices.WsRetGoodAdv.WsRetGoodAdv
             Dim objBatch As New bsBatch
             ' A status of "N" skips every branch, so the click only resets the cursor.
             If Trim(TxtStatus.Text) <> "N" Then
@@ -36,7 +36,7 @@ Partial Public Class FrmRGA
                         If MsgBox("Request No. - " & txtRgaNo.Text & "  will be reversed. " & vbCrLf & "Continue - ?", MsgBoxStyle.YesNo, "Meesage") = MsgBoxResult.Yes Then
                             'here we will delete the data from RGA_dtl and RGA_hdr
                             Dim dsdeleteTrans As New DataSet
-                            Dim objConRGA As New WsRetGoodAdv.ObjRetGoodAdv
+                            Dim objConRGA As New BusServices.WsRetGoodAdv.ObjRetGoodAdv
                             objConRGA = setBsProperties()
                             ' The request is deleted by the key held in txtRgaNo.Tag, not by the
                             ' displayed number. User id, IP address and machine name go along with
@@ -170,7 +170,7 @@ Partial Public Class FrmRGA
                                 ' A non-empty message stops the reversal before any service call.
                                 If strMsg <> "" Then Exit Sub
 
-                                Dim objConRGA As New WsRetGoodAdv.ObjRetGoodAdv
+                                Dim objConRGA As New BusServices.WsRetGoodAdv.ObjRetGoodAdv
                                 objConRGA = setBsProperties()
                                 ' The number passed is the displayed advice number from its fifth
                                 ' character on. For example, "RGA/0042" yields "0042". The

@@ -66,6 +66,29 @@ Partial Public Class FrmRGA
     End Enum
 
     ''Grid's Header Part
+    Private Enum enumDetGrid_Column
+        ProductCode = EnumFlxDet.Prod_name
+        BatchNumber = EnumFlxDet.BatchNo
+        Schm = EnumFlxDet.viewBatches
+        Dot = EnumFlxDet.ViewBtn
+        invoiceNo = EnumFlxDet.Invoiceno
+        BDE = EnumFlxDet.InvQty
+        ReturnMode = EnumFlxDet.InvFreeQty
+        Description = EnumFlxDet.RetQty
+        Unit = EnumFlxDet.RetFreeQty
+        MeasBy = EnumFlxDet.Mrp
+        RetAfterDisc = EnumFlxDet.Price
+        DAYS = EnumFlxDet.Tax
+        CASHDISC = EnumFlxDet.CashDisc
+        SP_DISC = EnumFlxDet.SpDisc
+        DiscountRate = EnumFlxDet.Disc
+        Weight = EnumFlxDet.Value
+        CASEREF = EnumFlxDet.CARTON_REF_NO
+        CARTON = EnumFlxDet.NO_OF_CARTONS
+        Reason = EnumFlxDet.Reason
+        Scheme_Discount_PerApplicable = EnumFlxDet.SchemePer
+    End Enum
+
     Private Enum EnumRGAHeader
         FirstCol = 0
         COMP_DOC_ID

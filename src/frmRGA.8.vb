@@ -11,7 +11,7 @@ Imports Microsoft.Office.Interop
 Imports System.Drawing.Printing
 Imports System.Xml
 Imports System.Xml.XPath
-Imports Printing = Interop.Printing
+Imports Printing = System.Drawing.Printing
 Imports Microsoft.Reporting.WinForms
 Imports System.collections.generic
 Imports CALDEMEX.IBISFingerProxy
