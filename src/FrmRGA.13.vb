@@ -363,7 +363,7 @@ Partial Public Class FrmRGA
             txtCartonNo.Text = flxList.TextMatrix(flxList.Row, 20)
             txtCartonRefNo.Text = flxList.TextMatrix(flxList.Row, 19)
             txtNoofCases.Text = flxList.TextMatrix(flxList.Row, 21)
-            DtpReceivedDate.Text = flxList.TextMatrix(flxList.Row, 22)
+            DtpReceivedDate.Value = If(flxList.TextMatrix(flxList.Row, 22) = "", Now, CDate(flxList.TextMatrix(flxList.Row, 22)))
             If flxList.TextMatrix(flxList.Row, 23) = "Y" Then
                 chkIsPreGST.Checked = True
             Else

@@ -32,11 +32,17 @@ INSERT OR IGNORE INTO SndHoReason (REASON_ID, REASON_NAME, SOURCE_ID, UPDATE_STO
   ('R000001', 'EXPIRED GOODS', 'R', 'N'), ('R000003', 'SALEABLE RETURN', 'R', 'Y'),
   ('R000005', 'DAMAGED IN TRANSIT', 'R', 'N');
 
+-- The right to turn a return into a credit note (the return screen reads it as menu item RGAtoCN),
+-- for every user who has the sales return menu.
+INSERT OR IGNORE INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('RGAtoCN', 'Sales Return to Credit Note');
+INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'RGAtoCN', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights WHERE MENU_ITEM = 'mnuRGA';
+
 -- The settings the sales return screens read, for every location that has none yet.
 INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, P.PARAM_ID, P.PARAM_VALUE FROM SndHoLocation L, (
   SELECT 'AttachScanDocForRGA' AS PARAM_ID, 'TRUE' AS PARAM_VALUE UNION ALL SELECT 'GSTBatchRateforOldInvoiceReturn', 'FALSE'
-  UNION ALL SELECT 'GSTCreditDateForSaleableReturn', 'FALSE' UNION ALL SELECT 'GSTInvoiceDateForNonSaleableReturn', 'FALSE'
-  UNION ALL SELECT 'GSTMiscChargeForNonSaleableReturn', 'FALSE' UNION ALL SELECT 'GSTTaxCreditDate', '01/07/2017'
+  UNION ALL SELECT 'GSTCreditDateForSaleableReturn', '' UNION ALL SELECT 'GSTInvoiceDateForNonSaleableReturn', '01/07/2017'
+  UNION ALL SELECT 'GSTMiscChargeForNonSaleableReturn', 'FALSE' UNION ALL SELECT 'GSTTaxCreditDate', '30/09'
   UNION ALL SELECT 'GSTTaxForNonSaleableReturn', 'FALSE' UNION ALL SELECT 'GSTforOldInvoiceReturn', 'FALSE'
   UNION ALL SELECT 'RateEditableForRGAWithInvRef', 'FALSE' UNION ALL SELECT 'SaleableRGAInvoiceDate', '01/01/2000'
   UNION ALL SELECT 'gblnAllowExpiryReturnCurrenrtMonth', 'FALSE' UNION ALL SELECT 'gblnApplyGSTTaxCreditDate', 'FALSE'

@@ -1,0 +1,150 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Sales returns (issue 14): RGA against a customer's invoice, finding it again, requests, and the form's own checks.</summary>
+<Collection("UI")>
+Public Class RgaTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
+    End Sub
+
+    ''' <summary>Returns are refused at the head office: the depot user logs in at the seeded depot.</summary>
+    Private Shared Sub LoginAtDepot()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>A customer and an invoice of 10 PARACETAMOL (batch PB001) at 40, as the pack list posts it.</summary>
+    Private Shared Sub SeedInvoice()
+        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
+        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) VALUES ('RGC01', 'C01', 'PNDP', 'L01', 'RGC01', 'RGA TEST CHEMISTS', 'D', 'PUNE', 'L', 'MH', 'Y')")
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES ('PNDP/IN/000071', 'C01', 'PNDP', 'L01', 'IN', 'IN', 71, '71', ?, 'RGC01', 448, 'A')", dt)
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT) VALUES ('PNDP/IN/000071', 1, 'P00001', 'PB001', 10, 0, 40, 12, 400)")
+        BusServices.Db.Execute("UPDATE SndBatch SET QTY = 20 WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")
+    End Sub
+
+    Private Shared Function OpenRga(ByVal blnRequest As Boolean) As FrmRGA
+        Dim frm As New FrmRGA
+        frm.strMnuItem = If(blnRequest, "mnuRgaRequest", "mnuRGA")
+        frm.Text = If(blnRequest, "Sales Returns Request", "Sales Returns")
+        frm.blnRGARequest = blnRequest
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Adds a return line: customer, LR, product, batch, the invoice, quantity and reason.</summary>
+    Private Shared Sub FillReturn(ByVal frm As FrmRGA, ByVal strQty As String, ByVal strReason As String)
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCustName, "RGA TEST CHEMISTS")
+        Ui.Pump()
+        frm.txtLRNo.Text = "LR-501"
+        Ui.Pick(frm.CmbProduct, "PARACETAMOL 500MG TAB")
+        frm.txtBatchNumber.Text = "PB001"
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbInvoice, "71")
+        Raise(frm.CmbInvoice, "OnValidated", EventArgs.Empty)
+        frm.TxtRetQty.Text = strQty
+        Ui.Pick(frm.CmbReason, strReason)
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub SaleableReturnTakesStockBackAndIsFoundAgain()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = OpenRga(False)
+        FillReturn(frm, "4", "SALEABLE RETURN")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT H.DOC_ID, H.USER_DOC_NO, H.CUST_LR_NO, H.RGA_FRC_VALUE, D.QTY, D.MAIN_ID FROM SndRGA H JOIN SndRGADetail D ON D.DOC_ID = H.DOC_ID WHERE H.ACC_ID = 'RGC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal("LR-501", dr(0)("CUST_LR_NO"))
+        Assert.Equal(4.0, CDbl(dr(0)("QTY")))
+        Assert.Equal(160.0, CDbl(dr(0)("RGA_FRC_VALUE")))
+        Assert.Equal("PNDP/IN/000071", dr(0)("MAIN_ID"))
+        Assert.Contains("RGA No " & CStr(dr(0)("USER_DOC_NO")) & " Saved.", Ui.Messages)
+        Assert.Equal(24.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        Assert.Equal(1, Rows("SELECT * FROM SndDocument WHERE DOC_ID = ? AND DOC_TYPE = 'RG'", dr(0)("DOC_ID")).Count)
+
+        ' Find it again: the list shows it and the grid its line.
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, frm.flxList.Rows)
+        Assert.Equal(CStr(dr(0)("USER_DOC_NO")), frm.txtRgaNo.Text)
+        Assert.True(frm.fgDet.get_TextMatrix(1, 17) = "4", String.Join(" | ", Ui.Messages))
+        Assert.Equal("SALEABLE RETURN", frm.fgDet.get_TextMatrix(1, 28))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BlankLrNoShowsTheFormsMessageAndSavesNothing()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = OpenRga(False)
+        FillReturn(frm, "2", "SALEABLE RETURN")
+        frm.txtLRNo.Text = ""
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("LR No Cannot be blank", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReturnQtyAboveTheInvoiceIsRefused()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = OpenRga(False)
+        FillReturn(frm, "12", "SALEABLE RETURN")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Return Qty Cannot Be Greater Than Invoice Qty"))
+        Assert.Equal(0, Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RequestWaitsForApprovalWithoutStock()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = OpenRga(True)
+        FillReturn(frm, "3", "DAMAGED IN TRANSIT")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT H.DOC_SUB_TYPE, H.APPROVAL_STATUS, D.QTY FROM SndRGA H JOIN SndRGADetail D ON D.DOC_ID = H.DOC_ID WHERE H.ACC_ID = 'RGC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal("OA", dr(0)("DOC_SUB_TYPE"))
+        Assert.Equal("N", dr(0)("APPROVAL_STATUS"))
+        Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("RGA Request No "))
+        frm.Close()
+    End Sub
+
+End Class
