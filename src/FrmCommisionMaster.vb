@@ -528,10 +528,10 @@ Public Class FrmCommisionMaster
 
                     .Columns("ACC_NAME").HeaderText = "Agent Name"
                     .Columns("ACC_NAME").ReadOnly = True
-                    .Columns("Acc_Name").Width = 250
+                    .Columns("ACC_NAME").Width = 250
 
                     .Columns("FROM_DATE").HeaderText = "From Date"
-                    .Columns("From_DATE").ReadOnly = True
+                    .Columns("FROM_DATE").ReadOnly = True
                     .Columns("TO_DATE").HeaderText = "To. Date"
                     .Columns("TO_DATE").ReadOnly = True
 
@@ -752,7 +752,7 @@ Public Class FrmCommisionMaster
             .Columns("TARGET_REMARKS").HeaderText = "Target Remarks"
             .Columns("TARGET_REMARKS").Width = 200
 
-            .Columns("Commission_ID").Visible = False
+            .Columns("COMMISSION_ID").Visible = False
             .Columns("PROD_ID").Visible = False
         End With
     End Sub

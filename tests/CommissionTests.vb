@@ -59,7 +59,7 @@ Public Class CommissionTests
         frm.TXTTDS.Text = "10"
         frm.txtRemarks.Text = "year terms"
         Save(frm.CmdSave)
-        Assert.Contains(Ui.Messages, Function(m) m.Contains("Saved Successfully."))
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
         Dim dr As DataRow = Rows("SELECT * FROM SndCommission WHERE ACC_ID = 'AG1'")(0)
         Assert.Equal(30.0, CDbl(dr("CREDIT_PERIOD")))
         Assert.Equal(10.0, CDbl(dr("TDS")))
