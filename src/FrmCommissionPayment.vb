@@ -141,7 +141,7 @@ Public Class FrmCommissionPayment
             ' A SelectedValue equal to 1 shows the order columns. Any other value, e.g. 2, hides
             ' ORDER_NO and the link IDs and shows the invoice number and date instead.
             If cmbCommissionType.SelectedValue = 1 Then
-                .Columns("Chk").HeaderText = "Select Order"
+                .Columns("CHK").HeaderText = "Select Order"
                 .Columns("CHK").Width = 50
 
                 .Columns("ORDERBDS_ID").Visible = False
@@ -466,7 +466,7 @@ Public Class FrmCommissionPayment
 
                     .Columns("ACC_NAME").HeaderText = "Party Name"
                     .Columns("ACC_NAME").ReadOnly = True
-                    .Columns("Acc_Name").Width = 250
+                    .Columns("ACC_NAME").Width = 250
 
                     .Columns("Payment_DATE").HeaderText = "Payment Date"
                     .Columns("Payment_DATE").ReadOnly = True

@@ -10,7 +10,6 @@ Imports System
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
-Imports BusServices.WsOrderCommission
 Imports CALDEMEX.ModGlobal
 
 ''' <summary>
@@ -740,7 +739,7 @@ Public Class frmOrderCommission
                 dgrdTMP.Columns("ACC_ID").ReadOnly = True
                 dgrdTMP.Columns("ACC_NAME").HeaderText = "Agent Name"
                 dgrdTMP.Columns("ACC_NAME").ReadOnly = True
-                dgrdTMP.Columns("Acc_Name").Width = 250
+                dgrdTMP.Columns("ACC_NAME").Width = 250
                 dgrdTMP.Columns("ORDERBDS_DATE").HeaderText = "Order Date"
                 dgrdTMP.Columns("ORDERBDS_DATE").ReadOnly = True
                 dgrdTMP.Columns("ORDERBDS_ID").Visible = False

@@ -110,4 +110,152 @@ Public Class CommissionTests
         frm.Close()
     End Sub
 
+    ' ---------------------------------------------------------------- Order BDSS
+
+    Private Shared Sub RaiseEvent_(ByVal ctl As Object, ByVal strMethod As String, ByVal objArgs As EventArgs)
+        ctl.GetType().GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
+    End Sub
+
+    ''' <summary>Terms for the agent over a long period: order BDS 2 %, invoice BDS 3 %, TDS 10 %, service tax 5 %.</summary>
+    Private Shared Sub AddTerms(ByVal strAcc As String)
+        BusServices.Db.Execute("INSERT INTO SndCommission (ACC_ID, FROM_DATE, TO_DATE, TDS, SERVICETAX) VALUES (?, '2000-01-01 00:00:00', '2099-12-31 00:00:00', 10, 5)", strAcc)
+        BusServices.Db.Execute("INSERT INTO SndCommissionDetails (COMMISSION_ID, PROD_ID, ORDERBDS, INVBDS, PAYMENTCOMM, INCENTIVE) SELECT MAX(COMMISSION_ID), 'P00001', 2, 3, 1, 4 FROM SndCommission")
+        BusServices.Db.Execute("INSERT INTO SndCommissionDetails (COMMISSION_ID, PROD_ID, ORDERBDS, INVBDS, PAYMENTCOMM, INCENTIVE) SELECT MAX(COMMISSION_ID), 'P00002', 2, 3, 1, 4 FROM SndCommission")
+    End Sub
+
+    Private Shared Function OpenOrderBdss() As frmOrderCommission
+        Dim objFrmComm As New frmOrderCommission
+        objFrmComm.strMnuItem = "mnuOrderCommission"
+        objFrmComm.Text = "Order BDSS"
+        objFrmComm.Show()
+        Ui.Pump()
+        Return objFrmComm
+    End Function
+
+    Private Shared Sub OrderLine(ByVal frm As frmOrderCommission, ByVal strOrderNo As String, ByVal strProd As String, ByVal strQty As String, ByVal strRate As String, ByVal ParamArray intTypes() As Integer)
+        frm.cmbProduct.SelectedValue = strProd
+        frm.txtOrderNo.Text = strOrderNo
+        frm.txtQty.Text = strQty
+        frm.txtRate.Text = strRate
+        For Each i As Integer In intTypes
+            frm.ChkListComType.SetItemChecked(i, True)
+        Next
+        frm.cmdAddtolist.PerformClick()
+    End Sub
+
+    ''' <summary>Saves an order BDSS entry for the agent: ORD1 (paracetamol 10 x 5, order and invoice BDS) and ORD2 (amoxycillin 4 x 25, order BDS).</summary>
+    Private Shared Function SaveOrderBdss(ByVal strAcc As String) As frmOrderCommission
+        Dim frm As frmOrderCommission = OpenOrderBdss()
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = strAcc
+        OrderLine(frm, "ORD1", "P00001", "10", "5", 0, 1)
+        OrderLine(frm, "ORD2", "P00002", "4", "25", 0)
+        Save(frm.CmdSave)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub OrderBdssSavesLinesWithTheirTypes()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        Dim frm As frmOrderCommission = SaveOrderBdss("AG1")
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
+        Dim dt As DataTable = BusServices.Db.GetDataSet("T", "SELECT d.* FROM SndOrderBDSDetails d JOIN SndOrderBDS h ON h.ORDERBDS_ID = d.ORDERBDS_ID WHERE h.ACC_ID = 'AG1' ORDER BY d.ORDER_NO").Tables(0)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(50.0, CDbl(dt.Rows(0)("VALUE")))
+        Assert.Equal("OB, IB", dt.Rows(0)("COMMISSIONTYPE"))
+        Assert.Equal(2, Rows("SELECT * FROM SndOrderBDSType WHERE ORDERBDSDETAILS_ID = ?", dt.Rows(0)("ORDERBDSDETAILS_ID")).Count)
+        Assert.Equal(1, Rows("SELECT * FROM SndOrderBDSType WHERE ORDERBDSDETAILS_ID = ?", dt.Rows(1)("ORDERBDSDETAILS_ID")).Count)
+        ' Find lists it, a double-click shows its lines again.
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(1, frm.dgrdOrderComDetails.Rows.Count)
+        frm.dgrdOrderComDetails.CurrentCell = frm.dgrdOrderComDetails.Rows(0).Cells("ACC_NAME")
+        RaiseEvent_(frm.dgrdOrderComDetails, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal(2, frm.dgrdOrderCom.Rows.Count)
+        Assert.Equal("AGENT ONE", frm.cmbPartyName.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OrderBdssNeedsACommissionType()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        Dim frm As frmOrderCommission = OpenOrderBdss()
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        OrderLine(frm, "ORD1", "P00001", "10", "5")
+        Assert.Contains("Select atleast one Commission Type.", Ui.Messages)
+        Assert.Equal(0, frm.dgrdOrderCom.Rows.Count)
+        frm.Close()
+    End Sub
+
+    ' ---------------------------------------------------------------- BDSS payment
+
+    Private Shared Function OpenPay() As FrmCommissionPayment
+        Dim objFrmComm As New FrmCommissionPayment
+        objFrmComm.strMnuItem = "mnuCommissionPay"
+        objFrmComm.Text = "BDSS Payment"
+        objFrmComm.Show()
+        Ui.Pump()
+        Return objFrmComm
+    End Function
+
+    <Fact>
+    Public Sub PaymentPaysTheTickedOrderLinesOnce()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        SaveOrderBdss("AG1").Close()
+        Dim frm As FrmCommissionPayment = OpenPay()
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.cmbCommissionType.SelectedValue = 1L
+        frm.CmdView.PerformClick()
+        Assert.Equal(2, frm.dgrdCommission.Rows.Count)
+        Dim intRow As Integer = If(frm.dgrdCommission.Rows(0).Cells("ORDER_NO").Value.ToString = "ORD2", 0, 1)
+        Assert.Equal(2.0, CDbl(frm.dgrdCommission.Rows(intRow).Cells("BDS_AMT").Value))
+        frm.dgrdCommission.Rows(intRow).Cells("CHK").Value = True
+        RaiseEvent_(frm.dgrdCommission, "OnCellEndEdit", New DataGridViewCellEventArgs(0, intRow))
+        Assert.Equal("2", frm.txtBDSAmt.Text)
+        Save(frm.CmdSave)
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
+        Dim dr As DataRow = Rows("SELECT * FROM SndCommissionPay WHERE ACC_ID = 'AG1'")(0)
+        Assert.Equal(2.0, CDbl(dr("TOTALBDS_AMT")))
+        Assert.Equal(0.2, CDbl(dr("TOTALTDS_AMT")), 3)
+        Assert.Equal("ORD2", Rows("SELECT ORDER_NO FROM SndCommissionPayDtls WHERE ORDINV_ID = ?", dr("ORDINV_ID"))(0)(0))
+        ' Only ORD1 is still due; the payment is found again.
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.cmbCommissionType.SelectedValue = 1L
+        frm.CmdView.PerformClick()
+        Assert.Equal(1, frm.dgrdCommission.Rows.Count)
+        frm.CmdCancel.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(1, frm.dgrdPayCommDetails.Rows.Count)
+        frm.dgrdPayCommDetails.CurrentCell = frm.dgrdPayCommDetails.Rows(0).Cells("ACC_NAME")
+        RaiseEvent_(frm.dgrdPayCommDetails, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal("2", frm.txtBDSAmt.Text)
+        Assert.Equal(1, frm.dgrdCommission.Rows.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PaymentNeedsATickedLine()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        SaveOrderBdss("AG1").Close()
+        Dim frm As FrmCommissionPayment = OpenPay()
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.cmbCommissionType.SelectedValue = 1L
+        frm.CmdView.PerformClick()
+        Save(frm.CmdSave)
+        Assert.Contains("Please Select atleast one Invoice for payment", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndCommissionPay WHERE ACC_ID = 'AG1'").Count)
+        frm.Close()
+    End Sub
+
 End Class
