@@ -225,7 +225,7 @@ Public Class FrmAdvancePayment
             .Columns("DOC_DATE").HeaderText = "Invoice Date"
             .Columns("DOC_DATE").ReadOnly = True
             .Columns("DOC_DATE").Width = 70
-            .Columns("prod_id").Visible = False
+            .Columns("PROD_ID").Visible = False
             .Columns("PROD_CODE").HeaderText = "Product Code"
             .Columns("PROD_CODE").ReadOnly = True
             .Columns("PROD_CODE").Width = 70
@@ -438,7 +438,7 @@ Public Class FrmAdvancePayment
                     .Columns("ACC_ID").Visible = False
                     .Columns("ACC_NAME").HeaderText = "Party Name"
                     .Columns("ACC_NAME").ReadOnly = True
-                    .Columns("Acc_Name").Width = 250
+                    .Columns("ACC_NAME").Width = 250
                     .Columns("AdvPayment_Date").HeaderText = " Advance Payment Date"
                     .Columns("AdvPayment_Date").ReadOnly = True
                     .Columns("AdvPayment_Date").Width = 100

@@ -323,7 +323,7 @@ Public Class FrmIncentive
             .Columns("DOC_DATE").HeaderText = "Invoice Date"
             .Columns("DOC_DATE").ReadOnly = True
             .Columns("DOC_DATE").Width = 70
-            .Columns("prod_id").Visible = False
+            .Columns("PROD_ID").Visible = False
             .Columns("PROD_CODE").HeaderText = "Product Code"
             .Columns("PROD_CODE").ReadOnly = True
             .Columns("PROD_CODE").Width = 70

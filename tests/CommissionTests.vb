@@ -119,7 +119,7 @@ Public Class CommissionTests
     ''' <summary>Terms for the agent over a long period: order BDS 2 %, invoice BDS 3 %, TDS 10 %, service tax 5 %.</summary>
     Private Shared Sub AddTerms(ByVal strAcc As String)
         BusServices.Db.Execute("INSERT INTO SndCommission (ACC_ID, FROM_DATE, TO_DATE, TDS, SERVICETAX) VALUES (?, '2000-01-01 00:00:00', '2099-12-31 00:00:00', 10, 5)", strAcc)
-        BusServices.Db.Execute("INSERT INTO SndCommissionDetails (COMMISSION_ID, PROD_ID, ORDERBDS, INVBDS, PAYMENTCOMM, INCENTIVE) SELECT MAX(COMMISSION_ID), 'P00001', 2, 3, 1, 4 FROM SndCommission")
+        BusServices.Db.Execute("INSERT INTO SndCommissionDetails (COMMISSION_ID, PROD_ID, ORDERBDS, INVBDS, PAYMENTCOMM, INCENTIVE, ADVANCE) SELECT MAX(COMMISSION_ID), 'P00001', 2, 3, 1, 4, 1 FROM SndCommission")
         BusServices.Db.Execute("INSERT INTO SndCommissionDetails (COMMISSION_ID, PROD_ID, ORDERBDS, INVBDS, PAYMENTCOMM, INCENTIVE) SELECT MAX(COMMISSION_ID), 'P00002', 2, 3, 1, 4 FROM SndCommission")
     End Sub
 
@@ -255,6 +255,140 @@ Public Class CommissionTests
         Save(frm.CmdSave)
         Assert.Contains("Please Select atleast one Invoice for payment", Ui.Messages)
         Assert.Equal(0, Rows("SELECT * FROM SndCommissionPay WHERE ACC_ID = 'AG1'").Count)
+        frm.Close()
+    End Sub
+
+    ' ---------------------------------------------------------------- Advance payment and incentive
+
+    ''' <summary>An invoice to the agent: paracetamol 10 x 100 (tax 12) and amoxycillin 5 x 40.</summary>
+    Private Shared Sub AddInvoice(ByVal strDocId As String, ByVal strAcc As String)
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES (?, 'C01', 'HDOF', 'L01', 'IN', 1, ?, '2026-05-10 00:00:00', ?, 1212)", strDocId, "U" & strDocId, strAcc)
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, RATE, TAX_AMT, AMOUNT) VALUES (?, 1, 'P00001', 'B1', 10, 100, 12, 1012)", strDocId)
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, RATE, TAX_AMT, AMOUNT) VALUES (?, 2, 'P00002', 'B2', 5, 40, 0, 200)", strDocId)
+    End Sub
+
+    Private Shared Function OpenAdvance() As FrmAdvancePayment
+        Dim frmAdvPay As New FrmAdvancePayment
+        frmAdvPay.strMnuItem = "mnuAdvancePayment"
+        frmAdvPay.Text = "Advance Payment"
+        frmAdvPay.Show()
+        Ui.Pump()
+        Return frmAdvPay
+    End Function
+
+    <Fact>
+    Public Sub AdvancePaymentOnAnInvoiceProduct()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        AddInvoice("INVA1", "AG1")
+        Dim frm As FrmAdvancePayment = OpenAdvance()
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.dtFromDate.Value = #5/1/2026#
+        frm.dtToDate.Value = #5/31/2026#
+        RaiseEvent_(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        frm.CMBINVOICE.SelectedValue = "INVA1"
+        RaiseEvent_(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+        Assert.Equal(2, frm.ChkProductName.Items.Count)
+        For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
+            If frm.ChkProductName.GetItemText(frm.ChkProductName.Items(i)) = "PARACETAMOL 500MG TAB" Then frm.ChkProductName.SetItemChecked(i, True)
+        Next
+        frm.cmdAddtolist.PerformClick()
+        Assert.Equal(1, frm.dgrdAdvPayment.Rows.Count)
+        Assert.Equal("982.2", frm.TxtTotalAdvanceAmt.Text)
+        Save(frm.CmdSave)
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
+        Dim dr As DataRow = Rows("SELECT * FROM SndAdvancePay WHERE ACC_ID = 'AG1'")(0)
+        Assert.Equal(982.2, CDbl(dr("TOTALADV_AMT")), 3)
+        Assert.Equal(10.0, CDbl(Rows("SELECT COMMISSION_AMT FROM SndAdvancePayDtls WHERE ADVANCEPAY_ID = ? AND DOC_ID = 'INVA1' AND PROD_ID = 'P00001'", dr("ADVANCEPAY_ID"))(0)(0)))
+        ' Found again; the invoice is no longer offered.
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(1, frm.dgrdAdvPaymentDetails.Rows.Count)
+        frm.dgrdAdvPaymentDetails.CurrentCell = frm.dgrdAdvPaymentDetails.Rows(0).Cells("ACC_NAME")
+        RaiseEvent_(frm.dgrdAdvPaymentDetails, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal("982.2", frm.TxtTotalAdvanceAmt.Text)
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.dtFromDate.Value = #5/1/2026#
+        frm.dtToDate.Value = #5/31/2026#
+        RaiseEvent_(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        Assert.Equal(0, frm.CMBINVOICE.Items.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AdvancePaymentNeedsAParty()
+        Ui.Login()
+        Dim frm As FrmAdvancePayment = OpenAdvance()
+        frm.CmdAdd.PerformClick()
+        Save(frm.CmdSave)
+        Assert.Contains("Select Party Name ", Ui.Messages)
+        Assert.Equal(0, CInt(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndAdvancePay")))
+        frm.Close()
+    End Sub
+
+    Private Shared Function OpenIncentive() As FrmIncentive
+        Dim frmIncent As New FrmIncentive
+        frmIncent.strMnuItem = "mnuIncentive"
+        frmIncent.Text = "Incentive"
+        frmIncent.Show()
+        Ui.Pump()
+        Return frmIncent
+    End Function
+
+    Private Shared Sub IncentiveLines(ByVal frm As FrmIncentive)
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.dtFromDate.Value = #5/1/2026#
+        frm.dtToDate.Value = #5/31/2026#
+        RaiseEvent_(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
+            frm.ChkProductName.SetItemChecked(i, True)
+        Next
+        frm.cmdAddtolist.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub IncentiveOnTheTickedInvoiceLines()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        AddInvoice("INVI1", "AG1")
+        Dim frm As FrmIncentive = OpenIncentive()
+        IncentiveLines(frm)
+        Assert.Equal(2, frm.dgrdIncentive.Rows.Count)
+        frm.cmdSelect.PerformClick()
+        Assert.Equal("48", frm.TxtTotalIncAmt.Text)
+        Save(frm.CmdSave)
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
+        Dim dr As DataRow = Rows("SELECT * FROM SndCommissionIncentive WHERE ACC_ID = 'AG1'")(0)
+        Assert.Equal(48.0, CDbl(dr("TOTALINCAMT")))
+        Assert.Equal(4.8, CDbl(dr("TOTALTDS")), 3)
+        Assert.Equal(45.6, CDbl(dr("TOTALNETAMT")), 3)
+        Assert.Equal(2, Rows("SELECT * FROM SndCommissionIncentiveDtls WHERE COMMISSIONINCENTIVE_ID = ?", dr("COMMISSIONINCENTIVE_ID")).Count)
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.CmdFind.PerformClick()
+        Assert.Equal(1, frm.dgrdIncentiveDetails.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+        frm.dgrdIncentiveDetails.CurrentCell = frm.dgrdIncentiveDetails.Rows(0).Cells("ACC_NAME")
+        RaiseEvent_(frm.dgrdIncentiveDetails, "OnDoubleClick", EventArgs.Empty)
+        Assert.Equal("48", frm.TxtTotalIncAmt.Text)
+        Assert.Equal(2, frm.dgrdIncentive.Rows.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub IncentiveNeedsATickedInvoice()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        AddInvoice("INVI1", "AG1")
+        Dim frm As FrmIncentive = OpenIncentive()
+        IncentiveLines(frm)
+        Save(frm.CmdSave)
+        Assert.Contains("Please Select atleast one Invoice for Commission Incentive.", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndCommissionIncentive WHERE ACC_ID = 'AG1'").Count)
         frm.Close()
     End Sub
 
