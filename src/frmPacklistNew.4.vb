@@ -22,6 +22,7 @@ Partial Public Class frmPacklistNew
         ' never reaches the services.
         If mblnCanAdd = False Then Exit Sub
         If dgrdOrd.RowCount = 0 Then Exit Sub
+        Me.BindingContext(dgrdOrd.DataSource).EndCurrentEdit() ' Mono keeps the grid's current row in edit when the grid loses focus; ExecuteOrder reads the table
 
         Try
 

@@ -251,15 +251,15 @@ Partial Public Class frmPacklistNew
                 ' rest of the setup is skipped.
                 dgrdPkl.Columns("SEQ_ID").Visible = False
                 dgrdPkl.Columns("PROD_CODE").HeaderText = "Prod. Code"
-                dgrdPkl.Columns("PROD_Name").HeaderText = "Prod. Name"
+                dgrdPkl.Columns("PROD_NAME").HeaderText = "Prod. Name"
                 dgrdPkl.Columns("PROD_NAME").Width = "150"
 
                 dgrdPkl.Columns("BATCH_ID").HeaderText = "Batch No"
                 dgrdPkl.Columns("EXP_DATE").HeaderText = "Exp. Date"
-                dgrdPkl.Columns("Qty").HeaderText = "Total Qty"
-                dgrdPkl.Columns("Qty").Width = "60"
+                dgrdPkl.Columns("QTY").HeaderText = "Total Qty"
+                dgrdPkl.Columns("QTY").Width = "60"
 
-                dgrdPkl.Columns("Qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                dgrdPkl.Columns("QTY").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 dgrdPkl.Columns("QTY").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
 
                 dgrdPkl.Columns("FREE_QTY").HeaderText = "Free Qty"
