@@ -95,4 +95,143 @@ Public Class PackList2Tests
         Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE ACC_ID = 'C0201'")(0)(0))
     End Sub
 
+    ''' <summary>Stockist, retailer and no-tax invoices (mnuSalesStockistPacklist, mnuSalesRetailorPacklist, mnuNoTaxSalesPacklist): the orders of their own sub type, an invoice of that sub type; no tax on a no-tax invoice.</summary>
+    <Theory>
+    <InlineData("02", "mnuSalePacklist", "Packlist (Stockist Invoice)", 434.0)>
+    <InlineData("01", "mnuSalePacklist", "Packlist (Retailor Invoice)", 434.0)>
+    <InlineData("NT", "mnuNoTaxSalesPacklist", "Packlist (No Tax Invoice)", 400.0)>
+    Public Sub OtherInvoices_AllocateThenInvoice(ByVal strSub As String, ByVal strMnu As String, ByVal strText As String, ByVal dblAmt As Double)
+        Ui.Login()
+        SeedStock()
+        SeedOrder("HDOF/SO/000302", "302", "C0201", strSub)
+        SeedOrder("HDOF/SO/000303", "303", "C0201", "SI")
+        Dim frm As frmPacklistNew = Open(strSub, strMnu, strText)
+        Assert.Equal(1, frm.cmbOrderAccName.Items.Count)
+        frm.cmbOrderAccName.SelectedValue = "C0201"
+        Ui.Pump()
+        Assert.Equal(1, frm.cmbOrderNo.Items.Count)          ' the SI order belongs to Packlist (Invoice)
+        Allocate(frm, "C0201", "HDOF/SO/000302")
+        Assert.Equal(strSub, Rows("SELECT DOC_SUB_TYPE FROM SndPackList WHERE ACC_ID = 'C0201'")(0)(0))
+        ViewPackList(frm, "C0201")
+        frm.CmdInvoice.PerformClick()
+        Ui.Pump()
+        Dim drI As DataRowCollection = Rows("SELECT DOC_AMT, DOC_SUB_TYPE FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'C0201'")
+        Assert.True(drI.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(dblAmt, CDbl(drI(0)("DOC_AMT")))
+        Assert.Equal(strSub, drI(0)("DOC_SUB_TYPE"))
+        Assert.Equal("P", Rows("SELECT SO_STATUS FROM SndSalesOrder WHERE COMP_DOC_ID = 'HDOF/SO/000303'")(0)(0))
+    End Sub
+
+    ''' <summary>STNs (mnuSTNPacklist / mnuSTNGSPacklist GS, mnuSTN01Packlist G1): a location's order at the transfer rate becomes a stock transfer note.</summary>
+    <Theory>
+    <InlineData("GS", "Packlist (STN)")>
+    <InlineData("G1", "Packlist (Non-Scheduled STN)")>
+    Public Sub Stn_AllocateThenTransfer(ByVal strSub As String, ByVal strText As String)
+        Ui.Login()
+        SeedStock()
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('NS02', 'NAGPUR DEPOT', 'C01', 'MH')")
+        SeedOrder("HDOF/SO/000304", "304", "NS02", strSub)
+        Dim frm As frmPacklistNew = Open(strSub, "mnuSalePacklist", strText)
+        Assert.Equal("Location Code / Name", frm.lblOrderAcc.Text)
+        Allocate(frm, "NS02", "HDOF/SO/000304")
+        Assert.Equal(strSub, Rows("SELECT DOC_SUB_TYPE FROM SndPackList WHERE ACC_ID = 'NS02'")(0)(0))
+        ViewPackList(frm, "NS02")
+        Assert.Equal("PackList Value :380", frm.lblPklValue.Text)   ' 10 x 20 (order rate) + 4 x 45 (TRF)
+        frm.CmdInvoice.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT DOC_AMT, DOC_SUB_TYPE FROM SndDocument WHERE DOC_TYPE = 'ST' AND ACC_ID = 'NS02'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(strSub, dr(0)("DOC_SUB_TYPE"))
+        Assert.Equal(413.0, CDbl(dr(0)("DOC_AMT")))                 ' 200 + 24 + 180 + 9
+        Assert.Contains(Ui.Messages, Function(s) s.StartsWith("STN No. "))
+        Assert.Equal(46.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'NB2'")(0)(0)))
+    End Sub
+
+    ''' <summary>Non-saleable STN (mnuNSPackList): the order is viewed only once the box is ticked and a reason picked; the pack list keeps the reason.</summary>
+    <Fact>
+    Public Sub NonSaleableStn_NeedsReason()
+        Ui.Login()
+        SeedStock()
+        Exec("INSERT INTO SndHoReason (REASON_ID, REASON_NAME) VALUES ('RX1', 'BREAKAGE IN TRANSIT')")
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('NS02', 'NAGPUR DEPOT', 'C01', 'MH')")
+        SeedOrder("HDOF/SO/000305", "305", "NS02", "GN")
+        Dim frm As frmPacklistNew = Open("GN", "mnuNSPacklist", "Packlist (Non Saleable STN)")
+        frm.cmbOrderAccName.SelectedValue = "NS02"
+        Ui.Pump()
+        frm.cmbOrderNo.SelectedValue = "HDOF/SO/000305"
+        Assert.False(frm.cmdViewOrder.Enabled)
+        frm.ChkNonSaleableSTN.Checked = True
+        frm.cmbReason.SelectedValue = "RX1"
+        Assert.True(frm.cmdViewOrder.Enabled)
+        frm.cmdViewOrder.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdAllocate.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT PKL_ID, REASON_ID, IS_NONSALEABLE FROM SndPackList WHERE ACC_ID = 'NS02'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal("RX1", dr(0)("REASON_ID"))
+        Assert.Equal("Y", dr(0)("IS_NONSALEABLE"))
+    End Sub
+
+    ''' <summary>A product without a rate for the customer's state is left out with the form's message; nothing is allocated.</summary>
+    <Fact>
+    Public Sub Invoice_NoRateSavesNothing()
+        Ui.Login()
+        SeedStock()
+        Exec("DELETE FROM SndBatchRate WHERE PROD_ID = 'PN002'")
+        Exec("INSERT INTO SndSalesOrder (COMP_DOC_ID, COM_ID, LOB_ID, LOC_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, DOC_DATE, ACC_ID, SO_STATUS) VALUES ('HDOF/SO/000306', 'C01', 'L01', 'HDOF', 'SOIN', 'SI', '306', ?, 'C0201', 'P')", gStrLoginDate)
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, RATE) VALUES ('HDOF/SO/000306', 1, 'PN002', 'L01', 4, 0)")
+        Dim frm As frmPacklistNew = Open("IN", "mnuSalePacklist", "Packlist (Invoice)")
+        Allocate(frm, "C0201", "HDOF/SO/000306")
+        Assert.Contains(Ui.Messages, Function(s) s.Contains("Rates not Availble Following Products") AndAlso s.Contains("AZI500"))
+        Assert.Equal(0, frm.dgrdOrd.RowCount)
+        Assert.Equal(0, Rows("SELECT * FROM SndPackList").Count)
+    End Sub
+
+    ''' <summary>An order over the customer's credit limit: the form asks, No stops it and nothing is allocated; Yes makes the pack list.</summary>
+    <Fact>
+    Public Sub Invoice_CreditLimitAsks()
+        Ui.Login()
+        SeedStock()
+        Exec("INSERT INTO SndCustLimit (ACC_ID, LOB_ID, LOC_ID, COM_ID, CUST_CREDIT_LIMIT) VALUES ('C0201', 'L01', 'HDOF', 'C01', 300)")
+        SeedOrder("HDOF/SO/000307", "307", "C0201", "SI")
+        Dim frm As frmPacklistNew = Open("IN", "mnuSalePacklist", "Packlist (Invoice)")
+        frm.cmbOrderAccName.SelectedValue = "C0201"
+        Ui.Pump()
+        frm.cmbOrderNo.SelectedValue = "HDOF/SO/000307"
+        frm.cmdViewOrder.PerformClick()
+        Ui.Pump()
+        Dim tmr As New Timer With {.Interval = 20}
+        AddHandler tmr.Tick, Sub()
+                                 If Ui.Messages.Count > 0 Then Ui.Answer("No") : tmr.Stop()
+                             End Sub
+        Ui.Answer("Yes")
+        tmr.Start()
+        frm.CmdAllocate.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(s) s.Contains("Credit Limit Exceed"))
+        Assert.Equal(0, Rows("SELECT * FROM SndPackList").Count)
+        Ui.Messages.Clear()
+        Allocate(frm, "C0201", "HDOF/SO/000307")
+        Assert.Equal(1, Rows("SELECT * FROM SndPackList WHERE ACC_ID = 'C0201'").Count)
+    End Sub
+
+    ''' <summary>Reversing an open pack list gives the order its quantities back.</summary>
+    <Fact>
+    Public Sub Invoice_ReverseGivesTheOrderBack()
+        Ui.Login()
+        SeedStock()
+        SeedOrder("HDOF/SO/000308", "308", "C0201", "SI")
+        Dim frm As frmPacklistNew = Open("IN", "mnuSalePacklist", "Packlist (Invoice)")
+        Allocate(frm, "C0201", "HDOF/SO/000308")
+        ViewPackList(frm, "C0201")
+        frm.CmdCancelPkL.PerformClick()
+        Ui.Pump()
+        Assert.Contains("PackList Reversed", Ui.Messages)
+        Assert.Equal("C", Rows("SELECT STATUS FROM SndPackList WHERE ACC_ID = 'C0201'")(0)(0))
+        Assert.Equal("P", Rows("SELECT SO_STATUS FROM SndSalesOrder WHERE COMP_DOC_ID = 'HDOF/SO/000308'")(0)(0))
+        Assert.Equal(0, frm.cmbPklAccName.Items.Count)
+    End Sub
+
 End Class
