@@ -227,7 +227,7 @@ Public Class FrmNonSaleableSTN
 
         With dgDetails
             .Columns.Add("DOC_ID", "DOC_ID")
-            .Columns("DOC_ID").Width = 0
+            .Columns("DOC_ID").Width = .Columns("DOC_ID").MinimumWidth
             .Columns("DOC_ID").Visible = False
             .Columns("DOC_ID").ReadOnly = True
 
@@ -249,7 +249,7 @@ Public Class FrmNonSaleableSTN
 
 
             .Columns.Add("PROD_ID", "PROD_ID")
-            .Columns("PROD_ID").Width = 0
+            .Columns("PROD_ID").Width = .Columns("PROD_ID").MinimumWidth
             .Columns("PROD_ID").Visible = False
             .Columns("PROD_ID").ReadOnly = True
 
@@ -275,17 +275,17 @@ Public Class FrmNonSaleableSTN
             .Columns("AVL_QTY").HeaderText = "STN Qty"
 
             .Columns.Add("CN_ID", "CN_ID")
-            .Columns("CN_ID").Width = 0
+            .Columns("CN_ID").Width = .Columns("CN_ID").MinimumWidth
             .Columns("CN_ID").Visible = False
             .Columns("CN_ID").ReadOnly = True
 
             .Columns.Add("DOC_NO", "Doc. no.")
-            .Columns("DOC_NO").Width = 0
+            .Columns("DOC_NO").Width = .Columns("DOC_NO").MinimumWidth
             .Columns("DOC_NO").Visible = False
             .Columns("DOC_NO").ReadOnly = True
 
             .Columns.Add("ACC_ID", "ACC_ID")
-            .Columns("ACC_ID").Width = 0
+            .Columns("ACC_ID").Width = .Columns("ACC_ID").MinimumWidth
             .Columns("ACC_ID").Visible = False
             .Columns("ACC_ID").ReadOnly = True
 
@@ -305,7 +305,7 @@ Public Class FrmNonSaleableSTN
 
 
             .Columns.Add("REASON_ID", "REASON_ID")
-            .Columns("REASON_ID").Width = 0
+            .Columns("REASON_ID").Width = .Columns("REASON_ID").MinimumWidth
             .Columns("REASON_ID").Visible = False
             .Columns("REASON_ID").ReadOnly = True
 

@@ -93,4 +93,124 @@ Public Class ReturnTests
         Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'DVTR'").Count)
     End Sub
 
+    ''' <summary>Transactions are refused at the head office: the depot user logs in at the seeded depot.</summary>
+    Private Shared Sub LoginAtDepot()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>Non-saleable stock of a customer's return at a location.</summary>
+    Private Shared Sub SeedNonSaleable(ByVal strLoc As String, ByVal strDocId As String, ByVal strBatch As String, ByVal dblQty As Double)
+        BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, CN_ID, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) " & _
+            "VALUES ('C01', 'L01', ?, ?, '7', '7', '2026-04-02 00:00:00', 'S0001', 'CN7', 'P00001', ?, 'NS', 'NS', ?)", strLoc, strDocId, strBatch, dblQty)
+    End Sub
+
+    Private Shared Function OpenNonSaleableSTN(ByVal strTranType As String, ByVal strMenu As String, ByVal strText As String) As FrmNonSaleableSTN
+        Dim frm As New FrmNonSaleableSTN
+        frm.TranType = strTranType
+        frm.strMnuItem = strMenu
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub NonSaleableSTNSendsTheStockToAnotherLocationAndFindsTheNote()
+        LoginAtDepot()
+        SeedNonSaleable("PNDP", "PNDP/RGA/000007", "PB001", 10)
+        Dim frm As FrmNonSaleableSTN = OpenNonSaleableSTN("L", "mnuNonSaleableSTN", "Nonsalable Stock Transfer")
+        Ui.Pick(frm.cmbToLoc, "HEAD OFFICE")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgDetails.Rows.Count)
+        Assert.Equal("10", frm.dgDetails.Rows(0).Cells("AVL_QTY").Value.ToString)
+        frm.dgDetails.Rows(0).Cells(0).Value = True
+        frm.txtRefNo.Text = "NS-REF-1"
+        frm.txtRemark.Text = "damaged goods to head office"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Saved Sucessfully"))
+        Assert.Equal(10.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = 'PNDP/RGA/000007'")(0)("OUT_QTY")))
+        Dim dr As DataRow = Rows("SELECT H.TO_LOC_ID, H.STN_STATUS, D.OUT_QTY FROM SndNSTransfer H INNER JOIN SndNSTransferDetail D ON D.DOC_ID = H.DOC_ID WHERE H.LOC_ID = 'PNDP' AND H.TRAN_TYPE = 'L'")(0)
+        Assert.Equal("HDOF", dr("TO_LOC_ID"))
+        Assert.Equal("P", dr("STN_STATUS"))
+        Assert.Equal(10.0, CDbl(dr("OUT_QTY")))
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgView.Rows.Count)
+        Assert.Equal("NS-REF-1", frm.dgView.Rows(0).Cells("REF_NO").Value)
+        Assert.Equal("HEAD OFFICE", frm.dgView.Rows(0).Cells("LOC_NAME").Value)
+    End Sub
+
+    <Fact>
+    Public Sub NonSaleableSTNWithoutRemarksSavesNothing()
+        LoginAtDepot()
+        SeedNonSaleable("PNDP", "PNDP/RGA/000007", "PB001", 10)
+        Dim frm As FrmNonSaleableSTN = OpenNonSaleableSTN("L", "mnuNonSaleableSTN", "Nonsalable Stock Transfer")
+        Ui.Pick(frm.cmbToLoc, "HEAD OFFICE")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        frm.dgDetails.Rows(0).Cells(0).Value = True
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please enter remarks", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndNSTransfer").Count)
+        Assert.Equal(0.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock")(0)("OUT_QTY")))
+    End Sub
+
+    <Fact>
+    Public Sub NonSaleableGRNReceivesANoteFromAnotherLocation()
+        LoginAtDepot()
+        SeedNonSaleable("HDOF", "HDOF/RGA/000003", "HB001", 8)
+        Dim dsNote As New DataSet
+        Dim dt As DataTable = dsNote.Tables.Add("Lines")
+        For Each strCol As String In New String() {"DOC_ID", "Prod_ID", "Batch_ID", "ScrapQty", "RecQty", "CN_ID", "REASON_ID"}
+            dt.Columns.Add(strCol)
+        Next
+        dt.Rows.Add("HDOF/RGA/000003", "P00001", "HB001", "8", "", "CN7", "NS")
+        Dim strMsg As String = New BusServices.WsNonSaleableSTN.WsNonSaleableSTN().Insert("C01", "L01", "HDOF", "2026", "02/04/2026", "to depot", "ADM", 0, "", New Date(1899, 1, 1), dsNote, "NS", "PNDP")
+        Assert.Contains("Sucessfully", strMsg)
+
+        Dim frm As FrmNonSaleableSTN = OpenNonSaleableSTN("R", "mnuNonSaleableGRN", "Nonsalable Stock Receipt")
+        Ui.Pick(frm.cmbToLoc, "HEAD OFFICE")
+        Raise(frm.cmbToLoc, "OnValidated", EventArgs.Empty)
+        Ui.Pick(frm.cmbSTNno, "1")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgDetails.Rows.Count)
+        frm.dgDetails.Rows(0).Cells("REC_QTY").Value = "6"
+        frm.txtRemark.Text = "received at depot"
+        frm.cmdView.Focus()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Enter Reference Number", Ui.Messages)
+        frm.txtRefNo.Text = "LR-55"
+        frm.dtpRefDate.Checked = True
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Nonsaleable Stock Receipt No. "))
+        Assert.Equal(6.0, CDbl(Rows("SELECT QTY FROM SndNonSaleableStock WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'HB001'")(0)("QTY")))
+        Assert.Equal("R", Rows("SELECT STN_STATUS FROM SndNSTransfer WHERE TRAN_TYPE = 'L'")(0)("STN_STATUS"))
+        Dim drRec As DataRow = Rows("SELECT D.REF_QTY, D.IN_QTY FROM SndNSTransferDetail D INNER JOIN SndNSTransfer H ON H.DOC_ID = D.DOC_ID WHERE H.TRAN_TYPE = 'R'")(0)
+        Assert.Equal(8.0, CDbl(drRec("REF_QTY")))
+        Assert.Equal(6.0, CDbl(drRec("IN_QTY")))
+    End Sub
+
 End Class
