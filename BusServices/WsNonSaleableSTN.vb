@@ -84,7 +84,7 @@ Namespace WsNonSaleableSTN
         Public Function Insert(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strYear As String, ByVal strLoginDate As String, ByVal strRemarks As String, _
                                ByVal strUserId As String, ByVal intStatus As Integer, ByVal strRefNo As String, ByVal dtRefDate As Date, ByVal dsData As DataSet, ByVal strStorageId As String, ByVal strToLoc As String) As String
             Try
-                Return Save("L", strCompId, strLobId, strLocId, strLoginDate, strRemarks, strUserId, strRefNo, dtRefDate, dsData, strStorageId, strToLoc, "")
+                Return Save("L", strCompId, strLobId, strLocId, strLoginDate, strRemarks, strUserId, strRefNo, dtRefDate, dsData, strStorageId, strToLoc, "") & " Saved Sucessfully"
             Catch ex As Exception
                 Return "ERR: " & ex.Message
             End Try
@@ -94,7 +94,7 @@ Namespace WsNonSaleableSTN
         Public Function InsertSTNs(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strYear As String, ByVal strLoginDate As String, ByVal strRemarks As String, _
                                    ByVal strUserId As String, ByVal intStatus As Integer, ByVal strRefNo As String, ByVal dtRefDate As Date, ByVal dsData As DataSet, ByVal strStorageId As String, ByVal strFromLoc As String, ByVal strStnId As String) As String
             Try
-                Return Save("R", strCompId, strLobId, strLocId, strLoginDate, strRemarks, strUserId, strRefNo, dtRefDate, dsData, strStorageId, strFromLoc, strStnId)
+                Return Save("R", strCompId, strLobId, strLocId, strLoginDate, strRemarks, strUserId, strRefNo, dtRefDate, dsData, strStorageId, strFromLoc, strStnId) & " Saved Sucessfully"
             Catch ex As Exception
                 Return "ERR: " & ex.Message
             End Try
@@ -102,7 +102,7 @@ Namespace WsNonSaleableSTN
 
         ''' <summary>
         ''' Posts a note (L), a receipt (R) or an issue to scrap (I) of the lines in dsData's last table
-        ''' (DOC_ID, CN_ID, Prod_ID, Batch_ID, ScrapQty, RecQty, REASON_ID); returns the message.
+        ''' (DOC_ID, CN_ID, Prod_ID, Batch_ID, ScrapQty, RecQty, REASON_ID); returns "<kind> No. <n>".
         ''' </summary>
         Friend Shared Function Save(ByVal strTranType As String, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strLoginDate As String, ByVal strRemarks As String, _
                                     ByVal strUserId As String, ByVal strRefNo As String, ByVal dtRefDate As Date, ByVal dsData As DataSet, ByVal strStorageId As String, ByVal strOtherLoc As String, ByVal strStnId As String, _
@@ -150,7 +150,7 @@ Namespace WsNonSaleableSTN
                 End Using
             End Using
             Dim strWhat As String = If(strTranType = "L", "Nonsaleable Stock Transfer", If(strTranType = "R", "Nonsaleable Stock Receipt", "Issue To Scrap"))
-            Return strWhat & " No. " & strDocNo & " Saved Sucessfully"
+            Return strWhat & " No. " & strDocNo
         End Function
 
     End Class

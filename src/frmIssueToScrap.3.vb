@@ -3,8 +3,6 @@ Imports BusServices
 Partial Public Class frmIssueToScrap
     Inherits System.Windows.Forms.Form
 
-    Public Property TranType As String
-
     Private Function GridClmn(ByVal dsTrans As DataSet)
         dgvFind.AutoGenerateColumns = False
         dgvFind.Columns.Clear()
@@ -354,7 +352,7 @@ Partial Public Class frmIssueToScrap
 
     Private Sub VerticallyAlignAllControlsonGrid()
         Try
-            VerticallyAlignControlOnGrid(FlxDet, Enum_Flxdet.SCRAP_Qty, txtQty)
+            VerticallyAlignControlOnGrid(FlxDet, EnFlxDet.ScrapQty, txtQty)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
         End Try

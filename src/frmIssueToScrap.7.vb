@@ -40,11 +40,6 @@ Partial Public Class frmIssueToScrap
     End Enum
 #End Region
 #Region "Property"
-    ''' <summary>
-    ''' The value "L" enables grid validation, and the value is also passed to the tax form as its
-    ''' transfer mode.
-    ''' </summary>
-    Public Property TranType() As String
 #End Region
 #Region " ValidateGrdFind "
     ''' <summary>

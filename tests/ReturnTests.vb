@@ -213,4 +213,71 @@ Public Class ReturnTests
         Assert.Equal(6.0, CDbl(drRec("IN_QTY")))
     End Sub
 
+    Private Shared Function OpenIssueToScrap(ByVal strTranType As String, ByVal strMenu As String, ByVal strText As String) As frmIssueToScrap
+        Dim frm As New frmIssueToScrap
+        frm.TranType = strTranType
+        frm.strMnuItem = strMenu
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub IssueToScrapTakesTheScrappedQuantityOutOfTheReasonsStock()
+        LoginAtDepot()
+        BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) VALUES " & _
+            "('C01', 'L01', 'PNDP', 'PNDP/RGA/000001', '2026-04-01 00:00:00', 'P00001', 'PB001', 'A000005', 'A000005', 3), " & _
+            "('C01', 'L01', 'PNDP', 'PNDP/RGA/000002', '2026-04-02 00:00:00', 'P00001', 'PB001', 'A000005', 'A000005', 5)")
+        Dim frm As frmIssueToScrap = OpenIssueToScrap("I", "mnuIssueToScrap", "Issue To Scrap")
+        Ui.Pick(frm.cmbReason, "BREAKAGE/DAMAGE")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("PB001", frm.FlxDet.get_TextMatrix(1, 4))
+        Assert.Equal("8", frm.FlxDet.get_TextMatrix(1, 6))
+        frm.FlxDet.set_TextMatrix(1, 7, "9")
+        frm.txtRemark.Text = "broken strips"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Scrap Qty cannot be greater and available qty", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndNSTransfer").Count)
+        frm.FlxDet.set_TextMatrix(1, 7, "4")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Issue To Scrap No. ") AndAlso m.Contains("Successfully"))
+        Assert.Equal(3.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = 'PNDP/RGA/000001'")(0)("OUT_QTY")))
+        Assert.Equal(1.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = 'PNDP/RGA/000002'")(0)("OUT_QTY")))
+        Assert.Equal("A000005", Rows("SELECT STORAGE_ID FROM SndNSTransfer WHERE TRAN_TYPE = 'I'")(0)("STORAGE_ID"))
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgvFind.Rows.Count)
+        Assert.Equal("broken strips", frm.dgvFind.Rows(0).Cells("REMARKS").Value)
+    End Sub
+
+    <Fact>
+    Public Sub IssueToLocationSendsTheStockToTheChosenLocation()
+        LoginAtDepot()
+        BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) VALUES " & _
+            "('C01', 'L01', 'PNDP', 'PNDP/RGA/000007', '2026-04-01 00:00:00', 'P00001', 'PB001', 'A000006', 'A000006', 10)")
+        Dim frm As frmIssueToScrap = OpenIssueToScrap("L", "mnuIssueToLocation", "Nonsalable Stock Transfer")
+        Ui.Pick(frm.cmbReason, "EXPIRED STOCK")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        frm.FlxDet.set_TextMatrix(1, 7, "10")
+        frm.txtRemark.Text = "to head office"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Select To Location", Ui.Messages)
+        Ui.Pick(frm.cmbToLoc, "HEAD OFFICE")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Nonsaleable Stock Transfer No. "))
+        Assert.Equal("HDOF", Rows("SELECT TO_LOC_ID FROM SndNSTransfer WHERE TRAN_TYPE = 'L'")(0)("TO_LOC_ID"))
+        Assert.Equal(10.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = 'PNDP/RGA/000007'")(0)("OUT_QTY")))
+    End Sub
+
 End Class
