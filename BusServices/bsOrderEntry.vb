@@ -97,15 +97,6 @@ Partial Public Class bsOrderEntry
         End Try
     End Function
 
-    ''' <summary>Products a free quantity may be given on (table BudProduct: PROD_ID): the active products, there being no separate budget.</summary>
-    Public Function GetBudgetedProducts(ByVal strLobYear As String, ByVal dtLoginDate As Date) As DataSet
-        Try
-            Return Db.GetDataSet("BudProduct", "SELECT PROD_ID FROM SndHoProduct WHERE IFNULL(ISACTIVE, 'Y') = 'Y'")
-        Catch ex As Exception
-            Throw New ApplicationException(ex.Message)
-        End Try
-    End Function
-
     ''' <summary>
     ''' The active schemes on the order date for the products (strProducts: 'P1','P2',…) that fit the
     ''' customer, its type and tax base, or any (table Scheme); every product when strProducts is empty.
