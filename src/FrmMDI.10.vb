@@ -2,34 +2,6 @@ Partial Public Class FrmMDI
     Inherits System.Windows.Forms.Form
 
 
-    ''' <summary>
-    ''' Every handler in this class follows the same order: set a busy cursor, create a new child
-    ''' form, make this window its MdiParent, assign the menu key and caption, call Show, then
-    ''' restore the cursor and call disableMenus with the clicked item. MdiParent must be set before
-    ''' Show so the form opens inside this window rather than as a separate top-level window, and
-    ''' Windows Forms throws if this form is not an MDI container.
-    ''' </summary>
-    Private Sub mnuAdvancePayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdvancePayment.Click
-        ' AppStarting is set before the constructor runs, so any loading work in the child's
-        ' constructor shows a busy cursor. There is no Try block, so if the constructor or Show
-        ' throws, the cursor stays AppStarting and disableMenus is never reached.
-        Me.Cursor = Cursors.AppStarting
-        ' A new instance is created on every click, and nothing here looks for a copy that is
-        ' already open.
-        Dim frmAdvPay As New FrmAdvancePayment
-        frmAdvPay.MdiParent = Me
-        ' The menu key is assigned before Show, so it is already set when the child's Load event
-        ' runs during Show.
-        frmAdvPay.strMnuItem = "mnuAdvancePayment"
-        frmAdvPay.Text = "Advance Payment"
-        frmAdvPay.Show()
-        ' Show is modeless and returns without waiting for the child to close, so the busy cursor
-        ' covers only construction and first display.
-        Me.Cursor = Cursors.Default
-        ' disableMenus receives the clicked MenuItem as sender together with this window, and it
-        ' runs only after the child has been shown.
-        Call disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuIntransitImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitImport.Click
         Me.Cursor = Cursors.AppStarting
@@ -93,25 +65,6 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    ''' <summary>
-    ''' The key passed here is mnuSalePacklist, the same key used by the invoice, stockist and
-    ''' retailer packlist handlers, so only gstrSubTranType GS and the caption differ.
-    ''' mnuSTNGSPacklist_Click sets identical values.
-    ''' </summary>
-    Private Sub mnuSTNPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNPacklist.Click
-        Me.Cursor = Cursors.AppStarting
-        ' The packlist form takes document type ININ, where order entry uses SOIN, and it receives
-        ' its key through mstrMnuItem rather than strMnuItem.
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "GS"
-        frm.mstrMnuItem = "mnuSalePacklist"
-        frm.Text = "Packlist (STN)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' Order process is given no document type, only TranType INV and a sub-type. The key
@@ -134,35 +87,7 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' Packlist sub-types repeat the entry codes, 02 here and 01 in the retailer handler below, so
-    ''' a stockist order and its packlist are given the same code.
-    ''' </summary>
-    Private Sub mnuSalesStockistPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesStockistPacklist.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "02"
-        frm.mstrMnuItem = "mnuSalePacklist"
-        frm.Text = "Packlist (Stockist Invoice)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuSalesRetailorPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesRetailorPacklist.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "01"
-        frm.mstrMnuItem = "mnuSalePacklist"
-        frm.Text = "Packlist (Retailor Invoice)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' Process sub-types 02 and 01 match the stockist and retailer entry and packlist handlers, so
@@ -194,22 +119,6 @@ Partial Public Class FrmMDI
 
     End Sub
 
-    ''' <summary>
-    ''' The sub-type here is IN, not the SI passed by mnusi_Click.
-    ''' </summary>
-    Private Sub mnupl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupl.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "IN"
-        frm.mstrMnuItem = "mnuSalePacklist"
-        frm.Text = "Packlist (Invoice)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-
-    End Sub
 
     ''' <summary>
     ''' This matches mnupl_Click with sub-type IN, under the shared process key mnuOrderProcessINV.
@@ -230,37 +139,7 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' The values are identical to mnuSTNPacklist_Click.
-    ''' </summary>
-    Private Sub mnuSTNGSPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSPacklist.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "GS"
-        frm.mstrMnuItem = "mnuSalePacklist"
-        frm.Text = "Packlist (STN)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
-    ''' <summary>
-    ''' G1 matches the non-scheduled entry handler above, and the key is the shared mnuSalePacklist.
-    ''' </summary>
-    Private Sub mnuSTN01Packlist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01Packlist.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "G1"
-        frm.mstrMnuItem = "mnuSalePacklist"
-        frm.Text = "Packlist (Non-Scheduled STN)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' The values are identical to mnuSTNOrderProcess_Click.
@@ -309,22 +188,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    ''' <summary>
-    ''' Unlike the invoice and STN packlists, this handler passes its own item name as the key, with
-    ''' sub-type NT.
-    ''' </summary>
-    Private Sub mnuNoTaxSalesPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesPacklist.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "NT"
-        frm.mstrMnuItem = "mnuNoTaxSalesPacklist"
-        frm.Text = "Packlist (No Tax Invoice)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuNoTaxSalesOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrderProcess.Click
         Me.Cursor = Cursors.AppStarting
@@ -381,28 +244,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuIncentive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIncentive.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmIncent As New FrmIncentive
-        frmIncent.MdiParent = Me
-        frmIncent.strMnuItem = "mnuIncentive"
-        frmIncent.Text = "Incentive"
-        frmIncent.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuNSPackList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSPackList.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frm As New frmPacklistNew
-        frm.MdiParent = Me
-        frm.mstrDocType = "ININ"
-        frm.gstrSubTranType = "GN"
-        frm.mstrMnuItem = "mnuNSPacklist"
-        frm.Text = "Packlist (Non Saleable STN)"
-        frm.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
     Private Sub mnuNSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderProcess.Click
         Me.Cursor = Cursors.AppStarting
         Dim frmProcess As New FrmOrderProcess

@@ -2782,4 +2782,332 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
     End Sub
+    ''' <summary>
+    ''' Every handler in this class follows the same order: set a busy cursor, create a new child
+    ''' form, make this window its MdiParent, assign the menu key and caption, call Show, then
+    ''' restore the cursor and call disableMenus with the clicked item. MdiParent must be set before
+    ''' Show so the form opens inside this window rather than as a separate top-level window, and
+    ''' Windows Forms throws if this form is not an MDI container.
+    ''' </summary>
+    Private Sub mnuAdvancePayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAdvancePayment.Click
+        ' AppStarting is set before the constructor runs, so any loading work in the child's
+        ' constructor shows a busy cursor. There is no Try block, so if the constructor or Show
+        ' throws, the cursor stays AppStarting and disableMenus is never reached.
+        Me.Cursor = Cursors.AppStarting
+        ' A new instance is created on every click, and nothing here looks for a copy that is
+        ' already open.
+        Dim frmAdvPay As New FrmAdvancePayment
+        frmAdvPay.MdiParent = Me
+        ' The menu key is assigned before Show, so it is already set when the child's Load event
+        ' runs during Show.
+        frmAdvPay.strMnuItem = "mnuAdvancePayment"
+        frmAdvPay.Text = "Advance Payment"
+        frmAdvPay.Show()
+        ' Show is modeless and returns without waiting for the child to close, so the busy cursor
+        ' covers only construction and first display.
+        Me.Cursor = Cursors.Default
+        ' disableMenus receives the clicked MenuItem as sender together with this window, and it
+        ' runs only after the child has been shown.
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The key passed here is mnuSalePacklist, the same key used by the invoice, stockist and
+    ''' retailer packlist handlers, so only gstrSubTranType GS and the caption differ.
+    ''' mnuSTNGSPacklist_Click sets identical values.
+    ''' </summary>
+    Private Sub mnuSTNPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        ' The packlist form takes document type ININ, where order entry uses SOIN, and it receives
+        ' its key through mstrMnuItem rather than strMnuItem.
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "GS"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Packlist sub-types repeat the entry codes, 02 here and 01 in the retailer handler below, so
+    ''' a stockist order and its packlist are given the same code.
+    ''' </summary>
+    Private Sub mnuSalesStockistPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesStockistPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "02"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Stockist Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSalesRetailorPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSalesRetailorPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "01"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Retailor Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The sub-type here is IN, not the SI passed by mnusi_Click.
+    ''' </summary>
+    Private Sub mnupl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnupl.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "IN"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' The values are identical to mnuSTNPacklist_Click.
+    ''' </summary>
+    Private Sub mnuSTNGSPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "GS"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' G1 matches the non-scheduled entry handler above, and the key is the shared mnuSalePacklist.
+    ''' </summary>
+    Private Sub mnuSTN01Packlist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01Packlist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "G1"
+        frm.mstrMnuItem = "mnuSalePacklist"
+        frm.Text = "Packlist (Non-Scheduled STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Unlike the invoice and STN packlists, this handler passes its own item name as the key, with
+    ''' sub-type NT.
+    ''' </summary>
+    Private Sub mnuNoTaxSalesPacklist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesPacklist.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "NT"
+        frm.mstrMnuItem = "mnuNoTaxSalesPacklist"
+        frm.Text = "Packlist (No Tax Invoice)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuIncentive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIncentive.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmIncent As New FrmIncentive
+        frmIncent.MdiParent = Me
+        frmIncent.strMnuItem = "mnuIncentive"
+        frmIncent.Text = "Incentive"
+        frmIncent.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNSPackList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSPackList.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frm As New frmPacklistNew
+        frm.MdiParent = Me
+        frm.mstrDocType = "ININ"
+        frm.gstrSubTranType = "GN"
+        frm.mstrMnuItem = "mnuNSPacklist"
+        frm.Text = "Packlist (Non Saleable STN)"
+        frm.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Most handlers below follow one pattern: set the wait cursor, create a new child form and
+    ''' make this window its MDI parent. They then pass a menu-item key and any mode flags, show the
+    ''' form, restore the cursor and call disableMenus with the clicked item. A new instance is
+    ''' created per click, so repeated clicks open separate windows. Here FrmRGA opens in request
+    ''' mode with its own caption.
+    ''' </summary>
+    Private Sub mnuRgaRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRgaRequest.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRGA As FrmRGA
+        objFrmRGA = New FrmRGA
+        With objFrmRGA
+            .MdiParent = Me
+            ' Properties are assigned before Show, because Show raises the form's Load event.
+            ' Values set only after Show would not yet be there while Load runs.
+            .strMnuItem = "mnuRgaRequest"
+            .Text = "Sales Returns Request"
+            .blnRGARequest = True
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        ' disableMenus is called after the form is shown. It receives the clicked menu item as
+        ' sender, together with this window.
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The shared packing-list form is opened for invoices. The document type "ININ" and the
+    ''' sub-transaction type "IN" select what it handles. The menu key passed is "mnuSalePacklist",
+    ''' not the clicked item's own name, so the form sees that key.
+    ''' </summary>
+    Private Sub mnuPackListInvNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPackListInvNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfpack As frmPacklistNew
+        objfpack = New frmPacklistNew
+
+        With objfpack
+            .MdiParent = Me
+            .mstrDocType = "ININ"
+            .gstrSubTranType = "IN"
+            .mstrMnuItem = "mnuSalePacklist"
+            .Text = "Packlist (Invoice)"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The commission master screen is captioned "BDSS Master". The order and payment commission
+    ''' handlers below use the same "BDSS" wording.
+    ''' </summary>
+    Private Sub mnuCommissionMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommissionMaster.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmComm As FrmCommisionMaster
+        objFrmComm = New FrmCommisionMaster
+        objFrmComm = New FrmCommisionMaster
+        With objFrmComm
+            .MdiParent = Me
+            .strMnuItem = "mnuCommissionMaster"
+            .Text = "BDSS Master"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Order commission is a separate form class from the master screen and gets its own menu key.
+    ''' </summary>
+    Private Sub mnuOrderCommission_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderCommission.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmComm As frmOrderCommission
+        objFrmComm = New frmOrderCommission
+        With objFrmComm
+            .MdiParent = Me
+            .strMnuItem = "mnuOrderCommission"
+            .Text = "Order BDSS"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCommissionPay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommissionPay.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmComm As FrmCommissionPayment
+        objFrmComm = New FrmCommissionPayment
+        With objFrmComm
+            .MdiParent = Me
+            .strMnuItem = "mnuCommissionPay"
+            .Text = "BDSS Payment"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+
+
+    End Sub
+    Private Sub mnuIssueToScrap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueToScrap.Click
+        Dim frm As New frmIssueToScrap
+        frm.MdiParent = Me
+        frm.TranType = "I"
+        frm.strMnuItem = "mnuIssueToScrap"
+        frm.Text = "Issue To Scrap"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuIssueToLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueToLocation.Click
+        Dim frm As New frmIssueToScrap
+        frm.MdiParent = Me
+        frm.TranType = "L"
+        frm.strMnuItem = "mnuIssueToLocation"
+        frm.Text = "Nonsalable Stock Transfer"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuIssueReceived_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueReceived.Click
+        Dim frm As New frmIssueToScrap
+        frm.MdiParent = Me
+        frm.TranType = "R"
+        frm.strMnuItem = "mnuIssueReceived"
+        frm.Text = "Nonsalable Stock Receipts"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDivisionTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDivisionTransfer.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmDivisionTransfer
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuDivisionTransfer"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNonSaleableSTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleableSTN.Click
+        Dim frm As New FrmNonSaleableSTN
+        frm.MdiParent = Me
+        ' FrmNonSaleableSTN uses L for transfer and R for receipt, the same letters
+        ' frmIssueToScrap receives from its own menus.
+        frm.TranType = "L"
+        frm.strMnuItem = "mnuNonSaleableSTN"
+        frm.Text = "Nonsalable Stock Transfer"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNonSaleableGRN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleableGRN.Click
+        Dim frm As New FrmNonSaleableSTN
+        frm.MdiParent = Me
+        frm.TranType = "R"
+        frm.strMnuItem = "mnuNonSaleableGRN"
+        frm.Text = "Nonsalable Stock Receipt"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Unlike the order and pack list screens, no type codes are passed; blnRGARequest False is the
+    ''' only mode flag set on FrmRGA.
+    ''' </summary>
+    Private Sub mnuRGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGA.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim SalReturn As New FrmRGA
+        SalReturn.MdiParent = Me
+        SalReturn.strMnuItem = "mnuRGA"
+        SalReturn.Text = "Sales Returns"
+        SalReturn.blnRGARequest = False
+        SalReturn.Show()
+        Me.Cursor = Cursors.Default
+        Call Main.disableMenus(sender, Me)
+    End Sub
 End Class

@@ -27,15 +27,6 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub mnuIssueToScrap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueToScrap.Click
-        Dim frm As New frmIssueToScrap
-        frm.MdiParent = Me
-        frm.TranType = "I"
-        frm.strMnuItem = "mnuIssueToScrap"
-        frm.Text = "Issue To Scrap"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 
 
     Private Sub MnuPurchaseReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturn.Click
@@ -73,25 +64,7 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuIssueToLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueToLocation.Click
-        Dim frm As New frmIssueToScrap
-        frm.MdiParent = Me
-        frm.TranType = "L"
-        frm.strMnuItem = "mnuIssueToLocation"
-        frm.Text = "Nonsalable Stock Transfer"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuIssueReceived_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIssueReceived.Click
-        Dim frm As New frmIssueToScrap
-        frm.MdiParent = Me
-        frm.TranType = "R"
-        frm.strMnuItem = "mnuIssueReceived"
-        frm.Text = "Nonsalable Stock Receipts"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 
 
 
@@ -156,15 +129,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 #End Region
-    Private Sub mnuDivisionTransfer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDivisionTransfer.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmDivisionTransfer
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuDivisionTransfer"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 #Region "Credit Note"
 
@@ -183,27 +147,7 @@ Partial Public Class FrmMDI
 #End Region
 #Region "Non Salable"
 
-    Private Sub mnuNonSaleableSTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleableSTN.Click
-        Dim frm As New FrmNonSaleableSTN
-        frm.MdiParent = Me
-        ' FrmNonSaleableSTN uses L for transfer and R for receipt, the same letters
-        ' frmIssueToScrap receives from its own menus.
-        frm.TranType = "L"
-        frm.strMnuItem = "mnuNonSaleableSTN"
-        frm.Text = "Nonsalable Stock Transfer"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuNonSaleableGRN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNonSaleableGRN.Click
-        Dim frm As New FrmNonSaleableSTN
-        frm.MdiParent = Me
-        frm.TranType = "R"
-        frm.strMnuItem = "mnuNonSaleableGRN"
-        frm.Text = "Nonsalable Stock Receipt"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 
 

@@ -7,54 +7,8 @@ Partial Public Class FrmMDI
 
 #Region " Windows Form Designer generated code "
 
-    ''' <summary>
-    ''' Most handlers below follow one pattern: set the wait cursor, create a new child form and
-    ''' make this window its MDI parent. They then pass a menu-item key and any mode flags, show the
-    ''' form, restore the cursor and call disableMenus with the clicked item. A new instance is
-    ''' created per click, so repeated clicks open separate windows. Here FrmRGA opens in request
-    ''' mode with its own caption.
-    ''' </summary>
-    Private Sub mnuRgaRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRgaRequest.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmRGA As FrmRGA
-        objFrmRGA = New FrmRGA
-        With objFrmRGA
-            .MdiParent = Me
-            ' Properties are assigned before Show, because Show raises the form's Load event.
-            ' Values set only after Show would not yet be there while Load runs.
-            .strMnuItem = "mnuRgaRequest"
-            .Text = "Sales Returns Request"
-            .blnRGARequest = True
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        ' disableMenus is called after the form is shown. It receives the clicked menu item as
-        ' sender, together with this window.
-        disableMenus(sender, Me)
-    End Sub
 
 
-    ''' <summary>
-    ''' The shared packing-list form is opened for invoices. The document type "ININ" and the
-    ''' sub-transaction type "IN" select what it handles. The menu key passed is "mnuSalePacklist",
-    ''' not the clicked item's own name, so the form sees that key.
-    ''' </summary>
-    Private Sub mnuPackListInvNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPackListInvNew.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objfpack As frmPacklistNew
-        objfpack = New frmPacklistNew
-
-        With objfpack
-            .MdiParent = Me
-            .mstrDocType = "ININ"
-            .gstrSubTranType = "IN"
-            .mstrMnuItem = "mnuSalePacklist"
-            .Text = "Packlist (Invoice)"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
     ''' <summary>
@@ -488,58 +442,6 @@ Partial Public Class FrmMDI
             Me.Cursor = Cursors.Default
             disableMenus(sender, Me)
         End If
-    End Sub
-    ''' <summary>
-    ''' The commission master screen is captioned "BDSS Master". The order and payment commission
-    ''' handlers below use the same "BDSS" wording.
-    ''' </summary>
-    Private Sub mnuCommissionMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommissionMaster.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmComm As FrmCommisionMaster
-        objFrmComm = New FrmCommisionMaster
-        objFrmComm = New FrmCommisionMaster
-        With objFrmComm
-            .MdiParent = Me
-            .strMnuItem = "mnuCommissionMaster"
-            .Text = "BDSS Master"
-            .Show()
-        End With
-
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    ''' <summary>
-    ''' Order commission is a separate form class from the master screen and gets its own menu key.
-    ''' </summary>
-    Private Sub mnuOrderCommission_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderCommission.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmComm As frmOrderCommission
-        objFrmComm = New frmOrderCommission
-        With objFrmComm
-            .MdiParent = Me
-            .strMnuItem = "mnuOrderCommission"
-            .Text = "Order BDSS"
-            .Show()
-        End With
-
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuCommissionPay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCommissionPay.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmComm As FrmCommissionPayment
-        objFrmComm = New FrmCommissionPayment
-        With objFrmComm
-            .MdiParent = Me
-            .strMnuItem = "mnuCommissionPay"
-            .Text = "BDSS Payment"
-            .Show()
-        End With
-
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-
-
     End Sub
 
     ''' <summary>
