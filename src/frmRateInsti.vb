@@ -1174,7 +1174,7 @@ Errorhandler:
                 strCusId = cmbInstName.SelectedItem.col3
             End If
             If Not cmbDoctorName.SelectedItem Is Nothing Then
-                strDoctorId = cmbDoctorName.SelectedItem.col3
+                strDoctorId = cmbDoctorName.SelectedItem.col2
             End If
 
             If mskFrom.Checked Then

@@ -123,4 +123,100 @@ Public Class LeftoverTests
         frm.Close()
     End Sub
 
+    ''' <summary>Raises a protected event method of a control (OnValidated …), as focus moves do.</summary>
+    Private Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
+        GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A double click on a data cell of the grid, as the mouse gives it.</summary>
+    Private Sub DoubleClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        flx.Row = intRow
+        flx.Col = intCol
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, flx.CellLeft \ 15 + 3, flx.CellTop \ 15 + 3, 0)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {e})
+        flx.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Function OpenRateInsti() As frmRateInsti
+        Ui.Login()
+        SeedProducts()
+        BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOB_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'L01', 'HDOF', 'LTC01', 'LTC01', 'LT CITY HOSPITAL', 'D')")
+        BusServices.Db.Execute("INSERT INTO SndInstitution (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, STATUS) VALUES ('LTD01', 'C01', 'HDOF', 'LTD01', 'DR LT RAO', 'Y')")
+        Dim Obj As New frmRateInsti
+        Obj.strMnuItem = "mnuSpecialPrice"
+        Obj.Text = "Special Price Master"
+        Obj.Show()
+        Ui.Pump()
+        Ui.Pick(Obj.cmbPlantName, "HEAD OFFICE")
+        Raise(Obj.cmbPlantName, "OnValidated")
+        Return Obj
+    End Function
+
+    ''' <summary>Puts a product and its price on a row of the price grid, as the row's editors do.</summary>
+    Private Sub EnterPrice(ByVal frm As frmRateInsti, ByVal intRow As Integer, ByVal strProduct As String, ByVal strPrice As String)
+        If frm.flxInstPrice.Rows <= intRow Then frm.flxInstPrice.Rows = intRow + 1
+        frm.flxInstPrice.Row = intRow
+        Ui.Pick(frm.cmbProd_name, strProduct)
+        frm.txtInstPrice.Text = strPrice
+    End Sub
+
+    <Fact>
+    Public Sub RateInstiSavesFindsAndEditsASpecialPriceList()
+        Dim frm As frmRateInsti = OpenRateInsti()
+        Ui.Pick(frm.cmbInstName, "LT CITY HOSPITAL")
+        Ui.Pick(frm.cmbDoctorName, "DR LT RAO")
+        frm.TxtRefNo.Text = "Q-17"
+        frm.CmdEdit.PerformClick()
+        frm.mskUpTo.Value = frm.mskFrom.Value.AddDays(30)
+        EnterPrice(frm, 1, "PARACETAMOL 500 TAB", "12.5")
+        EnterPrice(frm, 2, "AMOXYCILLIN 250 CAP", "8")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Special Prices Saved Successfully for 2 product(s).", Ui.Messages)
+        Dim ds As DataSet = BusServices.Db.GetDataSet("P", "SELECT * FROM SndHoInstPrice ORDER BY PROD_ID")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal(12.5, CDbl(ds.Tables(0).Rows(0)("INST_PRICE")))
+        Assert.Equal("LTC01", ds.Tables(0).Rows(0)("ACC_ID"))
+        Assert.Equal("LTD01", ds.Tables(0).Rows(1)("INST_ID"))
+        Assert.Equal("Q-17", ds.Tables(0).Rows(1)("REF_NO"))
+
+        ' Found again, opened from the list, a price changed and saved over the list.
+        Ui.Pick(frm.cmbPlantName, "HEAD OFFICE")
+        Raise(frm.cmbPlantName, "OnValidated")
+        Ui.Pick(frm.cmbInstName, "LT CITY HOSPITAL")
+        Ui.Pick(frm.cmbDoctorName, "DR LT RAO")
+        frm.CmdFind.PerformClick()
+        Assert.Equal(2, frm.FlxList.Rows)
+        Assert.Equal("Q-17", frm.FlxList.TextMatrix(1, 8))
+        DoubleClickCell(frm.FlxList, 1, 3)
+        Assert.Equal(3, frm.flxInstPrice.Rows)
+        Assert.Equal("AMOXYCILLIN 250 CAP", frm.flxInstPrice.TextMatrix(1, 2))
+        Assert.Equal("8.00", frm.flxInstPrice.TextMatrix(1, 7))
+        frm.CmdEdit.PerformClick()
+        frm.flxInstPrice.Row = 1
+        frm.txtInstPrice.Text = "7.25"
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoInstPrice"))
+        Assert.Equal(7.25, CDbl(BusServices.Db.Scalar("SELECT INST_PRICE FROM SndHoInstPrice WHERE PROD_ID = 'LT002'")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RateInstiWantsACustomerAndPrices()
+        Dim frm As frmRateInsti = OpenRateInsti()
+        frm.CmdEdit.PerformClick()
+        frm.mskUpTo.Value = frm.mskFrom.Value.AddDays(30)
+        EnterPrice(frm, 1, "PARACETAMOL 500 TAB", "")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Price not entered " & vbCrLf & "for Product : PARACETAMOL 500 TAB" & vbCrLf & "in Row :1 Column : Price", Ui.Messages)
+        frm.txtInstPrice.Text = "10"
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Please select Customer Name", Ui.Messages)
+        Assert.Equal(0L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoInstPrice"))
+        frm.Close()
+    End Sub
+
 End Class

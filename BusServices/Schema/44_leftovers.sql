@@ -10,3 +10,11 @@ CREATE TABLE IF NOT EXISTS SndHoProdInfo (INFO_PROD_ID INTEGER PRIMARY KEY AUTOI
   MODIFIED_BY TEXT, MODIFIED_DATE DATETIME, LOGIN_LOC_ID TEXT, SYSTEM_IP TEXT);
 CREATE TABLE IF NOT EXISTS SndHoOtherTax (COM_ID TEXT, LOC_ID TEXT, TAX_NAME TEXT, TAX_COLUMN_ID TEXT);
 INSERT INTO SndHoOtherTax VALUES ('C01', 'HDOF', 'ENTRY TAX', 'Tax2');
+-- Special (institutional) prices (frmRateInsti): one row per product of a price list, a list being a
+-- location, customer (ACC_ID), doctor (INST_ID, SndInstitution), reference and validity dates.
+CREATE TABLE IF NOT EXISTS SndHoInstPrice (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, ACC_ID TEXT, INST_ID TEXT, REF_NO TEXT, REF_DATE DATETIME,
+  PROD_ID TEXT, FROM_DATE DATETIME, TO_DATE DATETIME, INST_PRICE REAL DEFAULT 0, MODIFIED_BY TEXT, MODIFIED_DATE DATETIME,
+  LOGIN_LOC_ID TEXT, SYSTEM_IP TEXT);
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnLobwiseSpecialPrice', 'FALSE');
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnIsRefNoMandatoryForSPPriceandPDCN', 'FALSE');
+INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnCustomerwiseSpecialPrice', 'TRUE');
