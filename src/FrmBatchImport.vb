@@ -115,6 +115,9 @@ Public Class FrmBatchImport
             ' cmdValidate runs again.
             blnRowEnter = False
 
+            If TabSheet.IsTabText(strFilePath) Then
+                objDS = TabSheet.ReadSheet(strFilePath, "Batch")
+            Else
             ' Only .xls (Jet 4.0) and .xlsx (ACE 12.0) get a connection; any other extension
             ' leaves oConnection Nothing, so the Open call below throws and the catch shows the
             ' error.
@@ -159,6 +162,7 @@ Public Class FrmBatchImport
             sdaAdapter = New OleDbDataAdapter("Select * From [Batch$]", oConnection)
             objDS = New DataSet()
             sdaAdapter.Fill(objDS, "Batch")
+            End If
 
             ' cmdValidate depends on this DataSet-plus-DataMember binding when it casts DataSource
             ' back to a DataSet.
@@ -170,7 +174,7 @@ Public Class FrmBatchImport
                 column.SortMode = DataGridViewColumnSortMode.NotSortable
             Next
 
-            oConnection.Close()
+            If oConnection IsNot Nothing Then oConnection.Close()
 
             ' View is disabled and Validate enabled, steering the user to validate this preview
             ' next.

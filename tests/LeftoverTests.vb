@@ -11,7 +11,7 @@ Public Class LeftoverTests
 
     Private Sub SeedProducts()
         BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, UOM, ISACTIVE) VALUES " &
-            "('C01', 'L01', 'LT001', 'PARA500', 'PARACETAMOL 500 TAB', 'STRIP', 'Y'), ('C01', 'L01', 'LT002', 'AMOX250', 'AMOXYCILLIN 250 CAP', 'STRIP', 'Y')")
+            "('C01', 'L01', 'LT001', 'LTPARA', 'PARACETAMOL 500 TAB', 'STRIP', 'Y'), ('C01', 'L01', 'LT002', 'LTAMOX', 'AMOXYCILLIN 250 CAP', 'STRIP', 'Y')")
     End Sub
 
     Private Function OpenProdInfo() As FrmProdInfo
@@ -216,6 +216,68 @@ Public Class LeftoverTests
         frm.CmdSave.PerformClick()
         Assert.Contains("Please select Customer Name", Ui.Messages)
         Assert.Equal(0L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoInstPrice"))
+        frm.Close()
+    End Sub
+
+    ''' <summary>Writes a sheet as the Excel stand-in saves one: tab-separated text, the first line the column names.</summary>
+    Private Function WriteSheet(ByVal ParamArray strLines() As String) As String
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-sheet-" & Guid.NewGuid().ToString("N") & ".xls")
+        IO.File.WriteAllText(strFile, String.Join(vbCrLf, strLines).Replace("|", vbTab) & vbCrLf, Text.Encoding.UTF8)
+        Return strFile
+    End Function
+
+    Private Function OpenBatchImport() As FrmBatchImport
+        Ui.Login()
+        SeedProducts()
+        Dim frmBtchImport As New FrmBatchImport
+        frmBtchImport.strMnuItem = "mnuBatchImport"
+        frmBtchImport.Text = "Batch Import"
+        frmBtchImport.Show()
+        Ui.Pump()
+        Return frmBtchImport
+    End Function
+
+    Private Const BATCH_COLUMNS As String = "PROD_CODE|STATE|BATCH_NO|MRP|UED|NRP|PTR|PTS|PTD|PIN|SUPP_CODE"
+
+    <Fact>
+    Public Sub BatchImportCreatesTheSheetsBatchesAndRates()
+        Dim frm As FrmBatchImport = OpenBatchImport()
+        frm.txtFileName.Text = WriteSheet(BATCH_COLUMNS, "LTPARA|MAHARASHTRA|LTB01|25.5|0|22|20.4|19|18|17|S01", "LTAMOX|MH|LTB02|60||52|50|48|45|44|S01")
+        frm.cmdView.PerformClick()
+        Assert.Equal(2, frm.dgrdHeader.RowCount)
+        frm.cmdValidate.PerformClick()
+        Assert.Equal("", frm.lblMsg.Text)
+        Assert.True(frm.cmdImport.Enabled)
+        frm.cmdImport.PerformClick()
+        Assert.Contains("Batch Import Completed Successfully." & vbCrLf & "4 batch(es) and 4 batch rate(s) created.", Ui.Messages)
+        Dim ds As DataSet = BusServices.Db.GetDataSet("R", "SELECT * FROM SndBatchRate WHERE LOC_ID = 'HDOF' AND BATCH_ID LIKE 'LTB%' ORDER BY BATCH_ID")
+        Assert.Equal(2, ds.Tables(0).Rows.Count)
+        Assert.Equal("LT001", ds.Tables(0).Rows(0)("PROD_ID"))
+        Assert.Equal(25.5, CDbl(ds.Tables(0).Rows(0)("MRP")))
+        Assert.Equal(20.4, CDbl(ds.Tables(0).Rows(0)("RATE1")), 4)
+        Assert.Equal(48.0, CDbl(ds.Tables(0).Rows(1)("RATE2")))
+        Assert.Equal("MH", ds.Tables(0).Rows(1)("STATE_ID"))
+        Assert.Equal("S01", BusServices.Db.Scalar("SELECT SUPP_CODE FROM SndBatch WHERE LOC_ID = 'PNB1' AND BATCH_ID = 'LTB02'"))
+
+        ' The same sheet again: every row is now a duplicate, and Import stays off.
+        frm.cmdView.PerformClick()
+        frm.cmdValidate.PerformClick()
+        Assert.False(frm.cmdImport.Enabled)
+        Assert.Equal(Drawing.Color.Thistle, frm.dgrdHeader.Rows(0).DefaultCellStyle.BackColor)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BatchImportFlagsAnUnknownProductAndABadPrice()
+        Dim frm As FrmBatchImport = OpenBatchImport()
+        frm.txtFileName.Text = WriteSheet(BATCH_COLUMNS, "NOSUCH|MAHARASHTRA|LTB03|25|0|22|20|19|18|17|S01", "LTPARA|MAHARASHTRA|LTB04|-5|0|22|20|19|18|17|S01")
+        frm.cmdView.PerformClick()
+        frm.cmdValidate.PerformClick()
+        Assert.False(frm.cmdImport.Enabled)
+        Assert.Equal(Drawing.Color.Wheat, frm.dgrdHeader.Rows(0).Cells("PROD_CODE").Style.BackColor)
+        Assert.Equal(Drawing.Color.Wheat, frm.dgrdHeader.Rows(1).Cells("MRP").Style.BackColor)
+        Assert.Equal("Please Check MRP.", frm.lblMsg.Text)
+        Assert.Equal(0L, BusServices.Db.Scalar("SELECT COUNT(*) FROM SndBatch WHERE BATCH_ID LIKE 'LTB%'"))
         frm.Close()
     End Sub
 

@@ -18,3 +18,5 @@ CREATE TABLE IF NOT EXISTS SndHoInstPrice (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnLobwiseSpecialPrice', 'FALSE');
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnIsRefNoMandatoryForSPPriceandPDCN', 'FALSE');
 INSERT INTO SndIbisParameter VALUES ('C01', 'L01', 'HDOF', 'gblnCustomerwiseSpecialPrice', 'TRUE');
+-- Batch import (FrmBatchImport): the supplier code the sheet gives for a batch.
+ALTER TABLE SndBatch ADD COLUMN SUPP_CODE TEXT;
