@@ -90,7 +90,7 @@ Partial Public Class bsOrderEntry
     Public Function GetSpecialPrice(ByVal strLocId As String, ByVal strAccId As String, ByVal dtLoginDate As Date, ByVal strTranDate As String, ByVal strDoctorId As String) As DataSet
         Try
             Return Db.GetDataSet("SPECIALPRICE", "SELECT PROD_ID, INST_PRICE FROM SndHoInstPrice WHERE LOC_ID = ? AND (ACC_ID = ? OR IFNULL(ACC_ID, '') = '') " & _
-                "AND (? = '' OR IFNULL(INST_ID, '') IN ('', ?)) AND date(IFNULL(FROM_DATE, '1900-01-01')) <= date(?) AND date(IFNULL(UPTO_DATE, '2999-12-31')) >= date(?)", _
+                "AND (? = '' OR IFNULL(INST_ID, '') IN ('', ?)) AND date(IFNULL(FROM_DATE, '1900-01-01')) <= date(?) AND date(IFNULL(TO_DATE, '2999-12-31')) >= date(?)", _
                 strLocId, strAccId, If(strDoctorId, ""), If(strDoctorId, ""), dtLoginDate, dtLoginDate)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)

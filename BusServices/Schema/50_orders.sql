@@ -31,9 +31,6 @@ INSERT OR IGNORE INTO SndHoSchemeType VALUES ('S000001', 'QUANTITY SCHEME'), ('S
   ('S000003', 'OCTROI'), ('S000005', 'DISCOUNT %'), ('S000006', 'VALUE DISCOUNT');
 
 -- Doctors / institutions (the doctor master's tables; created here only if that area's file has not).
--- Special (institution) prices of a location (rate master's table; created here only if absent).
-CREATE TABLE IF NOT EXISTS SndHoInstPrice (COM_ID TEXT, LOC_ID TEXT, INST_ID TEXT, ACC_ID TEXT, PROD_ID TEXT,
-  INST_PRICE REAL DEFAULT 0, FROM_DATE DATETIME, UPTO_DATE DATETIME, REF_NO TEXT);
 
 -- Order entry refuses the head office ("Transaction entries are not allowed at Head Office"): orders
 -- are entered at a branch, which takes these parameters from the head office's rows (see README).
