@@ -14,16 +14,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuBatchImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchImport.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmBtchImport As New FrmBatchImport
-        frmBtchImport.MdiParent = Me
-        frmBtchImport.strMnuItem = "mnuBatchImport"
-        frmBtchImport.Text = "Batch Import"
-        frmBtchImport.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
     ''' <summary>

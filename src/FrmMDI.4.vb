@@ -3110,4 +3110,46 @@ Partial Public Class FrmMDI
         Me.Cursor = Cursors.Default
         Call Main.disableMenus(sender, Me)
     End Sub
+    Private Sub mnuBatchImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBatchImport.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmBtchImport As New FrmBatchImport
+        frmBtchImport.MdiParent = Me
+        frmBtchImport.strMnuItem = "mnuBatchImport"
+        frmBtchImport.Text = "Batch Import"
+        frmBtchImport.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Opens FrmProdInfo under the product tax caption and menu name.
+    ''' </summary>
+    Private Sub mnuProductTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuProductTax.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmProdInfo
+
+        Obj = New FrmProdInfo
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuProductTax"
+        Obj.Text = "Product Tax Details Master"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Special prices open frmRateInsti with the standard sequence.
+    ''' </summary>
+    Private Sub mnuSpecialPrice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSpecialPrice.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As frmRateInsti
+
+        Obj = New frmRateInsti
+        Obj.MdiParent = Me
+        Obj.strMnuItem = "mnuSpecialPrice"
+        Obj.Text = "Special Price Master"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
 End Class
