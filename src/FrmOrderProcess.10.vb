@@ -157,52 +157,52 @@ Partial Public Class FrmOrderProcess
                     ' report name, the parameter file path, the plain list, BlnValue, an empty
                     ' string, the CmbLob text, then the date range. CmbLob must have an item
                     ' selected, or the late-bound col2 read throws and the Catch reports it.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "TBLT") Then
                     ' "TBLT", "TBHP" and "GLEN" pass 657 as the seventh argument; every other
                     ' listed invoice code passes 602.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 657, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 657, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "TBHP") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 657, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 657, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "GLEN") Then
                     ' 657 is passed here whichever of the two class choices the service produced.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 657, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 657, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "ADGL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "PCIL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "AREX") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MOLE") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "BSVL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "BESN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "SDMN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "HEXN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MDMR") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "ELAN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "PLTI") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "VSCN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "SLPL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "EMNX") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MCPK") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "CHFL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MASH") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "SNPL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, CmbLob.SelectedItem.col2, gstrUserId, StrInvoiceNo, 66, 602, "B", "D", "SndRptInvoiceDocument", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 Else
                     ' Reached by "WNPL", "ZENP" and any unlisted code; the call stops after
                     ' CmbLob.Text, so these classes get no date range.
@@ -274,48 +274,48 @@ Partial Public Class FrmOrderProcess
                 If (gstrPrintingCompCode = "TBLT") Then
                     ' "TBLT" and "TBHP" pass 652 as the seventh argument and add the dates; the
                     ' other listed STN codes pass 603.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 652, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 652, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MOLE") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "AREX") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "TBHP") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 652, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 652, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "ADGL") Then
                     ' "ADGL" is the only STN call that uses the full invoice-style tail: BlnValue,
                     ' an empty string and the CmbLob text before the dates.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, BlnValue, "", CmbLob.Text, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "PCIL") Then
                     ' "PCIL" inserts one empty string between the plain list and the dates; "SDMN"
                     ' below uses the same shape.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, "", Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, "", Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "BSVL") Then
                     ' "BSVL" gets the bare twelve-argument call with 603 and no date range.
                     VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo)
                 ElseIf (gstrPrintingCompCode = "BESN") Then
                     ' Dates are formatted with "MM/dd/yyyy"; under .NET format rules the "/"
                     ' becomes the current culture's date separator.
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "SDMN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, "", Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, "", Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "HEXN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MDMR") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "ELAN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "VSCN") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "SLPL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "EMNX") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "CHFL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "MASH") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 ElseIf (gstrPrintingCompCode = "SNPL") Then
-                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Format(DtpFrom.Value, "MM/dd/yyyy"), Format(DtpTo.Value, "MM/dd/yyyy"))
+                    VarPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, StrInvoiceNo, 66, 603, "B", "D", "SNDRPTSTNDOCUMENT", gstrFilePath_IbisParameter, StrPrintInvoiceNo, Strings.Format(DtpFrom.Value, "MM/dd/yyyy"), Strings.Format(DtpTo.Value, "MM/dd/yyyy"))
                 Else
                     ' Reached by "WNPL", "MCPK", "ELDP", "ZENP", "GLEN", "PLTI" and any unlisted
                     ' code: twelve arguments, 652, no date range.

@@ -54,7 +54,7 @@ Partial Public Class FrmOrderProcess
                         Value = Value & "," & Me.FgrInvoice.TextMatrix(i, Col.DocId) & ""
                     End If
                 Next
-                If Trim(strInvoiceNo) = "" Then MsgBox("No " & IIf(TranType = "INV", "Invoice", "STN") & " Selected For Print", MsgBoxStyle.Information, "Message") : Exit Sub
+                If Strings.Trim(strInvoiceNo) = "" Then MsgBox("No " & IIf(TranType = "INV", "Invoice", "STN") & " Selected For Print", MsgBoxStyle.Information, "Message") : Exit Sub
                 ' Mid from position 2 drops the leading comma. For an empty list this line is
                 ' never reached, because of the check above.
                 strInvoiceNo = Mid(strInvoiceNo, 2, Len(strInvoiceNo))
@@ -238,7 +238,7 @@ Partial Public Class FrmOrderProcess
                 Else
                     ' The typed value is written back only for rows that carry a product ID. The
                     ' cursor then moves down and the box is repositioned either way.
-                    If Trim(GrdProductDetails.TextMatrix(GrdProductDetails.Row, PCol.ProdID)) <> "" Then
+                    If Strings.Trim(GrdProductDetails.TextMatrix(GrdProductDetails.Row, PCol.ProdID)) <> "" Then
                         TxtShippers.BringToFront()
                         TxtShippers.Visible = True
                         ' This path writes the raw text to literal column 13, while the Up path
@@ -254,7 +254,7 @@ Partial Public Class FrmOrderProcess
                 If GrdProductDetails.Row = 1 Then
                     Exit Sub
                 Else
-                    If Trim(GrdProductDetails.TextMatrix(GrdProductDetails.Row, PCol.ProdID)) <> "" Then
+                    If Strings.Trim(GrdProductDetails.TextMatrix(GrdProductDetails.Row, PCol.ProdID)) <> "" Then
                         TxtShippers.BringToFront()
                         TxtShippers.Visible = True
                         GrdProductDetails.TextMatrix(GrdProductDetails.Row, PCol.Shippers) = Me.TxtShippers.Text
@@ -346,7 +346,7 @@ Partial Public Class FrmOrderProcess
                 End If
             Next
 
-            If Trim(strInvoiceNo) = "" Then MsgBox("No " & IIf(TranType = "INV", "Invoice", "STN") & " Selected ", MsgBoxStyle.Information, "Message") : Exit Sub
+            If Strings.Trim(strInvoiceNo) = "" Then MsgBox("No " & IIf(TranType = "INV", "Invoice", "STN") & " Selected ", MsgBoxStyle.Information, "Message") : Exit Sub
             strInvoiceNo = Mid(strInvoiceNo, 2, Len(strInvoiceNo))
             Value = Mid(Value, 2, Len(Value))
             strInvoiceNo = "'(" & strInvoiceNo & ")'"

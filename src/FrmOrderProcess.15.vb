@@ -63,6 +63,31 @@ Partial Public Class FrmOrderProcess
 
     End Enum
 
+    ' FgrInvoice columns by the names the grid-control and text-file code use (EnumOrdProc's positions).
+    Private Enum Col
+        DocId = 0
+        InvoiceNo = 1
+        LrNo = 10
+        LrDate = 11
+        Shipper = 12
+        Transport = 13
+        Freight = 16
+        CashDiscountPer = 18
+        CashDiscount = 19
+        RoadPermitNo = 21
+        Vehicle_No = 22
+        CSTDiscount = 32
+        ChkTag = 34
+    End Enum
+
+    ' GrdProductDetails columns by the names the shipper code uses (EnumProductDetails' positions).
+    Private Enum PCol
+        DocID = 1
+        ProdID = 2
+        SageID = 7
+        Shippers = 13
+    End Enum
+
     Private Enum EnumProductDetails
 
         FirstCol = 0

@@ -449,7 +449,7 @@ Partial Public Class FrmOrderProcess
                     If gblnCustomerCitywise = False Then
                         Dim aryStates(3) As String
                         Dim aryStates1(3) As String
-                        aryStates(0) = "ACC_NAME" : aryStates(1) = "ACC_CODE" : aryStates(2) = "TAX_BASE" : aryStates(3) = ""
+                        aryStates(0) = "ACC_NAME" : aryStates(1) = "ACC_CODE" : aryStates(2) = "ACC_ID" : aryStates(3) = "TAX_BASE"
                         aryStates1(0) = "ACC_CODE" : aryStates1(1) = "ACC_NAME" : aryStates1(2) = "TAX_BASE" : aryStates1(3) = ""
                         'Desc:We should show aways the code and name,but bind with code
                         ds = ObjBsOrdProc.GetAccCustomers("%", gStrLocCode, gStrCompCode, "%", ObjErr)
@@ -496,7 +496,7 @@ Partial Public Class FrmOrderProcess
                     If gblnCustomerCitywise = False Then
                         Dim aryStates(3) As String
                         Dim aryStates1(3) As String
-                        aryStates(0) = "ACC_NAME" : aryStates(1) = "ACC_CODE" : aryStates(2) = "TAX_BASE" : aryStates(3) = ""
+                        aryStates(0) = "ACC_NAME" : aryStates(1) = "ACC_CODE" : aryStates(2) = "ACC_ID" : aryStates(3) = "TAX_BASE"
                         aryStates1(0) = "ACC_CODE" : aryStates1(1) = "ACC_NAME" : aryStates1(2) = "TAX_BASE" : aryStates1(3) = ""
                         ds = ObjBsOrdProc.GetAccCustomers(gStrLOBCode, gStrLocCode, gStrCompCode, Me.cmbCustType.SelectedItem.col2, ObjErr)
                         If ObjErr.ErrorMessage <> "" Then MsgBox(ObjErr.ErrorMessage, MsgBoxStyle.Exclamation, "MESSAGE")

@@ -151,12 +151,12 @@ Partial Public Class FrmOrderProcess
                     ' remarks (24, 25, 28) are non-blank, or if any pair 19/20, 32/33, 16/17,
                     ' 12/39, 14/15 differs. After a save, ClearSaveFlags copies 14, 19 and 16 into
                     ' 15, 20 and 17, so those pairs mark edits made since the last save.
-                    If Trim(.TextMatrix(rowNumber, 31)) <> "" Or Trim(.TextMatrix(rowNumber, 24)) <> "" Or Trim(.TextMatrix(rowNumber, 25)) <> "" Or Trim(.TextMatrix(rowNumber, 28)) <> "" Or (Val(.TextMatrix(rowNumber, 19)) <> Val(.TextMatrix(rowNumber, 20))) Or (Val(.TextMatrix(rowNumber, 32)) <> Val(.TextMatrix(rowNumber, 33))) Or (Val(.TextMatrix(rowNumber, 16)) <> Val(.TextMatrix(rowNumber, 17))) Or (Val(.TextMatrix(rowNumber, 12)) <> Val(.TextMatrix(rowNumber, 39))) Or (Val(.TextMatrix(rowNumber, 14)) <> Val(.TextMatrix(rowNumber, 15))) Then
+                    If Strings.Trim(.TextMatrix(rowNumber, 31)) <> "" Or Strings.Trim(.TextMatrix(rowNumber, 24)) <> "" Or Strings.Trim(.TextMatrix(rowNumber, 25)) <> "" Or Strings.Trim(.TextMatrix(rowNumber, 28)) <> "" Or (Val(.TextMatrix(rowNumber, 19)) <> Val(.TextMatrix(rowNumber, 20))) Or (Val(.TextMatrix(rowNumber, 32)) <> Val(.TextMatrix(rowNumber, 33))) Or (Val(.TextMatrix(rowNumber, 16)) <> Val(.TextMatrix(rowNumber, 17))) Or (Val(.TextMatrix(rowNumber, 12)) <> Val(.TextMatrix(rowNumber, 39))) Or (Val(.TextMatrix(rowNumber, 14)) <> Val(.TextMatrix(rowNumber, 15))) Then
 
                         ' If the transporter, cash discount or tax discount pair changed but
                         ' column 31 is blank, the prompt treats the row as having no LR number and
                         ' date.
-                        If (Val(.TextMatrix(rowNumber, 14)) <> Val(.TextMatrix(rowNumber, 15)) Or (.TextMatrix(rowNumber, 19) <> .TextMatrix(rowNumber, 20)) Or (Val(.TextMatrix(rowNumber, 32)) <> Val(.TextMatrix(rowNumber, 33)))) And Trim(.TextMatrix(rowNumber, 31)) = "" Then
+                        If (Val(.TextMatrix(rowNumber, 14)) <> Val(.TextMatrix(rowNumber, 15)) Or (.TextMatrix(rowNumber, 19) <> .TextMatrix(rowNumber, 20)) Or (Val(.TextMatrix(rowNumber, 32)) <> Val(.TextMatrix(rowNumber, 33)))) And Strings.Trim(.TextMatrix(rowNumber, 31)) = "" Then
 
                             ' The LR number cell is blanked before the prompt, so a Yes answer
                             ' saves an empty lr_no for this row.
@@ -165,7 +165,7 @@ Partial Public Class FrmOrderProcess
                             ' MessageBox.Show returns a DialogResult. Its Yes, No and Cancel
                             ' values are numerically equal to the MsgBoxResult members used in the
                             ' checks below.
-                            strMessage = MessageBox.Show("Document No. " & Trim(.TextMatrix(rowNumber, 1)) & vbCr & "LrNo and LrDate Absence, Do you wish to Save other details?", "SAVE", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
+                            strMessage = MessageBox.Show("Document No. " & Strings.Trim(.TextMatrix(rowNumber, 1)) & vbCr & "LrNo and LrDate Absence, Do you wish to Save other details?", "SAVE", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
 
                             ' No skips this row and leaves it out of the DataSet. Yes falls
                             ' through and saves the other details.
@@ -209,7 +209,7 @@ Partial Public Class FrmOrderProcess
                         DrRow("transporter_name") = .TextMatrix(rowNumber, 13)
                         ' A blank insurance flag in column 26 is saved as "N". Any other text is
                         ' saved trimmed, as entered.
-                        DrRow("insurance_covered") = IIf(Trim(.TextMatrix(rowNumber, 26)) = "", "N", Trim(.TextMatrix(rowNumber, 26)))
+                        DrRow("insurance_covered") = IIf(Strings.Trim(.TextMatrix(rowNumber, 26)) = "", "N", Strings.Trim(.TextMatrix(rowNumber, 26)))
                         DrRow("insurance_text") = .TextMatrix(rowNumber, 27)
                         DrRow("bank_name") = .TextMatrix(rowNumber, 24)
                         DrRow("bank_branch") = .TextMatrix(rowNumber, 25)
@@ -221,12 +221,12 @@ Partial Public Class FrmOrderProcess
 
                         ' A due date is worked out only for invoice transactions (TranType "INV")
                         ' that have an LR date in column 11.
-                        If Trim(.TextMatrix(rowNumber, 11)) <> "" And TranType = "INV" Then
+                        If Strings.Trim(.TextMatrix(rowNumber, 11)) <> "" And TranType = "INV" Then
 
                             ' Credit days come from the location, the company, the four characters
                             ' starting at position 9 of the document id and the account id in
                             ' column 3. AttachDoc passes the same slice of the id as AccLobID.
-                            intAllowedCreditDays = ObjBsOrdProc.GetCreditDays(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, Mid(.TextMatrix(rowNumber, 0), 9, 4), Trim(.TextMatrix(rowNumber, 3)), "", TxMsgOrd)
+                            intAllowedCreditDays = ObjBsOrdProc.GetCreditDays(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, Mid(.TextMatrix(rowNumber, 0), 9, 4), Strings.Trim(.TextMatrix(rowNumber, 3)), "", TxMsgOrd)
 
                             ' A second credit-day figure is looked up by the document id just
                             ' stored in the row.
@@ -235,7 +235,7 @@ Partial Public Class FrmOrderProcess
                             ' GetInvDueDate combines both credit-day figures with the LR date in
                             ' column 11, and the result is formatted for display before it is
                             ' stored.
-                            DrRow("due_date") = objUtil.DateInUIFormat(GetInvDueDate(Trim(.TextMatrix(rowNumber, 0)), intAllowedCreditDays, intschCreditDays, .TextMatrix(rowNumber, 11)))
+                            DrRow("due_date") = objUtil.DateInUIFormat(GetInvDueDate(Strings.Trim(.TextMatrix(rowNumber, 0)), intAllowedCreditDays, intschCreditDays, .TextMatrix(rowNumber, 11)))
                         Else
                             ' Without an LR date, or for other transaction types, the due date is
                             ' saved blank and grid column 7 is cleared as well.
@@ -293,7 +293,7 @@ ExitFunction:
 
         Catch exp As Exception
             'Show the error on the screen
-            If Trim(TxMsgOrd.ErrorMessage) <> "" Then
+            If Strings.Trim(TxMsgOrd.ErrorMessage) <> "" Then
                 MsgBox(TxMsgOrd.ErrorMessage, MsgBoxStyle.Exclamation, "MESSAGE")
             End If
             ' Any exception marks the save as canceled before the wrapped error goes to UpdateLr.
@@ -333,16 +333,16 @@ ExitFunction:
 
             ' Messages are checked in order: Message first, then ErrorMessage. Flags are cleared
             ' only if neither is set and the save was not canceled.
-            If Trim(TxMsgOrd.Message) <> "" Then
+            If Strings.Trim(TxMsgOrd.Message) <> "" Then
                 MsgBox(TxMsgOrd.Message, MsgBoxStyle.Information, "MESSAGE")
-            ElseIf Trim(TxMsgOrd.ErrorMessage) <> "" Then
+            ElseIf Strings.Trim(TxMsgOrd.ErrorMessage) <> "" Then
                 MsgBox(TxMsgOrd.ErrorMessage, MsgBoxStyle.Information, "MESSAGE")
             ElseIf Not IsSaveCanceled Then
                 ' Resetting the saved-copy columns means the next save does not resend these same
                 ' edits.
                 ClearFlags = ClearSaveFlags()
                 MsgBox(StrMessage, MsgBoxStyle.Information, "Message")
-                If Trim(ClearFlags) <> "" Then
+                If Strings.Trim(ClearFlags) <> "" Then
                     MsgBox(ClearFlags, MsgBoxStyle.Critical)
                 End If
             End If
@@ -399,7 +399,7 @@ ExitFunction:
             With FgrInvoice
                 ' Uses the trimmed document id of the selected grid row, not the strDocId
                 ' argument.
-                If Not ObjBsOrdProc.IsAdjusted(Trim(.TextMatrix(.Row, 0)), TranType, TxMsgOrd, "") Then
+                If Not ObjBsOrdProc.IsAdjusted(Strings.Trim(.TextMatrix(.Row, 0)), TranType, TxMsgOrd, "") Then
                     ' The global setting decides which button is enabled. In attach mode, the
                     ' document id is kept in StrInvStn_DocId for the attach step.
                     If Not gblnAttachorAdjust Then
@@ -420,7 +420,7 @@ ExitFunction:
                     If ObjBsOrdProc.IsMandtoryCD(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, strCustId, Mid(.TextMatrix(.Row, 0), 9, 4), TxMsgOrd, blnEvidentMandatory) Then
                         ' douAdjustableAmt and strCQDD are read after this call to choose the
                         ' adjustment path.
-                        ObjBsOrdProc.IsCQDDAttached(Trim(.TextMatrix(.Row, 0)), ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, Trim(CmbCustName.SelectedItem.COL3), douAdjustableAmt, strCQDD, TxMsgOrd)
+                        ObjBsOrdProc.IsCQDDAttached(Strings.Trim(.TextMatrix(.Row, 0)), ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, Strings.Trim(CmbCustName.SelectedItem.COL3), douAdjustableAmt, strCQDD, TxMsgOrd)
                         If strCQDD = "D" Then
                             ' Example: an adjustable amount of 5000 against an invoice value of
                             ' 6000 in column 6 stops here without adjusting, and cash discount and
@@ -437,7 +437,7 @@ ExitFunction:
                                     TxMsgOrd.gblnDirectClearance = objMisc.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gblnDirectClearance", ModGlobal.gstrFilePath_IbisParameter & "IbisParameters.xml", "")
                                     ' The draft path passes 0.0 and the invoice value. The
                                     ' blank-cheque path passes the invoice value in both places.
-                                    ObjBsOrdProc.AdjustInvoice(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, ModGlobal.gStrLOBYear, ModGlobal.gStrLoginDate, Trim(.TextMatrix(.Row, 0)), 0.0, Val(.TextMatrix(.Row, 6)), TxMsgOrd)
+                                    ObjBsOrdProc.AdjustInvoice(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, ModGlobal.gStrLOBYear, ModGlobal.gStrLoginDate, Strings.Trim(.TextMatrix(.Row, 0)), 0.0, Val(.TextMatrix(.Row, 6)), TxMsgOrd)
                                 Else
                                     MsgBox("Adjustments of Invoice not completed.", MsgBoxStyle.Information, "MESSAGE")
                                     Exit Function
@@ -446,7 +446,7 @@ ExitFunction:
                         ElseIf strCQDD = "B" Then
                             Response = MessageBox.Show("Invoice will Be Adjusted with Blank Cheque.", "MESSATE", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                             If Response = MsgBoxResult.Yes Then
-                                ObjBsOrdProc.AdjustInvoice(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, ModGlobal.gStrLOBYear, ModGlobal.gStrLoginDate, Trim(.TextMatrix(.Row, 0)), Val(.TextMatrix(.Row, 6)), Val(.TextMatrix(.Row, 6)), TxMsgOrd)
+                                ObjBsOrdProc.AdjustInvoice(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, ModGlobal.gStrLOBYear, ModGlobal.gStrLoginDate, Strings.Trim(.TextMatrix(.Row, 0)), Val(.TextMatrix(.Row, 6)), Val(.TextMatrix(.Row, 6)), TxMsgOrd)
                             Else
                                 MsgBox("Adjustments of Invoice not completed.", MsgBoxStyle.Information, "MESSAGE")
                                 Exit Function
@@ -553,21 +553,21 @@ ExitFunction:
             ' Documents sent through the bank need an account number, a bank name and a branch,
             ' each non-blank after trimming.
             If chkDocThroBank.Checked Then
-                If Trim(txtbank_ac.Text) = "" Or Trim(icmbBank_Name.Text) = "" Or Trim(icmbBank_Branch.Text) = "" Then
+                If Strings.Trim(txtbank_ac.Text) = "" Or Strings.Trim(icmbBank_Name.Text) = "" Or Strings.Trim(icmbBank_Branch.Text) = "" Then
                     MsgBox("Incomplete bank details given.", MsgBoxStyle.Information, "MESSAGE")
                     Return False
                 End If
             End If
 
             ' A ticked insurance box needs non-blank insurance text.
-            If chkInsurance_covered.Checked = True And Trim(txtInsurancetext.Text) = "" Then
+            If chkInsurance_covered.Checked = True And Strings.Trim(txtInsurancetext.Text) = "" Then
                 MsgBox("Insurance details are compalsory.", MsgBoxStyle.Information, "MESSAGE")
                 Return False
             End If
 
             ' Documents sent through the bank also need remarks, checked after the bank and
             ' insurance rules.
-            If chkDocThroBank.Checked = True And Trim(TxtRemarks.Text) = "" Then
+            If chkDocThroBank.Checked = True And Strings.Trim(TxtRemarks.Text) = "" Then
                 MsgBox("Remark is compalsory.", MsgBoxStyle.Information, "MESSAGE")
                 Return False
             End If

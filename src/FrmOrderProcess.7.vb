@@ -29,8 +29,8 @@ Partial Public Class FrmOrderProcess
                 ' A row can still be edited when its LR number, LR date or shipper is blank, or
                 ' when column 31 holds "Y". Only such rows get the overlay editors and the bank
                 ' and reversal buttons.
-                If Trim(.TextMatrix(.Row, 10)) = "" Or Trim(.TextMatrix(.Row, 11)) = "" Or Trim(.TextMatrix(.Row, 12)) = "" Or Trim(.TextMatrix(.Row, 31)) = "Y" Then
-                    IsInvAdjusted(Trim(.TextMatrix(.Row, 0)))
+                If Strings.Trim(.TextMatrix(.Row, 10)) = "" Or Strings.Trim(.TextMatrix(.Row, 11)) = "" Or Strings.Trim(.TextMatrix(.Row, 12)) = "" Or Strings.Trim(.TextMatrix(.Row, 31)) = "Y" Then
+                    IsInvAdjusted(Strings.Trim(.TextMatrix(.Row, 0)))
                     ShowControls()
                     BtnBankDtl.Enabled = True
                     BtnRev.Enabled = True
@@ -51,7 +51,7 @@ Partial Public Class FrmOrderProcess
                 ' Adjust and attach are only offered while the row lacks an LR number, an LR date
                 ' or a transporter code in column 14. For example, a row with all three filled
                 ' gets all three buttons disabled.
-                If Trim(FgrInvoice.TextMatrix(FgrInvoice.Row, 10)) <> "" And Trim(FgrInvoice.TextMatrix(FgrInvoice.Row, 11)) <> "" And Trim(FgrInvoice.TextMatrix(FgrInvoice.Row, 14)) <> "" Then
+                If Strings.Trim(FgrInvoice.TextMatrix(FgrInvoice.Row, 10)) <> "" And Strings.Trim(FgrInvoice.TextMatrix(FgrInvoice.Row, 11)) <> "" And Strings.Trim(FgrInvoice.TextMatrix(FgrInvoice.Row, 14)) <> "" Then
                     CmdInvAdjs.Enabled = False
                     CmdAttach.Enabled = False
                     cmdAttachDBNote.Enabled = False
@@ -199,9 +199,9 @@ Partial Public Class FrmOrderProcess
             With FgrInvoice
 
                 ' variable values are checked before assignment
-                If Trim(.TextMatrix(FgrInvoice.Row, 23)) <> "" Then
+                If Strings.Trim(.TextMatrix(FgrInvoice.Row, 23)) <> "" Then
                     chkDocThroBank.Checked = True
-                    txtbank_ac.Text = Trim(.TextMatrix(FgrInvoice.Row, 23))
+                    txtbank_ac.Text = Strings.Trim(.TextMatrix(FgrInvoice.Row, 23))
                     icmbBank_Name.Text = .TextMatrix(FgrInvoice.Row, 24)
                     icmbBank_Branch.Text = .TextMatrix(FgrInvoice.Row, 25)
                 Else
@@ -209,7 +209,7 @@ Partial Public Class FrmOrderProcess
                 End If
                 ' Column 26 holds "Y" or "N". The insurance text in column 27 is loaded only when
                 ' it holds "Y".
-                If Trim(.TextMatrix(FgrInvoice.Row, 26)) = "Y" Then
+                If Strings.Trim(.TextMatrix(FgrInvoice.Row, 26)) = "Y" Then
                     chkInsurance_covered.Checked = True
                     txtInsurancetext.Text = .TextMatrix(FgrInvoice.Row, 27)
                 Else
@@ -383,21 +383,21 @@ ExitFunction:
                 End If
 
                 With FgrInvoice
-                    If Trim(txtbank_ac.Text) <> "" Then
-                        .TextMatrix(FgrInvoice.Row, 23) = Trim(txtbank_ac.Text)
+                    If Strings.Trim(txtbank_ac.Text) <> "" Then
+                        .TextMatrix(FgrInvoice.Row, 23) = Strings.Trim(txtbank_ac.Text)
                     End If
-                    If Trim(icmbBank_Name.Text) <> "" Then
-                        .TextMatrix(FgrInvoice.Row, 24) = Trim(icmbBank_Name.Text)
+                    If Strings.Trim(icmbBank_Name.Text) <> "" Then
+                        .TextMatrix(FgrInvoice.Row, 24) = Strings.Trim(icmbBank_Name.Text)
                     End If
-                    If Trim(icmbBank_Name.Text) <> "" Then
-                        .TextMatrix(FgrInvoice.Row, 25) = Trim(icmbBank_Branch.Text)
+                    If Strings.Trim(icmbBank_Name.Text) <> "" Then
+                        .TextMatrix(FgrInvoice.Row, 25) = Strings.Trim(icmbBank_Branch.Text)
                     End If
                     .TextMatrix(FgrInvoice.Row, 26) = IIf(chkInsurance_covered.Checked = True, "Y", "N")
-                    If Trim(txtInsurancetext.Text) <> "" Then
-                        .TextMatrix(FgrInvoice.Row, 27) = Trim(txtInsurancetext.Text)
+                    If Strings.Trim(txtInsurancetext.Text) <> "" Then
+                        .TextMatrix(FgrInvoice.Row, 27) = Strings.Trim(txtInsurancetext.Text)
                     End If
-                    If Trim(TxtRemarks.Text) <> "" Then
-                        .TextMatrix(FgrInvoice.Row, 28) = Trim(TxtRemarks.Text)
+                    If Strings.Trim(TxtRemarks.Text) <> "" Then
+                        .TextMatrix(FgrInvoice.Row, 28) = Strings.Trim(TxtRemarks.Text)
                     End If
 
                     PanelBankDtl.Visible = False
@@ -476,7 +476,7 @@ ExitFunction:
             'Check for last date of Transaction
 
             With FgrInvoice
-                If ObjBsOrdProc.IsAdjusted(Trim(.TextMatrix(.Row, 0)), TranType, objArapPass, "") = False Then
+                If ObjBsOrdProc.IsAdjusted(Strings.Trim(.TextMatrix(.Row, 0)), TranType, objArapPass, "") = False Then
 
 
                     ' The year is the four characters starting at position 9 of the document id in

@@ -1,0 +1,144 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Order processing (issue 12): FrmOrderProcess over the invoices and transfers pack lists post, and FrmAttach.</summary>
+<Collection("UI")>
+Public Class OrderProcessTests
+    Implements IDisposable
+
+    Private ReadOnly mstrFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-op-print-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Ui.NewDatabase()
+        Environment.SetEnvironmentVariable("CALDEMEX_PRINT", mstrFolder)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If IO.Directory.Exists(mstrFolder) Then IO.Directory.Delete(mstrFolder, True)
+    End Sub
+
+    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.Execute(strSql, objValues)
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Raises a control's Validated event, as leaving the field does.</summary>
+    Private Shared Sub Leave(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A customer type, a customer of it, a transporter, and a product with a batch.</summary>
+    Private Shared Sub SeedMasters()
+        Exec("INSERT INTO SndHoCustType (KEY_ID, CUST_TYPE, COM_ID) VALUES (912, 'OP STOCKIST', 'C01')")
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, CUST_TYPE_ID) VALUES ('OPC01', 'C01', 'HDOF', 'L01', 'OPC01', 'OP MEDICALS', 'D', 'PUNE', 'L', 'MH', 912)")
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, CUST_TYPE_ID) VALUES ('OPC02', 'C01', 'HDOF', 'L01', 'OPC02', 'OTHER PHARMACY', 'D', 'PUNE', 'L', 'MH', 912)")
+        Exec("INSERT INTO SndTransporter (TRANSPORTER_ID, TRANSPORTER_NAME, COM_ID, LOC_ID) VALUES ('OPT1', 'OP ROADWAYS', 'C01', 'HDOF')")
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, PACK) VALUES ('C01', 'L01', 'OPP1', 'OPP1', 'OPCILLIN 250 CAP', '10S')")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'OPP1', 'OB1', '2028-12-01 00:00:00', 100)")
+    End Sub
+
+    ''' <summary>Posts an invoice (or transfer) of the product to the account as a pack list does; returns its id.</summary>
+    Private Shared Function Post(ByVal strAccId As String, ByVal dblQty As Double, Optional ByVal strType As String = "IN", Optional ByVal strSub As String = "IN") As String
+        Dim dt As DataTable = BusServices.bsPackList.NewPostLines()
+        dt.Rows.Add("OPP1", "OB1", dblQty, 0, 10, 0, 12)
+        Dim objInfo As New BusServices.WsPackList.fnaPackList With {.StrPklCustBillBase = "L"}
+        Dim objLogin As New BusServices.WsPackList.fnaLoginData With {.CompCode = "C01", .LOB = "L01", .LocCode = "HDOF", .LogDate = gStrLoginDate, .UserId = "ADM"}
+        BusServices.bsPackList.PostDocument(objInfo, objLogin, strType, strSub, strAccId, "", dt, Nothing, Nothing, Nothing)
+        Return CStr(BusServices.Db.Scalar("SELECT MAX(DOC_ID) FROM SndDocument WHERE DOC_TYPE = ? AND ACC_ID = ?", strType, strAccId))
+    End Function
+
+    ''' <summary>Opens the form as FrmMDI's handler does and lists the customer's invoices.</summary>
+    Private Shared Function OpenAndView(ByVal strMnu As String, ByVal strText As String, ByVal strTranType As String, ByVal strSub As String) As FrmOrderProcess
+        Dim frm As New FrmOrderProcess
+        frm.TranType = strTranType
+        frm.gstrSubTranType = strSub
+        frm.strMnuItem = strMnu
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbLob, "PHARMA")
+        Leave(frm.CmbLob)
+        If strTranType = "INV" AndAlso Not strSub.Contains("G") Then
+            Ui.Pick(frm.cmbCustType, "OP STOCKIST")
+            Ui.Pick(frm.CmbCustName, "OP MEDICALS")
+        End If
+        Ui.Pump()
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Order Process(Invoice): lists the customer's invoices, saves LR details of one, prints it.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_ListsUpdatesLrAndPrints()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv1 As String = Post("OPC01", 10)
+        Dim strInv2 As String = Post("OPC01", 5)
+        Post("OPC02", 3)
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessINV", "Order Process(Invoice)", "INV", "IN")
+        Assert.Equal(3, frm.FgrInvoice.Rows)
+        Assert.Equal(strInv1, frm.FgrInvoice.TextMatrix(1, 0))
+        Assert.Equal(strInv2, frm.FgrInvoice.TextMatrix(2, 0))
+        Assert.Equal("OP MEDICALS", frm.FgrInvoice.TextMatrix(1, 4))
+        Assert.Equal("112.00", frm.FgrInvoice.TextMatrix(1, 6))
+
+        frm.FgrInvoice.Row = 2
+        Ui.Pump()
+        Dim txtLr As TextBox = CType(GetType(FrmOrderProcess).GetField("_TxtLrNo", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), TextBox)
+        txtLr.Text = "LR-7781"
+        Leave(txtLr)
+        frm.DtpLr.Checked = True
+        frm.DtpLr.Value = CDate(gStrLoginDate)
+        Leave(frm.DtpLr)
+        frm.TxtShiper.Text = "3"
+        Leave(frm.TxtShiper)
+        Ui.Pick(frm.CmbTransport, "OP ROADWAYS")
+        Ui.Answer("Yes")
+        frm.BtnSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT LR_NO, LR_DATE, PACKAGES, TRANSPORTER_ID FROM SndDocDispatch WHERE DOC_ID = ?", strInv2)
+        Assert.Equal(1, dr.Count)
+        Assert.Equal("LR-7781", dr(0)("LR_NO"))
+        Assert.Equal(CDate(gStrLoginDate).Date, CDate(dr(0)("LR_DATE")).Date)
+        Assert.Equal(3.0, CDbl(dr(0)("PACKAGES")))
+        Assert.Equal("OPT1", dr(0)("TRANSPORTER_ID"))
+        Assert.Equal(0, Rows("SELECT * FROM SndDocDispatch WHERE DOC_ID = ? AND IFNULL(LR_NO, '') <> ''", strInv1).Count)
+        Assert.Contains(Ui.Messages, Function(s) s.Contains("Details Updated Successfully"))
+        ' the list read again shows the saved LR
+        Assert.Equal("LR-7781", frm.FgrInvoice.TextMatrix(2, 10))
+        Assert.Equal("OP ROADWAYS", frm.FgrInvoice.TextMatrix(2, 13))
+
+        frm.FgrInvoice.TextMatrix(2, 34) = "Y"
+        frm.CmdPrint.PerformClick()
+        Ui.Pump()
+        Dim strFiles() As String = IO.Directory.GetFiles(mstrFolder)
+        Assert.Single(strFiles)
+        Dim strText As String = IO.File.ReadAllText(strFiles(0))
+        Assert.Contains("TAX INVOICE", strText)
+        Assert.Contains("OP MEDICALS", strText)
+        Assert.Contains("OPCILLIN 250 CAP", strText)
+        Assert.Contains("LR-7781", strText)
+        Assert.Contains("OP ROADWAYS", strText)
+        frm.Close()
+    End Sub
+
+    ''' <summary>Printing with no invoice ticked shows the form's message and prints nothing.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_PrintWithoutTick_SaysSo()
+        Ui.Login()
+        SeedMasters()
+        Post("OPC01", 10)
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessINV", "Order Process(Invoice)", "INV", "IN")
+        Assert.Equal(2, frm.FgrInvoice.Rows)
+        frm.CmdPrint.PerformClick()
+        Ui.Pump()
+        Assert.Contains("No Invoice Selected For Print", Ui.Messages)
+        Assert.False(IO.Directory.Exists(mstrFolder) AndAlso IO.Directory.GetFiles(mstrFolder).Length > 0)
+        frm.Close()
+    End Sub
+
+End Class
