@@ -35,6 +35,7 @@ Public Class OrderProcessTests
         Exec("INSERT INTO SndHoCustType (KEY_ID, CUST_TYPE, COM_ID) VALUES (912, 'OP STOCKIST', 'C01')")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, CUST_TYPE_ID) VALUES ('OPC01', 'C01', 'HDOF', 'L01', 'OPC01', 'OP MEDICALS', 'D', 'PUNE', 'L', 'MH', 912)")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, CUST_TYPE_ID) VALUES ('OPC02', 'C01', 'HDOF', 'L01', 'OPC02', 'OTHER PHARMACY', 'D', 'PUNE', 'L', 'MH', 912)")
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_CITY) VALUES ('OPBR', 'OP BRANCH', 'C01', 'MH', 'NAGPUR')")
         Exec("INSERT INTO SndTransporter (TRANSPORTER_ID, TRANSPORTER_NAME, COM_ID, LOC_ID) VALUES ('OPT1', 'OP ROADWAYS', 'C01', 'HDOF')")
         Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, PACK) VALUES ('C01', 'L01', 'OPP1', 'OPP1', 'OPCILLIN 250 CAP', '10S')")
         Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'OPP1', 'OB1', '2028-12-01 00:00:00', 100)")
@@ -64,6 +65,8 @@ Public Class OrderProcessTests
         If strTranType = "INV" AndAlso Not strSub.Contains("G") Then
             Ui.Pick(frm.cmbCustType, "OP STOCKIST")
             Ui.Pick(frm.CmbCustName, "OP MEDICALS")
+        Else
+            Ui.Pick(frm.CmbCustName, "OP BRANCH")
         End If
         Ui.Pump()
         frm.CmdView.PerformClick()
@@ -138,6 +141,66 @@ Public Class OrderProcessTests
         Ui.Pump()
         Assert.Contains("No Invoice Selected For Print", Ui.Messages)
         Assert.False(IO.Directory.Exists(mstrFolder) AndAlso IO.Directory.GetFiles(mstrFolder).Length > 0)
+        frm.Close()
+    End Sub
+
+    ''' <summary>Order Process(Stock Transfer): lists the transfers to a branch, saves LR and vehicle, prints the STN.</summary>
+    <Fact>
+    Public Sub OrderProcessSTN_ListsUpdatesLrAndPrints()
+        Ui.Login()
+        SeedMasters()
+        Dim strStn As String = Post("LOPBR", 20, "ST", "ST")
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessSTN", "Order Process(Stock Transfer)", "STN", "ST")
+        Assert.Equal(2, frm.FgrInvoice.Rows)
+        Assert.Equal(strStn, frm.FgrInvoice.TextMatrix(1, 0))
+        Assert.Equal("OP BRANCH", frm.FgrInvoice.TextMatrix(1, 4))
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        Dim txtLr As TextBox = CType(GetType(FrmOrderProcess).GetField("_TxtLrNo", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), TextBox)
+        txtLr.Text = "STLR-5"
+        frm.DtpLr.Checked = True
+        frm.DtpLr.Value = CDate(gStrLoginDate)
+        Leave(frm.DtpLr)
+        frm.TxtShiper.Text = "2"
+        Leave(frm.TxtShiper)
+        frm.TxtVehicleNo.Text = "MH12AB1234"
+        Ui.Pick(frm.CmbTransport, "OP ROADWAYS")
+        Ui.Answer("Yes")
+        frm.BtnSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT LR_NO, VEHICLE_NO, PACKAGES FROM SndDocDispatch WHERE DOC_ID = ?", strStn)
+        Assert.Equal("STLR-5", dr(0)("LR_NO"))
+        Assert.Equal("MH12AB1234", dr(0)("VEHICLE_NO"))
+        frm.FgrInvoice.TextMatrix(1, 34) = "Y"
+        frm.CmdPrint.PerformClick()
+        Ui.Pump()
+        Dim strText As String = IO.File.ReadAllText(IO.Directory.GetFiles(mstrFolder)(0))
+        Assert.Contains("STOCK TRANSFER NOTE", strText)
+        Assert.Contains("OP BRANCH", strText)
+        Assert.Contains("MH12AB1234", strText)
+        frm.Close()
+    End Sub
+
+    ''' <summary>Reverse STN: the transfer is marked reversed, its stock comes back and it leaves the list.</summary>
+    <Fact>
+    Public Sub OrderProcessSTN_Reverse_ReturnsStock()
+        Ui.Login()
+        SeedMasters()
+        Dim strStn As String = Post("LOPBR", 20, "ST", "ST")
+        Assert.Equal(80.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'OB1'")(0)(0)))
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessSTN", "Order Process(Stock Transfer)", "STN", "ST")
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        Assert.True(frm.BtnRev.Enabled)
+        Ui.Answer("Yes")
+        frm.BtnRev.PerformClick()
+        Ui.Pump()
+        Assert.Equal("C", Rows("SELECT STATUS FROM SndDocument WHERE DOC_ID = ?", strStn)(0)(0))
+        Assert.Equal(100.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'OB1'")(0)(0)))
+        Assert.Contains("Reverse Completed Successfully", Ui.Messages)
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.FgrInvoice.Rows)
         frm.Close()
     End Sub
 
