@@ -204,4 +204,42 @@ Public Class OrderProcessTests
         frm.Close()
     End Sub
 
+    ''' <summary>The attach dialog as order processing opens it (AttachDoc): a receipt of the customer is attached to the invoice.</summary>
+    <Fact>
+    Public Sub Attach_ReceiptToInvoice_RecordsMatching()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv As String = Post("OPC01", 10)
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES ('HDOF/BR/OP0001', 'C01', 'HDOF', 'L01', 'BR', 1, '1', ?, 'OPC01', 50, 'A')", CDate(gStrLoginDate))
+        Exec("INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT) VALUES ('HDOF/BR/OP0001', 1, 'C01', 'HDOF', 'L01', 'OPC01', ?, 0, 50)", CDate(gStrLoginDate))
+        Dim frm As New FrmAttach
+        frm.ViewArap = False
+        frm.CallArapTrasaction = "AT"
+        frm.AccLobID = Mid(strInv, 9, 4)
+        frm.AccountID = "OPC01"
+        frm.AccountName = "OP MEDICALS"
+        frm.AccAmount = 112
+        frm.CallArapFromAmtOrDeduc = "Amount"
+        frm.InvDocId = strInv
+        frm.InvDocDate = CDate(gStrLoginDate)
+        frm.LblAccountname.Text = "OP MEDICALS"
+        frm.LblAmt.Text = "112"
+        frm.Show()
+        Ui.Pump()
+        Dim intRow As Integer = -1
+        For i As Integer = 1 To frm.flxArap.Rows - 1
+            If frm.flxArap.TextMatrix(i, 4) = "HDOF/BR/OP0001" Then intRow = i
+        Next
+        Assert.True(intRow > 0, "the receipt is listed")
+        frm.flxArap.TextMatrix(intRow, 22) = "Y"
+        frm.flxArap.TextMatrix(intRow, 21) = "50"
+        frm.CmdOK.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT DR_ID, CR_ID, AMOUNT FROM SndArap WHERE TRANSACT_ID = ?", strInv)
+        Assert.Equal(1, dr.Count)
+        Assert.Equal("HDOF/BR/OP0001", dr(0)("CR_ID"))
+        Assert.Equal(50.0, CDbl(dr(0)("AMOUNT")))
+        Assert.True(New BusServices.bsOrderProcess().IsAttached(strInv, "INV", New BusServices.WsOrdProcess.OrdProcPar))
+    End Sub
+
 End Class
