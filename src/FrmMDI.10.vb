@@ -56,109 +56,21 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' Order process is given no document type, only TranType INV and a sub-type. The key
-    ''' mnuOrderProcessINV is shared by the STN, invoice, stockist and retailer process handlers.
-    ''' The no-tax, retail and non-saleable process handlers pass their own item names instead.
-    ''' </summary>
-    Private Sub mnuSTNOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNOrderProcess.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "GS"
-        frmProcess.strMnuItem = "mnuOrderProcessINV"
-        frmProcess.Text = "Order Process(STN)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 
 
 
 
-    ''' <summary>
-    ''' Process sub-types 02 and 01 match the stockist and retailer entry and packlist handlers, so
-    ''' all three screens for one customer group receive the same code.
-    ''' </summary>
-    Private Sub mnuOrderProcessStockistInv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessStockistInv.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "02"
-        frmProcess.strMnuItem = "mnuOrderProcessINV"
-        frmProcess.Text = "Order Process(Stockist Invoice)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuOrderProcessRetailorInv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessRetailorInv.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "01"
-        frmProcess.strMnuItem = "mnuOrderProcessINV"
-        frmProcess.Text = "Order Process(Retailor Invoice)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-
-    End Sub
-
-
-    ''' <summary>
-    ''' This matches mnupl_Click with sub-type IN, under the shared process key mnuOrderProcessINV.
-    ''' </summary>
-    Private Sub mnuIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIN.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "IN"
-        frmProcess.strMnuItem = "mnuOrderProcessINV"
-        frmProcess.Text = "Order Process(Invoice)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 
 
 
 
-    ''' <summary>
-    ''' The values are identical to mnuSTNOrderProcess_Click.
-    ''' </summary>
-    Private Sub mnuSTNGSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSOrderProcess.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "GS"
-        frmProcess.strMnuItem = "mnuOrderProcessINV"
-        frmProcess.Text = "Order Process(STN)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuSTN01OrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01OrderProcess.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "G1"
-        frmProcess.strMnuItem = "mnuOrderProcessINV"
-        frmProcess.Text = "Order Process(Non-Scheduled STN)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
+
+
 
     ''' <summary>
     ''' No-tax entry uses frmOrderEntryNew, which receives document type and sub-type through
@@ -179,18 +91,6 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    Private Sub mnuNoTaxSalesOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrderProcess.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "NT"
-        frmProcess.strMnuItem = "mnuNoTaxSalesOrderProcess"
-        frmProcess.Text = "Order Process (No Tax Invoice)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' Retail invoice opens FrmQuickInvoice with the key mnuQuickSales rather than this handler's
@@ -207,18 +107,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuRetailOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailOrderProcess.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "RT"
-        frmProcess.strMnuItem = "mnuRetailOrderProcess"
-        frmProcess.Text = "Order Process (Retail Invoice)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
     ''' <summary>
     ''' The OS-VAT screen is given only a key and caption before Show.
@@ -234,18 +122,6 @@ Partial Public Class FrmMDI
         Call disableMenus(sender, Me)
     End Sub
 
-    Private Sub mnuNSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderProcess.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmProcess As New FrmOrderProcess
-        frmProcess.MdiParent = Me
-        frmProcess.TranType = "INV"
-        frmProcess.gstrSubTranType = "GN"
-        frmProcess.strMnuItem = "mnuNSOrderProcess"
-        frmProcess.Text = "Order Process (Non Saleable STN)"
-        frmProcess.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 

@@ -3152,4 +3152,181 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
     End Sub
+    ''' <summary>
+    ''' Order process is given no document type, only TranType INV and a sub-type. The key
+    ''' mnuOrderProcessINV is shared by the STN, invoice, stockist and retailer process handlers.
+    ''' The no-tax, retail and non-saleable process handlers pass their own item names instead.
+    ''' </summary>
+    Private Sub mnuSTNOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "GS"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Process sub-types 02 and 01 match the stockist and retailer entry and packlist handlers, so
+    ''' all three screens for one customer group receive the same code.
+    ''' </summary>
+    Private Sub mnuOrderProcessStockistInv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessStockistInv.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "02"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Stockist Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuOrderProcessRetailorInv_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessRetailorInv.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "01"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Retailor Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' This matches mnupl_Click with sub-type IN, under the shared process key mnuOrderProcessINV.
+    ''' </summary>
+    Private Sub mnuIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIN.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "IN"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The values are identical to mnuSTNOrderProcess_Click.
+    ''' </summary>
+    Private Sub mnuSTNGSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTNGSOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "GS"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuSTN01OrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSTN01OrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "G1"
+        frmProcess.strMnuItem = "mnuOrderProcessINV"
+        frmProcess.Text = "Order Process(Non-Scheduled STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNoTaxSalesOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "NT"
+        frmProcess.strMnuItem = "mnuNoTaxSalesOrderProcess"
+        frmProcess.Text = "Order Process (No Tax Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuRetailOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "RT"
+        frmProcess.strMnuItem = "mnuRetailOrderProcess"
+        frmProcess.Text = "Order Process (Retail Invoice)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuNSOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNSOrderProcess.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmProcess As New FrmOrderProcess
+        frmProcess.MdiParent = Me
+        frmProcess.TranType = "INV"
+        frmProcess.gstrSubTranType = "GN"
+        frmProcess.strMnuItem = "mnuNSOrderProcess"
+        frmProcess.Text = "Order Process (Non Saleable STN)"
+        frmProcess.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCMOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderProcess.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmOrderProcess
+        frm.MdiParent = Me
+        frm.TranType = "INV"
+        ' Order process uses sub type IC and sets no document type, unlike the other two cash memo
+        ' screens.
+        frm.gstrSubTranType = "IC"
+        frm.strMnuItem = "mnuCMOrderProcess"
+        frm.Text = "Order Process(Invoice-CashMemo)"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Stock transfer and invoice processing share FrmOrderProcess. TranType ("STN" or "INV") and
+    ''' gstrSubTranType ("ST" or "IN") are set before Show, so the form has them when it loads.
+    ''' </summary>
+    Private Sub mnuOrderProcessSTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessSTN.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmOrderProcess
+
+        Obj = New FrmOrderProcess
+        Obj.MdiParent = Me
+        Obj.TranType = "STN"
+        Obj.gstrSubTranType = "ST"
+        Obj.strMnuItem = "mnuOrderProcessSTN"
+        Obj.Text = "Order Process(Stock Transfer)"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Same form as the stock transfer handler, given the invoice pair "INV" and "IN".
+    ''' </summary>
+    Private Sub mnuOrderProcessINV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessINV.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmOrderProcess
+
+        Obj = New FrmOrderProcess
+        Obj.MdiParent = Me
+        Obj.TranType = "INV"
+        Obj.gstrSubTranType = "IN"
+        Obj.strMnuItem = "mnuOrderProcessINV"
+        Obj.Text = "Order Process(Invoice)"
+
+        Obj.Show()
+
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
 End Class

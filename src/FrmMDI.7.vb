@@ -15,46 +15,7 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' Stock transfer and invoice processing share FrmOrderProcess. TranType ("STN" or "INV") and
-    ''' gstrSubTranType ("ST" or "IN") are set before Show, so the form has them when it loads.
-    ''' </summary>
-    Private Sub mnuOrderProcessSTN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessSTN.Click
-        Cursor = Cursors.AppStarting
-        Dim Obj As FrmOrderProcess
 
-        Obj = New FrmOrderProcess
-        Obj.MdiParent = Me
-        Obj.TranType = "STN"
-        Obj.gstrSubTranType = "ST"
-        Obj.strMnuItem = "mnuOrderProcessSTN"
-        Obj.Text = "Order Process(Stock Transfer)"
-
-        Obj.Show()
-
-        Cursor = Cursors.Default
-        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
-    End Sub
-
-    ''' <summary>
-    ''' Same form as the stock transfer handler, given the invoice pair "INV" and "IN".
-    ''' </summary>
-    Private Sub mnuOrderProcessINV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOrderProcessINV.Click
-        Cursor = Cursors.AppStarting
-        Dim Obj As FrmOrderProcess
-
-        Obj = New FrmOrderProcess
-        Obj.MdiParent = Me
-        Obj.TranType = "INV"
-        Obj.gstrSubTranType = "IN"
-        Obj.strMnuItem = "mnuOrderProcessINV"
-        Obj.Text = "Order Process(Invoice)"
-
-        Obj.Show()
-
-        Cursor = Cursors.Default
-        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
-    End Sub
 
 
 

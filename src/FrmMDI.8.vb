@@ -114,20 +114,6 @@ Partial Public Class FrmMDI
 #Region "Cash Memo"
 
 
-    Private Sub mnuCMOrderProcess_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCMOrderProcess.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmOrderProcess
-        frm.MdiParent = Me
-        frm.TranType = "INV"
-        ' Order process uses sub type IC and sets no document type, unlike the other two cash memo
-        ' screens.
-        frm.gstrSubTranType = "IC"
-        frm.strMnuItem = "mnuCMOrderProcess"
-        frm.Text = "Order Process(Invoice-CashMemo)"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 #End Region
 
 #Region "Credit Note"
