@@ -72,8 +72,10 @@ Public Module Db
     ''' <summary>Fills a new table of the given name into the DataSet and returns the DataSet.</summary>
     Public Function Fill(ByVal ds As DataSet, ByVal strTable As String, ByVal strSql As String, ByVal ParamArray objParams() As Object) As DataSet
         Using cn As SqliteConnection = Open()
-            Using da As New SqliteDataAdapter(NewCommand(cn, strSql, objParams))
-                da.Fill(ds, strTable)
+            Using cmd As SqliteCommand = NewCommand(cn, strSql, objParams)
+                Using da As New SqliteDataAdapter(cmd)
+                    da.Fill(ds, strTable)
+                End Using
             End Using
         End Using
         If ds.Tables(strTable) Is Nothing Then ds.Tables.Add(strTable)
@@ -86,23 +88,27 @@ Public Module Db
 
     Public Function Execute(ByVal strSql As String, ByVal ParamArray objParams() As Object) As Integer
         Using cn As SqliteConnection = Open()
-            Return NewCommand(cn, strSql, objParams).ExecuteNonQuery()
+            Return Execute(cn, strSql, objParams)
         End Using
     End Function
 
     ''' <summary>Runs inside the caller's connection and transaction, for a document saved in several statements.</summary>
     Public Function Execute(ByVal cn As SqliteConnection, ByVal strSql As String, ByVal ParamArray objParams() As Object) As Integer
-        Return NewCommand(cn, strSql, objParams).ExecuteNonQuery()
+        Using cmd As SqliteCommand = NewCommand(cn, strSql, objParams)
+            Return cmd.ExecuteNonQuery()
+        End Using
     End Function
 
     Public Function Scalar(ByVal strSql As String, ByVal ParamArray objParams() As Object) As Object
         Using cn As SqliteConnection = Open()
-            Return NewCommand(cn, strSql, objParams).ExecuteScalar()
+            Return Scalar(cn, strSql, objParams)
         End Using
     End Function
 
     Public Function Scalar(ByVal cn As SqliteConnection, ByVal strSql As String, ByVal ParamArray objParams() As Object) As Object
-        Return NewCommand(cn, strSql, objParams).ExecuteScalar()
+        Using cmd As SqliteCommand = NewCommand(cn, strSql, objParams)
+            Return cmd.ExecuteScalar()
+        End Using
     End Function
 
 End Module
