@@ -41,7 +41,7 @@ Partial Public Class bsSupplier
             Dim strAccId As String
             Using cn = Db.Open()
                 Using tx = cn.BeginTransaction()
-                    Dim intNo As Integer = CInt(Db.Scalar(cn, "SELECT COUNT(*) FROM SndAccounts WHERE ACC_TYPE = 'C'"))
+                    Dim intNo As Integer = CInt(Db.Scalar(cn, "SELECT COUNT(*) FROM SndAccounts WHERE ACC_TYPE = 'C' AND ACC_ID LIKE 'SUP%'"))
                     Do
                         intNo += 1
                         strAccId = "SUP" & Format(intNo, "0000")
