@@ -89,6 +89,7 @@ Public Class BatchTests
     <Fact>
     Public Sub BatchMasterRefusesABlankBatchAndAnNspAboveMrp()
         Ui.Login()
+        Dim intBefore As Integer = Rows("SELECT * FROM SndBatch").Count
         Dim frm As frmBatchMaster = OpenBatchMaster()
         AddBatch(frm, "", "50", "40", "35")
         Assert.Contains("Enter Batch ID.", Ui.Messages)
@@ -97,7 +98,8 @@ Public Class BatchTests
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Assert.Contains("NSP cannot be more than MRP value", Ui.Messages)
-        Assert.Equal(0, Rows("SELECT * FROM SndBatch").Count)
+        Assert.Equal(intBefore, Rows("SELECT * FROM SndBatch").Count)
+        Assert.Empty(Rows("SELECT * FROM SndBatch WHERE BATCH_ID IN ('', 'B103')"))
         frm.Close()
     End Sub
 

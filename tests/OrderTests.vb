@@ -42,7 +42,7 @@ Public Class OrderTests
     Private Shared Sub Seed()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, CUST_TYPE_ID, TAX_BASE) VALUES " & _
             "('DT001', 'C01', 'SAT1', 'L01', 'C001', 'SHAH MEDICALS', 'D', 'PUNE', 'MH', 1, 'L'), ('DT002', 'C01', 'SAT1', 'L01', 'C002', 'CITY CHEMISTS', 'D', 'PUNE', 'MH', 2, 'L')")
-        For Each strProd As String In New String() {"P0001", "P0002"}
+        For Each strProd As String In New String() {"P00001", "P00002"}
             BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'SAT1', ?, 'B1', '2028-12-01', 500)", strProd)
             BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF, RATE1, RATE2) VALUES ('C01', 'L01', 'SAT1', ?, 'B1', 'MH', 20, 15, 12, 16, 14)", strProd)
         Next
@@ -97,7 +97,7 @@ Public Class OrderTests
         Assert.Equal(2240.0, CDbl(rowsHead(0)("SO_VALUE")))      ' 100 x 16 + 40 x 16 (rate 1)
         Dim rowsLine As DataRowCollection = Rows("SELECT PROD_ID, QTY, RATE FROM SndSOD WHERE COMP_DOC_ID = ? ORDER BY SEQ_NO", rowsHead(0)("COMP_DOC_ID"))
         Assert.Equal(2, rowsLine.Count)
-        Assert.Equal("P0001", rowsLine(0)("PROD_ID"))
+        Assert.Equal("P00001", rowsLine(0)("PROD_ID"))
         Assert.Equal(100.0, CDbl(rowsLine(0)("QTY")))
 
         ' Find it again by customer and open it.
@@ -146,7 +146,7 @@ Public Class OrderTests
         LoginAtBranch()
         Seed()
         BusServices.Db.Execute("INSERT INTO SndHoScheme (COM_ID, LOB_ID, SCHEME_NO, SCHEME_TYPE, SCHEME_DESC, PROD_ID, ACC_ID, FROM_DT, UPTO_DT, BASE_VALUE, FREE_VALUE) VALUES " & _
-            "('C01', 'L01', 'SC1', 'S000001', '10+1', 'P0001', 'DT001', '2020-01-01', '2099-12-31', 10, 1), ('C01', 'L01', 'SC2', 'S000001', '5+1', 'P0002', 'DT002', '2020-01-01', '2099-12-31', 5, 1)")
+            "('C01', 'L01', 'SC1', 'S000001', '10+1', 'P00001', 'DT001', '2020-01-01', '2099-12-31', 10, 1), ('C01', 'L01', 'SC2', 'S000001', '5+1', 'P00002', 'DT002', '2020-01-01', '2099-12-31', 5, 1)")
         Dim frm As New FrmSchemeStatus
         frm.Customer_ID = "DT001"
         frm.Customer_Type = "1"

@@ -20,13 +20,13 @@ Public Class PackListTests
     ''' <summary>A customer, two batches with stock (100 and 50), and a sales order of both products for the customer.</summary>
     Private Shared Sub SeedOrder()
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, TRADE_DISC) VALUES ('C0101', 'C01', 'HDOF', 'L01', 'CUS101', 'WELLNESS CHEMISTS', 'D', 'PUNE', 'L', 'MH', 0)")
-        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P0001', 'B101', '2028-12-01 00:00:00', 100)")
-        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P0002', 'B202', '2028-12-01 00:00:00', 50)")
-        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P0001', 'B101', 'MH', 25, 20, 18)")
-        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P0002', 'B202', 'MH', 60, 50, 45)")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P00001', 'B101', '2028-12-01 00:00:00', 100)")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P00002', 'B202', '2028-12-01 00:00:00', 50)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P00001', 'B101', 'MH', 25, 20, 18)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF) VALUES ('C01', 'L01', 'HDOF', 'P00002', 'B202', 'MH', 60, 50, 45)")
         Exec("INSERT INTO SndSalesOrder (COMP_DOC_ID, COM_ID, LOB_ID, LOC_ID, TRAN_TYPE, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, DOC_DATE, ACC_ID, SO_STATUS) VALUES ('HDOF/SO/000101', 'C01', 'L01', 'HDOF', 'INV', 'SOIN', 'SI', '101', ?, 'C0101', 'P')", gStrLoginDate)
-        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000101', 1, 'P0001', 'L01', 10, 0, 20)")
-        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000101', 2, 'P0002', 'L01', 4, 0, 50)")
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000101', 1, 'P00001', 'L01', 10, 0, 20)")
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000101', 2, 'P00002', 'L01', 4, 0, 50)")
     End Sub
 
     ''' <summary>The billing dialog in pack-list mode: it draws the elements of the pack list and OK posts the invoice.</summary>
@@ -35,8 +35,8 @@ Public Class PackListTests
         Ui.Login()
         SeedOrder()
         Exec("INSERT INTO SndPackList (PKL_ID, COM_ID, LOB_ID, LOC_ID, PKL_NO, PKL_DATE, ACC_ID, SO_ID, TRAN_TYPE, STATUS) VALUES ('HDOFPKL-L01-000001', 'C01', 'L01', 'HDOF', 1, ?, 'C0101', 'HDOF/SO/000101', 'INV', 'P')", gStrLoginDate)
-        Exec("INSERT INTO SndPackListDetail (PKL_ID, LINE_NO, SO_ID, PROD_ID, BATCH_ID, QTY, RATE, TAX_PER) VALUES ('HDOFPKL-L01-000001', 1, 'HDOF/SO/000101', 'P0001', 'B101', 10, 20, 12)")
-        Exec("INSERT INTO SndPackListDetail (PKL_ID, LINE_NO, SO_ID, PROD_ID, BATCH_ID, QTY, RATE, TAX_PER) VALUES ('HDOFPKL-L01-000001', 2, 'HDOF/SO/000101', 'P0002', 'B202', 4, 50, 5)")
+        Exec("INSERT INTO SndPackListDetail (PKL_ID, LINE_NO, SO_ID, PROD_ID, BATCH_ID, QTY, RATE, TAX_PER) VALUES ('HDOFPKL-L01-000001', 1, 'HDOF/SO/000101', 'P00001', 'B101', 10, 20, 12)")
+        Exec("INSERT INTO SndPackListDetail (PKL_ID, LINE_NO, SO_ID, PROD_ID, BATCH_ID, QTY, RATE, TAX_PER) VALUES ('HDOFPKL-L01-000001', 2, 'HDOF/SO/000101', 'P00002', 'B202', 4, 50, 5)")
         IO.File.WriteAllText(gstrFilePath_IbisParameter & "Invoice.xml", "<Invoice><Invoice StrPklCustID=""C0101"" StrPklID=""HDOFPKL-L01-000001"" StrPklCustBillBase=""L"" strPklCustName=""WELLNESS CHEMISTS"" StrPklLOBID=""L01"" CONST_DOCTYPE_SALESINVOICE=""SOIN"" TRANSTYPE=""INV"" SUBTRANSTYPE=""IN"" TotalAmt=""400"" gstrLocState=""24"" /></Invoice>")
         pstrDocID = "HDOFPKL-L01-000001" : pstrBillBase = "L" : pstrACC_ID = "C0101" : pstrDocNo = "1" : pstrDocType = "PLIN" : pstrDocDesc = "WELLNESS CHEMISTS"
         gstrBillingElementsFor = "PackList"
@@ -68,7 +68,7 @@ Public Class PackListTests
         Ui.Pump()
         With frm.FlxDetails
             .Rows = 2
-            .TextMatrix(1, 1) = "L01" : .TextMatrix(1, 2) = "PHARMA" : .TextMatrix(1, 3) = "P0001" : .TextMatrix(1, 4) = "P0002"
+            .TextMatrix(1, 1) = "L01" : .TextMatrix(1, 2) = "PHARMA" : .TextMatrix(1, 3) = "P00001" : .TextMatrix(1, 4) = "P00002"
             .TextMatrix(1, 5) = "AMOX250" : .TextMatrix(1, 6) = "AMOXYCILLIN 250MG CAP" : .TextMatrix(1, 7) = "B202" : .TextMatrix(1, 10) = "01/12/2028"
             .TextMatrix(1, 11) = "50" : .TextMatrix(1, 12) = "5" : .TextMatrix(1, 13) = "8"
             .Row = 1
@@ -179,7 +179,7 @@ Public Class PackListTests
         SeedOrder()
         Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('NS01', 'NASIK DEPOT', 'C01', 'MH')")
         Exec("INSERT INTO SndSalesOrder (COMP_DOC_ID, COM_ID, LOB_ID, LOC_ID, TRAN_TYPE, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, DOC_DATE, ACC_ID, SO_STATUS) VALUES ('HDOF/ST/000201', 'C01', 'L01', 'HDOF', 'STN', 'SOST', 'ST', '201', ?, 'NS01', 'P')", gStrLoginDate)
-        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/ST/000201', 1, 'P0002', 'L01', 20, 0, 0)")
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/ST/000201', 1, 'P00002', 'L01', 20, 0, 0)")
         Dim frm As FrmPackList = OpenPackList("STN", "ST", "SOST", "mnuTrfPackList", "Packlist (Stock Transfer)")
         Allocate(frm, "NASIK DEPOT", "201")
         Assert.Equal("PLST", Rows("SELECT PKL_DOC_TYPE FROM SndPackList WHERE ACC_ID = 'NS01'")(0)(0))

@@ -13,12 +13,12 @@ Public Class SamTests
     End Function
 
     Private Shared Function BatchQty(ByVal strBatch As String) As Double
-        Return CDbl(BusServices.Db.Scalar("SELECT QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'P0001' AND BATCH_ID = ?", strBatch))
+        Return CDbl(BusServices.Db.Scalar("SELECT QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'P00001' AND BATCH_ID = ?", strBatch))
     End Function
 
     ''' <summary>A batch of PARACETAMOL 500MG TAB at the head office with its stock.</summary>
     Private Shared Sub AddBatch(ByVal strBatch As String, ByVal dblQty As Double, Optional ByVal dtmExp As Date = #12/31/2099#)
-        BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P0001', ?, ?, ?, ?)", _
+        BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'P00001', ?, ?, ?, ?)", _
             strBatch, dtmExp.AddYears(-2), dtmExp, dblQty)
     End Sub
 
