@@ -220,7 +220,7 @@ Namespace WsPackListNew
             Next
             dt.Columns("IS_EXCLUSIVE").DefaultValue = "N" : dt.Columns("GracePeriod").DefaultValue = "N"
             If lstProd.Count = 0 OrElse CInt(Db.Scalar("SELECT COUNT(*) FROM sqlite_master WHERE type IN ('table', 'view') AND name = 'SndHoScheme'")) = 0 Then Return dt
-            Dim dsS As DataSet = Db.GetDataSet("S", "SELECT * FROM SndHoScheme WHERE PROD_ID IN (" & String.Join(", ", Enumerable.Repeat("?", lstProd.Count)) & ")", lstProd.Cast(Of Object).ToArray())
+            Dim dsS As DataSet = Db.GetDataSet("S", "SELECT * FROM SndHoSchemeFlat WHERE PROD_ID IN (" & String.Join(", ", Enumerable.Repeat("?", lstProd.Count)) & ")", lstProd.Cast(Of Object).ToArray())
             For Each drS As DataRow In dsS.Tables(0).Rows
                 If dsS.Tables(0).Columns.Contains("ISACTIVE") AndAlso drS("ISACTIVE").ToString = "N" Then Continue For
                 Dim dr As DataRow = dt.NewRow()
