@@ -581,7 +581,7 @@ Public Class FrmOrderApproval
                 strWhere = "SndOrderApproval.PENDING_STATUS = 'Y' "
                 strWhere = strWhere & " And SndOrderApproval.PROCESS_STATUS = 'N' "
                 strWhere = strWhere & " And SndOrderApproval.SENT_STATUS='N'"
-                strWhere = strWhere & " And Substring(snd_doc_id,1,4) =  '" & SqlText(gStrCompCode) & "' "
+                strWhere = strWhere & " And Substring(snd_doc_id,1," & Len(gStrCompCode) & ") =  '" & SqlText(gStrCompCode) & "' "
                 strWhere = strWhere & " And SndAccounts.Com_Id  =  '" & SqlText(gStrCompCode) & "'"
 
                 If gStrLOBCode <> "%" Then
