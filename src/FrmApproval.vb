@@ -72,8 +72,8 @@ Public Class FrmApproval
                 cmbLOB.DisplayMember = "LOB_NAME"
             End If
 
-            If dsLoc.Tables("Mytable").Rows.Count > 0 Then
-                cmbLocation.DataSource = dsLoc.Tables("Mytable")
+            If dsLoc.Tables("LOCATION").Rows.Count > 0 Then
+                cmbLocation.DataSource = dsLoc.Tables("LOCATION")
                 cmbLocation.ValueMember = "LOC_ID"
                 cmbLocation.DisplayMember = "LOC_NAME"
             End If

@@ -195,4 +195,132 @@ Public Class ApprovalTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ApprovalMatrixSavesTheLevelsAndNeedsALocation()
+        Ui.Login()
+        Dim frm As New FrmApprovalMatrix
+        frm.strMnuItem = "mnuApprovalMatrix"
+        frm.Show()
+        Ui.Pump()
+        frm.cmbLOB.SelectedValue = "L01"
+        frm.cmbDocType.SelectedValue = "O"
+        frm.cmbDocSubType.SelectedValue = "2"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select Location", Ui.Messages)
+        frm.cmbLocation.SelectedValue = "PNDP"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        frm.cmbUser.SelectedValue = "DEP"
+        frm.cmdAddLevel.PerformClick()
+        frm.cmbUser.SelectedValue = "ADM"
+        frm.cmdAddLevel.PerformClick()
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Dim rws As DataRowCollection = Rows("SELECT LEVEL_ID, USER_ID FROM SndApprovalMatrix WHERE LOC_ID = 'PNDP' AND DOC_TYPE = 'O' AND DOC_SUB_TYPE = '2' ORDER BY LEVEL_ID")
+        Assert.Equal(2, rws.Count)
+        Assert.Equal("DEP", rws(0)("USER_ID"))
+        Assert.Equal("ADM", rws(1)("USER_ID"))
+        Assert.Equal(2, frm.dgMatrix.Rows.Count)
+        frm.Close()
+    End Sub
+
+    Private Shared Function OpenDocApproval(ByVal strDocType As String, ByVal strSubType As String) As FrmApproval
+        Dim frm As New FrmApproval
+        frm.strMnuItem = "mnuDocApproval"
+        frm.Show()
+        Ui.Pump()
+        frm.cmbLOB.SelectedValue = "L01"
+        frm.cmbDocType.SelectedValue = strDocType
+        frm.cmbDocSubType.SelectedValue = strSubType
+        Raise(frm.cmbDocSubType, "OnValidated", EventArgs.Empty)
+        frm.cmbLocation.SelectedValue = "HDOF"
+        Raise(frm.cmbLocation, "OnValidated", EventArgs.Empty)
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Shared Function GridRow(ByVal frm As FrmApproval, ByVal strDocId As String) As DataGridViewRow
+        For Each r As DataGridViewRow In frm.dgDetails.Rows
+            If CStr(r.Cells("DOC_ID").Value & "") = strDocId Then Return r
+        Next
+        Throw New ArgumentException(strDocId & " is not in the grid; messages: " & String.Join(" | ", Ui.Messages))
+    End Function
+
+    <Fact>
+    Public Sub DocumentApprovalGoesThroughTheLevels()
+        Ui.Login()
+        SeedOrders()
+        BusServices.Db.Execute("INSERT INTO SndApprovalMatrix VALUES ('C01', 'L01', 'HDOF', 'O', '2', 1, 'ADM'), ('C01', 'L01', 'HDOF', 'O', '2', 2, 'BOSS')")
+        Dim frm As FrmApproval = OpenDocApproval("O", "2")
+        Dim r As DataGridViewRow = GridRow(frm, "C01L01HDOF26SOIN000901")
+        Assert.Equal("ADMIN", r.Cells("APPROVED_BY").Value)
+        r.Cells("YN").Value = "Y"
+        frm.cmdApproveOK.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Enter Details", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndApprovalLog").Count)
+        r = GridRow(frm, "C01L01HDOF26SOIN000901")
+        r.Cells("YN").Value = "Y"
+        r.Cells("APPROVAL_NO").Value = "HO/17"
+        r.Cells("REMARKS").Value = "Regular buyer"
+        frm.cmdApproveOK.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRow = Rows("SELECT LEVEL_ID, STATUS, APPROVAL_NO, APPROVED_BY FROM SndApprovalLog WHERE DOC_ID = 'C01L01HDOF26SOIN000901'")(0)
+        Assert.Equal(1L, CLng(dr("LEVEL_ID")))
+        Assert.Equal("HO/17", dr("APPROVAL_NO"))
+        ' Level 2 is still to approve: the order stays pending, and level 1 no longer lists it.
+        Assert.Equal("P", Rows("SELECT STATUS FROM SndStopSupplyApproval WHERE COMP_DOC_ID = 'C01L01HDOF26SOIN000901'")(0)("STATUS"))
+        Assert.Equal(0, frm.dgDetails.Rows.Cast(Of DataGridViewRow).Count(Function(x) CStr(x.Cells("DOC_ID").Value & "") = "C01L01HDOF26SOIN000901"))
+        frm.Close()
+
+        ' The last level's approval approves the order itself.
+        BusServices.Db.Execute("UPDATE SndApprovalMatrix SET USER_ID = 'ADM' WHERE LEVEL_ID = 2")
+        BusServices.Db.Execute("UPDATE SndApprovalMatrix SET USER_ID = 'DEP' WHERE LEVEL_ID = 1")
+        frm = OpenDocApproval("O", "2")
+        r = GridRow(frm, "C01L01HDOF26SOIN000901")
+        Assert.Equal("ADMIN", r.Cells("LEVEL1").Value)
+        r.Cells("YN").Value = "Y"
+        r.Cells("APPROVAL_NO").Value = "HO/18"
+        r.Cells("REMARKS").Value = "Cleared"
+        frm.cmdApproveOK.PerformClick()
+        Ui.Pump()
+        dr = Rows("SELECT STATUS, APPROVAL_NO, REMARKS FROM SndStopSupplyApproval WHERE COMP_DOC_ID = 'C01L01HDOF26SOIN000901'")(0)
+        Assert.Equal("A", dr("STATUS"))
+        Assert.Equal("HO/18", dr("APPROVAL_NO"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DocumentApprovalRejectsAnRgaRequest()
+        Ui.Login()
+        SeedRgaRequest()
+        BusServices.Db.Execute("INSERT INTO SndApprovalMatrix VALUES ('C01', 'L01', 'HDOF', 'R', 'R000005', 1, 'ADM')")
+        Dim frm As FrmApproval = OpenDocApproval("R", "R000005")
+        Dim r As DataGridViewRow = GridRow(frm, "HDOFRQN-L01-000077")
+        r.Cells("YN").Value = "Y"
+        r.Cells("APPROVAL_NO").Value = "HO/R1"
+        r.Cells("REMARKS").Value = "Not damaged in transit"
+        frm.cmdReject.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRow = Rows("SELECT APPROVAL_STATUS, APPROVAL_NO, APPROVAL_REMARKS FROM SndRGA WHERE DOC_ID = 'HDOFRQN-L01-000077'")(0)
+        Assert.Equal("R", dr("APPROVAL_STATUS"))
+        Assert.Equal("HO/R1", dr("APPROVAL_NO"))
+        Assert.Equal("Not damaged in transit", dr("APPROVAL_REMARKS"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PendingApprovalsListsTheRgaRequests()
+        Ui.Login()
+        SeedRgaRequest()
+        Dim frm As New FrmPendingApprovals
+        frm.Show()
+        Ui.Pump()
+        Assert.Contains("RGAs are Pending for Approval", frm.RichTextBox1.Text)
+        Assert.Contains("HEAD OFFICE -: (Non Saleable) - RQN/000077", frm.RichTextBox1.Text)
+        frm.Close()
+    End Sub
+
 End Class
