@@ -1,0 +1,49 @@
+-- Credit and debit notes: miscellaneous notes with and without tax, their requests, job-work
+-- service invoices, price difference notes (institutions too) and claim settlements.
+-- A note is a SndDocument row (DOC_TYPE CRNT credit note, DBNT debit note, CNRQ/DNRQ a request;
+-- DOC_SUB_TYPE the menu's sub type: CN, DN, GS, CA, DA, GA, JI, CS …) with one SndCNDN row (the
+-- customer, reasons, amounts and GST split, the request's approval status), its account lines in
+-- SndTransact (notes only, not requests), its elements in SndDocElement (tax and price difference
+-- notes) and its product lines in SndCNDNDetail (price difference, claim settlement, job work).
+-- A request's SndDocument row has no ACC_ID, so it never stands in a customer's ledger.
+CREATE TABLE IF NOT EXISTS SndCNDN (DOC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT,
+  REASON_ID TEXT, MISC_REASON_ID TEXT, GL_ACC_ID TEXT, MAIN_ID TEXT, REF_NO TEXT, REF_DATE DATETIME,
+  TAX_BASE TEXT, BASE_AMOUNT REAL DEFAULT 0, CGST REAL DEFAULT 0, SGST REAL DEFAULT 0, IGST REAL DEFAULT 0,
+  CGST_AMT REAL DEFAULT 0, SGST_AMT REAL DEFAULT 0, IGST_AMT REAL DEFAULT 0, RNDOFF REAL DEFAULT 0, HSN_CODE TEXT,
+  DOC_VALUE REAL DEFAULT 0, STATUS TEXT, APPROVAL_STATUS TEXT, APPROVED_BY TEXT, APPROVED_DATE DATETIME,
+  REQUEST_ID TEXT, DISC_REASON_ID TEXT, CURRENCY TEXT, EXCHANGE_RATE REAL DEFAULT 1,
+  CREATED_BY TEXT, CREATED_DATE DATETIME);
+-- The product lines of a note: the invoice (INV_ID) and product/batch it is raised on, the doctor
+-- or institution (DOCTOR_ID) and special price reference (SP_DOC_ID) of institution notes.
+CREATE TABLE IF NOT EXISTS SndCNDNDetail (DOC_ID TEXT, SEQ_ID INTEGER, INV_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT,
+  QTY REAL DEFAULT 0, FREE_QTY REAL DEFAULT 0, INV_RATE REAL DEFAULT 0, NEW_RATE REAL DEFAULT 0, RATE_DIFF REAL DEFAULT 0,
+  VALUE REAL DEFAULT 0, TAX_PER REAL DEFAULT 0, TAX_AMT REAL DEFAULT 0, CGST_AMT REAL DEFAULT 0, SGST_AMT REAL DEFAULT 0,
+  IGST_AMT REAL DEFAULT 0, NET_VALUE REAL DEFAULT 0, DOCTOR_ID TEXT, SP_DOC_ID TEXT, REMARKS TEXT);
+
+-- Reasons of notes: SOURCE_ID C credit note / D debit note, IS_MISC Y the miscellaneous ones
+-- (FrmCNDN lists them), FRM_TYPE JI those of job-work service invoices, CS claim settlement;
+-- IS_SYSTEM Y a reason raised only by the program itself (the form refuses it).
+ALTER TABLE SndHoReason ADD COLUMN IS_SYSTEM TEXT DEFAULT 'N';
+INSERT OR IGNORE INTO SndHoReason (REASON_ID, REASON_NAME, SOURCE_ID, IS_MISC, FRM_TYPE, IS_SYSTEM) VALUES
+  ('C000101', 'RATE DIFFERENCE', 'C', 'Y', NULL, 'N'),
+  ('C000102', 'TURNOVER DISCOUNT', 'C', 'Y', NULL, 'N'),
+  ('D000101', 'INTEREST ON LATE PAYMENT', 'D', 'Y', NULL, 'N'),
+  ('D000102', 'FREIGHT RECOVERY', 'D', 'Y', NULL, 'N'),
+  ('DU00999', 'JOB WORK CHARGES', 'D', 'N', 'JI', 'N'),
+  ('DU01000', 'LABOUR CHARGES', 'D', 'N', 'JI', 'N'),
+  ('D000201', 'EXPIRY CLAIM', 'D', 'N', 'CS', 'N'),
+  ('D000202', 'BREAKAGE CLAIM', 'D', 'N', 'CS', 'N');
+
+-- The ledger accounts a note posts to: customer ledger for miscellaneous notes, and the GST
+-- output accounts.
+INSERT OR IGNORE INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES
+  ('GG00000013', 'C01', 'GG00000013', 'MISCELLANEOUS INCOME / EXPENSE', 'G'),
+  ('GG00000021', 'C01', 'GG00000021', 'CGST OUTPUT', 'G'),
+  ('GG00000022', 'C01', 'GG00000022', 'SGST OUTPUT', 'G'),
+  ('GG00000023', 'C01', 'GG00000023', 'IGST OUTPUT', 'G');
+
+INSERT INTO SndIbisParameter SELECT 'C01', 'L01', 'HDOF', k, v FROM (
+  SELECT 'gstrRemarksMandatoryForCNDN' AS k, 'FALSE' AS v UNION ALL SELECT 'gstrPrintingCompCode', 'C01'
+  UNION ALL SELECT 'gstrEnableDocDateForUsers', '' UNION ALL SELECT 'gstrAllowDecimalInQty', 'FALSE'
+  UNION ALL SELECT 'gblnCustomerCitywise', 'FALSE')
+  WHERE NOT EXISTS (SELECT 1 FROM SndIbisParameter p WHERE p.PARAM_ID = k AND p.LOC_ID = 'HDOF');

@@ -1,0 +1,112 @@
+Imports CALDEMEX
+
+''' <summary>Credit and debit notes: miscellaneous notes with and without tax, their requests, job-work service invoices, price difference notes and claim settlement.</summary>
+<Collection("UI")>
+Public Class CndnTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    ''' <summary>A branch with the head office's period, rights and parameters (notes are not entered at head office), logged in there, with two customers.</summary>
+    Private Sub LoginAtBranch()
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('CND1', 'CNDN BRANCH', 'C01', 'MH')")
+        Exec("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'CND1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
+        Exec("INSERT INTO SndHoUser VALUES ('CNU', 'NOTES CLERK', 'admin123', 'CND1', 'C01', 'ADMIN', 'Y')")
+        Exec("INSERT INTO SndHoUserRights SELECT COM_ID, 'CND1', LOB_ID, 'CNU', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
+        Exec("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'CND1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "CNDN BRANCH")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "NOTES CLERK")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "admin123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('CN001', 'C01', 'CND1', 'L01', 'CNC01', 'APOLLO MEDICALS', 'D', 'PUNE', 'L')")
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('CN002', 'C01', 'CND1', 'L01', 'CNC02', 'GOA PHARMA HOUSE', 'D', 'PANAJI', 'O')")
+    End Sub
+
+    Private Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.GetDataSet("T", strSql, objValues)
+    End Sub
+
+    Private Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Opens FrmCNDN as FrmMDI's handler of the menu item does.</summary>
+    Private Function OpenCNDN(ByVal strMnu As String, ByVal strCaption As String, ByVal strReason As String, ByVal blnCN As Boolean, ByVal strSub As String, Optional ByVal blnRequest As Boolean = False, Optional ByVal blnJobWork As Boolean = False) As FrmCNDN
+        Dim frm As New FrmCNDN
+        frm.gstrCDReasonType = strReason
+        frm.gblnCN = blnCN
+        If blnJobWork Then frm.gblnJobWorkInvoice = True
+        frm.gstrSubTranType = strSub
+        frm.strMnuItem = strMnu
+        frm.Text = strCaption
+        If blnRequest Then frm.gblnCNDNRequest = True
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Add, the customer and reason, the base amount (and GST %), a remark; Save answered Yes.</summary>
+    Private Sub FillAndSave(ByVal frm As FrmCNDN, ByVal strCustomer As String, ByVal strReason As String, ByVal strBase As String, ByVal strRemark As String, Optional ByVal strGst As String = "")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        If strCustomer <> "" Then Ui.Pick(frm.cmbCustomer, strCustomer)
+        If strReason <> "" Then Ui.Pick(frm.cmbMiscReason, strReason)
+        frm.txtBaseAmount.Text = strBase
+        If strGst <> "" Then frm.txtGSTPer.Text = strGst
+        frm.txtRemark.Text = strRemark
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub MiscellaneousCreditNoteWithoutTaxIsSavedPostedAndFound()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuCNMiscellaneous", "Credit Note(Miscelleanous With No Tax)", "C000001", True, "CN")
+        FillAndSave(frm, "APOLLO MEDICALS", "RATE DIFFERENCE", "500", "Rate difference April")
+        FillAndSave(frm, "GOA PHARMA HOUSE", "TURNOVER DISCOUNT", "1250.50", "Turnover discount Q1")
+        Dim r As DataRowCollection = Rows("SELECT d.DOC_ID, d.DOC_SUB_TYPE, d.DOC_AMT, d.ACC_ID, c.MISC_REASON_ID, c.GL_ACC_ID, c.DOC_VALUE, d.REMARKS FROM SndDocument d JOIN SndCNDN c ON c.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'CRNT' AND d.LOC_ID = 'CND1' ORDER BY d.DOC_NO")
+        Assert.True(2 = r.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal("CN", r(0)("DOC_SUB_TYPE"))
+        Assert.Equal("CN001", r(0)("ACC_ID"))
+        Assert.Equal(500.0, CDbl(r(0)("DOC_AMT")))
+        Assert.Equal("C000101", r(0)("MISC_REASON_ID"))
+        Assert.Equal("GG00000013", r(0)("GL_ACC_ID"))
+        Assert.Equal(1250.5, CDbl(r(1)("DOC_VALUE")))
+        ' The customer is credited, the ledger account debited.
+        Dim t As DataRowCollection = Rows("SELECT ACC_ID, DR_AMT, CR_AMT FROM SndTransact WHERE TRANSACT_ID = ? ORDER BY SEQ_ID", r(0)("DOC_ID"))
+        Assert.Equal("CN001", t(0)("ACC_ID")) : Assert.Equal(500.0, CDbl(t(0)("CR_AMT")))
+        Assert.Equal("GG00000013", t(1)("ACC_ID")) : Assert.Equal(500.0, CDbl(t(1)("DR_AMT")))
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Saved Successfully"))
+        ' Find lists them; a click shows the first again.
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Dim ds As DataSet = CType(frm.dgView.DataSource, DataSet)
+        Assert.Equal(2, ds.Tables("OpenCD").Rows.Count)
+        Assert.Equal(2, frm.flxFind.Rows - 1)
+        ' The DOS print reads the rows the save wrote.
+        Assert.Equal("APOLLO MEDICALS", Rows("SELECT PARTY_NAME FROM SndRptCNDNMiscellaneous WHERE DOC_ID = ?", r(0)("DOC_ID"))(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NoteWithoutCustomerShowsTheFormsMessageAndSavesNothing()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuCNMiscellaneous", "Credit Note(Miscelleanous With No Tax)", "C000001", True, "CN")
+        FillAndSave(frm, "", "RATE DIFFERENCE", "500", "No customer")
+        Assert.Contains("Select Customer", Ui.Messages)
+        Assert.Equal(0L, CLng(Rows("SELECT COUNT(*) FROM SndDocument WHERE LOC_ID = 'CND1'")(0)(0)))
+        frm.Close()
+    End Sub
+
+End Class
