@@ -145,6 +145,7 @@ Partial Public Class bsCDMiscelleanous
                             dblBase, dblCgstPc, dblSgstPc, dblIgstPc, dblCgst, dblSgst, dblIgst, dblRound, strHsn, dblTotal, strStatus & "", IIf(blnRequest, "N", DBNull.Value), strDiscReason, _
                             strCurrency & "", IIf(Val(strExchangeRate & "") = 0, 1, Val(strExchangeRate & "")), strUserId, Now)
                         If Not blnRequest Then PostNote(cn, strDocId, blnCN, strCompId, strLobId, strLocId, dtDocDate, strCust, strGLAccId, dblBase, dblCgst, dblSgst, dblIgst, dblTotal, strRemarks)
+                        If dsGST IsNot Nothing AndAlso dsGST.Tables.Contains("DeliveryChallan") Then SaveChallanLines(cn, strDocId, dsGST.Tables("DeliveryChallan"))
                         WritePrintRows(cn, strDocId)
                         lstNos.Add(strUserNo)
                     Next
@@ -177,6 +178,18 @@ Partial Public Class bsCDMiscelleanous
             Dim blnCredit As Boolean = IIf(CBool(objLine(2)), blnCN, Not blnCN)
             Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
                 strDocId, intSeq, strCompId, strLocId, strLobId, objLine(0), dtDocDate.Date, IIf(blnCredit, 0, objLine(1)), IIf(blnCredit, objLine(1), 0), strNarration & "")
+        Next
+    End Sub
+
+    ''' <summary>The ticked challan lines of a job-work service invoice (SndCNDNDetail).</summary>
+    Private Shared Sub SaveChallanLines(ByVal cn As Mono.Data.Sqlite.SqliteConnection, ByVal strDocId As String, ByVal dtLines As DataTable)
+        Dim intSeq As Integer = 0
+        For Each drLine As DataRow In dtLines.Rows
+            If UCase(drLine("chk") & "") <> "TRUE" Then Continue For
+            intSeq += 1
+            Db.Execute(cn, "INSERT INTO SndCNDNDetail (DOC_ID, SEQ_ID, INV_ID, PROD_ID, BATCH_ID, QTY, NEW_RATE, VALUE, NET_VALUE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", _
+                strDocId, intSeq, drLine("DOC_ID") & "", drLine("PROD_ID") & "", drLine("BATCH_ID") & "", Val(drLine("OUT_QTY") & ""), Val(drLine("RATE") & ""), _
+                Val(drLine("VALUE") & ""), Val(drLine("VALUE") & ""))
         Next
     End Sub
 

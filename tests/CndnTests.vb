@@ -109,4 +109,124 @@ Public Class CndnTests
         frm.Close()
     End Sub
 
+    Private Function Note(ByVal strType As String) As DataRow
+        Dim r As DataRowCollection = Rows("SELECT d.DOC_ID, d.DOC_SUB_TYPE, d.DOC_AMT, d.ACC_ID AS DOC_ACC, c.ACC_ID, c.BASE_AMOUNT, c.CGST_AMT, c.SGST_AMT, c.IGST_AMT, c.DOC_VALUE, c.APPROVAL_STATUS, c.HSN_CODE, " & _
+            "(SELECT COUNT(*) FROM SndTransact t WHERE t.TRANSACT_ID = d.DOC_ID) AS LINES FROM SndDocument d JOIN SndCNDN c ON c.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = ? AND d.LOC_ID = 'CND1' ORDER BY d.DOC_NO DESC", strType)
+        Assert.True(r.Count > 0, String.Join(" | ", Ui.Messages))
+        Return r(0)
+    End Function
+
+    <Fact>
+    Public Sub MiscellaneousDebitNoteWithoutTaxDebitsTheCustomer()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuDNMiscellaneousD", "Debit Note(Miscelleanous With No Tax)", "D000001", False, "DN")
+        FillAndSave(frm, "APOLLO MEDICALS", "INTEREST ON LATE PAYMENT", "320", "Interest March")
+        Dim dr As DataRow = Note("DBNT")
+        Assert.Equal("DN", dr("DOC_SUB_TYPE"))
+        Assert.Equal(320.0, CDbl(dr("DOC_VALUE")))
+        Assert.Equal(320.0, CDbl(Rows("SELECT DR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'CN001'", dr("DOC_ID"))(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MiscellaneousCreditNoteRequestWaitsForApprovalAndPostsNothing()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuMiscCNRequest", "Credit Note(Miscelleanous Request With No Tax)", "C000001", True, "CA", True)
+        FillAndSave(frm, "APOLLO MEDICALS", "RATE DIFFERENCE", "700", "Please approve")
+        Dim dr As DataRow = Note("CNRQ")
+        Assert.Equal("CA", dr("DOC_SUB_TYPE"))
+        Assert.Equal("N", dr("APPROVAL_STATUS"))
+        Assert.Equal("CN001", dr("ACC_ID"))
+        Assert.True(IsDBNull(dr("DOC_ACC")))
+        Assert.Equal(0L, CLng(dr("LINES")))
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("N", frm.flxFind.TextMatrix(1, 6))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MiscellaneousDebitNoteRequestIsSaved()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuMiscDNRequest", "Debit Note(Miscelleanous Request With No Tax)", "D000001", False, "DA", True)
+        FillAndSave(frm, "GOA PHARMA HOUSE", "FREIGHT RECOVERY", "150", "Freight")
+        Dim dr As DataRow = Note("DNRQ")
+        Assert.Equal("DA", dr("DOC_SUB_TYPE"))
+        Assert.Equal(150.0, CDbl(dr("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TaxCreditNoteSplitsGstByTheCustomersTaxBase()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuTaxCNMiscellaneous", "Credit Note(Miscelleanous With Tax)", "C000001", True, "GS")
+        FillAndSave(frm, "APOLLO MEDICALS", "RATE DIFFERENCE", "1000", "Local GST", "18")
+        Dim dr As DataRow = Note("CRNT")
+        Assert.Equal("GS", dr("DOC_SUB_TYPE"))
+        Assert.Equal(1000.0, CDbl(dr("BASE_AMOUNT")))
+        Assert.Equal(90.0, CDbl(dr("CGST_AMT"))) : Assert.Equal(90.0, CDbl(dr("SGST_AMT")))
+        Assert.Equal(1180.0, CDbl(dr("DOC_VALUE")))
+        Assert.Equal(90.0, CDbl(Rows("SELECT DR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'GG00000021'", dr("DOC_ID"))(0)(0)))
+        FillAndSave(frm, "GOA PHARMA HOUSE", "RATE DIFFERENCE", "200", "Interstate GST", "12")
+        dr = Note("CRNT")
+        Assert.Equal(24.0, CDbl(dr("IGST_AMT")))
+        Assert.Equal(224.0, CDbl(dr("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TaxNoteWithoutGstPercentShowsTheFormsMessage()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuTaxDNMiscellaneousD", "Debit Note(Miscelleanous With Tax)", "D000001", False, "GS")
+        FillAndSave(frm, "APOLLO MEDICALS", "FREIGHT RECOVERY", "400", "No GST")
+        Assert.Contains("Enter GST Percentage", Ui.Messages)
+        Assert.Equal(0L, CLng(Rows("SELECT COUNT(*) FROM SndDocument WHERE LOC_ID = 'CND1'")(0)(0)))
+        FillAndSave(frm, "APOLLO MEDICALS", "FREIGHT RECOVERY", "400", "With GST", "5")
+        Dim dr As DataRow = Note("DBNT")
+        Assert.Equal(420.0, CDbl(dr("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TaxNoteRequestsOfBothSidesAreSaved()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuTaxMiscCNRequest", "Credit Note(Miscelleanous Request With Tax)", "C000001", True, "GA", True)
+        FillAndSave(frm, "APOLLO MEDICALS", "TURNOVER DISCOUNT", "500", "Tax request", "12")
+        Assert.Equal(560.0, CDbl(Note("CNRQ")("DOC_VALUE")))
+        frm.Close()
+        frm = OpenCNDN("mnuTaxMiscDNRequest", "Debit Note(Miscelleanous Request With Tax)", "D000001", False, "GA", True)
+        FillAndSave(frm, "APOLLO MEDICALS", "INTEREST ON LATE PAYMENT", "100", "Tax request", "18")
+        Dim dr As DataRow = Note("DNRQ")
+        Assert.Equal("GA", dr("DOC_SUB_TYPE"))
+        Assert.Equal(118.0, CDbl(dr("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub JobWorkServiceInvoiceIsADebitNoteWithGst()
+        LoginAtBranch()
+        Dim frm As FrmCNDN = OpenCNDN("mnuJobWorkServiceInvoice", "Debit Note(Job Work Service Invoice)", "D000099", False, "JI", False, True)
+        Assert.Equal("Delivery Challan", frm.lblInvocie.Text)
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Assert.Equal("", frm.txtHSNCode.Text)
+        FillAndSave(frm, "APOLLO MEDICALS", "JOB WORK CHARGES", "2000", "Job work April", "18")
+        Dim dr As DataRow = Note("DBNT")
+        Assert.Equal("JI", dr("DOC_SUB_TYPE"))
+        Assert.Equal(2360.0, CDbl(dr("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ApprovalMatrixTurnsDirectNotesIntoRequests()
+        LoginAtBranch()
+        Exec("INSERT INTO SndApprovalMatrix VALUES ('C01', 'L01', 'CND1', 'C', 'C000001', 1, 'ADM')")
+        Dim frm As FrmCNDN = OpenCNDN("mnuCNMiscellaneous", "Credit Note(Miscelleanous With No Tax)", "C000001", True, "CN")
+        Assert.False(frm.cmdAdd.Enabled)
+        frm.Close()
+        frm = OpenCNDN("mnuMiscCNRequest", "Credit Note(Miscelleanous Request With No Tax)", "C000001", True, "CA", True)
+        Assert.True(frm.cmdAdd.Enabled)
+        frm.Close()
+    End Sub
+
 End Class
