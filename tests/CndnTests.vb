@@ -229,4 +229,63 @@ Public Class CndnTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ClaimSettlementDebitsTheManufacturerForFreeGoodsBilled()
+        LoginAtBranch()
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('CNM01', 'C01', 'MFG01', 'SUNRISE LABS', 'M')")
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, MFG_ID) VALUES ('C01', 'L01', 'CNP01', 'CNP01', 'CNDN TABLETS', 'CNM01')")
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES ('CND1/IN/000050', 'C01', 'CND1', 'L01', 'IN', 50, '50', ?, 'CN001', 1000)", gStrLoginDate.Date)
+        Exec("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER) VALUES ('CND1/IN/000050', 1, 'CNP01', 'B1', 100, 10, 20, 12)")
+        Dim frm As New FrmClaimSettlement
+        frm.mstrDocType = "DBNT"
+        frm.gstrSubTranType = "CS"
+        frm.strMnuItem = "mnuDNClaimSettlement"
+        frm.Text = "Debit Note(Claim Settlement)"
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Select Reason Name", Ui.Messages)
+        frm.cmbReason.SelectedValue = "L00001"
+        frm.dtpFromDate.Value = gStrLoginDate : frm.dtpFromDate.Checked = True
+        frm.dtpToDate.Value = gStrLoginDate : frm.dtpToDate.Checked = True
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Dim dt As DataTable = CType(frm.dgInvoicedtls.DataSource, DataTable)
+        Assert.True(1 = dt.Rows.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal(224.0, CDbl(dt.Rows(0)("DOCVALUE")))
+        dt.Rows(0)("CHK") = True
+        frm.txtRemark.Text = "Free goods April"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim r As DataRowCollection = Rows("SELECT d.DOC_ID, d.DOC_SUB_TYPE, d.ACC_ID, c.DOC_VALUE, c.REASON_ID FROM SndDocument d JOIN SndCNDN c ON c.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'DBNT' AND d.LOC_ID = 'CND1'")
+        Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal("CS", r(0)("DOC_SUB_TYPE"))
+        Assert.Equal("CNM01", r(0)("ACC_ID"))
+        Assert.Equal(224.0, CDbl(r(0)("DOC_VALUE")))
+        Assert.Equal(224.0, CDbl(Rows("SELECT DR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'CNM01'", r(0)("DOC_ID"))(0)(0)))
+        ' Claimed lines are not offered again; Find lists the note and a click shows its lines.
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm.cmbReason.SelectedValue = "L00001"
+        frm.dtpFromDate.Checked = True : frm.dtpToDate.Checked = True
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Invoice details not available"))
+        frm.CmdCancel.PerformClick()
+        frm.cmbReason.SelectedValue = "L00001"
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Dim dtView As DataTable = CType(frm.dgview.DataSource, DataTable)
+        Assert.Equal(1, dtView.Rows.Count)
+        frm.dgview.CurrentCell = frm.dgview.Rows(0).Cells("USER_DOC_NO")
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgview, New Object() {EventArgs.Empty})
+        Assert.Equal("224.00", frm.txtAmount.Text)
+        Assert.Equal(1, CType(frm.dgInvoicedtls.DataSource, DataTable).Rows.Count)
+        frm.Close()
+    End Sub
+
 End Class
