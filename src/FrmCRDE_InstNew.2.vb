@@ -2,9 +2,6 @@ Partial Public Class FrmCRDE_InstNew
     Inherits System.Windows.Forms.Form
 
 
-    Public Property From_date() As Date
-    Public Property To_date() As Date
-    Public Property Doc_date() As Date
 
 
     Private Sub FrmCRDE_InstiNew_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
