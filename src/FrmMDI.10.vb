@@ -125,107 +125,12 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' Job work service invoice reuses the credit and debit note form with the D-prefixed reason
-    ''' code D000099, gblnJobWorkInvoice True and sub-type JI. Unlike the miscellaneous handlers, it
-    ''' does not assign gblnCN, so that flag keeps whatever value the form gives it.
-    ''' </summary>
-    Private Sub mnuJobWorkServiceInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJobWorkServiceInvoice.Click
-        Dim frmDN As New FrmCNDN
-        frmDN.MdiParent = Me
-        frmDN.gstrCDReasonType = "D000099"
-
-        frmDN.gblnJobWorkInvoice = True
-
-        frmDN.gstrSubTranType = "JI"
-        frmDN.strMnuItem = "mnuJobWorkServiceInvoice"
-        frmDN.Text = "Debit Note(Job Work Service Invoice)"
-        frmDN.Show()
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 
-    ''' <summary>
-    ''' The four miscellaneous handlers pair the reason code with gblnCN: C000001 goes with True for
-    ''' credit notes and D000001 with False for debit notes. Sub-type GS is used for direct notes
-    ''' and GA for requests, and only the GA handlers also set gblnCNDNRequest True.
-    ''' </summary>
-    Private Sub mnuTaxCNMiscellaneous_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxCNMiscellaneous.Click
-        Dim frmCN As New FrmCNDN
-        frmCN.MdiParent = Me
-        frmCN.gstrCDReasonType = "C000001"
-        frmCN.gblnCN = True
 
-        frmCN.gstrSubTranType = "GS"
-        frmCN.strMnuItem = "mnuTaxCNMiscellaneous"
-        frmCN.Text = "Credit Note(Miscelleanous With Tax)"
-        frmCN.Show()
-        Call disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuTaxDNMiscellaneousD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxDNMiscellaneousD.Click
-        Dim frmDN As New FrmCNDN
-        frmDN.MdiParent = Me
-        frmDN.gstrCDReasonType = "D000001"
-        frmDN.gblnCN = False
 
-        frmDN.gstrSubTranType = "GS"
-        frmDN.strMnuItem = "mnuTaxDNMiscellaneousD"
-        frmDN.Text = "Debit Note(Miscelleanous With Tax)"
-        frmDN.Show()
-        Call disableMenus(sender, Me)
-    End Sub
 
-    ''' <summary>
-    ''' This uses the same reason code and flag as the direct credit note above, with sub-type GA
-    ''' and the request flag.
-    ''' </summary>
-    Private Sub mnuTaxMiscCNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxMiscCNRequest.Click
-        Dim frmCN As New FrmCNDN
-        frmCN.MdiParent = Me
-        frmCN.gstrCDReasonType = "C000001"
-        frmCN.gblnCN = True
-
-        frmCN.gstrSubTranType = "GA"
-        frmCN.strMnuItem = "mnuTaxMiscCNRequest"
-        frmCN.Text = "Credit Note(Miscelleanous Request With Tax)"
-        frmCN.gblnCNDNRequest = True
-        frmCN.Show()
-        Call disableMenus(sender, Me)
-    End Sub
-
-    ''' <summary>
-    ''' This is the debit counterpart of the request above: D000001, gblnCN False, sub-type GA and
-    ''' gblnCNDNRequest True.
-    ''' </summary>
-    Private Sub mnuTaxMiscDNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxMiscDNRequest.Click
-        Dim frmDN As New FrmCNDN
-        frmDN.MdiParent = Me
-        frmDN.gstrCDReasonType = "D000001"
-        frmDN.gblnCN = False
-
-        frmDN.gstrSubTranType = "GA"
-        frmDN.strMnuItem = "mnuTaxMiscDNRequest"
-        frmDN.Text = "Debit Note(Miscelleanous Request With Tax)"
-        frmDN.gblnCNDNRequest = True
-        frmDN.Show()
-        Call disableMenus(sender, Me)
-    End Sub
-
-    ''' <summary>
-    ''' Claim settlement uses its own form, with document type DBNT and sub-type CS. Like the credit
-    ''' and debit note handlers, it changes no cursor.
-    ''' </summary>
-    Private Sub mnuDNClaimSettlement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNClaimSettlement.Click
-        Dim frmClmStld As New FrmClaimSettlement
-        frmClmStld.MdiParent = Me
-        frmClmStld.mstrDocType = "DBNT"
-        frmClmStld.gstrSubTranType = "CS"
-        frmClmStld.strMnuItem = "mnuDNClaimSettlement"
-        frmClmStld.Text = "Debit Note(Claim Settlement)"
-        frmClmStld.Show()
-        Call disableMenus(sender, Me)
-    End Sub
 
 End Class

@@ -3329,4 +3329,239 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
     End Sub
+    ''' <summary>
+    ''' Job work service invoice reuses the credit and debit note form with the D-prefixed reason
+    ''' code D000099, gblnJobWorkInvoice True and sub-type JI. Unlike the miscellaneous handlers, it
+    ''' does not assign gblnCN, so that flag keeps whatever value the form gives it.
+    ''' </summary>
+    Private Sub mnuJobWorkServiceInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJobWorkServiceInvoice.Click
+        Dim frmDN As New FrmCNDN
+        frmDN.MdiParent = Me
+        frmDN.gstrCDReasonType = "D000099"
+
+        frmDN.gblnJobWorkInvoice = True
+
+        frmDN.gstrSubTranType = "JI"
+        frmDN.strMnuItem = "mnuJobWorkServiceInvoice"
+        frmDN.Text = "Debit Note(Job Work Service Invoice)"
+        frmDN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The four miscellaneous handlers pair the reason code with gblnCN: C000001 goes with True for
+    ''' credit notes and D000001 with False for debit notes. Sub-type GS is used for direct notes
+    ''' and GA for requests, and only the GA handlers also set gblnCNDNRequest True.
+    ''' </summary>
+    Private Sub mnuTaxCNMiscellaneous_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxCNMiscellaneous.Click
+        Dim frmCN As New FrmCNDN
+        frmCN.MdiParent = Me
+        frmCN.gstrCDReasonType = "C000001"
+        frmCN.gblnCN = True
+
+        frmCN.gstrSubTranType = "GS"
+        frmCN.strMnuItem = "mnuTaxCNMiscellaneous"
+        frmCN.Text = "Credit Note(Miscelleanous With Tax)"
+        frmCN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuTaxDNMiscellaneousD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxDNMiscellaneousD.Click
+        Dim frmDN As New FrmCNDN
+        frmDN.MdiParent = Me
+        frmDN.gstrCDReasonType = "D000001"
+        frmDN.gblnCN = False
+
+        frmDN.gstrSubTranType = "GS"
+        frmDN.strMnuItem = "mnuTaxDNMiscellaneousD"
+        frmDN.Text = "Debit Note(Miscelleanous With Tax)"
+        frmDN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' This uses the same reason code and flag as the direct credit note above, with sub-type GA
+    ''' and the request flag.
+    ''' </summary>
+    Private Sub mnuTaxMiscCNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxMiscCNRequest.Click
+        Dim frmCN As New FrmCNDN
+        frmCN.MdiParent = Me
+        frmCN.gstrCDReasonType = "C000001"
+        frmCN.gblnCN = True
+
+        frmCN.gstrSubTranType = "GA"
+        frmCN.strMnuItem = "mnuTaxMiscCNRequest"
+        frmCN.Text = "Credit Note(Miscelleanous Request With Tax)"
+        frmCN.gblnCNDNRequest = True
+        frmCN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' This is the debit counterpart of the request above: D000001, gblnCN False, sub-type GA and
+    ''' gblnCNDNRequest True.
+    ''' </summary>
+    Private Sub mnuTaxMiscDNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuTaxMiscDNRequest.Click
+        Dim frmDN As New FrmCNDN
+        frmDN.MdiParent = Me
+        frmDN.gstrCDReasonType = "D000001"
+        frmDN.gblnCN = False
+
+        frmDN.gstrSubTranType = "GA"
+        frmDN.strMnuItem = "mnuTaxMiscDNRequest"
+        frmDN.Text = "Debit Note(Miscelleanous Request With Tax)"
+        frmDN.gblnCNDNRequest = True
+        frmDN.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Claim settlement uses its own form, with document type DBNT and sub-type CS. Like the credit
+    ''' and debit note handlers, it changes no cursor.
+    ''' </summary>
+    Private Sub mnuDNClaimSettlement_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNClaimSettlement.Click
+        Dim frmClmStld As New FrmClaimSettlement
+        frmClmStld.MdiParent = Me
+        frmClmStld.mstrDocType = "DBNT"
+        frmClmStld.gstrSubTranType = "CS"
+        frmClmStld.strMnuItem = "mnuDNClaimSettlement"
+        frmClmStld.Text = "Debit Note(Claim Settlement)"
+        frmClmStld.Show()
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The approval matrix and document approval screens are separate form classes, each opened
+    ''' with just its menu key.
+    ''' </summary>
+    Private Sub mnuApprovalMatrix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuApprovalMatrix.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmApprovalMatrix As FrmApprovalMatrix
+        objFrmApprovalMatrix = New FrmApprovalMatrix
+        With objFrmApprovalMatrix
+            .MdiParent = Me
+            .strMnuItem = "mnuApprovalMatrix"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDocApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDocApproval.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmApproval As FrmApproval
+        objFrmApproval = New FrmApproval
+        With objFrmApproval
+            .MdiParent = Me
+            .strMnuItem = "mnuDocApproval"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCNDNApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNDNApproval.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmOrderApproval
+        frm.MdiParent = Me
+        ' FrmOrderApproval takes its document family from mstrDocType, here CNDN, covering both
+        ' credit and debit notes.
+        frm.mstrDocType = "CNDN"
+        frm.strMnuItem = "mnuCNDNApproval"
+        frm.Text = "Approval(Credit/Debit Note)"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuMiscCNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMiscCNRequest.Click
+        Dim frm As New FrmCNDN
+        frm.MdiParent = Me
+        ' The request variant also sets sub type CA and gblnCNDNRequest True.
+        frm.gstrCDReasonType = "C000001"
+        frm.gblnCN = True
+        frm.gstrSubTranType = "CA"
+        frm.strMnuItem = "mnuMiscCNRequest"
+        frm.Text = "Credit Note(Miscelleanous Request With No Tax)"
+        frm.gblnCNDNRequest = True
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuMiscCNDocument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim frm As New FrmCNDN
+        frm.MdiParent = Me
+        ' Same form and reason code as the request handler above. gstrSubTranType and
+        ' gblnCNDNRequest are not set, so FrmCNDN keeps its own starting values for them.
+        frm.gstrCDReasonType = "C000001"
+        frm.gblnCN = True
+        ' The menu name passed is mnuCNMiscellaneous, not the name of this handler.
+        frm.strMnuItem = "mnuCNMiscellaneous"
+        frm.Text = "Credit Note(Miscelleanous)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuMiscDNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMiscDNRequest.Click
+        Dim frm As New FrmCNDN
+        frm.MdiParent = Me
+        ' gblnCN False puts FrmCNDN on the debit side. Sub type DA mirrors CA on the credit
+        ' request.
+        frm.gstrCDReasonType = "D000001"
+        frm.gblnCN = False
+        frm.gstrSubTranType = "DA"
+        frm.strMnuItem = "mnuMiscDNRequest"
+        frm.Text = "Debit Note(Miscelleanous Request With No Tax)"
+        frm.gblnCNDNRequest = True
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuMiscDNDocument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Dim frm As New FrmCNDN
+        frm.MdiParent = Me
+        frm.gstrCDReasonType = "D000001"
+        frm.gblnCN = False
+        ' The debit document variant passes mnuDNMiscellaneousD as its menu name and, like the
+        ' credit one, leaves the request fields unset.
+        frm.strMnuItem = "mnuDNMiscellaneousD"
+        frm.Text = "Debit Note(Miscelleanous)"
+        frm.Show()
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' FrmOrderApproval handles both approval screens, and mstrDocType selects between them: "SOIN"
+    ''' for sales orders here, "RGAN" in the sales return handler.
+    ''' </summary>
+    Private Sub MnuOrderApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuOrderApp.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmOrderApproval
+        Obj = New FrmOrderApproval
+        Obj.MdiParent = Me
+        Obj.mstrDocType = "SOIN"
+        Obj.strMnuItem = "MnuOrderApp"
+        Obj.Text = "Approval (Sales Order)"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    ''' <summary>
+    ''' Sales return variant of the approval screen, with document type "RGAN".
+    ''' </summary>
+    Private Sub mnuRgaApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRgaApproval.Click
+        Cursor = Cursors.AppStarting
+        Dim Obj As FrmOrderApproval
+        Obj = New FrmOrderApproval
+        Obj.MdiParent = Me
+        Obj.mstrDocType = "RGAN"
+        Obj.strMnuItem = "mnuRgaApproval"
+        Obj.Text = "Approval(Sales Return)"
+        Obj.Show()
+        Cursor = Cursors.Default
+        disableMenus(CType(sender, System.Windows.Forms.MenuItem), Me)
+    End Sub
+    Private Sub mnuMiscellaneousD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNMiscellaneousD.Click
+
+        Dim frmCreditDebitNotes = New FrmCNDN
+        frmCreditDebitNotes.MdiParent = Me
+        ' D000001 with gblnCN False and sub type DN makes this the debit-side counterpart of the
+        ' miscellaneous credit note.
+        frmCreditDebitNotes.gstrCDReasonType = "D000001"
+        frmCreditDebitNotes.gblnCN = False
+        frmCreditDebitNotes.gstrSubTranType = "DN"
+        frmCreditDebitNotes.strMnuItem = "mnuDNMiscellaneousD"
+        frmCreditDebitNotes.Text = "Debit Note(Miscelleanous With No Tax)"
+        frmCreditDebitNotes.Show()
+
+        disableMenus(sender, Me)
+
+    End Sub
 End Class

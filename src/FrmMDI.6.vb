@@ -51,22 +51,6 @@ Partial Public Class FrmMDI
 
     End Sub
 
-    Private Sub mnuMiscellaneousD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDNMiscellaneousD.Click
-
-        Dim frmCreditDebitNotes = New FrmCNDN
-        frmCreditDebitNotes.MdiParent = Me
-        ' D000001 with gblnCN False and sub type DN makes this the debit-side counterpart of the
-        ' miscellaneous credit note.
-        frmCreditDebitNotes.gstrCDReasonType = "D000001"
-        frmCreditDebitNotes.gblnCN = False
-        frmCreditDebitNotes.gstrSubTranType = "DN"
-        frmCreditDebitNotes.strMnuItem = "mnuDNMiscellaneousD"
-        frmCreditDebitNotes.Text = "Debit Note(Miscelleanous With No Tax)"
-        frmCreditDebitNotes.Show()
-
-        disableMenus(sender, Me)
-
-    End Sub
 
     Private Sub mnuMatching_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMatching.Click
         ' Matching receives only the menu item name and a caption, with no document type or reason

@@ -137,72 +137,7 @@ Partial Public Class FrmMDI
 #End Region
 
 
-    Private Sub mnuCNDNApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNDNApproval.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmOrderApproval
-        frm.MdiParent = Me
-        ' FrmOrderApproval takes its document family from mstrDocType, here CNDN, covering both
-        ' credit and debit notes.
-        frm.mstrDocType = "CNDN"
-        frm.strMnuItem = "mnuCNDNApproval"
-        frm.Text = "Approval(Credit/Debit Note)"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 #End Region
-    Private Sub mnuMiscCNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMiscCNRequest.Click
-        Dim frm As New FrmCNDN
-        frm.MdiParent = Me
-        ' The request variant also sets sub type CA and gblnCNDNRequest True.
-        frm.gstrCDReasonType = "C000001"
-        frm.gblnCN = True
-        frm.gstrSubTranType = "CA"
-        frm.strMnuItem = "mnuMiscCNRequest"
-        frm.Text = "Credit Note(Miscelleanous Request With No Tax)"
-        frm.gblnCNDNRequest = True
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuMiscCNDocument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim frm As New FrmCNDN
-        frm.MdiParent = Me
-        ' Same form and reason code as the request handler above. gstrSubTranType and
-        ' gblnCNDNRequest are not set, so FrmCNDN keeps its own starting values for them.
-        frm.gstrCDReasonType = "C000001"
-        frm.gblnCN = True
-        ' The menu name passed is mnuCNMiscellaneous, not the name of this handler.
-        frm.strMnuItem = "mnuCNMiscellaneous"
-        frm.Text = "Credit Note(Miscelleanous)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuMiscDNRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMiscDNRequest.Click
-        Dim frm As New FrmCNDN
-        frm.MdiParent = Me
-        ' gblnCN False puts FrmCNDN on the debit side. Sub type DA mirrors CA on the credit
-        ' request.
-        frm.gstrCDReasonType = "D000001"
-        frm.gblnCN = False
-        frm.gstrSubTranType = "DA"
-        frm.strMnuItem = "mnuMiscDNRequest"
-        frm.Text = "Debit Note(Miscelleanous Request With No Tax)"
-        frm.gblnCNDNRequest = True
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuMiscDNDocument_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim frm As New FrmCNDN
-        frm.MdiParent = Me
-        frm.gstrCDReasonType = "D000001"
-        frm.gblnCN = False
-        ' The debit document variant passes mnuDNMiscellaneousD as its menu name and, like the
-        ' credit one, leaves the request fields unset.
-        frm.strMnuItem = "mnuDNMiscellaneousD"
-        frm.Text = "Debit Note(Miscelleanous)"
-        frm.Show()
-        disableMenus(sender, Me)
-    End Sub
 #Region "Retail Sale"
     Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Cursor = Cursors.AppStarting

@@ -12,22 +12,6 @@ Partial Public Class FrmMDI
 
 
     ''' <summary>
-    ''' The approval matrix and document approval screens are separate form classes, each opened
-    ''' with just its menu key.
-    ''' </summary>
-    Private Sub mnuApprovalMatrix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuApprovalMatrix.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmApprovalMatrix As FrmApprovalMatrix
-        objFrmApprovalMatrix = New FrmApprovalMatrix
-        With objFrmApprovalMatrix
-            .MdiParent = Me
-            .strMnuItem = "mnuApprovalMatrix"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    ''' <summary>
     ''' frmOrderEntryNew serves both invoice orders and stock-transfer orders. The type/subtype pair
     ''' ("SOIN"/"SI" here, "SOST"/"ST" in the stock-transfer handler), the menu key and the caption
     ''' are all that tell them apart.
@@ -42,18 +26,6 @@ Partial Public Class FrmMDI
             .mstrDocSubType = "SI"
             .mstrMnuItem = "mnuSaleOrder"
             .Text = "Order Entry(Invoice)"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuDocApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDocApproval.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmApproval As FrmApproval
-        objFrmApproval = New FrmApproval
-        With objFrmApproval
-            .MdiParent = Me
-            .strMnuItem = "mnuDocApproval"
             .Show()
         End With
         Me.Cursor = Cursors.Default
