@@ -259,13 +259,10 @@ Partial Public Class bsBankReceipt
                     Dim lstEntries As New List(Of bsARAP.ArapEntry)
                     Dim dblNet As Double = 0
                     For Each dr As DataRow In dsGrid.Tables(0).Rows
+                        ' Amount (the grid's debit column) debits the account, Deductions credits it, receipts and payments alike.
                         Dim dblDr As Double = Math.Round(Val(dr("Amount") & ""), 2)
                         Dim dblCr As Double = Math.Round(Val(dr("Deductions") & ""), 2)
                         If dblDr = 0 And dblCr = 0 Then Continue For
-                        If strType = "BP" Then
-                            ' A payment's grid amount debits the account paid.
-                            Dim dblTmp As Double = dblDr : dblDr = dblCr : dblCr = dblTmp
-                        End If
                         intSeq += 1
                         dblNet += dblCr - dblDr
                         Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION, INV_NO, ARAP) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _

@@ -165,8 +165,8 @@ Partial Public Class FrmBankPayments
             lngPayToCount = 0
             For i As Integer = 1 To FlxBRBP.Rows - 1
                 If (Not cmbReceivedFrom.SelectedItem Is Nothing) Or (Not cmbReceivedFrom.SelectedItem Is Nothing) Then
-                    If FlxBRBP.TextMatrix(i, CNSTSUBLEDGERCOL) <> "" Then
-                        If cmbReceivedFrom.SelectedItem.COL2 = FlxBRBP.TextMatrix(i, CNSTSUBLEDGERCOL) Then
+                    If FlxBRBP.TextMatrix(i, EnumGridColumns.AccountId) <> "" Then
+                        If cmbReceivedFrom.SelectedItem.COL2 = FlxBRBP.TextMatrix(i, EnumGridColumns.AccountId) Then
                             lngPayToCount = lngPayToCount + 1
                         End If
                     End If
@@ -237,9 +237,9 @@ Partial Public Class FrmBankPayments
             For IntRowIndex = 1 To FlxBRBP.Rows - 1
                 ' A row with both a sub-ledger and an account name and any non-zero amount must
                 ' carry an LOB. The message reports the grid row index.
-                If Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTSUBLEDGERCOL)) <> "" And Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTACCNAMECOL)) <> "" Then
-                    If Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTDEBITAMOUNTCOL))) <> 0 Or Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTCREDITAMOUNTCOL))) <> 0 Then
-                        If Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTLOBCOL)) = "" Then
+                If Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.AccountId)) <> "" And Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.accountname)) <> "" Then
+                    If Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Amount))) <> 0 Or Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Deductions))) <> 0 Then
+                        If Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.LOBID)) = "" Then
                             MsgBox("Lob Name is not selected in the " & IntRowIndex & " row", MsgBoxStyle.Information, "Message")
                             Exit Function
                         End If
@@ -248,11 +248,11 @@ Partial Public Class FrmBankPayments
 
 
                 'Customer should not be same as Header Account
-                If FlxBRBP.TextMatrix(IntRowIndex, CNSTLOBCOL) <> "" And FlxBRBP.TextMatrix(IntRowIndex, CNSTSUBLEDGERCOL) <> "" Then
+                If FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.LOBID) <> "" And FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.AccountId) <> "" Then
 
                     ' A line may not post to the same sub-ledger as the bank book, compared
                     ' through the book's col2.
-                    If cmbAccount.SelectedItem.col2 = FlxBRBP.TextMatrix(IntRowIndex, CNSTSUBLEDGERCOL) Then
+                    If cmbAccount.SelectedItem.col2 = FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.AccountId) Then
                         MsgBox("Same Book Account should not be selected.", MsgBoxStyle.Information, "Message")
                         Exit Function
                     End If
@@ -264,11 +264,11 @@ Partial Public Class FrmBankPayments
                         ' "FALSE", compared case-insensitively.
                         If Remarks = "" Then
                             PsBit = PsBit + 1
-                        ElseIf Remarks <> FlxBRBP.TextMatrix(IntRowIndex, CNSTSUBLEDGERCOL) Then
+                        ElseIf Remarks <> FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.AccountId) Then
                             PsBit = PsBit + 1
                         End If
 
-                        Remarks = FlxBRBP.TextMatrix(IntRowIndex, CNSTSUBLEDGERCOL)
+                        Remarks = FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.AccountId)
 
                         If UCase(gstrMulticustomerinBKPY) = "FALSE" Then
 
@@ -283,24 +283,24 @@ Partial Public Class FrmBankPayments
                     ' account name are rejected, and the message names the first row by its
                     ' serial-number column.
                     For dblRowCount = IntRowIndex + 1 To FlxBRBP.Rows - 1
-                        If FlxBRBP.TextMatrix(IntRowIndex, CNSTLOBCOL) <> "" And FlxBRBP.TextMatrix(IntRowIndex, CNSTACCNAMECOL) <> "" Then
-                            If FlxBRBP.TextMatrix(IntRowIndex, CNSTLOBCOL) = FlxBRBP.TextMatrix(dblRowCount, CNSTLOBCOL) And FlxBRBP.TextMatrix(IntRowIndex, CNSTACCNAMECOL) = FlxBRBP.TextMatrix(dblRowCount, CNSTACCNAMECOL) Then
-                                MsgBox(FlxBRBP.TextMatrix(IntRowIndex, CNSTSLNOCOL) & " selected more than once.", MsgBoxStyle.Information, "Message")
+                        If FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.LOBID) <> "" And FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.accountname) <> "" Then
+                            If FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.LOBID) = FlxBRBP.TextMatrix(dblRowCount, EnumGridColumns.LOBID) And FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.accountname) = FlxBRBP.TextMatrix(dblRowCount, EnumGridColumns.accountname) Then
+                                MsgBox(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.lobcode) & " selected more than once.", MsgBoxStyle.Information, "Message")
                                 Exit Function
                             End If
                         End If
                     Next dblRowCount
                     ' Every row with an LOB and an account must have a debit or a credit amount.
-                    If FlxBRBP.TextMatrix(IntRowIndex, CNSTLOBCOL) <> "" And FlxBRBP.TextMatrix(IntRowIndex, CNSTACCNAMECOL) <> "" Then
-                        If Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTDEBITAMOUNTCOL))) = 0 And Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTCREDITAMOUNTCOL))) = 0 Then
-                            MsgBox("Enter Debit Amt or Credit Amt for  " & FlxBRBP.TextMatrix(IntRowIndex, CNSTNARRAATIONCOL) & ".", MsgBoxStyle.Information, "Message")
+                    If FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.LOBID) <> "" And FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.accountname) <> "" Then
+                        If Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Amount))) = 0 And Val(Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Deductions))) = 0 Then
+                            MsgBox("Enter Debit Amt or Credit Amt for  " & FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Description) & ".", MsgBoxStyle.Information, "Message")
                             Exit Function
                         End If
                     End If
                     ' Empty amount cells add 0. Otherwise Val of the cell text is added to the
                     ' running total.
-                    PmpdblDebitAmount = IIf(Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTDEBITAMOUNTCOL)) = "", 0, Val(FlxBRBP.TextMatrix(IntRowIndex, CNSTDEBITAMOUNTCOL))) + PmpdblDebitAmount
-                    PmpdblCreditAmount = IIf(Trim(FlxBRBP.TextMatrix(IntRowIndex, CNSTCREDITAMOUNTCOL)) = "", 0, Val(FlxBRBP.TextMatrix(IntRowIndex, CNSTCREDITAMOUNTCOL))) + PmpdblCreditAmount
+                    PmpdblDebitAmount = IIf(Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Amount)) = "", 0, Val(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Amount))) + PmpdblDebitAmount
+                    PmpdblCreditAmount = IIf(Trim(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Deductions)) = "", 0, Val(FlxBRBP.TextMatrix(IntRowIndex, EnumGridColumns.Deductions))) + PmpdblCreditAmount
                     ' The net is recomputed after each row, so after the loop it reflects all
                     ' qualifying rows. For example, a payment with debits of 1000 and credits of
                     ' 200 gives 800.
@@ -358,8 +358,8 @@ Partial Public Class FrmBankPayments
             lngPayToCount = 0
             For i As Integer = 1 To FlxBRBP.Rows - 1
                 If (Not cmbReceivedFrom.SelectedItem Is Nothing) Or (Not cmbReceivedFrom.SelectedItem Is Nothing) Then
-                    If FlxBRBP.TextMatrix(i, CNSTSUBLEDGERCOL) <> "" Then
-                        If cmbReceivedFrom.SelectedItem.COL2 = FlxBRBP.TextMatrix(i, CNSTSUBLEDGERCOL) Then
+                    If FlxBRBP.TextMatrix(i, EnumGridColumns.AccountId) <> "" Then
+                        If cmbReceivedFrom.SelectedItem.COL2 = FlxBRBP.TextMatrix(i, EnumGridColumns.AccountId) Then
                             lngPayToCount = lngPayToCount + 1
                         End If
                     End If
@@ -374,7 +374,7 @@ Partial Public Class FrmBankPayments
 
             ' Row 1 of the grid must be the payee. cmbReceivedFrom is known to be selected here
             ' because the header check above exits when it is empty.
-            If FlxBRBP.TextMatrix(1, CNSTSUBLEDGERCOL) <> cmbReceivedFrom.SelectedItem.col2 Then
+            If FlxBRBP.TextMatrix(1, EnumGridColumns.AccountId) <> cmbReceivedFrom.SelectedItem.col2 Then
                 MsgBox("First row selection will allways be Customer in the Account details..", MsgBoxStyle.Information, "Message")
                 FlxBRBP.Focus()
                 Exit Function
