@@ -10,7 +10,7 @@ Namespace WsJournalEntry
 
         ''' <summary>
         ''' Table Documents: Status (False), DOC_ID, SEQ_ID, LOB_ID, ACC_ID, ACC_CODE, ACC_NAME,
-        ''' Doc_Type, User_Doc_no, DOC_DATE, DOC_AMT, BAL_AMT, DR_CR (D: a debit left open, C: a
+        ''' DOC_TYPE, USER_DOC_NO, DOC_DATE, DOC_AMT, BAL_AMT, DR_CR (D: a debit left open, C: a
         ''' credit) of the customers' entries whose open balance is above 0 and at most dblAmount
         ''' (strFilter: the form's condition on SndDocument.DOC_DATE, dates as 'MM/dd/yyyy').
         ''' </summary>
@@ -19,8 +19,8 @@ Namespace WsJournalEntry
                 Dim strWhere As String = ""
                 If Trim(strFilter & "") <> "" Then strWhere = " AND " & bsJournalEntry.SqlDates(strFilter)
                 Dim ds As DataSet = Db.GetDataSet("Documents", "SELECT * FROM (SELECT l.TRANSACT_ID AS DOC_ID, l.SEQ_ID, l.LOB_ID, l.ACC_ID, IFNULL(a.ACC_CODE, a.ACC_ID) AS ACC_CODE, a.ACC_NAME, " & _
-                    "CASE l.DOC_TYPE WHEN 'IN' THEN 'Invoice' WHEN 'BR' THEN 'Bank Receipt' WHEN 'BP' THEN 'Bank Payment' WHEN 'JV' THEN 'Journal' WHEN 'CN' THEN 'Credit Note' WHEN 'DN' THEN 'Debit Note' ELSE l.DOC_TYPE END AS Doc_Type, " & _
-                    "IFNULL(l.USER_DOC_NO, '') AS User_Doc_no, strftime('%d/%m/%Y', l.DOC_DATE) AS DOC_DATE, CASE WHEN l.DR_AMT <> 0 THEN l.DR_AMT ELSE l.CR_AMT END AS DOC_AMT, " & _
+                    "CASE l.DOC_TYPE WHEN 'IN' THEN 'Invoice' WHEN 'BR' THEN 'Bank Receipt' WHEN 'BP' THEN 'Bank Payment' WHEN 'JV' THEN 'Journal' WHEN 'CN' THEN 'Credit Note' WHEN 'DN' THEN 'Debit Note' ELSE l.DOC_TYPE END AS DOC_TYPE, " & _
+                    "IFNULL(l.USER_DOC_NO, '') AS USER_DOC_NO, strftime('%d/%m/%Y', l.DOC_DATE) AS DOC_DATE, CASE WHEN l.DR_AMT <> 0 THEN l.DR_AMT ELSE l.CR_AMT END AS DOC_AMT, " & _
                     "ROUND((l.DR_AMT - IFNULL((SELECT SUM(x.AMOUNT) FROM SndArap x WHERE IFNULL(x.REVERSED, 'N') = 'N' AND x.DR_ID = l.TRANSACT_ID AND x.DR_SEQ = l.SEQ_ID), 0)) " & _
                     "- (l.CR_AMT - IFNULL((SELECT SUM(x.AMOUNT) FROM SndArap x WHERE IFNULL(x.REVERSED, 'N') = 'N' AND x.CR_ID = l.TRANSACT_ID AND x.CR_SEQ = l.SEQ_ID), 0)), 2) AS NET, l.DOC_DATE AS SORT_DATE " & _
                     "FROM SndArapLedger l JOIN SndAccounts a ON a.ACC_ID = l.ACC_ID JOIN SndDocument ON SndDocument.DOC_ID = l.TRANSACT_ID " & _
@@ -84,7 +84,7 @@ Namespace WsJournalEntry
                             intSeq += 1
                             ' An open debit is credited off, an open credit debited off.
                             Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
-                                strDocId, intSeq, objLog.CompCode, objLog.LocCode, strLob, strAcc, dtDoc, IIf(blnOpenDebit, 0, dblBal), IIf(blnOpenDebit, dblBal, 0), "R&A " & dr("Doc_Type") & " " & dr("User_Doc_no"))
+                                strDocId, intSeq, objLog.CompCode, objLog.LocCode, strLob, strAcc, dtDoc, IIf(blnOpenDebit, 0, dblBal), IIf(blnOpenDebit, dblBal, 0), "R&A " & dr("DOC_TYPE") & " " & dr("USER_DOC_NO"))
                             Dim lstEntries As New List(Of bsARAP.ArapEntry)
                             lstEntries.Add(New bsARAP.ArapEntry(strDocId, intSeq, Not blnOpenDebit, dblBal))
                             lstEntries.Add(New bsARAP.ArapEntry(dr("DOC_ID") & "", CInt(Val(dr("SEQ_ID") & "")), blnOpenDebit, dblBal))

@@ -15,8 +15,11 @@ Namespace WsLoginData
             Return New bsLoginData().GetLOBInfo(strCompId, strLobId)
         End Function
 
+        ''' <summary>The company's locations in the table its caller (the R&amp;A journal voucher) reads: Mytable (LOC_NAME, LOC_ID ...).</summary>
         Public Function GetLocationInfo(ByVal strCompId As String, Optional ByVal strLocId As String = "%") As DataSet
-            Return New bsLoginData().GetLocationInfo(strCompId, strLocId)
+            Dim ds As DataSet = New bsLoginData().GetLocationInfo(strCompId, strLocId)
+            ds.Tables(0).TableName = "Mytable"
+            Return ds
         End Function
 
         ''' <summary>The document types and sub-types that need approval here (table Approval).</summary>

@@ -138,8 +138,8 @@ Public Class FrmRAJournalVoucher
                 With dgvDetails.Columns(ColIndex)
                     ' Only these columns are shown; every other column the service returns,
                     ' including any key columns, stays in the bound table for the save.
-                    If .Name = "Status" Or .Name = "User_Doc_no" Or .Name = "DOC_DATE" Or .Name = "ACC_CODE" Or .Name = "ACC_NAME" Or .Name = "DOC_AMT" Or .Name = "BAL_AMT" _
-                    Or .Name = "Doc_Type" Then
+                    If .Name = "Status" Or .Name = "USER_DOC_NO" Or .Name = "DOC_DATE" Or .Name = "ACC_CODE" Or .Name = "ACC_NAME" Or .Name = "DOC_AMT" Or .Name = "BAL_AMT" _
+                    Or .Name = "DOC_TYPE" Then
                         .Visible = True
                     Else
                         .Visible = False
