@@ -67,6 +67,7 @@ Public Class PaymentTests
         Ui.Pump()
         Ui.Pick(frm.cmbAccount, "HDFC PAYMENTS A/C")
         Ui.Pick(frm.cmbReceivedFrom, strPayee)
+        Raise(frm.cmbReceivedFrom, "OnValidated", EventArgs.Empty)
         Ui.Pump()
         frm.FlxBRBP.Row = 1
         Ui.Pick(frm.CmbLob, "PHARMA")
@@ -119,7 +120,55 @@ Public Class PaymentTests
         Ui.Pump()
         Assert.Equal("250.50", frm.FlxBRBP.TextMatrix(1, 8))
         Assert.Equal("PC002", frm.FlxBRBP.TextMatrix(1, 6))
+        ' The found payment's cheque bounces: Delete cancels it.
+        Ui.Answer("Yes")
+        frm.CmdDelete.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Deleted")), String.Join(" | ", Ui.Messages))
+        Assert.Equal("C", PaymentRows()(1)("STATUS"))
+        Assert.Equal("N", PaymentRows()(0)("STATUS"))
         frm.Close()
+    End Sub
+
+    ''' <summary>Adjusts the payment's line against the first document in FrmArap (mark its row, OK) while the dialog is up.</summary>
+    Private Sub AdjustFirstDocument(ByVal frm As FrmBankPayments)
+        Dim tmr As New Timer With {.Interval = 100}
+        Dim blnDone As Boolean = False
+        AddHandler tmr.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms
+                                     If TypeOf f Is FrmArap AndAlso f.Visible AndAlso Not blnDone Then
+                                         blnDone = True
+                                         tmr.Stop()
+                                         Dim frmArap As FrmArap = CType(f, FrmArap)
+                                         frmArap.flxArap.Row = 1
+                                         frmArap.flxArap.Col = 22
+                                         DoubleClick(frmArap.flxArap)
+                                         frmArap.cmdOK.PerformClick()
+                                         Exit For
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        frm.cmdArap.PerformClick()
+        Ui.Pump()
+        tmr.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub RefundIsAdjustedAgainstTheCreditNoteInFrmArap()
+        LoginAtBranch()
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES ('PAY1/CN/000701', 'C01', 'PAY1', 'L01', 'CN', 701, '701', ?, 'PC001', 600)", gStrLoginDate.Date)
+        Dim frm As FrmBankPayments = OpenPayments()
+        FillPayment(frm, "SUNRISE MEDICALS", "300301", "600")
+        AdjustFirstDocument(frm)
+        Save(frm)
+        frm.Close()
+        Dim r As DataRowCollection = Rows("SELECT DR_ID, CR_ID, AMOUNT FROM SndArap WHERE ACC_ID = 'PC001'")
+        Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal("PAY1/CN/000701", r(0)("CR_ID"))
+        Assert.Equal(CStr(PaymentRows()(0)("DOC_ID")), r(0)("DR_ID"))
+        Assert.Equal(600.0, CDbl(r(0)("AMOUNT")))
     End Sub
 
     <Fact>
