@@ -17,13 +17,14 @@ Namespace wsEntryFinishedGoods
             "FROM snddocument INNER JOIN SndFinishedGoods ON SndFinishedGoods.DOC_ID = snddocument.DOC_ID " & _
             "WHERE snddocument.DOC_TYPE = 'FGEN' AND IFNULL(snddocument.STATUS, 'A') <> 'C' "
 
-        ''' <summary>An empty grid table (FGoods: ProductID) and the active products to pick (ProdDtls: ProductID, ProductCode, ProductName).</summary>
+        ''' <summary>
+        ''' The active products to pick (ProdDtls: ProductID, ProductCode, ProductName). No FGoods table
+        ''' comes with them: the lines are typed into the grid's own cells, so the grid stays unbound
+        ''' (under Mono a grid bound to an empty table drops what is typed into its unbound cells).
+        ''' </summary>
         Public Function Details() As DataSet
             Try
-                Dim ds As New DataSet
-                Dim dt As DataTable = ds.Tables.Add("FGoods")
-                dt.Columns.Add("ProductID", GetType(String))
-                Return Db.Fill(ds, "ProdDtls", "SELECT PROD_ID AS ProductID, PROD_CODE AS ProductCode, PROD_NAME AS ProductName FROM SndHoProduct WHERE IFNULL(ISACTIVE, 'Y') = 'Y' ORDER BY PROD_CODE")
+                Return Db.Fill(New DataSet, "ProdDtls", "SELECT PROD_ID AS ProductID, PROD_CODE AS ProductCode, PROD_NAME AS ProductName FROM SndHoProduct WHERE IFNULL(ISACTIVE, 'Y') = 'Y' ORDER BY PROD_CODE")
             Catch ex As Exception
                 Throw New ApplicationException(ex.Message)
             End Try
