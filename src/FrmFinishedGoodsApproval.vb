@@ -155,7 +155,7 @@ Public Class FrmFinishedGoodsApproval
                         strFg = "Rejected"
                     End If
 
-                    Me.grdDetails.Rows.Insert(i, New String() {.Item("DOC_ID").ToString, False, .Item("DOC_NO").ToString, .Item("DOC_DATE").ToString, .Item("REF_NO").ToString, .Item("REF_DATE").ToString, "", strFg})
+                    Me.grdDetails.Rows.Add(New String() {.Item("DOC_ID").ToString, False, .Item("DOC_NO").ToString, .Item("DOC_DATE").ToString, .Item("REF_NO").ToString, .Item("REF_DATE").ToString, "", strFg})
                     strFg = ""
 
                 End With

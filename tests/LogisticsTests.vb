@@ -64,6 +64,8 @@ Public Class LogisticsTests
         Assert.Equal("EWB771", dr("EWAY_NO"))
         Assert.Equal(gStrLoginDate.Date.AddDays(1), CDate(dr("DISPATCH_DATE")))
         ' Show All lists both
+        frm.cmbLocation.SelectedValue = "HDOF"
+        frm.cmbDocType.SelectedValue = "IN"
         frm.chkShowAll.Checked = True
         frm.cmdView.PerformClick()
         Ui.Pump()
@@ -111,6 +113,8 @@ Public Class LogisticsTests
         Ui.Pump()
         Assert.Contains("Please Genarate Gate Pass No", Ui.Messages)
         dt.Rows(0)("chk") = True
+        Dim mi = GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        mi.Invoke(frm.dgrdDispatch, New Object() {New DataGridViewCellEventArgs(0, 0)})   ' leaving the ticked cell enables Generate
         frm.CmdGenerateGatePassNo.PerformClick()
         Assert.Equal("8", frm.TxtNewGatePassNo.Text)
         frm.CmdSave.PerformClick()
@@ -325,7 +329,7 @@ Public Class LogisticsTests
         frm.grdFill_DoubleClick(frm.grdFill, EventArgs.Empty)
         Ui.Pump()
         Assert.Equal("SUPINV-1", frm.txtRefNo.Text)
-        Assert.True(2 = frm.grdFGoods.Rows.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal(2, frm.grdFGoods.Rows.Count)
         ' cancel it
         Ui.Answer("Yes")
         frm.CmdDelete.PerformClick()
@@ -345,7 +349,7 @@ Public Class LogisticsTests
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        Assert.True(Ui.Messages.Contains("Quantity Should Not Be Less Than Sample Quantity "), String.Join(" | ", Ui.Messages) & " rows " & frm.grdFGoods.Rows.Count & " v=" & CStr(frm.grdFGoods.Rows(0).Cells("Prod_ID").Value))
+        Assert.Contains("Quantity Should Not Be Less Than Sample Quantity ", Ui.Messages)
         Assert.Equal(0, Rows("SELECT * FROM SndFinishedGoods").Count)
         ' a batch still pending approval cannot be entered again
         Exec("INSERT INTO SndFinishedGoods (DOC_ID, COM_ID, LOC_ID, FG_STATUS) VALUES ('HDOF/FGEN/X', 'C01', 'HDOF', 'N')")
@@ -388,7 +392,7 @@ Public Class LogisticsTests
         PendingGoods("HDOF/FGEN/A1", 11)
         PendingGoods("HDOF/FGEN/A2", 12)
         Dim frm As FrmFinishedGoodsApproval = OpenApproval()
-        Assert.True(2 = frm.grdDetails.Rows.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal(2, frm.grdDetails.Rows.Count)
         Dim row As DataGridViewRow = frm.grdDetails.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("DOC_ID").Value) = "HDOF/FGEN/A1")
         Assert.Equal("Pending", row.Cells("FG_STATUS").Value)
         Dim strCoa As String = IO.Path.GetTempFileName()
@@ -414,8 +418,10 @@ Public Class LogisticsTests
         Ui.Pump()
         Assert.Equal(1, frm.grdDetails.Rows.Count)
         frm.grdDetails.Rows(0).Cells("Approve").Value = True
+        frm.grdDetails.Rows(0).Cells("COA_PATH").Value = strCoa    ' the COA is read on rejection too
         frm.cmdReject.PerformClick()
         Ui.Pump()
+        Assert.Contains("Finished Goods Rejected Successfully!!!", Ui.Messages)
         Assert.Equal("D", Rows("SELECT FG_STATUS FROM SndFinishedGoods WHERE DOC_ID = 'HDOF/FGEN/A2'")(0)(0))
         frm.Close()
     End Sub
