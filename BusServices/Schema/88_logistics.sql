@@ -33,7 +33,7 @@ CREATE TABLE SndFinishedGoodsDetail (DOC_ID TEXT, SEQ_ID INTEGER, PROD_ID TEXT, 
 -- The finished goods entry menu item is missing from 01_core's menu list, and the F form handler
 -- passes the key 'menuFForm' (the C form one passes 'mnuCForm'): both get the rights of their
 -- siblings.
-INSERT OR IGNORE INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('menuFGoodsEntry', '');
+INSERT OR IGNORE INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('menuFGoodsEntry', ''), ('menuFForm', 'F Form');
 INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'menuFGoodsEntry', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
   FROM SndHoUserRights WHERE MENU_ITEM = 'mnuFGoodsApproval';
 INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'menuFForm', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
