@@ -3564,4 +3564,160 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
 
     End Sub
+    ''' <summary>
+    ''' The journal voucher form gets only its menu key and keeps its designer caption.
+    ''' </summary>
+    Private Sub mnuRAJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRAJV.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmAcc As FrmRAJournalVoucher
+        objFrmAcc = New FrmRAJournalVoucher
+        With objFrmAcc
+            .MdiParent = Me
+            .strMnuItem = "mnuRAJV"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The finished-goods entry and approval handlers never set the wait cursor. They only reset it
+    ''' to the default after showing the form.
+    ''' </summary>
+    Private Sub menuFGoodsEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuFGoodsEntry.Click
+        Dim objFrmEntry As FrmEntryFinishedGoods
+        objFrmEntry = New FrmEntryFinishedGoods
+        With objFrmEntry
+
+            .MdiParent = Me
+            .strMnuItem = "menuFGoodsEntry"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+
+    End Sub
+    ''' <summary>
+    ''' The approval screen is a separate class from the entry screen, and its menu key
+    ''' "mnuFGoodsApproval" matches the handled item.
+    ''' </summary>
+    Private Sub menuFGoodsApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFGoodsApproval.Click
+        Dim objFrmApproval As FrmFinishedGoodsApproval
+        objFrmApproval = New FrmFinishedGoodsApproval
+        With objFrmApproval
+
+            .MdiParent = Me
+            .strMnuItem = "mnuFGoodsApproval"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' FrmFForm handles both F and C forms. strFormType ("F_Form" or "C_Form") picks which one, and
+    ''' the caption and menu key are set to match.
+    ''' </summary>
+    Private Sub menuFForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFForm.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmF As FrmFForm
+        objFrmF = New FrmFForm
+        With objFrmF
+            .MdiParent = Me
+            .strMnuItem = "menuFForm"
+            .Text = "F Form"
+            .strFormType = "F_Form"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuCForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCForm.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmF As FrmFForm
+        objFrmF = New FrmFForm
+        With objFrmF
+            .MdiParent = Me
+            .strMnuItem = "mnuCForm"
+            .Text = "C Form"
+            .strFormType = "C_Form"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuDispatchConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDispatchConfirmation.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRBC As FrmDispatchConfirmation
+        objFrmRBC = New FrmDispatchConfirmation
+        With objFrmRBC
+            .MdiParent = Me
+            .strMnuItem = "mnuDispatchConfirmation"
+            .Text = "Dispatch Confirmation"
+            .Show()
+        End With
+
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuLRUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLRUpdate.Click
+        If gStrLocCode <> "HDOF" And gstrUserId = "Administrator" Then
+            MsgBox("You don't have rights to update LR,Please Contact HO", MsgBoxStyle.Critical, "MessageBox")
+        Else
+            Me.Cursor = Cursors.AppStarting
+            Dim FrmObj As frmUpdateLR
+            FrmObj = New frmUpdateLR
+            With FrmObj
+                .MdiParent = Me
+                .strMnuItem = "mnuLRUpdate"
+                .Text = "LR Update"
+                .Show()
+            End With
+            Me.Cursor = Cursors.Default
+            disableMenus(sender, Me)
+        End If
+    End Sub
+    Private Sub mnuBankReco_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBankReco.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New frmBankReco
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuBankReco"
+        frm.Text = "Bank Reco"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuBPProperCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBPProperCheques.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmBankPayments
+        ' Payment mode is fixed by two codes, BP with C. The intransit receipts handler below uses
+        ' BR with T on FrmBankReceipts.
+        frm.gstrBankRP = "BP"
+        frm.gstrBC_PC_DD = "C"
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuBPProperCheques"
+        frm.Text = "Bank Payments"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJV.Click
+        Cursor = Cursors.AppStarting
+        ' The journal entry screen keeps its own title, since no Text is set here. The pay-in
+        ' slip, post-dated cheque and deposit screens below do the same.
+        Dim frm As New FrmJournalEntry
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuJV"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuMatching_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMatching.Click
+        ' Matching receives only the menu item name and a caption, with no document type or reason
+        ' code.
+        Dim frmForm = New FrmMatching
+        frmForm.MdiParent = Me
+        frmForm.strMnuItem = "mnuMatching"
+        frmForm.Text = "Matching"
+        frmForm.Show()
+        disableMenus(sender, Me)
+    End Sub
 End Class

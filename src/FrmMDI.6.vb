@@ -52,16 +52,6 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    Private Sub mnuMatching_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMatching.Click
-        ' Matching receives only the menu item name and a caption, with no document type or reason
-        ' code.
-        Dim frmForm = New FrmMatching
-        frmForm.MdiParent = Me
-        frmForm.strMnuItem = "mnuMatching"
-        frmForm.Text = "Matching"
-        frmForm.Show()
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub mnuCrRGA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCNRGA.Click
 

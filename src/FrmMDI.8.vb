@@ -70,44 +70,9 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub mnuBankReco_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBankReco.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New frmBankReco
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuBankReco"
-        frm.Text = "Bank Reco"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-
-    Private Sub mnuBPProperCheques_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBPProperCheques.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmBankPayments
-        ' Payment mode is fixed by two codes, BP with C. The intransit receipts handler below uses
-        ' BR with T on FrmBankReceipts.
-        frm.gstrBankRP = "BP"
-        frm.gstrBC_PC_DD = "C"
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuBPProperCheques"
-        frm.Text = "Bank Payments"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
-    Private Sub mnuJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJV.Click
-        Cursor = Cursors.AppStarting
-        ' The journal entry screen keeps its own title, since no Text is set here. The pay-in
-        ' slip, post-dated cheque and deposit screens below do the same.
-        Dim frm As New FrmJournalEntry
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuJV"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
+
 
 
 

@@ -228,92 +228,12 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' The journal voucher form gets only its menu key and keeps its designer caption.
-    ''' </summary>
-    Private Sub mnuRAJV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRAJV.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmAcc As FrmRAJournalVoucher
-        objFrmAcc = New FrmRAJournalVoucher
-        With objFrmAcc
-            .MdiParent = Me
-            .strMnuItem = "mnuRAJV"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
-    ''' <summary>
-    ''' The finished-goods entry and approval handlers never set the wait cursor. They only reset it
-    ''' to the default after showing the form.
-    ''' </summary>
-    Private Sub menuFGoodsEntry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuFGoodsEntry.Click
-        Dim objFrmEntry As FrmEntryFinishedGoods
-        objFrmEntry = New FrmEntryFinishedGoods
-        With objFrmEntry
-
-            .MdiParent = Me
-            .strMnuItem = "menuFGoodsEntry"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-
-    End Sub
-
-    ''' <summary>
-    ''' The approval screen is a separate class from the entry screen, and its menu key
-    ''' "mnuFGoodsApproval" matches the handled item.
-    ''' </summary>
-    Private Sub menuFGoodsApproval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFGoodsApproval.Click
-        Dim objFrmApproval As FrmFinishedGoodsApproval
-        objFrmApproval = New FrmFinishedGoodsApproval
-        With objFrmApproval
-
-            .MdiParent = Me
-            .strMnuItem = "mnuFGoodsApproval"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
-    ''' <summary>
-    ''' FrmFForm handles both F and C forms. strFormType ("F_Form" or "C_Form") picks which one, and
-    ''' the caption and menu key are set to match.
-    ''' </summary>
-    Private Sub menuFForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFForm.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmF As FrmFForm
-        objFrmF = New FrmFForm
-        With objFrmF
-            .MdiParent = Me
-            .strMnuItem = "menuFForm"
-            .Text = "F Form"
-            .strFormType = "F_Form"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
-    Private Sub mnuCForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCForm.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmF As FrmFForm
-        objFrmF = New FrmFForm
-        With objFrmF
-            .MdiParent = Me
-            .strMnuItem = "mnuCForm"
-            .Text = "C Form"
-            .strFormType = "C_Form"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
+
 
 
     Private Sub mnuOpenNClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenNClose.Click
@@ -382,39 +302,8 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub mnuDispatchConfirmation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDispatchConfirmation.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmRBC As FrmDispatchConfirmation
-        objFrmRBC = New FrmDispatchConfirmation
-        With objFrmRBC
-            .MdiParent = Me
-            .strMnuItem = "mnuDispatchConfirmation"
-            .Text = "Dispatch Confirmation"
-            .Show()
-        End With
-
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
-    Private Sub mnuLRUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuLRUpdate.Click
-        If gStrLocCode <> "HDOF" And gstrUserId = "Administrator" Then
-            MsgBox("You don't have rights to update LR,Please Contact HO", MsgBoxStyle.Critical, "MessageBox")
-        Else
-            Me.Cursor = Cursors.AppStarting
-            Dim FrmObj As frmUpdateLR
-            FrmObj = New frmUpdateLR
-            With FrmObj
-                .MdiParent = Me
-                .strMnuItem = "mnuLRUpdate"
-                .Text = "LR Update"
-                .Show()
-            End With
-            Me.Cursor = Cursors.Default
-            disableMenus(sender, Me)
-        End If
-    End Sub
 
     ''' <summary>
     ''' Here the form is created in its declaration with As New, which has the same effect as the
