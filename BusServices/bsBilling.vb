@@ -31,9 +31,7 @@ Partial Public Class bsBilling
     ''' <summary>Quick invoice: lines from the caller's grid DataSet.</summary>
     Public Function AssignParametersQuickInvoice(ByVal objBilling As WsPackList.FnaBilling, ByVal objLogin As WsPackList.fnaLoginData, ByRef dsElement As DataSet, ByRef dsTax As DataSet, ByRef dsProductTax As DataSet, ByVal dsQuickInvoice As DataSet) As String
         Try
-            Dim dt As DataTable = Nothing
-            If dsQuickInvoice IsNot Nothing AndAlso dsQuickInvoice.Tables.Count > 0 Then dt = dsQuickInvoice.Tables(0)
-            Calculate(dt, objBilling.DocID, objBilling.BillBase, dsElement, dsTax, dsProductTax)
+            Calculate(QuickInvoiceLines(dsQuickInvoice), objBilling.DocID, objBilling.BillBase, dsElement, dsTax, dsProductTax)
             Return ""
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
