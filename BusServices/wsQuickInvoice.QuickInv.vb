@@ -80,7 +80,7 @@ Namespace wsQuickInvoice
         ''' STATE_ID, QTY the packs, RATE the customer type): one row a component (SndHoProductCombi)
         ''' with its batch (the pack's batch, else the first in stock by expiry), ORD_QTY (paid plus
         ''' free units for the packs), ORD_FREE_QTY, AVL_QTY (Null when the batch is not at the
-        ''' location), ALLOC_QTY and Free_QTY (0, for the dialog to fill), the batch's prices for the
+        ''' location), ALLOC_QTY and FREE_QTY (0, for the dialog to fill), the batch's prices for the
         ''' state and RATE the customer type's rate (Null when the batch has no price).
         ''' </summary>
         Public Function GetCombiOrder(ByVal dsProd As DataSet) As DataSet
@@ -92,7 +92,7 @@ Namespace wsQuickInvoice
                 Next
                 dt.Columns.Add("MFG_DATE", GetType(Date))
                 dt.Columns.Add("EXP_DATE", GetType(Date))
-                For Each strCol As String In New String() {"ORD_QTY", "ORD_FREE_QTY", "AVL_QTY", "ALLOC_QTY", "Free_QTY", "MRP", "RATE", "UED", "NRP", "TRF", _
+                For Each strCol As String In New String() {"ORD_QTY", "ORD_FREE_QTY", "AVL_QTY", "ALLOC_QTY", "FREE_QTY", "MRP", "RATE", "UED", "NRP", "TRF", _
                                                            "RATE1", "RATE2", "RATE3", "RATE4", "RATE5", "RATE6", "RATE7", "RATE8", "RATE9"}
                     dt.Columns.Add(strCol, GetType(Double))
                 Next
@@ -112,7 +112,7 @@ Namespace wsQuickInvoice
                     dr("LOB_ID") = drC("LOB_ID") : dr("LOB_NAME") = drC("LOB_NAME") : dr("STATE_ID") = strStateId : dr("LOC_ID") = strLocId
                     dr("ORD_QTY") = (CDbl(drC("QTY")) + CDbl(drC("FREE_QTY"))) * dblPacks
                     dr("ORD_FREE_QTY") = CDbl(drC("FREE_QTY")) * dblPacks
-                    dr("ALLOC_QTY") = 0 : dr("Free_QTY") = 0
+                    dr("ALLOC_QTY") = 0 : dr("FREE_QTY") = 0
                     Dim strBatch As String = CStr(drC("BATCH_ID"))
                     Dim dsB As DataSet = objBatch.GetBatchesQtyRate(strLocId, "%", "%", CStr(drC("COMBI_PROD_ID")), If(strBatch = "", "%", strBatch), "Y", strStateId, strBatch = "", False)
                     If dsB.Tables(0).Rows.Count > 0 Then

@@ -39,7 +39,7 @@ Partial Public Class FrmQuickInvoice
             cols("ORGMRP").Width = 100
 
             cols.Add("MRP", "NET MRP")
-            cols("MRP").Width = 0
+            cols("MRP").Width = cols("MRP").MinimumWidth
             cols.Add("DiscRate", "Disc %")
             cols("DiscRate").Width = 100
             cols.Add("RATE", "Rate")
@@ -109,7 +109,7 @@ Partial Public Class FrmQuickInvoice
             cols("ORGMRP").Width = 75
 
             cols.Add("MRP", "NET MRP")
-            cols("MRP").Width = 0
+            cols("MRP").Width = cols("MRP").MinimumWidth
 
             cols.Add("NRP", "NRP")
             cols.Add("UED", "UED")

@@ -82,7 +82,7 @@ Partial Public Class FrmQuickInvoice
             rowDtl.Cells("PROD_CODE").Value = cmbProdCode.Text
             rowDtl.Cells("PROD_NAME").Value = CmbProdName.Text
             rowDtl.Cells("BATCH_ID").Value = cmbBatch.Text
-            rowDtl.Cells("Rate").Value = txtPrice.Text
+            rowDtl.Cells("RATE").Value = txtPrice.Text
             ' The selected index is used as a row index into the batch source table, so the combo
             ' items must stay in the same order as that table.
             Dim drBatch As DataRow = cmbBatch.SourceDataTable.Rows(cmbBatch.SelectedIndex)                  'OBJECT TO HOLD SELECTED BATCH INFORMATION
@@ -117,7 +117,7 @@ Partial Public Class FrmQuickInvoice
                 ' Discount is applied to the tax-exclusive price, then divided by the factor.
                 ' Example: price 100, DISC_RATE 10, factor 1 gives (100 - 10)/1 = 90.00. With
                 ' factor 10 it gives 9.00.
-                rowDtl.Cells("Rate").Value = Math.Round(((dblPrice - ((dblPrice * dtbFreeDiscDetails.Rows(0)("DISC_RATE")) / 100)) / intConvFact), 2)
+                rowDtl.Cells("RATE").Value = Math.Round(((dblPrice - ((dblPrice * dtbFreeDiscDetails.Rows(0)("DISC_RATE")) / 100)) / intConvFact), 2)
             Else
                 rowDtl.Cells("DiscRate").Value = ""
             End If
@@ -161,7 +161,7 @@ Partial Public Class FrmQuickInvoice
             End If
             ' The running total grows by qty × the row's final Rate. Example: qty 3 at Rate 9.00
             ' adds 27.00. Removing a grid row does not reduce it here.
-            txtOrderValue.Text = Math.Round(Val(txtOrderValue.Text) + (Val(TxtOrdQty.Text) * Val(rowDtl.Cells("Rate").Value)), 2)
+            txtOrderValue.Text = Math.Round(Val(txtOrderValue.Text) + (Val(TxtOrdQty.Text) * Val(rowDtl.Cells("RATE").Value)), 2)
             rowDtl = Nothing
         Catch ex As Exception
             MsgBox(ex.Message)

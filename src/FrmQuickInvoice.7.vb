@@ -98,7 +98,7 @@ Partial Public Class FrmQuickInvoice
                     ' The login date string is converted to DateTime by the DataRow. Text that
                     ' cannot be parsed as a date fails the whole build.
                     dr("DOC_DATE") = gStrLoginDate
-                    dr("PROD_ID") = .Cells("Prod_ID").Value
+                    dr("PROD_ID") = .Cells("PROD_ID").Value
                     dr("IS_UCP") = "Y"
                     dr("UCP") = "Y"
                     dr("BATCH_ID") = .Cells("BATCH_ID").Value
@@ -149,7 +149,7 @@ Partial Public Class FrmQuickInvoice
                     ' The filter matches rows already in the table, including free rows added
                     ' earlier in this same loop. Two free lines for the same product and batch
                     ' therefore also end up merged into one row.
-                    dt.DefaultView.RowFilter = "PROD_ID='" & .Cells("FREE_Prod_ID").Value & "' and BATCH_ID = '" & .Cells("FREE_BATCH_ID").Value & "'"
+                    dt.DefaultView.RowFilter = "PROD_ID='" & .Cells("FREE_PROD_ID").Value & "' and BATCH_ID = '" & .Cells("FREE_BATCH_ID").Value & "'"
                     ' No existing row for this product and batch: a free-only row is created. Its
                     ' QTY and FREE_QTY are both the allocated quantity.
                     If dt.DefaultView.Count = 0 Then
@@ -159,7 +159,7 @@ Partial Public Class FrmQuickInvoice
                         dr("ACC_ID") = Me.CmbCustName.SelectedItem.col3
                         dr("DOC_ID") = ""
                         dr("DOC_DATE") = gStrLoginDate
-                        dr("PROD_ID") = .Cells("FREE_Prod_ID").Value
+                        dr("PROD_ID") = .Cells("FREE_PROD_ID").Value
                         dr("IS_UCP") = "Y"
                         dr("UCP") = "Y"
                         dr("BATCH_ID") = .Cells("FREE_BATCH_ID").Value
@@ -199,7 +199,7 @@ Partial Public Class FrmQuickInvoice
                         dr("RATE9") = .Cells("RATE9").Value
                         dr("SCHEME_NO") = .Cells("SCHEME_NO").Value
                         dr("SCHEME_TYPE") = .Cells("SCHEME_TYPE").Value
-                        dr("CONV_FACTOR") = .Cells("CONV_FACTOR").Value
+                        dr("CONV_FACTOR") = If(.Cells("CONV_FACTOR").Value, DBNull.Value)
                         dt.Rows.Add(dr)
                     Else
                         ' Merging into an existing row adds the free quantity to both the billed
@@ -349,7 +349,7 @@ Partial Public Class FrmQuickInvoice
                             End With
                         Next
                     Else
-                        strProdId = Me.dgrdOrder.CurrentRow.Cells("Prod_ID").Value
+                        strProdId = Me.dgrdOrder.CurrentRow.Cells("PROD_ID").Value
                         strBatchId = Me.dgrdOrder.CurrentRow.Cells("BATCH_ID").Value
                         For K = Me.dgFreeDetails.RowCount - 1 To 0 Step -1
                             With Me.dgFreeDetails.Rows(K)

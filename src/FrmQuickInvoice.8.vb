@@ -26,11 +26,13 @@ Partial Public Class FrmQuickInvoice
                     .Cells("PROD_CODE").Value = dgrd.Rows(intCount1).Cells("PROD_CODE").Value
                     .Cells("PROD_NAME").Value = dgrd.Rows(intCount1).Cells("PROD_NAME").Value
                     .Cells("BATCH_ID").Value = dgrd.Rows(intCount1).Cells("BATCH_ID").Value
-                    .Cells("Rate").Value = dgrd.Rows(intCount1).Cells("RATE").Value
+                    .Cells("RATE").Value = dgrd.Rows(intCount1).Cells("RATE").Value
                     .Cells("Lobid").Value = dgrd.Rows(intCount1).Cells("LOB_ID").Value
                     ' The paid quantity is the allocation minus the free quantity, so ALLOC_QTY 10
                     ' with FREE_QTY 2 gives a paid line of 8.
                     .Cells("ALLOC_QTY").Value = dgrd.Rows(intCount1).Cells("ALLOC_QTY").Value - dgrd.Rows(intCount1).Cells("FREE_QTY").Value
+                    .Cells("QTY").Value = .Cells("ALLOC_QTY").Value
+                    .Cells("CONV_FACTOR").Value = 1
                     ' The order line starts with empty UCP and discount rate values, unlike the
                     ' free line, which copies ISUCP.
                     .Cells("UCP").Value = ""
@@ -41,6 +43,7 @@ Partial Public Class FrmQuickInvoice
                     .Cells("Octroi").Value = txtOctroi.Text
                     .Cells("TAX_RATE").Value = txtTax.Text
 
+                    .Cells("ORGMRP").Value = dgrd.Rows(intCount1).Cells("MRP").Value
                     .Cells("MRP").Value = dgrd.Rows(intCount1).Cells("MRP").Value
                     .Cells("UED").Value = dgrd.Rows(intCount1).Cells("UED").Value
                     .Cells("NRP").Value = dgrd.Rows(intCount1).Cells("NRP").Value

@@ -118,8 +118,8 @@ Public Class frmQuickInvoiceCombi
             dgrdPack.Columns("AVL_QTY").Width = 75
             dgrdPack.Columns("ALLOC_QTY").HeaderText = "ALLOC QTY"
             dgrdPack.Columns("ALLOC_QTY").Width = 75
-            dgrdPack.Columns("Free_QTY").HeaderText = "ALLOC FREE QTY"
-            dgrdPack.Columns("Free_QTY").Width = 75
+            dgrdPack.Columns("FREE_QTY").HeaderText = "ALLOC FREE QTY"
+            dgrdPack.Columns("FREE_QTY").Width = 75
             dgrdPack.Columns("MRP").HeaderText = "MRP"
             dgrdPack.Columns("MRP").Width = 75
             dgrdPack.Columns("RATE").HeaderText = "RATE"
@@ -134,7 +134,7 @@ Public Class frmQuickInvoiceCombi
                     "STATE_ID", "LOC_ID"
                         dgrdPack.Columns(i).Visible = False
                     Case "PROD_CODE", "PROD_NAME", "BATCH_ID", "MFG_DATE", "EXP_DATE", _
-                    "ORD_QTY", "ORD_FREE_QTY", "AVL_QTY", "ALLOC_QTY", "Free_QTY", "MRP"
+                    "ORD_QTY", "ORD_FREE_QTY", "AVL_QTY", "ALLOC_QTY", "FREE_QTY", "MRP"
                         dgrdPack.Columns(i).ReadOnly = True
                 End Select
             Next
