@@ -99,7 +99,7 @@ Partial Public Class bsOrderEntry
 
     ''' <summary>
     ''' The active schemes on the order date for the products (strProducts: 'P1','P2',…) that fit the
-    ''' customer, its type and tax base, or any (table Scheme); every product when strProducts is empty.
+    ''' customer, its type (1 and 01 alike) and tax base, or any (table Scheme); every product when strProducts is empty.
     ''' </summary>
     Public Function GetScheme(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strAccId As String, ByVal strCustTypeId As String, ByVal strTaxBase As String, ByVal dtDate As Date, ByVal strInstId As String, ByVal strProducts As String) As DataSet
         Try
@@ -111,9 +111,9 @@ Partial Public Class bsOrderEntry
                 "IFNULL(CUST_TYPE_ID, '') AS CUST_TYPE_ID, IFNULL(TAX_BASE, '') AS TAX_BASE, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE, FROM_DT, UPTO_DT, " & _
                 "IFNULL(T.SCHEME_TYPE_NAME, S.SCHEME_TYPE) AS SCHEME_TYPE_NAME, P.PROD_NAME FROM SndHoSchemeFlat S LEFT JOIN SndHoSchemeType T ON T.SCHEME_TYPE = S.SCHEME_TYPE " & _
                 "LEFT JOIN SndHoProduct P ON P.PROD_ID = S.PROD_ID " & _
-                "WHERE IFNULL(S.COM_ID, ?) = ? AND IFNULL(S.ISACTIVE, 'Y') = 'Y' AND IFNULL(S.LOC_ID, ?) = ? AND IFNULL(S.ACC_ID, ?) = ? AND IFNULL(S.CUST_TYPE_ID, ?) = ? " & _
+                "WHERE IFNULL(S.COM_ID, ?) = ? AND IFNULL(S.ISACTIVE, 'Y') = 'Y' AND IFNULL(S.LOC_ID, ?) = ? AND IFNULL(S.ACC_ID, ?) = ? AND (IFNULL(S.CUST_TYPE_ID, ?) = ? OR CAST(S.CUST_TYPE_ID AS INTEGER) <> 0 AND CAST(S.CUST_TYPE_ID AS INTEGER) = CAST(? AS INTEGER)) " & _
                 "AND IFNULL(S.TAX_BASE, ?) = ? AND date(S.FROM_DT) <= date(?) AND date(S.UPTO_DT) >= date(?) ORDER BY P.PROD_NAME, S.FROM_SLAB", _
-                strCompId, strCompId, strLocId, strLocId, strAccId, strAccId, strCustTypeId, strCustTypeId, strTaxBase, strTaxBase, dtDate, dtDate)
+                strCompId, strCompId, strLocId, strLocId, strAccId, strAccId, strCustTypeId, strCustTypeId, strCustTypeId, strTaxBase, strTaxBase, dtDate, dtDate)
             For Each dr As DataRow In ds.Tables("Scheme").Select()
                 If lstProd.Count > 0 AndAlso Not lstProd.Contains(CStr(dr("PROD_ID"))) Then dr.Delete()
             Next
