@@ -92,20 +92,6 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' Retail invoice opens FrmQuickInvoice with the key mnuQuickSales rather than this handler's
-    ''' own item name. The retail process handler below uses sub-type RT.
-    ''' </summary>
-    Private Sub mnuRetailInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailInvoice.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmQuickInv As New FrmQuickInvoice
-        frmQuickInv.MdiParent = Me
-        frmQuickInv.strMnuItem = "mnuQuickSales"
-        frmQuickInv.Text = "RetailSales Invoice"
-        frmQuickInv.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
     ''' <summary>

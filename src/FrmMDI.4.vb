@@ -3720,4 +3720,29 @@ Partial Public Class FrmMDI
         frmForm.Show()
         disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' Retail invoice opens FrmQuickInvoice with the key mnuQuickSales rather than this handler's
+    ''' own item name. The retail process handler below uses sub-type RT.
+    ''' </summary>
+    Private Sub mnuRetailInvoice_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailInvoice.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmQuickInv As New FrmQuickInvoice
+        frmQuickInv.MdiParent = Me
+        frmQuickInv.strMnuItem = "mnuQuickSales"
+        frmQuickInv.Text = "RetailSales Invoice"
+        frmQuickInv.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuQuickSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuickSales.Click
+        Cursor = Cursors.AppStarting
+        ' FrmQuickInvoice gets only a menu name and title; nothing else is configured before Show.
+        Dim frm As New FrmQuickInvoice
+        frm.MdiParent = Me
+        frm.strMnuItem = "mnuQuickSales"
+        frm.Text = "RetailSales Invoice"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

@@ -132,17 +132,6 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub mnuQuickSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuickSales.Click
-        Cursor = Cursors.AppStarting
-        ' FrmQuickInvoice gets only a menu name and title; nothing else is configured before Show.
-        Dim frm As New FrmQuickInvoice
-        frm.MdiParent = Me
-        frm.strMnuItem = "mnuQuickSales"
-        frm.Text = "RetailSales Invoice"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
 
