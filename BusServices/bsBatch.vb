@@ -4,14 +4,14 @@ Partial Public Class bsBatch
     ''' <summary>
     ''' Stock by batch of the products strProdIds ('P1','P2',… ; "" for all) at the location:
     ''' prod_id, Prod_CODE, prod_name, batch_id, AvlQty, ALLOCATE_QTY (held), exp_date,
-    ''' PROD_NEAR_EXP_MONTH, LOB_NAME. blnWithZero False leaves out batches without stock.
+    ''' PROD_NEAR_EXP_MONTH, LOB_NAME (and mfg_date). blnWithZero False leaves out batches without stock.
     ''' </summary>
     Public Function GetAvailBatchs(ByVal strCompId As String, ByVal strLocId As String, ByVal blnWithZero As Boolean, ByVal blnHold As Boolean, ByVal blnWithProduct As Boolean, _
                                    ByVal strProdIds As String, ByVal strLobId As String, ByVal strProdId As String, ByVal strBatchId As String) As DataSet
         Try
             Dim ds As DataSet = Db.GetDataSet("STOCK", "SELECT B.PROD_ID, P.PROD_CODE, P.PROD_NAME, B.BATCH_ID, " & _
                 "IFNULL((SELECT SUM(S.QTY) FROM SndStockLedger S WHERE S.LOC_ID = B.LOC_ID AND S.PROD_ID = B.PROD_ID AND S.BATCH_ID = B.BATCH_ID), IFNULL(B.QTY, 0)) AS AvlQty, " & _
-                "IFNULL(B.HOLD_QTY, 0) AS ALLOCATE_QTY, B.EXP_DATE, IFNULL(P.PROD_NEAR_EXP_MONTH, 0) AS PROD_NEAR_EXP_MONTH, IFNULL(L.LOB_NAME, '') AS LOB_NAME " & _
+                "IFNULL(B.HOLD_QTY, 0) AS ALLOCATE_QTY, B.MFG_DATE, B.EXP_DATE, IFNULL(P.PROD_NEAR_EXP_MONTH, 0) AS PROD_NEAR_EXP_MONTH, IFNULL(L.LOB_NAME, '') AS LOB_NAME " & _
                 "FROM SndBatch B JOIN SndHoProduct P ON P.PROD_ID = B.PROD_ID LEFT JOIN SndHoLob L ON L.LOB_ID = P.LOB_ID " & _
                 "WHERE B.LOC_ID = ? AND IFNULL(P.LOB_ID, '') LIKE ? AND B.PROD_ID LIKE ? AND B.BATCH_ID LIKE ?", _
                 strLocId, If(strLobId, "%"), If(strProdId, "%"), If(strBatchId, "%"))

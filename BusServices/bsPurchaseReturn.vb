@@ -43,6 +43,7 @@ Partial Public Class bsPurchaseReturn
                         Next
                     End If
                     bsBilling.SaveElements(cn, strDocId, dsTax, dsProdTax, dsProdWiseTax)
+                    SaveReturn(cn, dsDocData, objReturn, objLogin, dtDate, strDocId, blnRequest)
                     tx.Commit()
                 End Using
             End Using

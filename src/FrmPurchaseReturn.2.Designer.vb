@@ -617,6 +617,7 @@ Partial Class FrmPurchaseReturn
         '
         'DtpLRDate
         '
+        Me.DtpLRDate.CustomFormat = "dd/MM/yyyy"
         Me.DtpLRDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DtpLRDate.Location = New System.Drawing.Point(730, 32)
         Me.DtpLRDate.Name = "DtpLRDate"
@@ -685,6 +686,7 @@ Partial Class FrmPurchaseReturn
         '
         'DtpRefDate
         '
+        Me.DtpRefDate.CustomFormat = "dd/MM/yyyy"
         Me.DtpRefDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DtpRefDate.Location = New System.Drawing.Point(730, 6)
         Me.DtpRefDate.Name = "DtpRefDate"
@@ -735,6 +737,7 @@ Partial Class FrmPurchaseReturn
         '
         'DtpPurReturnDate
         '
+        Me.DtpPurReturnDate.CustomFormat = "dd/MM/yyyy"
         Me.DtpPurReturnDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DtpPurReturnDate.Location = New System.Drawing.Point(240, 6)
         Me.DtpPurReturnDate.Name = "DtpPurReturnDate"

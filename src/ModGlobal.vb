@@ -743,4 +743,26 @@ Err_Renamed:
         ' Shows the error number and text instead of raising the error to the calling key handler.
         MsgBox(Err.Number & " . " & Err.Description, MsgBoxStyle.Information, "General - FlexFind ()")
     End Sub
+
+    ''' <summary>
+    ''' Return-line grid columns that the purchase return's checks read (the same positions as
+    ''' FrmPurchaseReturn's own EnumFlxDetCols).
+    ''' </summary>
+    Public Enum EnumGrn
+        COLPRODUCTID = 3        ' prod_id
+        COLPRODUCTDESCR = 5     ' Prod_Name
+        COLITEMDESCR = 5        ' Prod_Name
+        COLBATCHNO = 7          ' BatchNo
+        BATCHEXPIRYDATE = 10    ' ExpDate
+        SUPPLIER = 11           ' Grnno: "GRN" for a return against the batch, not a receipt
+        ACCEPTEDQTY = 15        ' GRNqty
+        RETURNQTY = 17          ' purRetQty
+        COLSURCHARGE = 23       ' SurCharge
+        COLTAXONTURNOVER = 24   ' tot
+        PURRETVALUE = 26        ' Purretvalue
+        RESIDUALSTOCK = 28      ' REASONCODE
+        COLPAYTERMS = 29        ' Reason
+        Batch_ExpiryDays = 33   ' PROD_NEAR_EXP_MONTH
+        IGSTPERC = 36           ' IGST
+    End Enum
 End Module

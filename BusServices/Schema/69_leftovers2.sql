@@ -1,0 +1,18 @@
+-- Leftovers 2: purchase returns (issue 17), payments and OS VAT (issue 25), barcodes (issue 16).
+
+-- A purchase return is an RGA of type RGAP (sub type PR; PQ for a request awaiting approval): its
+-- transporter and the supplier it goes to, beside the sales returns' columns.
+ALTER TABLE SndRGA ADD COLUMN TRANSPORTER_NAME TEXT;
+ALTER TABLE SndRGA ADD COLUMN TOLOC_ID TEXT;
+
+-- Settings the purchase return reads: the batch rate a return without receipt is priced at, and
+-- whether expired goods go back without tax.
+INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, P.PARAM_ID, P.PARAM_VALUE FROM SndHoLocation L,
+  (SELECT 'gStrPurchaseReturnRate' AS PARAM_ID, 'RATE1' AS PARAM_VALUE UNION ALL SELECT 'gstrNoTaxForExpiredPurchaseReturn', 'TRUE') P
+  WHERE L.LOC_ID IN ('HDOF', 'PNDP')
+    AND NOT EXISTS (SELECT 1 FROM SndIbisParameter X WHERE X.LOC_ID = L.LOC_ID AND X.PARAM_ID = P.PARAM_ID);
+
+-- The purchase return request screen checks its rights under the key its menu handler passes.
+INSERT OR IGNORE INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('MnuPurchaseReturnNew', 'Purchase Returns Request');
+INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'MnuPurchaseReturnNew', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights WHERE MENU_ITEM = 'MnuPurchaseReturnRequest';

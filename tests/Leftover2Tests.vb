@@ -1,0 +1,183 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Purchase returns and their requests (issue 17), payments and OS VAT (issue 25), barcodes (issue 16).</summary>
+<Collection("UI")>
+Public Class Leftover2Tests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Raises a control's protected On… event method, as the user's typing or moving on does.</summary>
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
+    End Sub
+
+    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
+    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is T AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         act(CType(frm, T))
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Purchases and their returns are refused at the head office: the depot user logs in at the seeded depot.</summary>
+    Private Shared Sub LoginAtDepot()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>A goods receipt at the depot from the seeded supplier: 20 of PARACETAMOL batch PB001 at 30, taken into stock.</summary>
+    Private Shared Sub SeedGrn(ByVal strNo As String)
+        Dim strId As String = "PNDP/PGRN/" & strNo
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES (?, 'C01', 'PNDP', 'L01', 'PGRN', 'GR', ?, ?, ?, 'S0001', 600, 'A')", strId, CInt(strNo), strNo, #4/2/2026#)
+        BusServices.Db.Execute("INSERT INTO SndFGRN (DOC_ID, COM_ID, LOC_ID, LOB_ID, TRF_MODE, ACC_ID, REF_NO) VALUES (?, 'C01', 'PNDP', 'L01', 'P', 'S0001', 'SUPINV-1')", strId)
+        BusServices.Db.Execute("INSERT INTO SndFGRNDetail (DOC_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, PROD_ID, BATCH_ID, IN_QTY, REF_QTY, FREE_QTY, NRP, MRP, UED, RATE, UCP) VALUES (?, 1, 'C01', 'PNDP', 'L01', 'P00001', 'PB001', 20, 20, 0, 40, 50, 45, 30, 'N')", strId)
+        BusServices.Db.Execute("UPDATE SndBatch SET QTY = QTY + 20 WHERE LOC_ID = 'PNDP' AND PROD_ID = 'P00001' AND BATCH_ID = 'PB001'")
+    End Sub
+
+    Private Shared Function OpenPurchaseReturn(ByVal blnRequest As Boolean) As FrmPurchaseReturn
+        Dim frm As New FrmPurchaseReturn
+        If blnRequest Then
+            frm.strMnuItem = "MnuPurchaseReturnNew"
+            frm.Text = "Purchase Returns Request"
+            frm.gblnPurchaseRequest = True
+        Else
+            frm.strMnuItem = "MnuPurchaseReturn"
+            frm.Text = "Purchase Returns"
+        End If
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Enters one line against the receipt: product, batch, the receipt (after View), the quantity and the reason, then Enter.</summary>
+    Private Shared Sub EnterLine(ByVal frm As FrmPurchaseReturn, ByVal strGrnNo As String, ByVal intQty As Integer, ByVal strReason As String)
+        frm.FgDet.Row = 1
+        frm.FgDet.Col = 5
+        Ui.Pick(frm.cmbProduct, "PARACETAMOL 500MG TAB")
+        Ui.Pick(frm.cmbBatch, "PB001")
+        frm.CmdView.PerformClick()
+        Ui.Pick(frm.CmbGRN, strGrnNo)
+        Raise(frm.CmbGRN, "OnValidated", EventArgs.Empty)
+        frm.TxtRetQty.Text = CStr(intQty)
+        Raise(frm.TxtRetQty, "OnValidated", EventArgs.Empty)
+        Ui.Pick(frm.cmbReason, strReason)
+        Raise(frm.cmbReason, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseReturn_AgainstGrn_PostsReturnDebitNoteAndStock()
+        SeedGrn("901")
+        LoginAtDepot()
+        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(False)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
+        frm.txtRefNo.Text = "PR-REF-1"
+        frm.txtLRNo.Text = "LR-55"
+        frm.DtpLRDate.Checked = True
+        frm.txtTransporter.Text = "SWIFT CARRIERS"
+        EnterLine(frm, "901", 5, "DAMAGED IN TRANSIT")
+        Assert.Equal("150", frm.txtPurchaseReturnValue.Text.Split("."c)(0))
+        WhenShown(Of FrmBilling)(Sub(b) b.CmdOK.PerformClick())
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+
+        Assert.True(Rows("SELECT * FROM SndRGA WHERE DOC_TYPE = 'RGAP'").Count = 1, String.Join(" | ", Ui.Messages))
+        Dim drRet As DataRow = Rows("SELECT * FROM SndRGA WHERE DOC_TYPE = 'RGAP' AND LOC_ID = 'PNDP'")(0)
+        Assert.Equal("S0001", drRet("ACC_ID"))
+        Assert.Equal("PR-REF-1", drRet("REF_NO"))
+        Assert.Equal("LR-55", drRet("CUST_LR_NO"))
+        Assert.Equal("SWIFT CARRIERS", drRet("TRANSPORTER_NAME"))
+        Dim drLine As DataRow = Rows("SELECT * FROM SndRGADetail WHERE DOC_ID = ?", drRet("DOC_ID"))(0)
+        Assert.Equal(5.0, CDbl(drLine("QTY")))
+        Assert.Equal("PNDP/PGRN/901", drLine("MAIN_ID"))
+        Assert.Equal("R000005", drLine("REASON_ID"))
+        Dim drDn As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_ID = ?", drRet("CN_DOC_ID"))(0)
+        Assert.Equal("DBNT", drDn("DOC_TYPE"))
+        Assert.Equal(15.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
+
+        ' Find lists it; the next return against the same receipt sees the 5 already returned.
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("MEDILINK PHARMA SUPPLIERS", frm.FlxList.get_TextMatrix(1, 1))
+        Assert.Equal("LR-55", frm.FlxList.get_TextMatrix(1, 8))
+        Dim ds As DataSet = New BusServices.bsPurchaseReturn().OpenGRNData("C01", "PNDP", "PNDP/PGRN/901", "P00001", "PB001")
+        Assert.Equal(5.0, CDbl(ds.Tables("PurRetDetails").Rows(0)("Qty")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseReturn_BlankLrNo_ShowsMessageAndSavesNothing()
+        SeedGrn("902")
+        LoginAtDepot()
+        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(False)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
+        EnterLine(frm, "902", 5, "DAMAGED IN TRANSIT")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Enter Supplier's LR No. .", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndRGA WHERE DOC_TYPE = 'RGAP'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseReturn_MoreThanReceived_IsRefusedOnTheLine()
+        SeedGrn("903")
+        LoginAtDepot()
+        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(False)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
+        EnterLine(frm, "903", 25, "DAMAGED IN TRANSIT")
+        Assert.Contains("Invoice Qty Cannot Be Greater Than Returned Qty.", Ui.Messages)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseReturnRequest_IsPendingAndLeavesStock()
+        SeedGrn("904")
+        LoginAtDepot()
+        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(True)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
+        frm.txtLRNo.Text = "LR-77"
+        frm.DtpLRDate.Checked = True
+        EnterLine(frm, "904", 4, "DAMAGED IN TRANSIT")
+        WhenShown(Of FrmBilling)(Sub(b) b.CmdOK.PerformClick())
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim drRet As DataRow = Rows("SELECT * FROM SndRGA WHERE DOC_TYPE = 'RGAP' AND DOC_SUB_TYPE = 'PQ'")(0)
+        Assert.Equal("N", drRet("APPROVAL_STATUS"))
+        Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("Pending", frm.FlxList.get_TextMatrix(1, 18))
+        frm.Close()
+    End Sub
+
+End Class
