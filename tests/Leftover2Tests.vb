@@ -180,4 +180,79 @@ Public Class Leftover2Tests
         frm.Close()
     End Sub
 
+    ''' <summary>An agent (a customer account) with one invoice of 1000 + 12% tax on the login date.</summary>
+    Private Shared Function SeedAgentInvoice(ByVal strAcc As String, ByVal strName As String, ByVal strInvNo As String) As Date
+        Dim dtInv As Date = CDate(ModGlobal.gStrLoginDate)
+        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, STATE_ID, ACTIVE) VALUES (?, 'C01', 'HDOF', 'L01', ?, ?, 'D', 'MH', 'Y')", strAcc, strAcc, strName)
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES (?, 'C01', 'HDOF', 'L01', 'IN', 'IN', ?, ?, ?, ?, 1120, 'A')", "HDOF/IN/" & strInvNo, CInt(strInvNo), strInvNo, dtInv, strAcc)
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER, AMOUNT) VALUES (?, 1, 'P00001', 'B1', 10, 0, 100, 0, 12, 1000)", "HDOF/IN/" & strInvNo)
+        Return dtInv
+    End Function
+
+    Private Shared Function OpenOSVat() As FrmOSVat
+        Dim frm As New FrmOSVat
+        frm.strMnuItem = "mnuOSVAT"
+        frm.Text = "OS-VAT with Held"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Adds the agent's invoice to a new OS-VAT entry.</summary>
+    Private Shared Sub AddOSVatInvoice(ByVal frm As FrmOSVat, ByVal strAcc As String, ByVal strInvNo As String, ByVal dtInv As Date)
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = strAcc
+        Raise(frm.cmbPartyName, "OnValidated", EventArgs.Empty)
+        frm.CMBINVOICE.Text = strInvNo
+        frm.dtInvoiceDate.Value = dtInv
+        frm.cmdAddDetails.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub OSVat_HeldVatOnInvoice_IsSavedAndFound()
+        Ui.Login()
+        Dim dtInv As Date = SeedAgentInvoice("AG001", "ASHA AGENCIES", "7001")
+        Dim frm As FrmOSVat = OpenOSVat()
+        AddOSVatInvoice(frm, "AG001", "7001", dtInv)
+        Assert.Equal(1, frm.dgrdOSVAT.Rows.Count)
+        Assert.Equal(120.0, CDbl(frm.dgrdOSVAT.Rows(0).Cells("VAT_AMOUNT").Value))
+        frm.dgrdOSVAT.Rows(0).Cells("IS_VAT").Value = "True"
+        frm.dgrdOSVAT.Rows(0).Cells("OSVAT_AMOUNT").Value = 120.0
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+        Assert.Contains("OS VAT Commission Saved Successfully.", Ui.Messages)
+        Dim dr As DataRow = Rows("SELECT D.* FROM SndCommissionOSVATDtls D JOIN SndCommissionOSVAT H ON H.COMMISSIONOSVAT_ID = D.COMMISSIONOSVAT_ID WHERE H.ACC_ID = 'AG001'")(0)
+        Assert.Equal("HDOF/IN/7001", dr("DOC_ID"))
+        Assert.Equal("True", dr("IS_VAT"))
+        Assert.Equal(120.0, CDbl(dr("OSVAT_AMOUNT")))
+
+        frm.cmbPartyName.SelectedValue = "AG001"
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("ASHA AGENCIES", frm.dgrdOsVATDetails.Rows(0).Cells("ACC_NAME").Value)
+        frm.dgrdOsVATDetails.CurrentCell = frm.dgrdOsVATDetails.Rows(0).Cells("ACC_NAME")
+        Raise(frm.dgrdOsVATDetails, "OnDoubleClick", EventArgs.Empty)
+        Ui.Pump()
+        Assert.Equal("7001", frm.dgrdOSVAT.Rows(0).Cells("USER_DOC_NO").Value)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub OSVat_NeitherVatNorOutstanding_ShowsMessageAndSavesNothing()
+        Ui.Login()
+        Dim dtInv As Date = SeedAgentInvoice("AG002", "BHARAT AGENCIES", "7002")
+        Dim frm As FrmOSVat = OpenOSVat()
+        AddOSVatInvoice(frm, "AG002", "7002", dtInv)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+        Assert.Contains("Please Select Vat Or Outstanding on Invoice No :7002", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndCommissionOSVAT WHERE ACC_ID = 'AG002'").Count)
+        frm.Close()
+    End Sub
+
 End Class
