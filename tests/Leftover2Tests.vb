@@ -255,4 +255,36 @@ Public Class Leftover2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub Barcode_BadOrRepeatedCodes_ShowTheFormsMessages()
+        Ui.Login()
+        Dim frm As New FrmBarcode
+        frm.Show()
+        Ui.Pump()
+        frm.txtBarcode.Text = "AP1C6B0012" & vbCrLf & "AP1C6B00"
+        frm.cmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Invalid Batch Format AP1C6B00 Has been Entered", Ui.Messages)
+        frm.txtBarcode.Text = "AP1C6B0012" & vbCrLf & "AP1C6B0012"
+        frm.cmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains("The Batch AP1C6B0012 Has been selected more than once", Ui.Messages)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Barcode_CodeParts_AreDecodedByBrandProductAndMasks()
+        BusServices.Db.Execute("INSERT INTO SndHoBrand (BRAND_CODE, COM_ID, BRAND_ID, BRAND_NAME, LOB_ID, LOC_ID) VALUES ('A', 'C01', 'M01', 'ACME', 'L01', 'HDOF')")
+        BusServices.Db.Execute("UPDATE SndHoProduct SET MFG_ID = 'M01', BARCODE_CODE = 'P1' WHERE PROD_ID = 'P00001'")
+        Dim objGrn As New BusServices.bsPurchaseGrn
+        Dim objLoc As Object = objGrn.Openloc("A", "C01")
+        Assert.Equal(New String() {"M01", "L01", "HDOF"}, CType(objLoc, String()))
+        Dim ds As DataSet = objGrn.Open_Products_Barcode("%", "M01", "F", "Y", "Y", "L01", "C01", "P1", "AP1C6B0012")
+        Assert.Equal("P00001", ds.Tables("PurchaseGRN").Rows(0)("PROD_ID"))
+        Assert.Equal("03", objGrn.OpenMonthMask("C"))
+        Assert.Equal("2026", objGrn.OpenYearMask("6"))
+        Assert.Equal("", objGrn.OpenMonthMask("Z"))
+        Assert.Single(CType(objGrn.Openloc("Q", "C01"), String()))
+    End Sub
+
 End Class

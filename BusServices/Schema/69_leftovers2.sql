@@ -23,3 +23,14 @@ CREATE TABLE SndCommissionOSVAT (COMMISSIONOSVAT_ID INTEGER PRIMARY KEY AUTOINCR
 CREATE TABLE SndCommissionOSVATDtls (COMMISSIONOSVAT_ID INTEGER, DOC_ID TEXT, USER_DOC_NO TEXT, DOC_DATE DATETIME, ACC_ID TEXT,
   VAT_AMOUNT REAL DEFAULT 0, DOC_VALUE REAL DEFAULT 0, IS_OS TEXT DEFAULT 'False', IS_VAT TEXT DEFAULT 'False', OSVAT_AMOUNT REAL DEFAULT 0,
   IS_FORM_RECEIVED TEXT DEFAULT 'False', RECEIVED_DATE DATETIME, PAY_ID TEXT);
+
+-- Batch barcodes: the brand letter (its team and receiving location), the product's two-character
+-- code within its brand (SndHoProduct.MFG_ID is the brand), and the month and year letters.
+CREATE TABLE SndHoBrand (BRAND_CODE TEXT, COM_ID TEXT, BRAND_ID TEXT, BRAND_NAME TEXT, LOB_ID TEXT, LOC_ID TEXT, PRIMARY KEY (COM_ID, BRAND_CODE));
+ALTER TABLE SndHoProduct ADD COLUMN BARCODE_CODE TEXT;
+CREATE TABLE SndHoMonthMask (MASK_CHAR TEXT PRIMARY KEY, MONTH_NO TEXT);
+INSERT INTO SndHoMonthMask VALUES ('A', '01'), ('B', '02'), ('C', '03'), ('D', '04'), ('E', '05'), ('F', '06'),
+  ('G', '07'), ('H', '08'), ('I', '09'), ('J', '10'), ('K', '11'), ('L', '12');
+CREATE TABLE SndHoYearMask (MASK_CHAR TEXT PRIMARY KEY, YEAR_NO TEXT);
+INSERT INTO SndHoYearMask VALUES ('0', '2020'), ('1', '2021'), ('2', '2022'), ('3', '2023'), ('4', '2024'), ('5', '2025'),
+  ('6', '2026'), ('7', '2027'), ('8', '2028'), ('9', '2029');
