@@ -94,19 +94,6 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' The OS-VAT screen is given only a key and caption before Show.
-    ''' </summary>
-    Private Sub mnuOSVAT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOSVAT.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmOSVatHeld As New FrmOSVat
-        frmOSVatHeld.MdiParent = Me
-        frmOSVatHeld.strMnuItem = "mnuOSVAT"
-        frmOSVatHeld.Text = "OS-VAT with Held"
-        frmOSVatHeld.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 

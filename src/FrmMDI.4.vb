@@ -3745,4 +3745,42 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' The OS-VAT screen is given only a key and caption before Show.
+    ''' </summary>
+    Private Sub mnuOSVAT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOSVAT.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmOSVatHeld As New FrmOSVat
+        frmOSVatHeld.MdiParent = Me
+        frmOSVatHeld.strMnuItem = "mnuOSVAT"
+        frmOSVatHeld.Text = "OS-VAT with Held"
+        frmOSVatHeld.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' The purchase return request opens FrmPurchaseReturn with gblnPurchaseRequest = True and
+    ''' passes the key "MnuPurchaseReturnNew". It neither changes the cursor nor calls disableMenus.
+    ''' </summary>
+    Private Sub MnuPurchaseReturnRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturnRequest.Click
+        Dim FrmObj As New FrmPurchaseReturn
+        With FrmObj
+            .MdiParent = Me
+            .strMnuItem = "MnuPurchaseReturnNew"
+
+            .Text = "Purchase Returns Request"
+            .gblnPurchaseRequest = True
+            .Show()
+        End With
+    End Sub
+    Private Sub MnuPurchaseReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturn.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmPurchaseReturn
+        frm.MdiParent = Me
+        frm.strMnuItem = "MnuPurchaseReturn"
+        frm.Text = "Purchase Returns"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

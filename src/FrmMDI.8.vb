@@ -29,16 +29,6 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub MnuPurchaseReturn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturn.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmPurchaseReturn
-        frm.MdiParent = Me
-        frm.strMnuItem = "MnuPurchaseReturn"
-        frm.Text = "Purchase Returns"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
     Private Sub MnuSchemeDisc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSchemeDisc.Click
         ' FrmCRDE is also opened by mnuCNPriceDiff with a different reason code. The reason code

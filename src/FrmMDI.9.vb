@@ -283,21 +283,6 @@ Partial Public Class FrmMDI
         End With
     End Sub
 
-    ''' <summary>
-    ''' The purchase return request opens FrmPurchaseReturn with gblnPurchaseRequest = True and
-    ''' passes the key "MnuPurchaseReturnNew". It neither changes the cursor nor calls disableMenus.
-    ''' </summary>
-    Private Sub MnuPurchaseReturnRequest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPurchaseReturnRequest.Click
-        Dim FrmObj As New FrmPurchaseReturn
-        With FrmObj
-            .MdiParent = Me
-            .strMnuItem = "MnuPurchaseReturnNew"
-
-            .Text = "Purchase Returns Request"
-            .gblnPurchaseRequest = True
-            .Show()
-        End With
-    End Sub
 
 
 
