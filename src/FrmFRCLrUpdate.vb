@@ -271,8 +271,8 @@ Public Class FrmFRCLrUpdate
                         ReDim strColumns(3)
                         strColumns(0) = "ACC_NAME"
                         strColumns(1) = "ACC_CODE"
-                        strColumns(2) = "TAX_BASE"
-                        strColumns(3) = ""
+                        strColumns(2) = "ACC_ID"
+                        strColumns(3) = "TAX_BASE"
                         dstnew = objBs.GetAccCustomers("%", gStrLocCode, gStrCompCode, "%", objOrdProcPar)
                         ' A business-layer error message is only shown; the combo is still filled
                         ' from whatever dataset came back.
@@ -284,8 +284,8 @@ Public Class FrmFRCLrUpdate
                         ReDim strColumns(3)
                         strColumns(0) = "ACC_NAME_CITY"
                         strColumns(1) = "ACC_CODE"
-                        strColumns(2) = "TAX_BASE"
-                        strColumns(3) = ""
+                        strColumns(2) = "ACC_ID"
+                        strColumns(3) = "TAX_BASE"
                         dstnew = objBs.GetAccCustomers("%", gStrLocCode, gStrCompCode, "%", objOrdProcPar)
                         If objOrdProcPar.ErrorMessage <> "" Then
                             MsgBox(objOrdProcPar.ErrorMessage, MsgBoxStyle.Exclamation, "MESSAGE")
@@ -299,8 +299,8 @@ Public Class FrmFRCLrUpdate
                         ReDim strColumns(3)
                         strColumns(0) = "ACC_NAME"
                         strColumns(1) = "ACC_CODE"
-                        strColumns(2) = "TAX_BASE"
-                        strColumns(3) = ""
+                        strColumns(2) = "ACC_ID"
+                        strColumns(3) = "TAX_BASE"
                         dstnew = objBs.GetAccCustomers(gStrLOBCode, gStrLocCode, gStrCompCode, cmbCustType.SelectedItem.col2, objOrdProcPar)
                         If objOrdProcPar.ErrorMessage <> "" Then
                             MsgBox(objOrdProcPar.ErrorMessage, MsgBoxStyle.Exclamation, "MESSAGE")

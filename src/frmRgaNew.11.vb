@@ -135,7 +135,7 @@ Partial Public Class frmRgaNew
 
                 ' These columns switch only inside the loop, so an invoice with no lines leaves
                 ' their visibility unchanged.
-                dgrdDetails.Columns("REASON").Visible = False
+                dgrdDetails.Columns("Reason").Visible = False
                 dgrdDetails.Columns("REASON_ID_COMBO").Visible = True
 
             Next

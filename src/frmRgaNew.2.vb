@@ -202,6 +202,8 @@ Partial Public Class frmRgaNew
 
             ' Grid setup runs after the settings, lists and visibility are in place.
             Call SetdgrdDetails()
+            ' Mono binds a grid again when its window is made, dropping the columns the code renamed: make the hidden grids' windows now.
+            Dim hGrid As IntPtr = dgrdInvDetails.Handle : hGrid = dgrdList.Handle
 
             ' Runs the cancel button's Click handler as the last step, after the lists, visibility
             ' and grid are ready.

@@ -226,7 +226,7 @@ Partial Public Class frmRgaNew
                 .Columns("NO_OF_CARTONS").Width = 90
                 .Columns("CARTON_REF_NO").Width = 90
                 .Columns("APPROVAL_STATUS").Width = 50
-                .Columns("PRINT").Width = 40
+                .Columns("Print").Width = 40
                 .Columns("RGA_FRC_VALUE").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("RGA_FRC_VALUE").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("Print").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter

@@ -201,7 +201,7 @@ Partial Public Class frmRgaNew
 
                 ' Every expiry, reason, legacy and tax rule below applies to the row only when
                 ' this test on PROD_ID passes.
-                If dgrdDetails.Rows(iCntGrid).Cells("PROD_ID").Value = True Then
+                If dgrdDetails.Rows(iCntGrid).Cells("PROD_ID").Value <> "" Then
 
                     ' A batch-controlled row whose expiry is before the LR date must use reason
                     ' R000001, which the message calls Expiry. For example, an expiry one day
