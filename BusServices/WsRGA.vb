@@ -93,6 +93,8 @@ Namespace WsRGA
             dt.Columns.Add("BATCH_ITEM", GetType(String))
             dt.Columns.Add("MFG_DATE", GetType(Date))
             dt.Columns.Add("EXP_DATE", GetType(Date))
+            dt.Columns.Add("PROD_ID", GetType(String))
+            dt.Columns.Add("BATCH_ID", GetType(String))
             Return dt
         End Function
 
@@ -124,6 +126,8 @@ Namespace WsRGA
                                                                    "DISC_RATE", "DISC_PRICE", "SP_DISC", "DISC_PER", "OCT_RATE", "BATCH_ITEM", "MFG_DATE", "EXP_DATE"}
                             If Not IsDBNull(drL(strCol)) Then drN(strCol) = drL(strCol)
                         Next
+                        drN("PROD_ID") = strProdId
+                        drN("BATCH_ID") = strBatchId
                         drN("REASON_ID") = strReasonId
                         drN("REASON") = strReasonId
                         drN("UPDATESTOCK") = If(objStock Is Nothing, "N", CStr(objStock))

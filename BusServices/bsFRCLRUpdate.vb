@@ -24,10 +24,10 @@ Partial Public Class bsFRCLRUpdate
         End Try
     End Function
 
-    ''' <summary>The transporters: TRANSPORTER_NAME, TRANSPORTER_ID (the location's and those of no location).</summary>
+    ''' <summary>The transporters: TRANSPORTER_NAME, TRANSPORTER_ID.</summary>
     Public Function GetTranspData(ByVal strLocId As String) As DataSet
         Try
-            Return Db.GetDataSet("TRANSPORTER", "SELECT TRANSPORTER_NAME, TRANSPORTER_ID FROM SndTransporter WHERE IFNULL(LOC_ID, '') IN ('', ?) ORDER BY TRANSPORTER_NAME", strLocId)
+            Return Db.GetDataSet("TRANSPORTER", "SELECT TRANSPORTER_NAME, TRANSPORTER_ID FROM SndTransporter ORDER BY TRANSPORTER_NAME")
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try

@@ -277,6 +277,7 @@ Partial Public Class frmRgaNew
         Try
             DocValue = 0
             For i = 0 To dgrdDetails.Rows.Count - 1
+                If dgrdDetails.Rows(i).IsNewRow Then Continue For ' Mono can't write into the new row of a bound grid; it holds no line.
                 Value = 0
                 If UCase(gblnIsRGAOnMRP) = "TRUE" Then
                     Value = (Val(dgrdDetails.Rows(i).Cells("RET_QTY").Value) - Val(dgrdDetails.Rows(i).Cells("RET_FQTY").Value)) * _
