@@ -256,6 +256,32 @@ Namespace WsRGA
         End Function
 
         ''' <summary>
+        ''' Writes the lines of a return (SndRptRgaDocument) or request (SndRptRGARequestDocument) again
+        ''' where the DOS print reads them: one row a line, the header repeated, REF_NO/REF_DATE the invoice.
+        ''' </summary>
+        Private Shared Sub WritePrintRows(ByVal strDocId As String, ByVal blnRequest As Boolean)
+            Dim strTable As String = If(blnRequest, "SndRptRGARequestDocument", "SndRptRgaDocument")
+            Const ISO As String = "CASE WHEN LENGTH(R.{0}) = 10 THEN SUBSTR(R.{0}, 7, 4) || '-' || SUBSTR(R.{0}, 4, 2) || '-' || SUBSTR(R.{0}, 1, 2) END"
+            Dim strCommon As String = "H.DOC_ID, H.USER_DOC_NO, H.DOC_DATE, H.COM_ID, H.LOC_ID, H.LOB_ID, A.ACC_CODE, A.ACC_NAME, A.ADD1, A.ADD2, A.CITY, A.STATE_ID, A.GSTNO, " & _
+                "R.OLD_INV_NO, " & String.Format(ISO, "OLD_DATE") & ", "
+            Dim strLine As String = "R.SEQ_ID, P.PROD_CODE, P.PROD_NAME, P.PACK, R.BATCH_ID, " & String.Format(ISO, "EXP_DATE") & ", R.QTY, R.PRICE, "
+            Dim strFrom As String = " FROM SndRGA H JOIN SndRGADetail R ON R.DOC_ID = H.DOC_ID LEFT JOIN SndAccounts A ON A.ACC_ID = H.ACC_ID " & _
+                "LEFT JOIN SndHoProduct P ON P.PROD_ID = R.PROD_ID LEFT JOIN SndHoReason N ON N.REASON_ID = R.REASON_ID WHERE H.DOC_ID = ?"
+            Db.Execute("DELETE FROM " & strTable & " WHERE DOC_ID = ?", strDocId)
+            If blnRequest Then
+                Db.Execute("INSERT INTO SndRptRGARequestDocument (DOC_ID, DOC_NO, DOC_DATE, COM_ID, LOC_ID, LOB_ID, PARTY_CODE, PARTY_NAME, PARTY_ADD1, PARTY_ADD2, PARTY_CITY, PARTY_STATE, PARTY_TIN, " & _
+                    "REF_NO, REF_DATE, SR_NO, PROD_CODE, PROD_NAME, PACK, BATCH_NO, EXP_DATE, QTY, RATE, AMOUNT, REASON, NET_AMT, REMARKS) SELECT " & strCommon & strLine & _
+                    "R.PROD_VALUE, N.REASON_NAME, H.RGA_FRC_VALUE, H.REMARKS" & strFrom, strDocId)
+            Else
+                Db.Execute("INSERT INTO SndRptRgaDocument (DOC_ID, DOC_NO, DOC_DATE, COM_ID, LOC_ID, LOB_ID, PARTY_CODE, PARTY_NAME, PARTY_ADD1, PARTY_ADD2, PARTY_CITY, PARTY_STATE, PARTY_TIN, " & _
+                    "REF_NO, REF_DATE, TRANSPORTER, LR_NO, SR_NO, PROD_CODE, PROD_NAME, PACK, BATCH_NO, EXP_DATE, QTY, RATE, TAX_AMT, AMOUNT, REASON, GROSS_AMT, TOTAL_TAX, NET_AMT, REMARKS) SELECT " & _
+                    strCommon & "'', H.CUST_LR_NO, " & strLine & "ROUND(R.PROD_VALUE * R.STAX_RATE / 100, 2), R.PROD_VALUE, N.REASON_NAME, H.RGA_FRC_VALUE, " & _
+                    "(SELECT ROUND(SUM(X.PROD_VALUE * X.STAX_RATE / 100), 2) FROM SndRGADetail X WHERE X.DOC_ID = H.DOC_ID), " & _
+                    "H.RGA_FRC_VALUE + (SELECT ROUND(SUM(X.PROD_VALUE * X.STAX_RATE / 100), 2) FROM SndRGADetail X WHERE X.DOC_ID = H.DOC_ID), H.REMARKS" & strFrom, strDocId)
+            End If
+        End Sub
+
+        ''' <summary>
         ''' Saves a new return (tables HDR and Details) through bsRGA.InsertRGA: SndRGA/SndRGADetail,
         ''' the 'RG' document and the stock of saleable lines. Returns the message the screen shows.
         ''' </summary>
@@ -283,6 +309,7 @@ Namespace WsRGA
                     strDocId = objBs.InsertRGA(dsLines, objRGA, objLogin, strRetNo, Txt(drH("CURRENCY")), Txt(drH("EXCHNG_RATE")))
                 End If
                 Db.Execute("UPDATE SndRGA SET CST_REIMBURSEMENT = ? WHERE DOC_ID = ?", If(Txt(drH("CST_REIMBURSEMENT")) = "Y", "Y", "N"), strDocId)
+                WritePrintRows(strDocId, blnRequest)
                 If blnRequest Then Return "RGA Request No. " & strRetNo & " Saved and Sent for HO Approval."
                 Return "RGA No. " & strRetNo & " Saved."
             Catch ex As Exception
@@ -302,6 +329,7 @@ Namespace WsRGA
                 Dim strErr As String = New bsRGA().UpdateRGARequest(dsLines, objRGA, objLogin, strDocId, Nothing)
                 If strErr <> "" Then Return strErr
                 Db.Execute("UPDATE SndRGA SET CST_REIMBURSEMENT = ? WHERE DOC_ID = ?", If(Txt(drH("CST_REIMBURSEMENT")) = "Y", "Y", "N"), strDocId)
+                WritePrintRows(strDocId, True)
                 Return "RGA Request No. " & Txt(drH("DOC_NO")) & " Updated."
             Catch ex As Exception
                 Return "RGA Request not updated: " & ex.Message
@@ -317,6 +345,7 @@ Namespace WsRGA
                 If obj Is Nothing Then Return "RGA Request not found or already cancelled."
                 If Txt(obj) <> "N" Then Return "This RGA Request is already processed by HO, it can't be cancelled."
                 Call New bsRGA().DeleteRGARequest(strDocId, Txt(drH("UID")), Txt(drH("SYS_IP")), Txt(drH("SYS_NAME")))
+                Db.Execute("DELETE FROM SndRptRGARequestDocument WHERE DOC_ID = ?", strDocId)
                 Return "RGA Request No. " & Txt(drH("DOC_NO")) & " Cancelled."
             Catch ex As Exception
                 Throw New ApplicationException(ex.Message)

@@ -104,6 +104,19 @@ Public Class RgaNewTests
         Assert.Equal("LR-601", frm.txtLRNo.Text)
         Assert.Equal(4.0, Val(frm.dgrdDetails.Rows(0).Cells("RET_QTY").Value))
         Assert.Equal("SALEABLE RETURN", CStr(frm.dgrdDetails.Rows(0).Cells("Reason").Value))
+
+        ' Printed (DOS print to a file).
+        Dim strFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-rganew-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("CALDEMEX_PRINT", strFolder)
+        Ui.Answer("Yes")
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Dim strFiles() As String = If(IO.Directory.Exists(strFolder), IO.Directory.GetFiles(strFolder), New String() {})
+        Assert.True(strFiles.Length = 1, String.Join(" | ", Ui.Messages))
+        Dim strText As String = IO.File.ReadAllText(strFiles(0))
+        Assert.Contains("GOODS RETURN ADVICE", strText)
+        Assert.Contains("PARACETAMOL", strText)
+        Assert.Contains("LR-601", strText)
         frm.Close()
     End Sub
 
