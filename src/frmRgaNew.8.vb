@@ -226,7 +226,7 @@ Partial Public Class frmRgaNew
                 .Columns("NO_OF_CARTONS").Width = 90
                 .Columns("CARTON_REF_NO").Width = 90
                 .Columns("APPROVAL_STATUS").Width = 50
-                .Columns("PRINT").Width = 40
+                .Columns("Print").Width = 40
                 .Columns("RGA_FRC_VALUE").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("RGA_FRC_VALUE").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("Print").HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -277,6 +277,7 @@ Partial Public Class frmRgaNew
         Try
             DocValue = 0
             For i = 0 To dgrdDetails.Rows.Count - 1
+                If dgrdDetails.Rows(i).IsNewRow Then Continue For ' Mono can't write into the new row of a bound grid; it holds no line.
                 Value = 0
                 If UCase(gblnIsRGAOnMRP) = "TRUE" Then
                     Value = (Val(dgrdDetails.Rows(i).Cells("RET_QTY").Value) - Val(dgrdDetails.Rows(i).Cells("RET_FQTY").Value)) * _
