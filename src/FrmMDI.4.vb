@@ -3783,4 +3783,46 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' frmRgaNew covers both actual sales returns and return requests. Here mblnRgaRequest is
+    ''' False; the request handler below sets it to True and passes its own menu key and caption.
+    ''' </summary>
+    Private Sub mnuRGANew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGANew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRGA As frmRgaNew
+        objFrmRGA = New frmRgaNew
+        With objFrmRGA
+            .MdiParent = Me
+            .mstrMnuItem = "mnuRGA"
+            .Text = "Sales Returns"
+            .mblnRgaRequest = False
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub mnuRGARequestNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGARequestNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmRGA As frmRgaNew
+        objFrmRGA = New frmRgaNew
+        With objFrmRGA
+            .MdiParent = Me
+            .mstrMnuItem = "mnuRGARequestNew"
+            .Text = "Sales Returns Request"
+            .mblnRgaRequest = True
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    Private Sub MnuFrcLrUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFrcLrUpdation.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmFRCLrUpdate
+        frm.MdiParent = Me
+        frm.strMnuItem = "MnuFrcLrUpdation"
+        frm.Text = "Order Process (FRC)"
+        frm.Show()
+        Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

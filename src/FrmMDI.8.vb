@@ -43,16 +43,6 @@ Partial Public Class FrmMDI
         disableMenus(sender, Me)
     End Sub
 
-    Private Sub MnuFrcLrUpdation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFrcLrUpdation.Click
-        Cursor = Cursors.AppStarting
-        Dim frm As New FrmFRCLrUpdate
-        frm.MdiParent = Me
-        frm.strMnuItem = "MnuFrcLrUpdation"
-        frm.Text = "Order Process (FRC)"
-        frm.Show()
-        Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
 

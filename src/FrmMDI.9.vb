@@ -187,38 +187,6 @@ Partial Public Class FrmMDI
     End Sub
 
 
-    ''' <summary>
-    ''' frmRgaNew covers both actual sales returns and return requests. Here mblnRgaRequest is
-    ''' False; the request handler below sets it to True and passes its own menu key and caption.
-    ''' </summary>
-    Private Sub mnuRGANew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGANew.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmRGA As frmRgaNew
-        objFrmRGA = New frmRgaNew
-        With objFrmRGA
-            .MdiParent = Me
-            .mstrMnuItem = "mnuRGA"
-            .Text = "Sales Returns"
-            .mblnRgaRequest = False
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    Private Sub mnuRGARequestNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRGARequestNew.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmRGA As frmRgaNew
-        objFrmRGA = New frmRgaNew
-        With objFrmRGA
-            .MdiParent = Me
-            .mstrMnuItem = "mnuRGARequestNew"
-            .Text = "Sales Returns Request"
-            .mblnRgaRequest = True
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
 
