@@ -41,6 +41,13 @@ Public Class FrmAbout
     Private Sub FrmAbout_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblProduct.Text = Application.ProductName & " - Sales and Distribution"
         lblVersion.Text = "Version " & Application.ProductVersion
+        ' The main window's dashboard lies over its child windows until one is opened; mnuAbout
+        ' disables no menus, so the box moves the dashboard back itself, as disableMenus does.
+        If TypeOf MdiParent Is FrmMDI Then CType(MdiParent, FrmMDI).TableLayoutPanel1.SendToBack()
+    End Sub
+
+    Private Sub FrmAbout_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        EnableMenus(Me)
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
