@@ -72,7 +72,7 @@ INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gstrBounceLetter', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gstrDueDateForm', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gstrFFormUpdationinGRN', 'TRUE'),
-  ('C01', 'L01', 'HDOF', 'gstrFRCSalesMenu', 'TRUE'),
+  ('C01', 'L01', 'HDOF', 'gstrFRCSalesMenu', 'FALSE'),
   ('C01', 'L01', 'HDOF', 'gstrFreeLimitInHierarchyMaster', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gstrIntransitCheques', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gstrMultipleSchemesEntry', 'TRUE'),
