@@ -245,4 +245,50 @@ Public Class Order2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub OrderEntryIsClosedForTheLocationsTicked()
+        Ui.Login()
+        Dim frm As New frmOrderOpenClose
+        frm.strMnuItem = "mnuOpenNClose"
+        frm.Text = "Order Open/Close"
+        frm.Show()
+        Ui.Pump()
+        frm.cmdView.PerformClick()                 ' no team chosen
+        Ui.Pump()
+        Assert.Contains("Select Division Name.", Ui.Messages)
+        frm.cmbLobNM.SelectedValue = "L01"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.dgvLocData.Rows.Count >= 2, String.Join(" | ", Ui.Messages))
+        frm.dtpDate.Value = New Date(2026, 5, 31)
+        frm.dtpDate.Checked = True
+        frm.cmdApply.PerformClick()
+        Ui.Answer("Yes")
+        frm.cmdOpen.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Details Updated Successfully", Ui.Messages)
+        For Each strLoc As String In New String() {"HDOF", "PNDP"}
+            Assert.Equal("2026-05-31", Rows("SELECT PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = ? AND LOB_ID = 'L01' AND PARAM_ID = 'gstrLastDayOfMonth'", strLoc)(0)(0))
+        Next
+        ' The grid shows the stored dates again.
+        Dim intRow As Integer = -1
+        For i As Integer = 0 To frm.dgvLocData.Rows.Count - 1
+            If CStr(frm.dgvLocData.Rows(i).Cells("LOC_ID").Value) = "PNDP" Then intRow = i
+        Next
+        Assert.Equal(New Date(2026, 5, 31), CDate(frm.dgvLocData.Rows(intRow).Cells("Date").Value))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClosedOrderEntryRefusesANewOrder()
+        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = '2000-01-31' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gstrLastDayOfMonth'")
+        LoginAtDepot()
+        Dim frm As frmOrderEntryNew = OpenOrder("SOIN", "SI", "mnuSaleOrder", "Order Entry(Invoice)")
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Assert.Contains("HO has Close the Sales Order Entry Please Contact HO", Ui.Messages)
+        Assert.False(frm.CmdSave.Enabled)
+        frm.Close()
+    End Sub
+
 End Class
