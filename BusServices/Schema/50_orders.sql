@@ -87,3 +87,7 @@ CREATE TABLE SndHoElement (ELE_ID TEXT PRIMARY KEY, ELE_NAME TEXT, LOC_ID TEXT, 
   ACC_ID TEXT, IS_EDITABLE TEXT DEFAULT 'N');
 INSERT OR IGNORE INTO SndHoElement (ELE_ID, ELE_NAME) VALUES ('94', 'TRADE DISCOUNT %'), ('95', 'SPECIAL DISCOUNT %'),
   ('96', 'BULK PURCHASE DISCOUNT %');
+-- The non-saleable STN order menu (mnuNSOrderEntry) asks for its rights under mnuNSSaleOrder.
+INSERT INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('mnuNSSaleOrder', 'Order Entry(Non Salebale STN)');
+INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'mnuNSSaleOrder', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights WHERE MENU_ITEM = 'mnuNSOrderEntry';
