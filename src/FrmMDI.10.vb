@@ -72,23 +72,6 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' No-tax entry uses frmOrderEntryNew, which receives document type and sub-type through
-    ''' mstrDocType and mstrDocSubType and has no TranType assigned. Sub-type NT is repeated by the
-    ''' no-tax packlist and process handlers below.
-    ''' </summary>
-    Private Sub mnuNoTaxSalesOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrder.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmEntry As New frmOrderEntryNew
-        frmEntry.MdiParent = Me
-        frmEntry.mstrDocType = "SOIN"
-        frmEntry.mstrDocSubType = "NT"
-        frmEntry.mstrMnuItem = "mnuNoTaxSalesOrder"
-        frmEntry.Text = "Order Entry (No Tax Invoice)"
-        frmEntry.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 

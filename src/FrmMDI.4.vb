@@ -3825,4 +3825,72 @@ Partial Public Class FrmMDI
         Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    ''' <summary>
+    ''' No-tax entry uses frmOrderEntryNew, which receives document type and sub-type through
+    ''' mstrDocType and mstrDocSubType and has no TranType assigned. Sub-type NT is repeated by the
+    ''' no-tax packlist and process handlers below.
+    ''' </summary>
+    Private Sub mnuNoTaxSalesOrder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNoTaxSalesOrder.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmEntry As New frmOrderEntryNew
+        frmEntry.MdiParent = Me
+        frmEntry.mstrDocType = "SOIN"
+        frmEntry.mstrDocSubType = "NT"
+        frmEntry.mstrMnuItem = "mnuNoTaxSalesOrder"
+        frmEntry.Text = "Order Entry (No Tax Invoice)"
+        frmEntry.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' frmOrderEntryNew serves both invoice orders and stock-transfer orders. The type/subtype pair
+    ''' ("SOIN"/"SI" here, "SOST"/"ST" in the stock-transfer handler), the menu key and the caption
+    ''' are all that tell them apart.
+    ''' </summary>
+    Private Sub mnuInvOrdEntryNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInvOrdEntryNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfOrder As frmOrderEntryNew
+        objfOrder = New frmOrderEntryNew
+        With objfOrder
+            .MdiParent = Me
+            .mstrDocType = "SOIN"
+            .mstrDocSubType = "SI"
+            .mstrMnuItem = "mnuSaleOrder"
+            .Text = "Order Entry(Invoice)"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Stock-transfer order entry uses the same form class as invoice order entry, with a different
+    ''' document type pair, menu key and caption.
+    ''' </summary>
+    Private Sub mnuStnOrdEntryNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStnOrdEntryNew.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfOrder As frmOrderEntryNew
+        objfOrder = New frmOrderEntryNew
+        With objfOrder
+            .MdiParent = Me
+            .mstrDocType = "SOST"
+            .mstrDocSubType = "ST"
+            .mstrMnuItem = "mnuTrfOrder"
+            .Text = "Order Entry(Stock Transfer)"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+    End Sub
+    Private Sub mnuOpenNClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenNClose.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objfOrder As frmOrderOpenClose
+        objfOrder = New frmOrderOpenClose
+        With objfOrder
+            .MdiParent = Me
+            .strMnuItem = "mnuOpenNClose"
+            .Text = "Order Open/Close"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

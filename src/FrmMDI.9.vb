@@ -12,26 +12,6 @@ Partial Public Class FrmMDI
 
 
     ''' <summary>
-    ''' frmOrderEntryNew serves both invoice orders and stock-transfer orders. The type/subtype pair
-    ''' ("SOIN"/"SI" here, "SOST"/"ST" in the stock-transfer handler), the menu key and the caption
-    ''' are all that tell them apart.
-    ''' </summary>
-    Private Sub mnuInvOrdEntryNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInvOrdEntryNew.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objfOrder As frmOrderEntryNew
-        objfOrder = New frmOrderEntryNew
-        With objfOrder
-            .MdiParent = Me
-            .mstrDocType = "SOIN"
-            .mstrDocSubType = "SI"
-            .mstrMnuItem = "mnuSaleOrder"
-            .Text = "Order Entry(Invoice)"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
-    ''' <summary>
     ''' All credit/debit note requests share FrmCRDE. Each handler sets a reason-type code, gblnCN
     ''' (True for credit notes, False for debit notes), a menu key, a caption and gblnCNDNRequest =
     ''' True. These handlers leave the cursor alone.
@@ -167,24 +147,6 @@ Partial Public Class FrmMDI
         End With
         disableMenus(sender, Me)
     End Sub
-    ''' <summary>
-    ''' Stock-transfer order entry uses the same form class as invoice order entry, with a different
-    ''' document type pair, menu key and caption.
-    ''' </summary>
-    Private Sub mnuStnOrdEntryNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStnOrdEntryNew.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objfOrder As frmOrderEntryNew
-        objfOrder = New frmOrderEntryNew
-        With objfOrder
-            .MdiParent = Me
-            .mstrDocType = "SOST"
-            .mstrDocSubType = "ST"
-            .mstrMnuItem = "mnuTrfOrder"
-            .Text = "Order Entry(Stock Transfer)"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-    End Sub
 
 
 
@@ -204,19 +166,6 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub mnuOpenNClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenNClose.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objfOrder As frmOrderOpenClose
-        objfOrder = New frmOrderOpenClose
-        With objfOrder
-            .MdiParent = Me
-            .strMnuItem = "mnuOpenNClose"
-            .Text = "Order Open/Close"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 
     ''' <summary>
