@@ -71,18 +71,18 @@ Public Class FrmOSVATDetails
         With Me.dgrdOSVATDetails
             .Columns("Chk").HeaderText = "Select Invoice"
             .Columns("Chk").Width = 50
-            .Columns("Invoice_ID").Visible = False
-            .Columns("User_Doc_No").HeaderText = "Invoice No."
-            .Columns("User_Doc_No").ReadOnly = True
-            .Columns("User_Doc_No").Width = 70
-            .Columns("Doc_date").HeaderText = "Invoice Date"
-            .Columns("Doc_date").ReadOnly = True
-            .Columns("Doc_date").Width = 70
+            .Columns("Invoice_Id").Visible = False
+            .Columns("user_doc_no").HeaderText = "Invoice No."
+            .Columns("user_doc_no").ReadOnly = True
+            .Columns("user_doc_no").Width = 70
+            .Columns("doc_date").HeaderText = "Invoice Date"
+            .Columns("doc_date").ReadOnly = True
+            .Columns("doc_date").Width = 70
             .Columns("OS_Amt").HeaderText = "Outstanding Amt"
             .Columns("OS_Amt").ReadOnly = True
             .Columns("OS_Amt").Width = 70
             .Columns("OS_Amt").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-            .Columns("VAT_Amt").Visible = False
+            .Columns("Vat_Amt").Visible = False
 
             .Columns("IS_VAT").Visible = False
             .Columns("IS_OS").Visible = False

@@ -363,7 +363,7 @@ Public Class FrmPayment
             ' that drives the interest calculation in CellEndEdit.
             .Columns("PAYRECD_DATE").HeaderText = "Pay Rec.Date"
             .Columns("PAYRECD_DATE").Width = 70
-            .Columns("Payrecd_date").DefaultCellStyle.Format = "dd/MM/yyyy"
+            .Columns("PAYRECD_DATE").DefaultCellStyle.Format = "dd/MM/yyyy"
 
             .Columns("NO_OF_DAYS").HeaderText = "No of Days"
             .Columns("NO_OF_DAYS").ReadOnly = True
@@ -402,7 +402,7 @@ Public Class FrmPayment
             .Columns("OS_Amt").Width = 70
             .Columns("OS_Amt").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             .Columns("IS_DEDCUTVAT").Visible = False
-            .Columns("VAT_Amt").Visible = False
+            .Columns("Vat_Amt").Visible = False
             .Columns("TDS").Visible = False
             .Columns("IS_OS").Visible = False
             .Columns("IS_VAT").Visible = False
@@ -591,7 +591,7 @@ Public Class FrmPayment
             blnOSDeduct = False
             blnVATDeduct = False
             dgRow = dgrdPayment.CurrentRow
-            If e.ColumnIndex <> dgrdPayment.Columns("Interest_Amt").Index And _StrMode <> "EDIT" Then
+            If e.ColumnIndex <> dgrdPayment.Columns("INTEREST_AMT").Index And _StrMode <> "EDIT" Then
 
                 If Not IsDBNull(dgRow.Cells("PAYRECD_DATE").Value) Then
                     ' Days run from the LR date to the payment-received date, less the row's
@@ -774,6 +774,7 @@ Public Class FrmPayment
                     ' the service. ToTable keeps the source table name, which lets the filtered
                     ' copy take the "Payment" slot. The old table must be removed first, because a
                     ' DataSet rejects two tables with the same name.
+                    Me.BindingContext(dgrdPayment.DataSource).EndCurrentEdit() ' Mono keeps the grid's current row in edit when the grid loses focus; the copy reads the table
                     dttCheck = CType(dgrdPayment.DataSource, DataTable).Copy()
                     dttCheck.DefaultView.RowFilter = "CHK = TRUE"
                     dttDetailed = dttCheck.DefaultView.ToTable().Copy()
@@ -784,6 +785,7 @@ Public Class FrmPayment
                     ' The whole OS deduction grid is sent, ticked or not, and only when it has
                     ' rows. If the user never opened it, the third DataSet is empty.
                     If dgrdOSDeduction.RowCount > 0 Then
+                        Me.BindingContext(dgrdOSDeduction.DataSource).EndCurrentEdit() ' as above
                         dttOSVAT = CType(dgrdOSDeduction.DataSource, DataTable).Copy()
                         dstPayment.Tables.Add(dttOSVAT)
                     End If
@@ -871,7 +873,7 @@ Public Class FrmPayment
                     .Columns("ACC_ID").Visible = False
                     .Columns("ACC_NAME").HeaderText = "Party Name"
                     .Columns("ACC_NAME").ReadOnly = True
-                    .Columns("Acc_Name").Width = 250
+                    .Columns("ACC_NAME").Width = 250
 
                     .Columns("Payment_DATE").HeaderText = "Payment Date"
                     .Columns("Payment_DATE").ReadOnly = True

@@ -1,0 +1,203 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Commission payment with its OS-VAT dialog (issue 25) and the in-transit data import (issue 8).</summary>
+<Collection("UI")>
+Public Class Leftover3Tests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.Execute(strSql, objValues)
+    End Sub
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
+    End Sub
+
+    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
+    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is T AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         act(CType(frm, T))
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Ticks a grid row and ends the edit, as the user's click in the tick box does.</summary>
+    Private Shared Sub Tick(ByVal dgrd As DataGridView, ByVal intRow As Integer)
+        dgrd.Rows(intRow).Cells("Chk").Value = True
+        dgrd.CurrentCell = dgrd.Rows(intRow).Cells("Chk")
+        Raise(dgrd, "OnCellEndEdit", New DataGridViewCellEventArgs(dgrd.Columns("Chk").Index, intRow))
+    End Sub
+
+    ' ---------------------------------------------------------------- Payment
+
+    ''' <summary>An agent with BDSS terms (payment commission 2 %, credit 30 days, interest 18 %, TDS 10 %, service tax 5 %).</summary>
+    Private Shared Sub SeedAgent(ByVal strAcc As String, ByVal strName As String)
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, ACTIVE) VALUES (?, 'C01', 'HDOF', 'L01', ?, ?, 'D', 'Y')", strAcc, strAcc, strName)
+        Exec("INSERT INTO SndCommission (ACC_ID, FROM_DATE, TO_DATE, CREDIT_PERIOD, INTEREST, TDS, SERVICETAX) VALUES (?, '2000-01-01 00:00:00', '2099-12-31 00:00:00', 30, 18, 10, 5)", strAcc)
+        Exec("INSERT INTO SndCommissionDetails (COMMISSION_ID, PROD_ID, ORDERBDS, INVBDS, PAYMENTCOMM) SELECT MAX(COMMISSION_ID), 'P00001', 2, 3, 2 FROM SndCommission")
+    End Sub
+
+    ''' <summary>
+    ''' An invoice of the agent (10 of P00001, LR dated 2 days after it) linked to an order BDSS line at 100, and,
+    ''' when a cheque number is given, the receipt that settled it on 22/05/2026.
+    ''' </summary>
+    Private Shared Sub SeedLinkedInvoice(ByVal strAcc As String, ByVal strNo As String, ByVal strChqNo As String)
+        Dim strDoc As String = "HDOF/IN/" & strNo
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, LR_DT) VALUES (?, 'C01', 'HDOF', 'L01', 'IN', ?, ?, '2026-04-10 00:00:00', ?, 1120, '2026-04-12 00:00:00')", strDoc, CInt(strNo), strNo, strAcc)
+        Exec("INSERT INTO SndOrderBDS (ACC_ID, ORDERBDS_DATE) VALUES (?, '2026-04-05 00:00:00')", strAcc)
+        Exec("INSERT INTO SndOrderBDSDetails (ORDERBDS_ID, ORDER_NO, ORDER_DATE, PROD_ID, QTY, RATE, VALUE, COMMISSIONTYPE) SELECT MAX(ORDERBDS_ID), ?, '2026-04-05 00:00:00', 'P00001', 10, 100, 1000, '3' FROM SndOrderBDS", "ORD" & strNo)
+        Exec("INSERT INTO SndCommissionLink (ACC_ID, LINK_DATE, DOC_ID, USER_DOC_NO, DOC_DATE) VALUES (?, '2026-04-15 00:00:00', ?, ?, '2026-04-10 00:00:00')", strAcc, strDoc, strNo)
+        Exec("INSERT INTO SndCommissionLinkDtls (COMMISSIONLINK_ID, DOC_ID, ORDERBDS_ID, ORDERBDSDETAILS_ID, PROD_ID, ALLOCATED_QTY) " & _
+             "SELECT (SELECT MAX(COMMISSIONLINK_ID) FROM SndCommissionLink), ?, (SELECT MAX(ORDERBDS_ID) FROM SndOrderBDS), (SELECT MAX(ORDERBDSDETAILS_ID) FROM SndOrderBDSDetails), 'P00001', 10", strDoc)
+        If strChqNo = "" Then Exit Sub
+        Dim strRec As String = "HDOF/BR/" & strNo
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, IS_RTGS) VALUES (?, 'C01', 'HDOF', 'L01', 'BR', ?, ?, '2026-05-22 00:00:00', ?, 1120, 'N')", strRec, CInt(strNo), strNo, strAcc)
+        Exec("INSERT INTO SndPayInSlipData (DOC_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, BC_PD_DD, CHQ_NO, CHQ_DT, CHQ_AMT) VALUES (?, 'C01', 'HDOF', 'L01', ?, 'B', ?, '2026-05-20 00:00:00', 1120)", strRec, strAcc, strChqNo)
+        Exec("INSERT INTO SndArap (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DR_ID, DR_SEQ, CR_ID, CR_SEQ, AMOUNT, ADJ_DATE) VALUES (?, 1, 'C01', 'HDOF', 'L01', ?, ?, 1, ?, 1, 1120, '2026-05-22 00:00:00')", strRec, strAcc, strDoc, strRec)
+    End Sub
+
+    Private Shared Function OpenPayment() As FrmPayment
+        Dim objFrmPay As New FrmPayment
+        With objFrmPay
+            .strMnuItem = "mnuPayment"
+            .Text = "Payment"
+            .Show()
+        End With
+        Ui.Pump()
+        Return objFrmPay
+    End Function
+
+    ''' <summary>Add, the agent, View.</summary>
+    Private Shared Sub ViewAgent(ByVal frm As FrmPayment, ByVal strAcc As String)
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = strAcc
+        Raise(frm.cmbPartyName, "OnValidating", New System.ComponentModel.CancelEventArgs())
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    Private Shared Sub Save(ByVal frm As FrmPayment)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+    End Sub
+
+    <Fact>
+    Public Sub Payment_PaysTheLinkedInvoiceLineAndFindsItAgain()
+        Ui.Login()
+        SeedAgent("AGP1", "PRAKASH AGENCIES")
+        SeedLinkedInvoice("AGP1", "8001", "123456")
+        Dim frm As FrmPayment = OpenPayment()
+        ViewAgent(frm, "AGP1")
+        Assert.True(1 = frm.dgrdPayment.Rows.Count, String.Join(" | ", Ui.Messages))
+        With frm.dgrdPayment.Rows(0)
+            Assert.Equal("123456", .Cells("DDCHEQ_NO").Value)
+            Assert.Equal(20.0, CDbl(.Cells("Payment_AMT").Value))
+            Assert.Equal(40.0, CDbl(.Cells("NO_OF_DAYS").Value))
+        End With
+        Tick(frm.dgrdPayment, 0)
+        Assert.Equal("20", frm.txtBDSAmt.Text)
+        Save(frm)
+
+        Assert.Contains("Payment Saved Successfully. Payment No : 1", Ui.Messages)
+        Dim drPay As DataRow = Rows("SELECT * FROM SndPayment WHERE ACC_ID = 'AGP1'")(0)
+        Assert.Equal(20.0, CDbl(drPay("TOTALBDS_AMT")))
+        Assert.Equal(30.0, CDbl(drPay("CREDIT_PERIOD")))
+        Dim drLine As DataRow = Rows("SELECT * FROM SndPaymentDtls WHERE PAY_ID = ?", drPay("PAY_ID"))(0)
+        Assert.Equal("HDOF/IN/8001", drLine("DOC_ID"))
+        Assert.Equal("123456", drLine("DDCHEQ_NO"))
+        Assert.Equal(10.0, CDbl(drLine("INTEREST_DAYS")))
+
+        ' The paid line is not offered again.
+        ViewAgent(frm, "AGP1")
+        Assert.Contains("Data not available for selected Suppiler", Ui.Messages)
+
+        frm.cmbPartyName.SelectedValue = "AGP1"
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("PRAKASH AGENCIES", frm.dgrdPaymentDetails.Rows(0).Cells("ACC_NAME").Value)
+        frm.dgrdPaymentDetails.CurrentCell = frm.dgrdPaymentDetails.Rows(0).Cells("ACC_NAME")
+        Raise(frm.dgrdPaymentDetails, "OnDoubleClick", EventArgs.Empty)
+        Ui.Pump()
+        Assert.Equal("1", frm.TxtPaymentId.Text)
+        Assert.Equal("30", frm.txtCreditPeriod.Text)
+        Assert.Equal("8001", frm.dgrdPayment.Rows(0).Cells("inv_no").Value)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Payment_OutstandingHeldBackIsPaidBackByTheNextPayment()
+        Ui.Login()
+        SeedAgent("AGP2", "QUALITY AGENCIES")
+        SeedLinkedInvoice("AGP2", "8002", "222222")
+        SeedLinkedInvoice("AGP2", "8003", "333333")
+        ' OS-VAT entry: 15 of outstanding held on invoice 8009.
+        Exec("INSERT INTO SndCommissionOSVAT (ACC_ID, DOC_DATE) VALUES ('AGP2', '2026-04-20 00:00:00')")
+        Exec("INSERT INTO SndCommissionOSVATDtls (COMMISSIONOSVAT_ID, DOC_ID, USER_DOC_NO, DOC_DATE, ACC_ID, IS_OS, OSVAT_AMOUNT) SELECT MAX(COMMISSIONOSVAT_ID), 'HDOF/IN/8009', '8009', '2026-04-01 00:00:00', 'AGP2', 'True', 15 FROM SndCommissionOSVAT")
+        Dim frm As FrmPayment = OpenPayment()
+
+        ' First payment: invoice 8002, the held outstanding deducted.
+        ViewAgent(frm, "AGP2")
+        Tick(frm.dgrdPayment, 0)
+        frm.cmdOSDeduction.PerformClick()
+        Assert.Equal(1, frm.dgrdOSDeduction.Rows.Count)
+        frm.dgrdOSDeduction.Rows(0).Cells("CHK").Value = True
+        frm.CmdOk.PerformClick()
+        Assert.Equal("15", frm.txtOSAmt.Text)
+        Save(frm)
+        Assert.Equal("1", Rows("SELECT DEDUCT_PAY_ID FROM SndCommissionOSVATDtls WHERE DOC_ID = 'HDOF/IN/8009'")(0)(0))
+        Assert.Equal(15.0, CDbl(Rows("SELECT TOTALOS_AMT FROM SndPayment WHERE PAY_ID = 1")(0)(0)))
+
+        ' Second payment: invoice 8003, the held amount paid back through the OS reimbursement dialog.
+        ViewAgent(frm, "AGP2")
+        Assert.Equal(1, frm.dgrdPayment.Rows.Count)
+        Tick(frm.dgrdPayment, 0)
+        WhenShown(Of FrmOSVATDetails)(Sub(d)
+                                          Tick(d.dgrdOSVATDetails, 0)
+                                          d.CmdOk.PerformClick()
+                                      End Sub)
+        frm.cmdOSReimbursment.PerformClick()
+        Ui.Pump()
+        Assert.Equal("15", frm.txtOSReimburse.Text)
+        Save(frm)
+        Assert.Equal("2", Rows("SELECT PAY_ID FROM SndCommissionOSVATDtls WHERE DOC_ID = 'HDOF/IN/8009'")(0)(0))
+        Assert.Equal(15.0, CDbl(Rows("SELECT TOTALOSREIMB_AMT FROM SndPayment WHERE PAY_ID = 2")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Payment_NoPartyOrNoChequeShowsMessageAndSavesNothing()
+        Ui.Login()
+        SeedAgent("AGP3", "RAVI AGENCIES")
+        SeedLinkedInvoice("AGP3", "8004", "")
+        Dim frm As FrmPayment = OpenPayment()
+        frm.CmdAdd.PerformClick()
+        Save(frm)
+        Assert.Contains("Select Party Name ", Ui.Messages)
+
+        ' Not yet received: no cheque on the line.
+        ViewAgent(frm, "AGP3")
+        Tick(frm.dgrdPayment, 0)
+        Save(frm)
+        Assert.Contains("DD Cheque No should not be balank.", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndPayment").Count)
+        frm.Close()
+    End Sub
+
+End Class
