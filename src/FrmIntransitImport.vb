@@ -93,6 +93,15 @@ Public Class FrmIntransitImport
             ' browsing freshly loaded sheets shows no error label.
             blnRowEnter = False
 
+            ' The Excel stand-in's sheets are tab-separated text files, one a sheet (README, Spreadsheet imports):
+            ' the chosen file is the Header sheet, the Details sheet the file beside it named with Details for Header.
+            Dim dsHeaderSheet As DataSet = Nothing
+            Dim strDetailsFile As String = IO.Path.Combine(file.DirectoryName, file.Name.Replace("Header", "Details"))
+            If TabSheet.IsTabText(FullName) Then
+                Tabname2 = If(file.Name.Contains("Header"), "Header$", "")
+                strTab = If(IO.File.Exists(strDetailsFile) And Tabname2 <> "", "Details$", "")
+                dsHeaderSheet = TabSheet.ReadSheet(FullName, "Header")
+            Else
             ' The match is exact and case-sensitive. Any other extension, ".XLS" included, leaves
             ' Cnn as Nothing, so Cnn.Open throws and the catch reports it. No HDR setting is
             ' given, so the provider's default applies and the first sheet row supplies the column
@@ -125,6 +134,7 @@ Public Class FrmIntransitImport
             ' The connection is closed before the sheets are read. The data adapter opens a closed
             ' connection for Fill and closes it again afterwards, so the reads below still work.
             Cnn.Close()
+            End If
 
             If Tabname2 <> "Header$" Then
                 MsgBox("First Excel Sheet Name Should be 'Header' ", MsgBoxStyle.Critical, "Message")
@@ -139,10 +149,10 @@ Public Class FrmIntransitImport
 
 
             'The adapter fill all rows in a sheet.
-            Dim adp As New System.Data.OleDb.OleDbDataAdapter("Select * From [Header$]", Cnn)
+            Dim adp As System.Data.OleDb.OleDbDataAdapter = Nothing
             Dim dt As New DataSet
 
-            adp.Fill(dt, "Header")
+            If dsHeaderSheet IsNot Nothing Then dt = dsHeaderSheet Else adp = New System.Data.OleDb.OleDbDataAdapter("Select * From [Header$]", Cnn) : adp.Fill(dt, "Header")
 
 
             Me.dgrdHeader.DataSource = dt
@@ -156,10 +166,9 @@ Public Class FrmIntransitImport
 
 
             adp = Nothing
-            adp = New System.Data.OleDb.OleDbDataAdapter("Select * From [Details$]", Cnn)
             dt = New DataSet
 
-            adp.Fill(dt, "Details")
+            If dsHeaderSheet IsNot Nothing Then dt = TabSheet.ReadSheet(strDetailsFile, "Details") Else adp = New System.Data.OleDb.OleDbDataAdapter("Select * From [Details$]", Cnn) : adp.Fill(dt, "Details")
 
             Me.dgrdDtls.DataSource = dt
             Me.dgrdDtls.DataMember = "Details"
@@ -167,7 +176,7 @@ Public Class FrmIntransitImport
             For Each col As DataGridViewColumn In dgrdDtls.Columns
                 col.SortMode = DataGridViewColumnSortMode.NotSortable
             Next
-            Cnn.Close()
+            If Cnn IsNot Nothing Then Cnn.Close()
 
 
             ' Only Validate is offered next. Validation replaces the grid sources with the
@@ -210,6 +219,7 @@ Public Class FrmIntransitImport
             ' from the service's schema.
             dgrdHeader.DataSource = Nothing
             dgrdDtls.DataSource = Nothing
+            dgrdHeader.DataMember = "" : dgrdDtls.DataMember = "" ' Mono keeps the sheets' DataMember and fails to bind it on the tables below; .NET drops it
 
             dgrdHeader.DataSource = ds.Tables("Header")
 

@@ -200,4 +200,89 @@ Public Class Leftover3Tests
         frm.Close()
     End Sub
 
+    ' ---------------------------------------------------------------- Intransit Data Import
+
+    ''' <summary>Writes the two sheets as the Excel stand-in does (tab-separated text), NAME-Header.xls and NAME-Details.xls; returns the Header file.</summary>
+    Private Shared Function WriteSheets(ByVal strName As String, ByVal strHeaderRow As String, ByVal ParamArray strDetailRows() As String) As String
+        Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-intransit-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(strDir)
+        Dim strHeader As String = IO.Path.Combine(strDir, strName & "-Header.xls")
+        IO.File.WriteAllText(strHeader, String.Join(vbTab, New String() {"REF_NO", "REF_DATE", "COM_ID", "From_LOC_ID", "TO_LOC_ID", "GP_NO", "GP_DATE", "LR_NO", "LR_DATE", "CARRIER", "NO_OF_SHIPPERS", "DOC_VALUE"}) & vbLf & strHeaderRow.Replace("|", vbTab) & vbLf)
+        If strDetailRows.Length > 0 Then
+            IO.File.WriteAllText(IO.Path.Combine(strDir, strName & "-Details.xls"), String.Join(vbTab, New String() {"REF_NO", "PROD_CODE", "BATCH_ID", "LOB_NAME", "QTY", "RATE", "VALUE", "CGST", "SGST", "IGST", "CGST_AMT", "SGST_AMT", "IGST_AMT"}) & vbLf & _
+                String.Join(vbLf, Array.ConvertAll(strDetailRows, Function(x) x.Replace("|", vbTab))) & vbLf)
+        End If
+        Return strHeader
+    End Function
+
+    Private Shared Function OpenImport(ByVal strFile As String) As FrmIntransitImport
+        Dim frmIntransit As New FrmIntransitImport
+        frmIntransit.strMnuItem = "mnuIntransitImport"
+        frmIntransit.Text = "Intransit Data Import"
+        frmIntransit.Show()
+        Ui.Pump()
+        frmIntransit.txtFileName.Text = strFile
+        frmIntransit.cmdView.PerformClick()
+        Ui.Pump()
+        Return frmIntransit
+    End Function
+
+    Private Const TRANSFER As String = "STN-501|10/05/2026|C01|HEAD OFFICE|PUNE DEPOT|GP-77|10/05/2026|LR-9|11/05/2026|SWIFT CARRIERS|2|1120"
+    Private Const TRANSFER_LINE As String = "STN-501|PARA500|PB001|PHARMA|20|50|1000|6|6|0|60|60|0"
+
+    <Fact>
+    Public Sub IntransitImport_TransferLandsWhereTheInterDepotGrnFindsIt()
+        Ui.Login()
+        Dim frm As FrmIntransitImport = OpenImport(WriteSheets("may", TRANSFER, TRANSFER_LINE))
+        Assert.Equal(1, frm.dgrdHeader.Rows.Count)
+        frm.cmdValidate.PerformClick()
+        Ui.Pump()
+        Assert.Empty(Ui.Messages)
+        Assert.True(frm.cmdImport.Enabled)
+        frm.cmdImport.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Intransit Data Imported Successfully. Reference No : STN-501", Ui.Messages)
+
+        Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'ISTN'")(0)
+        Assert.Equal("HDOF", drDoc("LOC_ID"))
+        Assert.Equal("LPNDP", drDoc("ACC_ID"))
+        Assert.Equal(-20.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0)))
+        ' The depot's inter-depot GRN finds the note by its reference, with its gate pass, and its line at the sheet's rate.
+        Dim dsNote As DataSet = New BusServices.bsIntDeptGRN().OpenGrnInTransit("PNDP", "C01", "STN-501", "T")
+        Assert.Equal("GP-77", dsNote.Tables(0).Rows(0)("GP_NO"))
+        Assert.Equal("SWIFT CARRIERS", dsNote.Tables(0).Rows(0)("CARRIER"))
+        Dim drLine As DataRow = New BusServices.bsIntDeptGRN().OpenInTransitStockLedger("L01", "MH", "PNDP", "C01", CStr(drDoc("DOC_ID"))).Tables("CommonTbl").Rows(0)
+        Assert.Equal(20.0, CDbl(drLine("IN_QTY")))
+        Assert.Equal(50.0, CDbl(drLine("Rate")))
+        frm.Close()
+
+        ' The same reference again is refused by the checks.
+        frm = OpenImport(WriteSheets("again", TRANSFER, TRANSFER_LINE))
+        frm.cmdValidate.PerformClick()
+        Ui.Pump()
+        Assert.False(frm.cmdImport.Enabled, frm.lblMsg.Text & " " & String.Join(" | ", Ui.Messages))
+        Assert.Equal(1, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'ISTN'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub IntransitImport_MissingSheetOrUnknownDivisionImportsNothing()
+        Ui.Login()
+        ' No Details sheet beside the Header one: the form's own message.
+        Dim frm As FrmIntransitImport = OpenImport(WriteSheets("lone", TRANSFER))
+        Assert.Contains("Second Excel Sheet Name Should be 'Details' ", Ui.Messages)
+        Assert.Equal(0, frm.dgrdHeader.Rows.Count)
+        frm.Close()
+
+        ' A division the master lacks: flagged, Import stays off.
+        frm = OpenImport(WriteSheets("bad", TRANSFER, TRANSFER_LINE.Replace("PHARMA", "SURGICAL")))
+        frm.cmdValidate.PerformClick()
+        Ui.Pump()
+        Assert.False(frm.cmdImport.Enabled, frm.lblMsg.Text & " " & String.Join(" | ", Ui.Messages))
+        Raise(frm.dgrdDtls, "OnRowEnter", New DataGridViewCellEventArgs(0, 0))
+        Assert.Equal("Please Check Division.", frm.lblMsg.Text)
+        Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'ISTN'").Count)
+        frm.Close()
+    End Sub
+
 End Class
