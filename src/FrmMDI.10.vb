@@ -3,16 +3,6 @@ Partial Public Class FrmMDI
 
 
 
-    Private Sub mnuIntransitImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitImport.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim frmIntransit As New FrmIntransitImport
-        frmIntransit.MdiParent = Me
-        frmIntransit.strMnuItem = "mnuIntransitImport"
-        frmIntransit.Text = "Intransit Data Import"
-        frmIntransit.Show()
-        Me.Cursor = Cursors.Default
-        Call disableMenus(sender, Me)
-    End Sub
 
 
 

@@ -3893,4 +3893,30 @@ Partial Public Class FrmMDI
         Me.Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    Private Sub mnuIntransitImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuIntransitImport.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim frmIntransit As New FrmIntransitImport
+        frmIntransit.MdiParent = Me
+        frmIntransit.strMnuItem = "mnuIntransitImport"
+        frmIntransit.Text = "Intransit Data Import"
+        frmIntransit.Show()
+        Me.Cursor = Cursors.Default
+        Call disableMenus(sender, Me)
+    End Sub
+    ''' <summary>
+    ''' Here the form is created in its declaration with As New, which has the same effect as the
+    ''' separate New used in the other handlers.
+    ''' </summary>
+    Private Sub mnuPayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPayment.Click
+        Me.Cursor = Cursors.AppStarting
+        Dim objFrmPay As New FrmPayment
+        With objFrmPay
+            .MdiParent = Me
+            .strMnuItem = "mnuPayment"
+            .Text = "Payment"
+            .Show()
+        End With
+        Me.Cursor = Cursors.Default
+        disableMenus(sender, Me)
+    End Sub
 End Class

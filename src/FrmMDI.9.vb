@@ -207,22 +207,6 @@ Partial Public Class FrmMDI
 
 
 
-    ''' <summary>
-    ''' Here the form is created in its declaration with As New, which has the same effect as the
-    ''' separate New used in the other handlers.
-    ''' </summary>
-    Private Sub mnuPayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPayment.Click
-        Me.Cursor = Cursors.AppStarting
-        Dim objFrmPay As New FrmPayment
-        With objFrmPay
-            .MdiParent = Me
-            .strMnuItem = "mnuPayment"
-            .Text = "Payment"
-            .Show()
-        End With
-        Me.Cursor = Cursors.Default
-        disableMenus(sender, Me)
-    End Sub
 
 #End Region
 
