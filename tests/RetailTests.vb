@@ -1,0 +1,118 @@
+Imports CALDEMEX
+
+''' <summary>Retail sales (issue 10): FrmRetailOrderEntry, a bar-code scanned sale saved as an invoice.</summary>
+<Collection("UI")>
+Public Class RetailTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.Execute(strSql, objValues)
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Retail sales are entered at a depot: bar codes and batches with stock and prices at PNDP, then the depot user logs in.</summary>
+    Private Shared Sub LoginAtDepot()
+        Exec("UPDATE SndHoProduct SET BAR_CODE = '8901111000011' WHERE PROD_ID = 'P00001'")
+        Exec("UPDATE SndHoProduct SET BAR_CODE = '8902222000021' WHERE PROD_ID = 'P00002'")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES " & _
+             "('C01', 'L01', 'PNDP', 'P00001', 'RB101', '2026-01-01', '2028-12-31', 100), ('C01', 'L01', 'PNDP', 'P00002', 'RB201', '2026-02-01', '2028-06-30', 50)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2) VALUES " & _
+             "('C01', 'L01', 'PNDP', 'P00001', 'RB101', 'MH', 56, 50, 45, 35, 38, 40), ('C01', 'L01', 'PNDP', 'P00002', 'RB201', 'MH', 105, 80, 70, 56, 60, 62)")
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>Opens the form as FrmMDI's mnuRetailSales handler does.</summary>
+    Private Shared Function OpenRetail() As FrmRetailOrderEntry
+        Dim frm As New FrmRetailOrderEntry
+        frm.strMnuItem = "mnuRetailSales"
+        frm.Text = "(Sales)"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Types the bar code in the item box and presses Enter, as a scanner does.</summary>
+    Private Shared Sub Scan(ByVal frm As FrmRetailOrderEntry, ByVal strBarCode As String)
+        frm.txtProduct.Text = strBarCode
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtProduct, New Object() {New KeyEventArgs(Keys.Enter)})
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>Types a quantity in a row's Qty cell and ends the edit.</summary>
+    Private Shared Sub EditQty(ByVal frm As FrmRetailOrderEntry, ByVal intRow As Integer, ByVal strQty As String)
+        Dim grd As DataGridView = frm.grdProduct
+        grd.CurrentCell = grd.Rows(intRow).Cells("QTY")
+        grd.Rows(intRow).Cells("QTY").Value = strQty
+        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grd, New Object() {New DataGridViewCellEventArgs(grd.Columns("QTY").Index, intRow)})
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub ScannedSaleOfTwoProductsIsSavedAsAnInvoiceWithItsStock()
+        LoginAtDepot()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        Scan(frm, "8902222000021")
+        ' MRP 56 at 12% is 50.00 before tax; MRP 105 at 5% is 100.00.
+        Assert.Equal("50.00", frm.grdProduct.Rows(0).Cells("PRICE").Value.ToString)
+        Assert.Equal("100.00", frm.grdProduct.Rows(1).Cells("PRICE").Value.ToString)
+        EditQty(frm, 0, "3")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+
+        ' 3 x 50 + 12% and 1 x 100 + 5%: 150 + 18 + 100 + 5 = 273.
+        Dim dr As DataRowCollection = Rows("SELECT DOC_ID, DOC_SUB_TYPE, DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'IN' AND LOC_ID = 'PNDP'")
+        Assert.Equal(1, dr.Count)
+        Assert.Equal("RS", dr(0)("DOC_SUB_TYPE"))
+        Assert.Equal(273.0, CDbl(dr(0)("DOC_AMT")))
+        Dim strDocId As String = CStr(dr(0)("DOC_ID"))
+        Dim drLines As DataRowCollection = Rows("SELECT PROD_ID, BATCH_ID, QTY, RATE, TAX_PER FROM SndDocDetail WHERE DOC_ID = ? ORDER BY LINE_NO", strDocId)
+        Assert.Equal(2, drLines.Count)
+        Assert.Equal("RB101", drLines(0)("BATCH_ID"))
+        Assert.Equal(3.0, CDbl(drLines(0)("QTY")))
+        Assert.Equal(12.0, CDbl(drLines(0)("TAX_PER")))
+        Assert.Equal(100.0, CDbl(drLines(1)("RATE")))
+        Assert.Equal(23.0, CDbl(Rows("SELECT SUM(EL_VAL) FROM SndDocTax WHERE DOC_ID = ?", strDocId)(0)(0)))
+        Assert.Equal(97.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'RB101'")(0)(0)))
+        Assert.Equal(-1.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE DOC_ID = ? AND BATCH_ID = 'RB201'", strDocId)(0)(0)))
+        Assert.Contains(Ui.Messages, Function(s) s.StartsWith("Invoice No. 1"))
+        ' The screen is cleared for the next sale, and the stock it shows is what is left.
+        Assert.Equal(1, frm.grdProduct.Rows.Count)
+        Scan(frm, "8901111000011")
+        Assert.Equal("97", frm.grdProduct.Rows(0).Cells("AVL_QTY").Value.ToString)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UnknownBarCodeAndEmptySaleShowTheFormsMessagesAndSaveNothing()
+        LoginAtDepot()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "0000000000000")
+        Assert.Contains("Bar Code Not Found !!!", Ui.Messages)
+        Assert.Equal(1, frm.grdProduct.Rows.Count)
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Enter Details", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'IN' AND LOC_ID = 'PNDP'").Count)
+        frm.Close()
+    End Sub
+
+End Class
