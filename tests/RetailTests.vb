@@ -102,6 +102,30 @@ Public Class RetailTests
     End Sub
 
     <Fact>
+    Public Sub FreeGoodsSchemeRaisesTheQuantityAndBillsOnlyThePaidUnits()
+        LoginAtDepot()
+        ' One free for every ten of paracetamol at the depot.
+        Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
+             "VALUES ('RS0001', 'C01', 'L01', 'S000001', 'PARA 10+1', '2020-01-01', '2099-12-31', 'P00001', 'P00001', 'PNDP', 'Y', 'Y')")
+        Exec("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE) VALUES ('RS0001', 1, 1, 1000, 10, 1, 'Y')")
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        EditQty(frm, 0, "20")
+        Assert.Equal("22", frm.grdProduct.Rows(0).Cells("QTY").Value.ToString)
+        Assert.Equal("2", frm.grdProduct.Rows(0).Cells("FREE_QTY").Value.ToString)
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 20 paid at 50 (1000) + 12% = 1120; 22 leave stock.
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_AMT, L.QTY, L.FREE_QTY FROM SndDocument D JOIN SndDocDetail L ON L.DOC_ID = D.DOC_ID WHERE D.DOC_TYPE = 'IN' AND D.LOC_ID = 'PNDP'")
+        Assert.Equal(1, dr.Count)
+        Assert.Equal(1120.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(20.0, CDbl(dr(0)("QTY")))
+        Assert.Equal(2.0, CDbl(dr(0)("FREE_QTY")))
+        Assert.Equal(78.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'RB101'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnknownBarCodeAndEmptySaleShowTheFormsMessagesAndSaveNothing()
         LoginAtDepot()
         Dim frm As FrmRetailOrderEntry = OpenRetail()
