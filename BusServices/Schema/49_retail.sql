@@ -24,3 +24,7 @@ INSERT INTO SndHoLocElement (COM_ID, LOC_ID, ELE_ID, ELE_NAME, ELE_POSITION, EFF
   ('C01', 'HDOF', '99', 'SURCHARGE', 99, 'A', 'P', 'N', '', 'Y'), ('C01', 'HDOF', '98', 'ROUNDING OFF', 98, 'A', 'V', 'Y', '', 'N');
 INSERT INTO SndHoLocElement SELECT COM_ID, 'PNDP', ELE_ID, ELE_NAME, ELE_POSITION, EFFECT, BASIS4CAL, ROUNDING, ACC_ID, PRODUCT_DEPENDENT
   FROM SndHoLocElement WHERE LOC_ID = 'HDOF';
+-- MenuItem10 opens retail sales asking for its rights under mnuRetailSaleOrder.
+INSERT INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('mnuRetailSaleOrder', 'Retail Sales');
+INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'mnuRetailSaleOrder', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights WHERE MENU_ITEM = 'mnuRetailSales';
