@@ -3919,4 +3919,27 @@ Partial Public Class FrmMDI
         Me.Cursor = Cursors.Default
         disableMenus(sender, Me)
     End Sub
+    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmRetailOrderEntry
+        frm.MdiParent = Me
+        ' This opens the same retail order form as mnuRetailSales, but passes mnuRetailSaleOrder
+        ' as its menu name and makes no disableMenus call.
+        frm.strMnuItem = "mnuRetailSaleOrder"
+        frm.Text = "(Sales)"
+        frm.Show()
+        Cursor = Cursors.Default
+    End Sub
+    Private Sub mnuRetailSales_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRetailSales.Click
+        Cursor = Cursors.AppStarting
+        Dim frm As New FrmRetailOrderEntry
+        frm.MdiParent = Me
+        ' Both retail handlers title the form (Sales). Only the menu name and the disableMenus
+        ' call differ.
+        frm.strMnuItem = "mnuRetailSales"
+        frm.Text = "(Sales)"
+        frm.Show()
+        disableMenus(sender, Me)
+        Cursor = Cursors.Default
+    End Sub
 End Class
