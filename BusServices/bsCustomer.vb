@@ -250,6 +250,8 @@ Partial Public Class bsCustomer
                                o.txtbtel_no, o.txtbfax_no, o.txtbemail_id, o.txtburl, o.txtbGSTNo, o.CmbbGSTType, o.txtbDistance)
                     Db.Execute(cn, SQL_ADDR, strAccId, "D", o.CompanyCode, o.txtdperson, o.txtdadd1, o.txtdadd2, IIf(blnCityFromCMS, o.cmbdcity, o.txtdcity), o.icmbdstate_id, o.txtdpin, _
                                o.txtdtel_no, o.txtdfax_no, o.txtdemail_id, o.txtdurl, o.txtdGSTNo, o.CmbdGSTType, o.txtdDistance)
+                    ' The account carries its business address's state and city too, as order entry reads them.
+                    Db.Execute(cn, "UPDATE SndAccounts SET STATE_ID = ?, CITY = ? WHERE ACC_ID = ?", o.icmbbstate_id, IIf(blnCityFromCMS, o.cmbbcity, o.txtbcity), strAccId)
                     ' The terms for the team.
                     Db.Execute(cn, "DELETE FROM SndCustLimit WHERE ACC_ID = ? AND LOB_ID = ?", strAccId, o.icmbTeam)
                     Db.Execute(cn, "INSERT INTO SndCustLimit (ACC_ID, LOB_ID, LOC_ID, COM_ID, CUST_CREDIT_LIMIT, CUST_CREDIT_DAYS, CUST_MIN_DESP_LIMIT, CUST_MAX_INV_LIMIT, OCTROI, " & _
