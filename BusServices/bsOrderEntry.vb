@@ -108,7 +108,7 @@ Partial Public Class bsOrderEntry
                 If Trim(strProd) <> "" Then lstProd.Add(Trim(strProd))
             Next
             Dim ds As DataSet = Db.GetDataSet("Scheme", "SELECT SCHEME_NO, S.SCHEME_TYPE, SCHEME_DESC, S.PROD_ID, IFNULL(ACC_ID, '') AS ACC_ID, IFNULL(INST_ID, '') AS INST_ID, IFNULL(LOC_ID, '') AS LOC_ID, " & _
-                "IFNULL(CUST_TYPE_ID, '') AS CUST_TYPE_ID, IFNULL(TAX_BASE, '') AS TAX_BASE, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE, FROM_DT, UPTO_DT, " & _
+                "IFNULL(CUST_TYPE_ID, '') AS CUST_TYPE_ID, IFNULL(TAX_BASE, '') AS TAX_BASE, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE, FREE_PROD_ID, FROM_DT, UPTO_DT, " & _
                 "IFNULL(T.SCHEME_TYPE_NAME, S.SCHEME_TYPE) AS SCHEME_TYPE_NAME, P.PROD_NAME FROM SndHoSchemeFlat S LEFT JOIN SndHoSchemeType T ON T.SCHEME_TYPE = S.SCHEME_TYPE " & _
                 "LEFT JOIN SndHoProduct P ON P.PROD_ID = S.PROD_ID " & _
                 "WHERE IFNULL(S.COM_ID, ?) = ? AND IFNULL(S.ISACTIVE, 'Y') = 'Y' AND IFNULL(S.LOC_ID, ?) = ? AND IFNULL(S.ACC_ID, ?) = ? AND IFNULL(S.CUST_TYPE_ID, ?) = ? " & _
