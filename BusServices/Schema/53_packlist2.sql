@@ -19,6 +19,3 @@ INSERT INTO SndIbisParameter SELECT 'C01', 'L01', 'HDOF', k, v FROM (
   UNION ALL SELECT 'gstrMTPrice', 'FALSE' UNION ALL SELECT 'gstTaxesForNonSaleableSTN', 'TRUE'
   UNION ALL SELECT 'gdblFreeValueLimit', '0' UNION ALL SELECT 'gdblTerritoryFreeValueLimit', '0')
   WHERE NOT EXISTS (SELECT 1 FROM SndIbisParameter p WHERE p.PARAM_ID = k AND p.LOC_ID = 'HDOF');
--- The Non Saleable STN pack list's handler reads the rights of 'mnuNSPacklist' (the menu item is mnuNSPackList; SQL
--- Server compared them without case, SQLite does not).
-INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'mnuNSPacklist', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE MENU_ITEM = 'mnuNSPackList';
