@@ -249,7 +249,11 @@ Public Class LeftoverTests
         Assert.Equal("", frm.lblMsg.Text)
         Assert.True(frm.cmdImport.Enabled)
         frm.cmdImport.PerformClick()
-        Assert.Contains("Batch Import Completed Successfully." & vbCrLf & "4 batch(es) and 4 batch rate(s) created.", Ui.Messages)
+        ' One batch and one rate per sheet row at every location of the state (HDOF, PNB1 and any MH location other areas seed).
+        Dim lngRows As Long = 2L * CLng(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndHoLocation WHERE COM_ID = 'C01' AND LOC_STATE = 'MH'"))
+        Assert.Contains("Batch Import Completed Successfully." & vbCrLf & lngRows & " batch(es) and " & lngRows & " batch rate(s) created.", Ui.Messages)
+        Assert.Equal(lngRows, CLng(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndBatch WHERE BATCH_ID IN ('LTB01', 'LTB02')")))
+        Assert.Equal(lngRows, CLng(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndBatchRate WHERE BATCH_ID IN ('LTB01', 'LTB02')")))
         Dim ds As DataSet = BusServices.Db.GetDataSet("R", "SELECT * FROM SndBatchRate WHERE LOC_ID = 'HDOF' AND BATCH_ID LIKE 'LTB%' ORDER BY BATCH_ID")
         Assert.Equal(2, ds.Tables(0).Rows.Count)
         Assert.Equal("LT001", ds.Tables(0).Rows(0)("PROD_ID"))

@@ -130,7 +130,7 @@ Public Class MastersTests
         Ui.Answer("Yes")
         frm.CmdAdd.PerformClick()
         Ui.Pick(frm.icmbSourceID, "RGA")
-        frm.txtReasonName.Text = "DAMAGED IN TRANSIT"
+        frm.txtReasonName.Text = "LEAKED IN TRANSIT"
         frm.chkUpdateStock.Checked = True
         frm.CmdSave.PerformClick()
         frm.CmdAdd.PerformClick()
@@ -145,7 +145,7 @@ Public Class MastersTests
         Assert.Equal("Y", Rows("SELECT UPDATE_STOCK FROM SndHoReason WHERE REASON_ID = 'R001'")(0)(0))
 
         ' Find by name, load the row, edit its name and type.
-        frm.txtReasonName.Text = "DAMAGED"
+        frm.txtReasonName.Text = "LEAKED"
         frm.CmdFind.PerformClick()
         Assert.Equal(2, frm.flxReason.Rows)
         frm.flxReason.Row = 1
@@ -153,9 +153,9 @@ Public Class MastersTests
         Assert.Equal("R001", frm.txtReasonID.Text)
         Assert.Equal("RGA", frm.icmbSourceID.Text)
         frm.CmdEdit.PerformClick()
-        frm.txtReasonName.Text = "DAMAGED ON ARRIVAL"
+        frm.txtReasonName.Text = "LEAKED ON ARRIVAL"
         frm.CmdSave.PerformClick()
-        Assert.Equal("DAMAGED ON ARRIVAL", Rows("SELECT REASON_NAME FROM SndHoReason WHERE REASON_ID = 'R001'")(0)(0))
+        Assert.Equal("LEAKED ON ARRIVAL", Rows("SELECT REASON_NAME FROM SndHoReason WHERE REASON_ID = 'R001'")(0)(0))
 
         ' A reason needs its type and its name.
         frm.CmdAdd.PerformClick()
