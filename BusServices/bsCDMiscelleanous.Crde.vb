@@ -1,0 +1,380 @@
+''' <summary>
+''' Credit and debit notes against invoices (FrmCRDE): the invoice lines a note may answer, saving
+''' notes and requests (SndDocument CRNT/DBNT/CNRQ/DNRQ, SndCNDN, SndCNDNDetail, the billing elements
+''' and the account lines), finding them again and their lines.
+''' </summary>
+Partial Public Class bsCDMiscelleanous
+
+    ''' <summary>Document type of the note (CRNT, DBNT, CNRQ, DNRQ) as setbsProperties or the caller sets it.</summary>
+    Public Property DocType As String
+    Public Property SubDocType As String
+    ''' <summary>C credit, D debit.</summary>
+    Public Property CDDocType As String
+    Public Property Status As String
+
+    Public Const GL_CNDN As String = "GCNDN01"
+
+    ''' <summary>A new instance typed for a credit or debit note, or a request of one.</summary>
+    Public Function setbsProperties(ByVal blnCN As Boolean, ByVal blnRequest As Boolean) As bsCDMiscelleanous
+        Dim obj As New bsCDMiscelleanous
+        If blnCN Then
+            obj.DocType = If(blnRequest, "CNRQ", "CRNT")
+            obj.SubDocType = "CN"
+            obj.CDDocType = "C"
+            obj.Status = "CN"
+        Else
+            obj.DocType = If(blnRequest, "DNRQ", "DBNT")
+            obj.SubDocType = "DN"
+            obj.CDDocType = "D"
+            obj.Status = "DN"
+        End If
+        Return obj
+    End Function
+
+    ''' <summary>"" when the picker's date may be used: not after the login date and not before the year's period.</summary>
+    Public Function validateDate(ByVal dtpDate As Object, ByVal strCompId As String, ByVal strYear As String, ByVal objLoginDate As Object) As String
+        Try
+            Dim dtValue As Date = CDate(dtpDate.Value).Date
+            Dim dtLogin As Date = ToDate(objLoginDate).Date
+            If dtValue > dtLogin Then Return "Date cannot be greater than Login Date (" & dtLogin.ToString("dd/MM/yyyy") & ")."
+            Dim objFrom As Object = Db.Scalar("SELECT MIN(FROM_DATE) FROM SndHoAccPeriod WHERE COM_ID = ?", strCompId)
+            If objFrom IsNot Nothing AndAlso Not IsDBNull(objFrom) AndAlso dtValue < ToDate(objFrom).AddYears(-1) Then
+                Return "Date cannot be less than " & ToDate(objFrom).AddYears(-1).ToString("dd/MM/yyyy") & "."
+            End If
+            Return ""
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>A date from a Date, or from text in dd/MM/yyyy (01/01/1899 and empty mean none: Date.MinValue).</summary>
+    Private Shared Function ToDate(ByVal obj As Object) As Date
+        If obj Is Nothing OrElse IsDBNull(obj) Then Return Date.MinValue
+        If TypeOf obj Is Date Then Return CDate(obj)
+        Dim str As String = CStr(obj).Trim
+        If str = "" Then Return Date.MinValue
+        Return bsBilling.LoginDate(str)
+    End Function
+
+    Private Shared Function NoDate(ByVal dt As Date) As Boolean
+        Return dt.Year <= 1900
+    End Function
+
+    Private Shared Function Wild(ByVal str As Object) As String
+        If str Is Nothing OrElse IsDBNull(str) Then Return "%"
+        Dim s As String = CStr(str).Trim
+        Return If(s = "", "%", s)
+    End Function
+
+    ''' <summary>
+    ''' The invoice lines (SndDocument IN + SndDocDetail) a note may answer, table InvDetails. For the
+    ''' interest note (D000004) the customers' invoices overdue within the dates, with the interest.
+    ''' Column 21 is DISC_PER (the billing dialog reads it by position).
+    ''' </summary>
+    Public Function DisplayDetails(ByVal strLocId As String, ByVal strCompId As String, ByVal strLobId As String, ByVal strDocType As String, ByVal strDocSubType As String, _
+                                   ByVal objDocDate As Object, ByVal strReasonType As String, ByVal objFromDate As Object, ByVal objToDate As Object, _
+                                   ByVal strProdId As Object, ByVal strBatchId As Object, ByVal dsCheckReverse As DataSet, ByVal strAccId As Object, ByVal strInvId As Object) As DataSet
+        Try
+            Dim dtFrom As Date = ToDate(objFromDate), dtTo As Date = ToDate(objToDate), dtDoc As Date = ToDate(objDocDate)
+            If NoDate(dtFrom) Then dtFrom = New Date(1900, 1, 1)
+            If NoDate(dtTo) Then dtTo = If(NoDate(dtDoc), New Date(9999, 12, 31), dtDoc)
+            If strReasonType = "D000004" Then Return OverdueInvoices(strLocId, strCompId, strLobId, dtFrom.Date, dtTo.Date, Wild(strAccId), Wild(strInvId))
+            Return Db.GetDataSet("InvDetails", "SELECT D.DOC_ID AS DocID, D.DOC_NO AS DocNo, D.DOC_DATE AS DocDate, D.ACC_ID AS AccId, IFNULL(A.ACC_NAME, '') AS AccName, " & _
+                "L.PROD_ID AS ProdID, IFNULL(P.PROD_NAME, L.PROD_ID) AS ProdName, IFNULL(L.BATCH_ID, '') AS Batch, IFNULL(L.QTY, 0) AS Qty, IFNULL(L.FREE_QTY, 0) AS FreeQty, " & _
+                "IFNULL(L.RATE, 0) AS Price, IFNULL(L.MRP, 0) AS MRP, IFNULL(L.AMOUNT, ROUND(IFNULL(L.QTY, 0) * IFNULL(L.RATE, 0), 2)) AS ProductValue, " & _
+                "IFNULL(L.TAX_PER, 0) AS STax, 0 AS Octroi, ROUND(IFNULL(L.RATE, 0) * (100 - IFNULL(L.DISC_PER, 0)) / 100, 2) AS DiscPrice, " & _
+                "IFNULL(L.DISC_PER, 0) AS DiscRate, IFNULL(L.MRP, 0) AS UCP, 0 AS UED, 0 AS STCK_MARGIN, IFNULL(L.RATE, 0) AS PTD, IFNULL(L.DISC_PER, 0) AS DISC_PER, " & _
+                "CASE WHEN IFNULL(A.STATE_ID, LC.LOC_STATE) = LC.LOC_STATE THEN IFNULL(L.TAX_PER, 0) / 2.0 ELSE 0 END AS CGST, " & _
+                "CASE WHEN IFNULL(A.STATE_ID, LC.LOC_STATE) = LC.LOC_STATE THEN IFNULL(L.TAX_PER, 0) / 2.0 ELSE 0 END AS SGST, " & _
+                "CASE WHEN IFNULL(A.STATE_ID, LC.LOC_STATE) = LC.LOC_STATE THEN 0 ELSE IFNULL(L.TAX_PER, 0) END AS IGST, IFNULL(A.TAX_BASE, '') AS TAX_BASE " & _
+                "FROM SndDocument D INNER JOIN SndDocDetail L ON L.DOC_ID = D.DOC_ID LEFT JOIN SndHoProduct P ON P.PROD_ID = L.PROD_ID " & _
+                "LEFT JOIN SndAccounts A ON A.ACC_ID = D.ACC_ID LEFT JOIN SndHoLocation LC ON LC.LOC_ID = D.LOC_ID " & _
+                "WHERE D.DOC_TYPE = 'IN' AND D.LOC_ID = ? AND D.COM_ID = ? AND IFNULL(D.LOB_ID, ?) = ? AND IFNULL(D.STATUS, 'A') <> 'N' " & _
+                "AND L.PROD_ID LIKE ? AND IFNULL(L.BATCH_ID, '') LIKE ? AND D.ACC_ID LIKE ? AND D.DOC_ID LIKE ? " & _
+                "AND date(D.DOC_DATE) BETWEEN date(?) AND date(?) ORDER BY D.DOC_NO, L.LINE_NO", _
+                strLocId, strCompId, strLobId, strLobId, Wild(strProdId), Wild(strBatchId), Wild(strAccId), Wild(strInvId), dtFrom.Date, dtTo.Date)
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Invoices due within the dates and unpaid (or paid late): the overdue days up to the payment or
+    ''' the end date, the customer's interest rate (SndCustLimit.OVERDUE_INTEREST) and the interest.
+    ''' </summary>
+    Private Function OverdueInvoices(ByVal strLocId As String, ByVal strCompId As String, ByVal strLobId As String, ByVal dtFrom As Date, ByVal dtTo As Date, ByVal strAccId As String, ByVal strInvId As String) As DataSet
+        Dim ds As DataSet = Db.GetDataSet("InvDetails", "SELECT D.DOC_ID AS DocID, D.DOC_NO AS DocNo, D.DOC_DATE AS DocDate, D.ACC_ID AS AccId, IFNULL(A.ACC_NAME, '') AS AccName, " & _
+            "IFNULL(C.OVERDUE_INTEREST, 0) AS InterestRate, IFNULL(D.DOC_AMT, 0) AS InvAmt, IFNULL(D.DUE_DATE, D.DOC_DATE) AS InvDuedate, " & _
+            "(SELECT MAX(T.TRANSACT_ID) FROM SndArap R INNER JOIN SndTransact T ON T.TRANSACT_ID = R.CR_ID WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N') AS ReceiptID, " & _
+            "IFNULL((SELECT SUM(R.AMOUNT) FROM SndArap R WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N'), 0) AS ReceiptAmt, " & _
+            "(SELECT MAX(R.ADJ_DATE) FROM SndArap R WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N') AS ReceiptDate, " & _
+            "IFNULL(A.TAX_BASE, '') AS TAX_BASE FROM SndDocument D LEFT JOIN SndAccounts A ON A.ACC_ID = D.ACC_ID " & _
+            "LEFT JOIN SndCustLimit C ON C.ACC_ID = D.ACC_ID AND C.LOB_ID = D.LOB_ID " & _
+            "WHERE D.DOC_TYPE = 'IN' AND D.LOC_ID = ? AND D.COM_ID = ? AND IFNULL(D.LOB_ID, ?) = ? AND IFNULL(D.STATUS, 'A') <> 'N' " & _
+            "AND D.ACC_ID LIKE ? AND D.DOC_ID LIKE ? AND date(IFNULL(D.DUE_DATE, D.DOC_DATE)) BETWEEN date(?) AND date(?) " & _
+            "AND NOT EXISTS (SELECT 1 FROM SndCNDNDetail X INNER JOIN SndCNDN H ON H.DOC_ID = X.DOC_ID WHERE X.INV_ID = D.DOC_ID AND H.REASON_ID = 'D000004' AND IFNULL(H.APPROVAL_STATUS, 'Y') <> 'R') " & _
+            "ORDER BY D.DOC_NO", strLocId, strCompId, strLobId, strLobId, strAccId, strInvId, dtFrom, dtTo)
+        Dim dt As DataTable = ds.Tables(0)
+        For Each strCol As String In New String() {"CHQ_NO", "CDType", "ODStartDate"}
+            dt.Columns.Add(strCol, GetType(String))
+        Next
+        dt.Columns.Add("OverDueAmt", GetType(Double))
+        dt.Columns.Add("OverDueDays", GetType(Integer))
+        dt.Columns.Add("IntDBAmt", GetType(Double))
+        For Each dr As DataRow In dt.Rows
+            Dim dtDue As Date = CDate(dr("InvDuedate")).Date
+            Dim dtPaid As Date = If(IsDBNull(dr("ReceiptDate")), dtTo, CDate(dr("ReceiptDate")).Date)
+            Dim intDays As Integer = Math.Max(0, CInt((dtPaid - dtDue).TotalDays))
+            Dim dblOver As Double = If(IsDBNull(dr("ReceiptDate")), Val(dr("InvAmt").ToString) - Val(dr("ReceiptAmt").ToString), Val(dr("ReceiptAmt").ToString))
+            If dblOver <= 0 Then dblOver = Val(dr("InvAmt").ToString)
+            dr("OverDueAmt") = dblOver
+            dr("OverDueDays") = intDays
+            dr("ODStartDate") = dtDue.ToString("yyyy-MM-dd")
+            dr("CDType") = If(IsDBNull(dr("ReceiptID")), "", "CQ")
+            dr("IntDBAmt") = Math.Round(dblOver * Val(dr("InterestRate").ToString) / 100 * intDays / 365, 2)
+        Next
+        For Each dr As DataRow In dt.Select("OverDueDays <= 0")
+            dt.Rows.Remove(dr)
+        Next
+        Return ds
+    End Function
+
+    ''' <summary>True when a pending request (APPROVAL_STATUS N) of the reason already covers the invoice line; strOutput gets its DOC_ID.</summary>
+    Public Function CheckRequestExists(ByVal strInvId As Object, ByVal strProdId As Object, ByVal strBatchId As Object, ByRef strOutput As String, ByVal strReasonType As String) As Boolean
+        Try
+            Dim obj As Object = Db.Scalar("SELECT H.DOC_ID FROM SndCNDN H INNER JOIN SndCNDNDetail X ON X.DOC_ID = H.DOC_ID " & _
+                "WHERE H.APPROVAL_STATUS = 'N' AND H.REASON_ID = ? AND X.INV_ID = ? AND (? = 'D000004' OR (IFNULL(X.PROD_ID, '') = ? AND IFNULL(X.BATCH_ID, '') = ?)) LIMIT 1", _
+                strReasonType, CStr(If(strInvId, "")), strReasonType, CStr(If(strProdId, "")), CStr(If(strBatchId, "")))
+            If obj Is Nothing OrElse IsDBNull(obj) Then Return False
+            strOutput = CStr(obj)
+            Return True
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>Saves the notes (one a customer of the lines); returns the numbers "… Saved Successfully".</summary>
+    Public Function InsertCNDN(ByVal blnCN As Boolean, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strDocType As String, ByVal strSubDocType As String, _
+                               ByVal strCDDocType As String, ByVal strYear As String, ByVal objDocDate As Object, ByVal strRemarks As String, ByVal strUserId As String, ByVal strReasonType As String, _
+                               ByVal strMiscReason As String, ByVal strAmount As String, ByVal strRefNo1 As String, ByVal strRefNo As String, ByVal objRefDate As Object, ByVal strGlAcc As String, _
+                               ByVal strStatus As String, ByVal strCurrency As String, ByVal strExchangeRate As String, ByVal strAccId As String, _
+                               Optional ByVal objDetails As Object = Nothing, Optional ByVal dsLines As DataSet = Nothing, Optional ByVal objDiscReason As Object = Nothing) As String
+        Return SaveNotes(False, blnCN, strCompId, strLobId, strLocId, strDocType, strSubDocType, strCDDocType, objDocDate, strRemarks, strUserId, strReasonType, strMiscReason, strAmount, _
+                         strRefNo, objRefDate, strGlAcc, strStatus, strCurrency, strExchangeRate, strAccId, objDetails, dsLines, objDiscReason)
+    End Function
+
+    ''' <summary>Saves requests of notes, sent for HO approval (APPROVAL_STATUS N, no account lines).</summary>
+    Public Function InsertCNDNRequest(ByVal blnCN As Boolean, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strDocType As String, ByVal strSubDocType As String, _
+                               ByVal strCDDocType As String, ByVal strYear As String, ByVal objDocDate As Object, ByVal strRemarks As String, ByVal strUserId As String, ByVal strReasonType As String, _
+                               ByVal strMiscReason As String, ByVal strAmount As String, ByVal strRefNo1 As String, ByVal strRefNo As String, ByVal objRefDate As Object, ByVal strGlAcc As String, _
+                               ByVal strStatus As String, ByVal strCurrency As String, ByVal strExchangeRate As String, ByVal strAccId As String, _
+                               Optional ByVal objDetails As Object = Nothing, Optional ByVal dsLines As DataSet = Nothing, Optional ByVal objDiscReason As Object = Nothing) As String
+        Return SaveNotes(True, blnCN, strCompId, strLobId, strLocId, strDocType, strSubDocType, strCDDocType, objDocDate, strRemarks, strUserId, strReasonType, strMiscReason, strAmount, _
+                         strRefNo, objRefDate, strGlAcc, strStatus, strCurrency, strExchangeRate, strAccId, objDetails, dsLines, objDiscReason)
+    End Function
+
+    Private Shared Function Num(ByVal dr As DataRow, ByVal strCol As String) As Double
+        If Not dr.Table.Columns.Contains(strCol) OrElse IsDBNull(dr(strCol)) Then Return 0
+        Return Val(CStr(dr(strCol)).Replace(",", ""))
+    End Function
+
+    Private Shared Function Txt(ByVal dr As DataRow, ByVal strCol As String) As String
+        If Not dr.Table.Columns.Contains(strCol) OrElse IsDBNull(dr(strCol)) Then Return ""
+        Return CStr(dr(strCol)).Trim
+    End Function
+
+    Private Function SaveNotes(ByVal blnRequest As Boolean, ByVal blnCN As Boolean, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strDocType As String, _
+                               ByVal strSubDocType As String, ByVal strCDDocType As String, ByVal objDocDate As Object, ByVal strRemarks As String, ByVal strUserId As String, _
+                               ByVal strReasonType As String, ByVal strMiscReason As String, ByVal strAmount As String, ByVal strRefNo As String, ByVal objRefDate As Object, _
+                               ByVal strGlAcc As String, ByVal strStatus As String, ByVal strCurrency As String, ByVal strExchangeRate As String, ByVal strAccId As String, _
+                               ByVal objDetails As Object, ByVal dsLines As DataSet, ByVal objDiscReason As Object) As String
+        Try
+            Dim dtDoc As Date = ToDate(objDocDate)
+            If NoDate(dtDoc) Then dtDoc = Today
+            Dim dtRef As Date = ToDate(objRefDate)
+            Dim objRef As Object = If(NoDate(dtRef), CObj(DBNull.Value), CObj(dtRef))
+            If String.IsNullOrEmpty(strDocType) Then strDocType = setbsProperties(blnCN, blnRequest).DocType
+            If String.IsNullOrEmpty(strCDDocType) Then strCDDocType = If(blnCN, "C", "D")
+            Dim strDiscReason As String = If(objDiscReason Is Nothing OrElse IsDBNull(objDiscReason), "", CStr(objDiscReason))
+
+            ' One note a customer: from the details the form worked out, else one for the account given.
+            Dim lstNotes As New List(Of WSCDMiscelleanous.CustomerDetails)
+            If TypeOf objDetails Is WSCDMiscelleanous.CustomerDetails() Then
+                For Each obj As WSCDMiscelleanous.CustomerDetails In CType(objDetails, WSCDMiscelleanous.CustomerDetails())
+                    If obj IsNot Nothing AndAlso Not String.IsNullOrEmpty(obj.CustNo) Then lstNotes.Add(obj)
+                Next
+            End If
+            If lstNotes.Count = 0 AndAlso strAccId <> "" AndAlso strAccId <> "%" Then
+                Dim obj As New WSCDMiscelleanous.CustomerDetails
+                obj.CustNo = strAccId
+                If dsLines IsNot Nothing AndAlso dsLines.Tables.Count > 0 Then
+                    For Each dr As DataRow In dsLines.Tables(0).Rows
+                        obj.DocValue += Num(dr, "DocValue")
+                    Next
+                End If
+                If obj.DocValue = 0 Then obj.DocValue = Val(strAmount)
+                lstNotes.Add(obj)
+            End If
+            If lstNotes.Count = 0 Then Return "No document to save."
+
+            Dim lstNos As New List(Of String)
+            Using cn = Db.Open()
+                Using tx = cn.BeginTransaction()
+                    For Each objNote As WSCDMiscelleanous.CustomerDetails In lstNotes
+                        Dim dblValue As Double = Math.Round(Math.Abs(objNote.DocValue), 2)
+                        If dblValue = 0 Then Continue For
+                        Dim strDocNo As String = ""
+                        Dim strDocId As String = bsBilling.NewDocument(cn, strCompId, strLocId, strLobId, strDocType, strReasonType, dtDoc, objNote.CustNo, dblValue, "", strRemarks, strUserId, strDocNo)
+                        Db.Execute(cn, "UPDATE SndDocument SET DR_CR = ?, ORDER_REF_NO = ?, ORDER_REF_DATE = ?, STATUS = ? WHERE DOC_ID = ?", _
+                                   If(strCDDocType = "D", "D", "C"), strRefNo, objRef, If(blnRequest, "N", "A"), strDocId)
+                        Db.Execute(cn, "INSERT INTO SndCNDN (DOC_ID, COM_ID, LOB_ID, LOC_ID, ACC_ID, CD_TYPE, REASON_ID, MISC_REASON_ID, DISC_REASON_ID, AMOUNT, DOC_VALUE, " & _
+                                   "REF_NO, REF_DATE, GL_ACC_ID, REMARKS, STATUS, APPROVAL_STATUS, CURRENCY, EXCHANGE_RATE, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
+                                   strDocId, strCompId, strLobId, strLocId, objNote.CustNo, strCDDocType, strReasonType, strMiscReason, strDiscReason, Val(strAmount), dblValue, _
+                                   strRefNo, objRef, If(strGlAcc = "", GL_CNDN, strGlAcc), strRemarks, strStatus, If(blnRequest, "N", "Y"), strCurrency, strExchangeRate, strUserId, Now)
+                        SaveLines(cn, strDocId, objNote.CustNo, dsLines)
+                        SaveElements(cn, strDocId, objNote)
+                        If blnRequest Then
+                            Db.Execute(cn, "INSERT INTO SndCNDNApprovalData (DOC_ID, COM_ID, LOB_ID, LOC_ID, ACC_ID, DOC_TYPE, REASON_ID, DOC_VALUE, APPROVAL_STATUS, CREATED_BY, CREATED_DATE) " & _
+                                       "VALUES (?, ?, ?, ?, ?, ?, ?, ?, 'N', ?, ?)", strDocId, strCompId, strLobId, strLocId, objNote.CustNo, strDocType, strReasonType, dblValue, strUserId, Now)
+                        Else
+                            ' The customer is credited (credit note) or debited (debit note); the notes' GL account takes the other side.
+                            Dim strNarration As String = If(blnCN, "Credit Note ", "Debit Note ") & strReasonType & " " & strRemarks
+                            Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION, INV_NO, ARAP) VALUES (?, 1, ?, ?, ?, ?, ?, ?, ?, ?, ?, 'Y')", _
+                                       strDocId, strCompId, strLocId, strLobId, objNote.CustNo, dtDoc, If(blnCN, 0, dblValue), If(blnCN, dblValue, 0), strNarration, objNote.InvoiceId)
+                            Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION, INV_NO, ARAP) VALUES (?, 2, ?, ?, ?, ?, ?, ?, ?, ?, ?, 'N')", _
+                                       strDocId, strCompId, strLocId, strLobId, If(strGlAcc = "", GL_CNDN, strGlAcc), dtDoc, If(blnCN, dblValue, 0), If(blnCN, 0, dblValue), strNarration, objNote.InvoiceId)
+                        End If
+                        lstNos.Add(strLocId & "/" & strDocNo)
+                    Next
+                    If lstNos.Count = 0 Then Return "No document value to save."
+                    tx.Commit()
+                End Using
+            End Using
+            Dim strWhat As String = If(blnRequest, If(blnCN, "Credit Note Request", "Debit Note Request"), If(blnCN, "Credit Note", "Debit Note"))
+            Return strWhat & " No(s). " & String.Join(", ", lstNos.ToArray()) & " Saved Successfully."
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>The customer's lines of the grid DataSet (CustNo; all when it has no such column).</summary>
+    Private Shared Sub SaveLines(ByVal cn As Object, ByVal strDocId As String, ByVal strAccId As String, ByVal dsLines As DataSet)
+        If dsLines Is Nothing OrElse dsLines.Tables.Count = 0 Then Exit Sub
+        Dim intSeq As Integer = 0
+        For Each dr As DataRow In dsLines.Tables(0).Rows
+            If dr.Table.Columns.Contains("CustNo") AndAlso Txt(dr, "CustNo") <> strAccId Then Continue For
+            intSeq += 1
+            Dim objInvDate As Object = DBNull.Value
+            If dr.Table.Columns.Contains("InvDate") AndAlso Not IsDBNull(dr("InvDate")) AndAlso Not NoDate(ToDate(dr("InvDate"))) Then objInvDate = ToDate(dr("InvDate"))
+            Db.Execute(cn, "INSERT INTO SndCNDNDetail (DOC_ID, SEQ_ID, INV_ID, INV_NO, INV_DATE, PROD_ID, BATCH_ID, QTY, FREE_QTY, PRICE, PRICE_DIFF, STAX, STAX_DIFF, " & _
+                "DISC_RATE, DISC_RATE_DIFF, DISC_PRICE, OCTROI, CGST, SGST, IGST, CGST_AMT, SGST_AMT, IGST_AMT, DOC_VALUE, UED, SP_PRICE, STCK_MARGIN, OLD_PTD, NEW_PTD, " & _
+                "OVERDUE_DAYS, INTEREST_RATE, OVERDUE_AMT, RECEIPT_ID, RECEIPT_DATE, RECEIPT_AMT, INV_AMT, CHQ_NO, CHQ_DD) " & _
+                "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
+                strDocId, intSeq, Txt(dr, "InvId"), Txt(dr, "InvNo"), objInvDate, Txt(dr, "ProdId"), Txt(dr, "Batch"), Num(dr, "Qty"), Num(dr, "FreeQty"), Num(dr, "Price"), _
+                Num(dr, "PriceDiff"), Num(dr, "STax"), Num(dr, "STaxDiff"), Num(dr, "DiscRate"), Num(dr, "DiscRateDiff"), Num(dr, "DiscPrice"), Num(dr, "Octroi"), _
+                Num(dr, "CGST"), Num(dr, "SGST"), Num(dr, "IGST"), Num(dr, "CGSTAMT"), Num(dr, "SGSTAMT"), Num(dr, "IGSTAMT"), Num(dr, "DocValue"), Num(dr, "UED"), _
+                Num(dr, "SPPrice"), Num(dr, "StckMargin"), Num(dr, "OldPTD"), Num(dr, "NewPTD"), Num(dr, "OverDueDays"), Num(dr, "InterestRate"), Num(dr, "OverDueAmt"), _
+                Txt(dr, "ReceiptID"), Txt(dr, "ReceiptDate"), Num(dr, "ReceiptAmt"), Num(dr, "InvAmt"), Txt(dr, "CHQ_NO"), Txt(dr, "CDType"))
+        Next
+    End Sub
+
+    ''' <summary>The note's billing elements and tax rows the form worked out (rows without an element id are skipped).</summary>
+    Private Shared Sub SaveElements(ByVal cn As Object, ByVal strDocId As String, ByVal objNote As WSCDMiscelleanous.CustomerDetails)
+        If objNote.dstTax IsNot Nothing AndAlso objNote.dstTax.Tables.Count > 0 Then
+            For Each dr As DataRow In objNote.dstTax.Tables(0).Rows
+                If Txt(dr, "ElId") = "" Then Continue For
+                Db.Execute(cn, "INSERT INTO SndDocElement (DOC_ID, EL_ID, EL_DESC, EL_POS, BASIS4CAL, EL_PC, EL_VAL, EFFECT, NET_VAL) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", _
+                    strDocId, Txt(dr, "ElId"), Txt(dr, "ElDesc"), Txt(dr, "ElPos"), Txt(dr, "Basis4Cal"), Num(dr, "ElPC"), Num(dr, "ElVal"), Txt(dr, "Effect"), Num(dr, "NetVal"))
+            Next
+        End If
+        If objNote.dstSalesTax IsNot Nothing AndAlso objNote.dstSalesTax.Tables.Count > 0 Then
+            For Each dr As DataRow In objNote.dstSalesTax.Tables(0).Rows
+                If Txt(dr, "ElId") = "" Then Continue For
+                Db.Execute(cn, "INSERT INTO SndDocTax (DOC_ID, PROD_ID, BATCH_ID, EL_ID, BASE_VAL, PC, EL_VAL, EL_TYPE) VALUES (?, '', '', ?, ?, ?, ?, ?)", _
+                    strDocId, Txt(dr, "ElId"), Num(dr, "BaseVal"), Num(dr, "PC"), Num(dr, "ElVal"), Txt(dr, "ElType"))
+            Next
+        End If
+        If objNote.dstProductTax IsNot Nothing AndAlso objNote.dstProductTax.Tables.Count > 0 Then
+            For Each dr As DataRow In objNote.dstProductTax.Tables(0).Rows
+                If Txt(dr, "ElId") = "" Then Continue For
+                Db.Execute(cn, "INSERT INTO SndDocTax (DOC_ID, PROD_ID, BATCH_ID, EL_ID, BASE_VAL, PC, EL_VAL, EL_TYPE) VALUES (?, ?, ?, ?, ?, ?, ?, ?)", _
+                    strDocId, Txt(dr, "ProdId"), Txt(dr, "BatchId"), Txt(dr, "ElId"), Num(dr, "BaseVal"), Num(dr, "PC"), Num(dr, "ElVal"), Txt(dr, "ElType"))
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The notes of a kind (strCDType C credit, D debit, RGAN credit notes of sales returns) and reason,
+    ''' table OpenCD, one row a note. strWhere is the form's own " AND …" text over [SndDocument] and
+    ''' [SndCNDN] (dates there compare as MM/dd/yyyy text, as the form writes them).
+    ''' </summary>
+    Public Function OpenCNDN(ByVal strCDType As String, ByVal strLobId As String, ByVal strCompId As String, ByVal strLocId As String, ByVal strReasonType As String, _
+                             ByVal blnRequest As Boolean, ByVal strDocNo As String, ByVal strAccId As String, ByVal strWhere As String) As DataSet
+        Try
+            Dim strDocs As String = "SELECT DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, ACC_ID, DOC_AMT, REMARKS, STATUS, " & _
+                "strftime('%m/%d/%Y', DOC_DATE) AS DOC_DATE, DOC_DATE AS DOC_DT FROM SndDocument"
+            Dim strSql As String
+            If strCDType = "RGAN" Then
+                ' Credit notes of sales returns: the RGA marks the note it was converted into.
+                strSql = "SELECT [SndDocument].DOC_ID AS doc_id, IFNULL(A.ACC_NAME, '') AS ACC_NAME, IFNULL(A.ACC_CODE, '') AS ACC_CODE, [SndDocument].ACC_ID AS ACC_ID, " & _
+                    "[SndDocument].USER_DOC_NO AS CustomerId, [SndDocument].USER_DOC_NO AS USER_DOC_NO, [SndDocument].DOC_DT AS DOC_DATE, " & _
+                    "[SndCNDN].USER_DOC_NO AS RGANo, [SndCNDN].DOC_DT AS RGADATE, [SndCNDN].REF_NO AS RgaRefNo, [SndCNDN].REF_DT AS RgaRefDate, " & _
+                    "[SndCNDN].REF_NO AS ref_no, [SndCNDN].REF_DT AS ref_date, [SndDocument].REMARKS AS remarks, IFNULL([SndDocument].DOC_AMT, 0) AS Doc_Value, " & _
+                    "IFNULL([SndDocument].DOC_AMT, 0) AS DBNOTEVALUE, 0 AS Price, 0 AS STAX_rate, '' AS PROD_NAME, 0 AS Disc_Rate, '' AS REASON_NAME, 'Y' AS APPROVAL_STATUS " & _
+                    "FROM (" & strDocs & ") AS [SndDocument] INNER JOIN (SELECT DOC_ID, CN_DOC_ID, USER_DOC_NO, DOC_DATE AS DOC_DT, REF_NO, REF_DATE AS REF_DT, " & _
+                    "strftime('%m/%d/%Y', REF_DATE) AS REF_DATE, ACC_ID FROM SndRGA) AS [SndCNDN] ON [SndCNDN].CN_DOC_ID = [SndDocument].DOC_ID " & _
+                    "LEFT JOIN SndAccounts A ON A.ACC_ID = [SndDocument].ACC_ID " & _
+                    "WHERE [SndDocument].DOC_TYPE = 'CRNT' AND [SndDocument].LOC_ID = ? AND [SndDocument].COM_ID = ? AND IFNULL([SndDocument].LOB_ID, ?) = ? " & _
+                    "AND [SndDocument].USER_DOC_NO LIKE ? AND [SndDocument].ACC_ID LIKE ? " & strWhere & " ORDER BY [SndDocument].DOC_NO"
+                Return Db.GetDataSet("OpenCD", strSql, strLocId, strCompId, strLobId, strLobId, Wild(strDocNo), Wild(strAccId))
+            End If
+            Dim strDocType As String = setbsProperties(strCDType <> "D", blnRequest).DocType
+            strSql = "SELECT [SndDocument].DOC_ID AS doc_id, IFNULL(A.ACC_NAME, '') AS ACC_NAME, IFNULL(A.ACC_CODE, '') AS ACC_CODE, [SndDocument].ACC_ID AS ACC_ID, " & _
+                "[SndDocument].USER_DOC_NO AS CustomerId, [SndDocument].USER_DOC_NO AS USER_DOC_NO, [SndDocument].DOC_DT AS DOC_DATE, '' AS RGANo, '' AS RGADATE, " & _
+                "'' AS RgaRefNo, NULL AS RgaRefDate, [SndCNDN].REF_NO AS ref_no, [SndCNDN].REF_DT AS ref_date, IFNULL([SndCNDN].REMARKS, [SndDocument].REMARKS) AS remarks, " & _
+                "IFNULL([SndCNDN].DOC_VALUE, [SndDocument].DOC_AMT) AS Doc_Value, IFNULL([SndCNDN].DOC_VALUE, [SndDocument].DOC_AMT) AS DBNOTEVALUE, " & _
+                "IFNULL([SndCNDN].AMOUNT, 0) AS Price, IFNULL([SndCNDN].AMOUNT, 0) AS STAX_rate, IFNULL([SndCNDN].AMOUNT, 0) AS Disc_Rate, " & _
+                "IFNULL((SELECT GROUP_CONCAT(DISTINCT P.PROD_NAME) FROM SndCNDNDetail X LEFT JOIN SndHoProduct P ON P.PROD_ID = X.PROD_ID WHERE X.DOC_ID = [SndDocument].DOC_ID), '') AS PROD_NAME, " & _
+                "IFNULL(R.REASON_NAME, '') AS REASON_NAME, IFNULL([SndCNDN].APPROVAL_STATUS, 'Y') AS APPROVAL_STATUS, [SndCNDN].REASON_ID AS REASON_ID " & _
+                "FROM (" & strDocs & ") AS [SndDocument] INNER JOIN (SELECT DOC_ID, ACC_ID, REASON_ID, DISC_REASON_ID, AMOUNT, DOC_VALUE, REF_NO, REF_DATE AS REF_DT, " & _
+                "strftime('%m/%d/%Y', REF_DATE) AS REF_DATE, REMARKS, APPROVAL_STATUS, MISC_REASON_ID FROM SndCNDN) AS [SndCNDN] ON [SndCNDN].DOC_ID = [SndDocument].DOC_ID " & _
+                "LEFT JOIN SndAccounts A ON A.ACC_ID = [SndDocument].ACC_ID LEFT JOIN SndHoReason R ON R.REASON_ID = [SndCNDN].DISC_REASON_ID " & _
+                "WHERE [SndDocument].DOC_TYPE = ? AND [SndDocument].LOC_ID = ? AND [SndDocument].COM_ID = ? AND IFNULL([SndDocument].LOB_ID, ?) = ? " & _
+                "AND IFNULL([SndCNDN].REASON_ID, '') LIKE ? AND [SndDocument].USER_DOC_NO LIKE ? AND [SndDocument].ACC_ID LIKE ? " & strWhere & " ORDER BY [SndDocument].DOC_NO"
+            Return Db.GetDataSet("OpenCD", strSql, strDocType, strLocId, strCompId, strLobId, strLobId, Wild(strReasonType), Wild(strDocNo), Wild(strAccId))
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The lines of a note as the form shows them again (table DocSource): the invoice line, its price,
+    ''' tax and discount and the revised figure of the note; for a note of a sales return, the RGA's lines.
+    ''' </summary>
+    Public Function DocSource(ByVal strDocId As String, ByVal strReasonType As String, ByVal blnRequest As Boolean) As DataSet
+        Try
+            If strReasonType = "C000004" Then
+                Return Db.GetDataSet("DocSource", "SELECT R.DOC_ID AS MAIN_ID, R.DOC_NO AS DOC_NO, R.DOC_DATE AS INVDATE, IFNULL(X.OLD_INV_NO, '') AS OLdINVNO, " & _
+                    "IFNULL(P.PROD_NAME, X.PROD_ID) AS Prod_Name, X.PROD_ID AS Prod_Code, IFNULL(X.BATCH_ID, '') AS Batch_Id, IFNULL(X.QTY, 0) AS QTY, IFNULL(X.FQTY, 0) AS FQTY, " & _
+                    "IFNULL(X.STAX_RATE, 0) AS STAX_RATE, IFNULL(X.PRICE, 0) AS PRICE FROM SndRGA R INNER JOIN SndRGADetail X ON X.DOC_ID = R.DOC_ID " & _
+                    "LEFT JOIN SndHoProduct P ON P.PROD_ID = X.PROD_ID WHERE R.CN_DOC_ID = ? ORDER BY X.SEQ_ID", strDocId)
+            End If
+            Return Db.GetDataSet("DocSource", "SELECT X.INV_ID AS MAIN_ID, X.INV_DATE AS INVDATE, X.INV_DATE AS InvDate, IFNULL(I.DOC_NO, X.INV_NO) AS INVNO, IFNULL(I.DOC_NO, X.INV_NO) AS InvNo, " & _
+                "IFNULL(P.PROD_NAME, X.PROD_ID) AS Prod_Name, X.PROD_ID AS Prod_Code, IFNULL(X.BATCH_ID, '') AS Batch_Id, X.QTY AS QTY, X.FREE_QTY AS FQTY, " & _
+                "CASE WHEN H.REASON_ID IN ('C000003', 'D000003') THEN IFNULL(H.AMOUNT, 0) ELSE X.STAX END AS STAX_RATE, X.STAX AS BASE_STAX_RATE, X.PRICE AS BASE_PRICE, " & _
+                "CASE WHEN H.REASON_ID = 'C000017' THEN X.PRICE - X.PRICE_DIFF ELSE IFNULL(H.AMOUNT, 0) END AS PRICE, " & _
+                "CASE WHEN H.REASON_ID = 'C000005' THEN IFNULL(H.AMOUNT, X.DISC_RATE_DIFF) ELSE X.DISC_RATE END AS DISC_RATE, " & _
+                "IFNULL(A.ACC_NAME, '') AS ACC_NAME, IFNULL(A.ACC_NAME, '') AS Acc_name, IFNULL(H.DOC_VALUE, 0) AS DOC_VALUE, X.DOC_VALUE AS Prod_Inv_Doc_Value, " & _
+                "X.CGST AS CGST, X.CGST_AMT AS CGST_AMT, X.SGST AS SGST, X.SGST_AMT AS SGST_AMT, X.IGST AS IGST, X.IGST_AMT AS IGST_AMT, " & _
+                "X.UED AS UED, X.SP_PRICE AS SP_PRICE, X.STCK_MARGIN AS STCK_MARGIN, X.OLD_PTD AS OLD_PTD, X.NEW_PTD AS NEW_PTD, " & _
+                "IFNULL(I.DUE_DATE, I.DOC_DATE) AS InvDueDate, X.INTEREST_RATE AS OVERDUE_INTEREST, X.DOC_VALUE AS DBNoteValue, X.INV_AMT AS Inv_Amount, " & _
+                "X.CHQ_NO AS CHQ_NO, X.CHQ_DD AS Chq_DD, NULLIF(X.RECEIPT_DATE, '') AS Receipt_Date, X.RECEIPT_AMT AS Receipt_Amount, X.OVERDUE_AMT AS OVERDUE_AMOUNT, " & _
+                "X.OVERDUE_DAYS AS OVERDUE_DAYS, NULLIF(X.RECEIPT_ID, '') AS ReceiptID, IFNULL(A.TAX_BASE, '') AS TAX_BASE, H.REMARKS AS Remarks " & _
+                "FROM SndCNDN H INNER JOIN SndCNDNDetail X ON X.DOC_ID = H.DOC_ID LEFT JOIN SndDocument I ON I.DOC_ID = X.INV_ID " & _
+                "LEFT JOIN SndHoProduct P ON P.PROD_ID = X.PROD_ID LEFT JOIN SndAccounts A ON A.ACC_ID = H.ACC_ID WHERE H.DOC_ID = ? ORDER BY X.SEQ_ID", strDocId)
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
+End Class

@@ -1,0 +1,151 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Credit and debit notes against invoices (issue 19, FrmCRDE): each job as its FrmMDI handler opens it.</summary>
+<Collection("UI")>
+Public Class CrdeTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    ''' <summary>Notes are refused at the head office: the depot user logs in at the seeded depot.</summary>
+    Private Shared Sub LoginAtDepot()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>A customer and an invoice of 10 PARACETAMOL (batch PB001) at 40 (GST 12), as the pack list posts it.</summary>
+    Private Shared Sub SeedInvoice(Optional ByVal strAcc As String = "CRC01", Optional ByVal strName As String = "CRDE TEST CHEMISTS", Optional ByVal intNo As Integer = 81, Optional ByVal dblRate As Double = 40)
+        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
+        If Rows("SELECT 1 FROM SndAccounts WHERE ACC_ID = ?", strAcc).Count = 0 Then
+            BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) VALUES (?, 'C01', 'PNDP', 'L01', ?, ?, 'D', 'PUNE', 'L', 'MH', 'Y')", strAcc, strAcc, strName)
+        End If
+        Dim strId As String = "PNDP/IN/" & Format(intNo, "000000")
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, STATUS) VALUES (?, 'C01', 'PNDP', 'L01', 'IN', 'IN', ?, ?, ?, ?, ?, ?, 'A')", strId, intNo, CStr(intNo), dt, strAcc, Math.Round(dblRate * 10 * 1.12), dt.AddDays(-30))
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES (?, 1, 'P00001', 'PB001', 10, 0, ?, 12, ?, 50)", strId, dblRate, dblRate * 10)
+    End Sub
+
+    Private Shared Function OpenCrde(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
+        Dim frm As New FrmCRDE
+        frm.gstrCDReasonType = strReason
+        frm.gblnCN = blnCN
+        frm.gblnCNDNRequest = blnRequest
+        frm.strMnuItem = strMnu
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Presses OK in the billing dialog each time it is shown (modally, by a double-click on the grid).</summary>
+    Private Shared Function OkBillingWhenShown() As Timer
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is FrmBilling AndAlso frm.Visible Then
+                                         CType(frm, FrmBilling).CmdOK.PerformClick()
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    ''' <summary>Double-clicks the Y/N column of a grid row, as the user picks a line for the note.</summary>
+    Private Shared Sub PickLine(ByVal frm As FrmCRDE, ByVal intRow As Integer, Optional ByVal intCol As Integer = 49)
+        frm.flxCNDN.Row = intRow
+        frm.flxCNDN.Col = intCol
+        frm.flxCNDN.RowSel = intRow
+        frm.flxCNDN.ColSel = intCol
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.flxCNDN, New Object() {EventArgs.Empty})
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the first note of the find list. Mono's DataGrid drops the form's table binding when the
+    ''' form sets DataSource again after SetDataBinding (it resets DataMember), so the form's own
+    ''' binding (mapDstToTable + SetDataBinding to OpenCD) is applied again first.
+    ''' </summary>
+    Private Shared Sub OpenFirstFound(ByVal frm As FrmCRDE)
+        Dim ds As DataSet = CType(frm.dgView.DataSource, DataSet)
+        GetType(FrmCRDE).GetMethod("mapDstToTable", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+        frm.dgView.SetDataBinding(ds, "OpenCD")
+        frm.dgView.CurrentRowIndex = 0
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgView, New Object() {EventArgs.Empty})
+        Ui.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub PriceOverchargeCreditNoteIsSavedAndFoundAgain()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = OpenCrde("C000002", True, "mnuCNPO", "Credit Note(Price Overcharge)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Assert.Equal("New", frm.txtDocNo.Text)
+        Ui.Pick(frm.cmbRga, "PARACETAMOL 500MG TAB")
+        frm.txtAmount.Text = "35"
+        frm.txtRefNo.Text = "PO-REF-1"
+        frm.txtRemark.Text = "Billed at 40 instead of 35"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.flxCNDN.Rows = 3, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("PNDP/IN/000081", frm.flxCNDN.get_TextMatrix(1, 3))
+        Assert.Equal("5", frm.flxCNDN.get_TextMatrix(1, 26))
+        Dim tmr As Timer = OkBillingWhenShown()
+        PickLine(frm, 1)
+        tmr.Stop()
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 49) = "Y", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        ' 10 x 5 = 50 + GST 12% = 56
+        Assert.Equal(56.0, Val(frm.flxCNDN.get_TextMatrix(1, 50)))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.USER_DOC_NO, D.DOC_AMT, D.DOC_TYPE, H.REASON_ID, H.AMOUNT, H.REF_NO, H.APPROVAL_STATUS FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01'")
+        Assert.True(dr.Count = 1, dr.Count & ": " & String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text & String.Join(",", Rows("SELECT DOC_ID || ACC_ID || DOC_TYPE FROM SndDocument").Cast(Of DataRow).Select(Function(x) CStr(x(0)))))
+        Assert.Equal("CRNT", dr(0)("DOC_TYPE"))
+        Assert.Equal(56.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal("C000002", dr(0)("REASON_ID"))
+        Assert.Equal(35.0, CDbl(dr(0)("AMOUNT")))
+        Assert.Equal("PO-REF-1", dr(0)("REF_NO"))
+        Dim strDocId As String = CStr(dr(0)("DOC_ID"))
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Saved Successfully"))
+        Dim drLine As DataRowCollection = Rows("SELECT INV_ID, PROD_ID, BATCH_ID, QTY, PRICE, DOC_VALUE FROM SndCNDNDetail WHERE DOC_ID = ?", strDocId)
+        Assert.Equal(1, drLine.Count)
+        Assert.Equal("PNDP/IN/000081", drLine(0)("INV_ID"))
+        Assert.Equal(40.0, CDbl(drLine(0)("PRICE")))
+        Assert.Equal(56.0, CDbl(Rows("SELECT CR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'CRC01'", strDocId)(0)(0)))
+        Assert.True(Rows("SELECT * FROM SndDocElement WHERE DOC_ID = ?", strDocId).Count > 0)
+
+        ' Find it again: the list shows the note, a click shows its line.
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.flxFind.Rows = 2, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(CStr(dr(0)("USER_DOC_NO")), frm.flxFind.get_TextMatrix(1, 3))
+        Assert.Equal("35", frm.flxFind.get_TextMatrix(1, 8))
+        OpenFirstFound(frm)
+        Assert.True(frm.txtDocNo.Text = CStr(dr(0)("USER_DOC_NO")), String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("PO-REF-1", frm.txtRefNo.Text)
+        Assert.Equal("PB001", frm.flxCNDN.get_TextMatrix(1, 10))
+        Assert.Equal("5", frm.flxCNDN.get_TextMatrix(1, 26))
+        frm.Close()
+    End Sub
+
+End Class
