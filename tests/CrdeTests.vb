@@ -148,4 +148,85 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    ''' <summary>Add, product and revised price, View, pick line 1 in the billing dialog; returns the form.</summary>
+    Private Shared Function PriceNote(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, ByVal strPrice As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
+        Dim frm As FrmCRDE = OpenCrde(strReason, blnCN, strMnu, strText, blnRequest)
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbRga, "PARACETAMOL 500MG TAB")
+        frm.txtAmount.Text = strPrice
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Dim tmr As Timer = OkBillingWhenShown()
+        PickLine(frm, 1)
+        tmr.Stop()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub PriceUnderchargeDebitNoteDebitsTheCustomer()
+        LoginAtDepot()
+        SeedInvoice()
+        SeedInvoice("CRC02", "SECOND CHEMISTS", 82, 44)
+        Dim frm As FrmCRDE = PriceNote("D000002", False, "mnuDNPU", "Debit Note(Price Undercharge)", "45")
+        ' Both invoices are below 45; the first line (invoice 81 at 40) is picked: 10 x 5 + 12% = 56.
+        Assert.True(frm.flxCNDN.Rows = 4, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("5", frm.flxCNDN.get_TextMatrix(1, 26))
+        Assert.Equal("Y", frm.flxCNDN.get_TextMatrix(1, 49))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, H.REASON_ID FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID WHERE D.ACC_ID IN ('CRC01', 'CRC02')")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("DBNT", dr(0)("DOC_TYPE"))
+        Assert.Equal("D000002", dr(0)("REASON_ID"))
+        Assert.Equal(56.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(56.0, CDbl(Rows("SELECT DR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'CRC01'", dr(0)("DOC_ID"))(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PriceOverchargeRequestWaitsForApprovalAndIsNotRaisedTwice()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = PriceNote("C000002", True, "mnuCNPORequest", "Credit Note(Price Overcharged Request)", "36", True)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, H.APPROVAL_STATUS, A.APPROVAL_STATUS AS PENDING FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID JOIN SndCNDNApprovalData A ON A.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CNRQ", dr(0)("DOC_TYPE"))
+        Assert.Equal(45.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal("N", dr(0)("APPROVAL_STATUS"))
+        Assert.Equal(0, Rows("SELECT * FROM SndTransact WHERE TRANSACT_ID = ?", dr(0)("DOC_ID")).Count)
+        frm.Close()
+
+        ' A second request for the same invoice line is refused while the first is pending.
+        frm = PriceNote("C000002", True, "mnuCNPORequest", "Credit Note(Price Overcharged Request)", "36", True)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Already Request For Invoice No : PNDP/81"))
+        Assert.Equal(1, Rows("SELECT * FROM SndDocument WHERE ACC_ID = 'CRC01' AND DOC_TYPE = 'CNRQ'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BlankProductShowsTheFormsMessageAndSavesNothing()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = OpenCrde("C000002", True, "mnuCNPO", "Credit Note(Price Overcharge)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm.txtAmount.Text = "35"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains(" Invalid Product. ", Ui.Messages)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE ACC_ID = 'CRC01' AND DOC_TYPE = 'CRNT'").Count)
+        frm.Close()
+    End Sub
+
 End Class
