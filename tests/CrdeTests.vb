@@ -229,4 +229,43 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub SalesTaxOverchargeCreditNoteCreditsTheTaxDifference()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = PriceNote("C000003", True, "mnuCNSTO", "Credit Note(Sales Tax Overcharge)", "5")
+        ' GST charged at 12% instead of 5% on 400: 48 - 20 = 28.
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 49) = "Y", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(28.0, Val(frm.flxCNDN.get_TextMatrix(1, 50)))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, H.REASON_ID, H.AMOUNT FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CRNT", dr(0)("DOC_TYPE"))
+        Assert.Equal(28.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(5.0, CDbl(dr(0)("AMOUNT")))
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("5", frm.flxFind.get_TextMatrix(1, 9))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SalesTaxUnderchargeDebitNote()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = PriceNote("D000003", False, "mnuDNSTU", "Debit Note(Sales Tax Undercharge)", "18")
+        ' GST charged at 12% instead of 18% on 400: 72 - 48 = 24.
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 49) = "Y", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_TYPE, D.DOC_AMT FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("DBNT", dr(0)("DOC_TYPE"))
+        Assert.Equal(24.0, CDbl(dr(0)("DOC_AMT")))
+        frm.Close()
+    End Sub
+
 End Class
