@@ -107,13 +107,13 @@ Partial Public Class bsCDMiscelleanous
             "IFNULL(C.OVERDUE_INTEREST, 0) AS InterestRate, IFNULL(D.DOC_AMT, 0) AS InvAmt, IFNULL(D.DUE_DATE, D.DOC_DATE) AS InvDuedate, " & _
             "(SELECT MAX(T.TRANSACT_ID) FROM SndArap R INNER JOIN SndTransact T ON T.TRANSACT_ID = R.CR_ID WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N') AS ReceiptID, " & _
             "IFNULL((SELECT SUM(R.AMOUNT) FROM SndArap R WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N'), 0) AS ReceiptAmt, " & _
-            "(SELECT MAX(R.ADJ_DATE) FROM SndArap R WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N') AS ReceiptDate, " & _
+            "IFNULL((SELECT MAX(R.ADJ_DATE) FROM SndArap R WHERE R.DR_ID = D.DOC_ID AND IFNULL(R.REVERSED, 'N') = 'N'), ?) AS ReceiptDate, " & _
             "IFNULL(A.TAX_BASE, '') AS TAX_BASE FROM SndDocument D LEFT JOIN SndAccounts A ON A.ACC_ID = D.ACC_ID " & _
             "LEFT JOIN SndCustLimit C ON C.ACC_ID = D.ACC_ID AND C.LOB_ID = D.LOB_ID " & _
             "WHERE D.DOC_TYPE = 'IN' AND D.LOC_ID = ? AND D.COM_ID = ? AND IFNULL(D.LOB_ID, ?) = ? AND IFNULL(D.STATUS, 'A') <> 'N' " & _
             "AND D.ACC_ID LIKE ? AND D.DOC_ID LIKE ? AND date(IFNULL(D.DUE_DATE, D.DOC_DATE)) BETWEEN date(?) AND date(?) " & _
             "AND NOT EXISTS (SELECT 1 FROM SndCNDNDetail X INNER JOIN SndCNDN H ON H.DOC_ID = X.DOC_ID WHERE X.INV_ID = D.DOC_ID AND H.REASON_ID = 'D000004' AND IFNULL(H.APPROVAL_STATUS, 'Y') <> 'R') " & _
-            "ORDER BY D.DOC_NO", strLocId, strCompId, strLobId, strLobId, strAccId, strInvId, dtFrom, dtTo)
+            "ORDER BY D.DOC_NO", dtTo, strLocId, strCompId, strLobId, strLobId, strAccId, strInvId, dtFrom, dtTo)
         Dim dt As DataTable = ds.Tables(0)
         For Each strCol As String In New String() {"CHQ_NO", "CDType", "ODStartDate"}
             dt.Columns.Add(strCol, GetType(String))
@@ -123,9 +123,9 @@ Partial Public Class bsCDMiscelleanous
         dt.Columns.Add("IntDBAmt", GetType(Double))
         For Each dr As DataRow In dt.Rows
             Dim dtDue As Date = CDate(dr("InvDuedate")).Date
-            Dim dtPaid As Date = If(IsDBNull(dr("ReceiptDate")), dtTo, CDate(dr("ReceiptDate")).Date)
+            Dim dtPaid As Date = bsBilling.LoginDate(dr("ReceiptDate").ToString).Date
             Dim intDays As Integer = Math.Max(0, CInt((dtPaid - dtDue).TotalDays))
-            Dim dblOver As Double = If(IsDBNull(dr("ReceiptDate")), Val(dr("InvAmt").ToString) - Val(dr("ReceiptAmt").ToString), Val(dr("ReceiptAmt").ToString))
+            Dim dblOver As Double = If(IsDBNull(dr("ReceiptID")), Val(dr("InvAmt").ToString) - Val(dr("ReceiptAmt").ToString), Val(dr("ReceiptAmt").ToString))
             If dblOver <= 0 Then dblOver = Val(dr("InvAmt").ToString)
             dr("OverDueAmt") = dblOver
             dr("OverDueDays") = intDays

@@ -268,4 +268,47 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub InterestDebitNoteOnAnOverdueInvoice()
+        LoginAtDepot()
+        SeedInvoice()
+        BusServices.Db.Execute("INSERT INTO SndCustLimit (ACC_ID, LOB_ID, LOC_ID, COM_ID, CUST_CREDIT_DAYS, OVERDUE_INTEREST) VALUES ('CRC01', 'L01', 'PNDP', 'C01', 30, 18)")
+        Dim frm As FrmCRDE = OpenCrde("D000004", False, "mnuDNI", "Debit Note(Interest)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Dim dtLogin As Date = BusServices.bsBilling.LoginDate(gStrLoginDate)
+        frm.dtpFromDate.Value = dtLogin.AddDays(-60)
+        frm.dtpFromDate.Checked = True
+        frm.dtpRgadate.Value = dtLogin
+        frm.dtpRgadate.Checked = True
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 3) = "PNDP/IN/000081", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("33", frm.flxCNDN.get_TextMatrix(1, 45))
+        PickLine(frm, 1)
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 49) = "Y", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        ' 448 overdue 33 days at 18% = 7.29, with GST 18% (9 + 9) = 8.6
+        Dim dblInterest As Double = Val(frm.flxCNDN.get_TextMatrix(1, 52))
+        Assert.InRange(dblInterest, 8.55, 8.65)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, X.INV_ID, X.OVERDUE_DAYS FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID JOIN SndCNDNDetail X ON X.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01' AND H.REASON_ID = 'D000004'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("DBNT", dr(0)("DOC_TYPE"))
+        Assert.Equal(dblInterest, Math.Round(CDbl(dr(0)("DOC_AMT")), 2))
+        Assert.Equal(33.0, CDbl(dr(0)("OVERDUE_DAYS")))
+        ' The invoice is not offered again for interest.
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm.dtpFromDate.Value = dtLogin.AddDays(-60)
+        frm.dtpFromDate.Checked = True
+        frm.dtpRgadate.Value = dtLogin
+        frm.dtpRgadate.Checked = True
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Invoice details not available"))
+        frm.Close()
+    End Sub
+
 End Class
