@@ -311,4 +311,38 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub SchemeDiscountCreditNoteForACustomer()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = OpenCrde("C000005", True, "mnuCNDiscount", "Credit Note(Scheme Discount)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbCustomer, "CRDE TEST CHEMISTS")
+        frm.txtAmount.Text = "10"
+        frm.cmbDiscReason.SelectedValue = "W000001"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 3) = "PNDP/IN/000081", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("10", frm.flxCNDN.get_TextMatrix(1, 37))
+        Dim tmr As Timer = OkBillingWhenShown()
+        PickLine(frm, 1)
+        tmr.Stop()
+        ' 10% of 400 = 40, with GST 12% = 44.8, rounded to 45.
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 49) = "Y", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_TYPE, D.DOC_AMT, H.AMOUNT, H.DISC_REASON_ID FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CRNT", dr(0)("DOC_TYPE"))
+        Assert.Equal(45.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(10.0, CDbl(dr(0)("AMOUNT")))
+        Assert.Equal("W000001", dr(0)("DISC_REASON_ID"))
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.Equal("10", frm.flxFind.get_TextMatrix(1, 11))
+        frm.Close()
+    End Sub
+
 End Class
