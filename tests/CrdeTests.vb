@@ -345,4 +345,26 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub SalesReturnCreditNotesAreListedWithTheirReturn()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate)
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES ('PNDP/CRNT/000051', 'C01', 'PNDP', 'L01', 'CRNT', 51, '51', ?, 'CRC01', 90, 'A')", dt)
+        BusServices.Db.Execute("INSERT INTO SndRGA (DOC_ID, COM_ID, LOB_ID, LOC_ID, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, CN_DOC_ID, ADJ_STATUS) VALUES ('PNDP/RG/000007', 'C01', 'L01', 'PNDP', 'RG', 7, '7', ?, 'CRC01', 'PNDP/CRNT/000051', 'Y')", dt)
+        BusServices.Db.Execute("INSERT INTO SndRGADetail (DOC_ID, SEQ_ID, PROD_ID, BATCH_ID, MAIN_ID, OLD_INV_NO, QTY, PRICE, STAX_RATE) VALUES ('PNDP/RG/000007', 1, 'P00001', 'PB001', 'PNDP/IN/000081', '81', 2, 40, 12)")
+        Dim frm As FrmCRDE = OpenCrde("C000004", True, "mnuCNRGA", "Credit Note(Sales Returns)")
+        Assert.False(frm.cmdAdd.Enabled)
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.flxFind.Rows = 2, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("51", frm.flxFind.get_TextMatrix(1, 3))
+        Assert.Equal("7", frm.flxFind.get_TextMatrix(1, 6))
+        OpenFirstFound(frm)
+        Assert.True(frm.txtDocNo.Text = "51", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("81", frm.flxCNDN.get_TextMatrix(1, 1))
+        Assert.Equal("2", frm.flxCNDN.get_TextMatrix(1, 11))
+        frm.Close()
+    End Sub
+
 End Class
