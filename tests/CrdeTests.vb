@@ -367,4 +367,35 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub PriceDifferenceCreditNoteAtASpecialPrice()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE = OpenCrde("C000017", True, "mnuCNPriceDiff", "Credit Note(Price Difference)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbCustomer, "CRDE TEST CHEMISTS")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.flxCNDN.get_TextMatrix(1, 3) = "PNDP/IN/000081", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        frm.flxCNDN.Row = 1
+        frm.txtAllocatedQty.Text = "10"
+        frm.txtSpPrice.Text = "30"
+        Assert.Equal("10", frm.flxCNDN.get_TextMatrix(1, 26))
+        Dim tmr As Timer = OkBillingWhenShown()
+        PickLine(frm, 1)
+        tmr.Stop()
+        ' 10 at (40 - 30) = 100, with GST 12% = 112.
+        Assert.True(Val(frm.flxCNDN.get_TextMatrix(1, 50)) = 112, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_AMT, X.SP_PRICE, X.PRICE_DIFF, X.QTY FROM SndDocument D JOIN SndCNDNDetail X ON X.DOC_ID = D.DOC_ID WHERE D.ACC_ID = 'CRC01' AND D.DOC_TYPE = 'CRNT'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(112.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(30.0, CDbl(dr(0)("SP_PRICE")))
+        Assert.Equal(10.0, CDbl(dr(0)("PRICE_DIFF")))
+        frm.Close()
+    End Sub
+
 End Class
