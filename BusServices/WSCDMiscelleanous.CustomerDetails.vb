@@ -1,6 +1,7 @@
 Namespace WSCDMiscelleanous
 
-    ''' <summary>One customer's share of a credit/debit note raised for several customers or invoices.</summary>
+    ''' <summary>One customer's document of a credit or debit note run: the invoice line it answers,
+    ''' its value, GST amounts and the element/tax DataSets the billing dialog worked out.</summary>
     Partial Public Class CustomerDetails
         Public CustNo As String
         Public InvoiceId As String
@@ -10,9 +11,9 @@ Namespace WSCDMiscelleanous
         Public CGSTAMT As Double
         Public SGSTAMT As Double
         Public IGSTAMT As Double
-        Public dstTax As DataSet
-        Public dstSalesTax As DataSet
-        Public dstProductTax As DataSet
+        Public dstTax As System.Data.DataSet
+        Public dstSalesTax As System.Data.DataSet
+        Public dstProductTax As System.Data.DataSet
     End Class
 
 End Namespace
