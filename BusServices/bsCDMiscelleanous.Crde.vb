@@ -105,13 +105,14 @@ Partial Public Class bsCDMiscelleanous
             If dr.Table.Columns.Contains("InvDate") AndAlso Not IsDBNull(dr("InvDate")) AndAlso Not NoDate(ToDate(dr("InvDate"))) Then objInvDate = ToDate(dr("InvDate"))
             Db.Execute(cn, "INSERT INTO SndCNDNDetail (DOC_ID, SEQ_ID, INV_ID, INV_NO, INV_DATE, PROD_ID, BATCH_ID, QTY, FREE_QTY, PRICE, PRICE_DIFF, STAX, STAX_DIFF, " & _
                 "DISC_RATE, DISC_RATE_DIFF, DISC_PRICE, OCTROI, CGST, SGST, IGST, CGST_AMT, SGST_AMT, IGST_AMT, DOC_VALUE, UED, SP_PRICE, STCK_MARGIN, OLD_PTD, NEW_PTD, " & _
-                "OVERDUE_DAYS, INTEREST_RATE, OVERDUE_AMT, RECEIPT_ID, RECEIPT_DATE, RECEIPT_AMT, INV_AMT, CHQ_NO, CHQ_DD) " & _
-                "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
+                "OVERDUE_DAYS, INTEREST_RATE, OVERDUE_AMT, RECEIPT_ID, RECEIPT_DATE, RECEIPT_AMT, INV_AMT, CHQ_NO, CHQ_DD, PARTY_NO, PARTY_NAME, PARTY_DATE, DOCTOR_ID) " & _
+                "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
                 strDocId, intSeq, Txt(dr, "InvId"), Txt(dr, "InvNo"), objInvDate, Txt(dr, "ProdId"), Txt(dr, "Batch"), Num(dr, "Qty"), Num(dr, "FreeQty"), Num(dr, "Price"), _
                 Num(dr, "PriceDiff"), Num(dr, "STax"), Num(dr, "STaxDiff"), Num(dr, "DiscRate"), Num(dr, "DiscRateDiff"), Num(dr, "DiscPrice"), Num(dr, "Octroi"), _
                 Num(dr, "CGST"), Num(dr, "SGST"), Num(dr, "IGST"), Num(dr, "CGSTAMT"), Num(dr, "SGSTAMT"), Num(dr, "IGSTAMT"), Num(dr, "DocValue"), Num(dr, "UED"), _
                 Num(dr, "SPPrice"), Num(dr, "StckMargin"), Num(dr, "OldPTD"), Num(dr, "NewPTD"), Num(dr, "OverDueDays"), Num(dr, "InterestRate"), Num(dr, "OverDueAmt"), _
-                Txt(dr, "ReceiptID"), Txt(dr, "ReceiptDate"), Num(dr, "ReceiptAmt"), Num(dr, "InvAmt"), Txt(dr, "CHQ_NO"), Txt(dr, "CDType"))
+                Txt(dr, "ReceiptID"), Txt(dr, "ReceiptDate"), Num(dr, "ReceiptAmt"), Num(dr, "InvAmt"), Txt(dr, "CHQ_NO"), Txt(dr, "CDType"), _
+                Txt(dr, "PartyNo"), Txt(dr, "PartyName"), Txt(dr, "PartyDate"), Txt(dr, "InstId"))
         Next
     End Sub
 
