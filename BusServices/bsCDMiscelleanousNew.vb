@@ -187,8 +187,10 @@ Partial Public Class bsCDMiscelleanousNew
                 If dr.Table.Columns.Contains("INV_DATE") AndAlso Not IsDBNull(dr("INV_DATE")) AndAlso IsDate(dr("INV_DATE")) Then drLine("InvDate") = CDate(dr("INV_DATE"))
                 drLine("ProdId") = Txt(dr, "PROD_ID") : drLine("Batch") = Txt(dr, "BATCH_ID")
                 drLine("Qty") = Num(dr, "QTY") : drLine("FreeQty") = Num(dr, "FREE_QTY")
-                Dim dblPrice As Double = If(dr.Table.Columns.Contains("PREV_RATE"), Num(dr, "PREV_RATE"), Num(dr, "RATE"))
-                Dim dblDiff As Double = If(dr.Table.Columns.Contains("PRICE_DIFF"), Num(dr, "PRICE_DIFF"), dblPrice - Num(dr, "SP_RATE"))
+                ' FrmCRDENew: RATE the invoice's rate and PRICE_DIFF; FrmCRDE_InstNew: RATE the difference itself.
+                Dim blnDiffCol As Boolean = dr.Table.Columns.Contains("PRICE_DIFF")
+                Dim dblDiff As Double = If(blnDiffCol, Num(dr, "PRICE_DIFF"), Num(dr, "RATE"))
+                Dim dblPrice As Double = If(blnDiffCol, Num(dr, "RATE"), If(Num(dr, "PREV_RATE") > 0, Num(dr, "PREV_RATE"), Num(dr, "SP_RATE") + dblDiff))
                 drLine("Price") = dblPrice : drLine("PriceDiff") = dblDiff : drLine("SPPrice") = Num(dr, "SP_RATE")
                 drLine("DiscRate") = Num(dr, "DISC_RATE") : drLine("STax") = Num(dr, "TAX_RATE")
                 drLine("UED") = Num(dr, "UED") : drLine("StckMargin") = Num(dr, "STCK_MARGIN")

@@ -35,7 +35,7 @@ Partial Public Class bsOrderEntry
     ''' </summary>
     Public Function GetHoProdMasters(ByVal strLobId As String, ByVal strLocId As String, ByVal strCompId As String, Optional ByVal strCatCode As String = "", Optional ByVal strLoginLocId As String = "") As DataSet
         Try
-            Return Db.GetDataSet("PRODUCT", "SELECT P.PROD_NAME, P.PROD_CODE, P.PROD_ID, P.PROD_SHORT_NAME, IFNULL(P.BATCH_ITEM, 'Y') AS BATCH_ITEM, P.LOB_ID, L.LOB_NAME, IFNULL(P.UCP, 'N') AS UCP, " & _
+            Return Db.GetDataSet("HO_PROD_MAST", "SELECT P.PROD_NAME, P.PROD_CODE, P.PROD_ID, P.PROD_SHORT_NAME, IFNULL(P.BATCH_ITEM, 'Y') AS BATCH_ITEM, P.LOB_ID, L.LOB_NAME, IFNULL(P.UCP, 'N') AS UCP, " & _
                 "IFNULL(P.PACKS_PER_CARTON, 0) AS PACKS_PER_CARTON, P.CARTON_PER_SHIPPER, IFNULL((SELECT MAX(O.OCTROI) FROM SndHoProductOctroi O WHERE O.PROD_ID = P.PROD_ID AND O.LOC_ID = ?), 0) AS OCT_RATE " & _
                 "FROM SndHoProduct P LEFT JOIN SndHoLob L ON L.LOB_ID = P.LOB_ID WHERE IFNULL(P.COM_ID, ?) = ? AND IFNULL(P.ISACTIVE, 'Y') = 'Y' " & _
                 "AND (? = '' OR P.PROD_ID IN (SELECT PROD_ID FROM SndHoProductAttb WHERE PROD_ANAL_ID = ?)) ORDER BY P.PROD_NAME", _

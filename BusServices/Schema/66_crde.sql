@@ -52,3 +52,6 @@ INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, P.K, P.V FROM SndHoL
 -- The GST elements of price difference notes (bsCDMiscelleanousNew.BillingElements).
 INSERT OR IGNORE INTO SndHoElement (ELE_ID, ELE_NAME, ELE_POSITION, EFFECT, BASIS4CAL, ACC_ID, IS_EDITABLE) VALUES
   ('21', 'CGST', 21, 'A', 'P', 'GG00000021', 'N'), ('22', 'SGST', 22, 'A', 'P', 'GG00000022', 'N'), ('23', 'IGST', 23, 'A', 'P', 'GG00000023', 'N');
+-- Days after which an invoice's price difference note carries no GST (FrmCRDENew, FrmCRDE_InstNew read it as a number).
+INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, 'PricediffrenceInvDateLogindateDiff', '180' FROM SndHoLocation L
+  WHERE L.LOC_ID IN ('HDOF', 'PNDP') AND NOT EXISTS (SELECT 1 FROM SndIbisParameter X WHERE X.LOC_ID = L.LOC_ID AND X.PARAM_ID = 'PricediffrenceInvDateLogindateDiff');

@@ -1,0 +1,143 @@
+Imports System.Reflection
+Imports CALDEMEX
+
+''' <summary>Price difference credit notes (issue 20): for institutions (FrmCRDE_InstNew) and the new form with its details dialog (FrmCRDENew, FrmCRDEDetails).</summary>
+<Collection("UI")>
+Public Class PriceDiffTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(ctl, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Notes are refused at the head office: the depot user logs in at the seeded depot.</summary>
+    Private Shared Sub LoginAtDepot()
+        Dim frm As New FrmLogin()
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
+        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
+        Ui.Commit(frm.CmbLocation)
+        Ui.Pick(frm.CmbTeam, "PHARMA")
+        Ui.Commit(frm.CmbTeam)
+        Ui.Pick(frm.CmbUserName, "DEPOT")
+        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
+        frm.TxtPwd.Text = "depot123"
+        frm.CmdLogin.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>A customer (code PDC01, in the depot's state) and an invoice of 10 PARACETAMOL (batch PB001) at 40 with GST 12.</summary>
+    Private Shared Sub SeedInvoice()
+        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
+        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) " & _
+            "SELECT 'PDC01', 'C01', 'PNDP', 'L01', 'PDC01', 'PRICE DIFF CHEMISTS', 'D', 'PUNE', 'L', LOC_STATE, 'Y' FROM SndHoLocation WHERE LOC_ID = 'PNDP'")
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, STATUS) " & _
+            "VALUES ('PNDP/IN/000091', 'C01', 'PNDP', 'L01', 'IN', 'IN', 91, '91', ?, 'PDC01', 448, ?, 'A')", dt, dt)
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES ('PNDP/IN/000091', 1, 'P00001', 'PB001', 10, 0, 40, 12, 400, 50)")
+    End Sub
+
+    ''' <summary>Opens FrmCRDE_InstNew as FrmMDI's handler does, Add, and picks customer, product, batch and invoice.</summary>
+    Private Shared Function InstitutionNote(ByVal strMnu As String, ByVal strText As String, ByVal blnRequest As Boolean) As FrmCRDE_InstNew
+        Dim frm As New FrmCRDE_InstNew
+        frm.gstrCDReasonType = "C000017"
+        frm.gblnCN = True
+        frm.strMnuItem = strMnu
+        frm.Text = strText
+        If blnRequest Then frm.gblnCNDNRequest = True
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbCustCode, "PDC01")
+        frm.CmbProdName.SelectedValue = "P00001"
+        frm.cmdGetBatch.PerformClick()
+        Ui.Pump()
+        frm.CmbBatch.SelectedValue = "PB001"
+        frm.cmdGetInvoice.PerformClick()
+        Ui.Pump()
+        frm.CmbInvoice.SelectedValue = "PNDP/IN/000091"
+        Raise(frm.CmbInvoice, "OnSelectionChangeCommitted")
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub InstitutionPriceDifferenceNoteCreditsTheDifferenceWithGst()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE_InstNew = InstitutionNote("mnuCNPriceDiffInsti", "Credit Note(Price Difference Institution(NEW))", False)
+        Assert.True(frm.txtBalanceQty.Text = "10", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        ' The party typed in (not a quotation's doctor and reference).
+        frm.rdbEntry.Checked = True
+        frm.txtPartyNo.Text = "SP-7"
+        frm.txtPartName.Text = "CITY HOSPITAL"
+        frm.txtSPPrice.Text = "30"
+        frm.cmdAddProduct.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1, frm.dgrdView.Rows.Count - If(frm.dgrdView.AllowUserToAddRows, 1, 0))
+        frm.cmdCalculate.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 10 at (40 - 30) = 100, with CGST 6 + SGST 6 = 112.
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, H.REASON_ID, X.SP_PRICE, X.PRICE_DIFF, X.QTY, X.PARTY_NO, X.PARTY_NAME FROM SndDocument D " & _
+            "JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID JOIN SndCNDNDetail X ON X.DOC_ID = D.DOC_ID WHERE H.ACC_ID = 'PDC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CRNT", dr(0)("DOC_TYPE"))
+        Assert.Equal("C000017", dr(0)("REASON_ID"))
+        Assert.Equal(112.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(30.0, CDbl(dr(0)("SP_PRICE")))
+        Assert.Equal(10.0, CDbl(dr(0)("PRICE_DIFF")))
+        Assert.Equal("SP-7", dr(0)("PARTY_NO"))
+        Assert.Equal(112.0, CDbl(Rows("SELECT CR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'PDC01'", dr(0)("DOC_ID"))(0)(0)))
+        Assert.Equal(6.0, CDbl(Rows("SELECT EL_VAL FROM SndDocTax WHERE DOC_ID = ? AND EL_ID = '21'", dr(0)("DOC_ID"))(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InstitutionPriceDifferenceRequestWaitsForApproval()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE_InstNew = InstitutionNote("mnuCNPDRequestInsti", "Credit Note(Price Difference Request Institution(NEW))", True)
+        frm.rdbEntry.Checked = True
+        frm.txtPartyNo.Text = "SP-8"
+        frm.txtPartName.Text = "CITY HOSPITAL"
+        frm.txtSPPrice.Text = "35"
+        frm.cmdAddProduct.PerformClick()
+        Ui.Pump()
+        frm.cmdCalculate.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 10 at (40 - 35) = 50 + 12% = 56, pending at HO, nothing posted.
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, A.APPROVAL_STATUS FROM SndDocument D JOIN SndCNDNApprovalData A ON A.DOC_ID = D.DOC_ID WHERE A.ACC_ID = 'PDC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CNRQ", dr(0)("DOC_TYPE"))
+        Assert.Equal(56.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal("N", dr(0)("APPROVAL_STATUS"))
+        Assert.Equal(0, Rows("SELECT * FROM SndTransact WHERE TRANSACT_ID = ?", dr(0)("DOC_ID")).Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InstitutionNoteWithoutSpecialPriceShowsTheFormsMessage()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE_InstNew = InstitutionNote("mnuCNPriceDiffInsti", "Credit Note(Price Difference Institution(NEW))", False)
+        frm.cmdAddProduct.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please enter SP Price", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndCNDN WHERE ACC_ID = 'PDC01'").Count)
+        frm.Close()
+    End Sub
+
+End Class
