@@ -55,3 +55,11 @@ INSERT OR IGNORE INTO SndHoElement (ELE_ID, ELE_NAME, ELE_POSITION, EFFECT, BASI
 -- Days after which an invoice's price difference note carries no GST (FrmCRDENew, FrmCRDE_InstNew read it as a number).
 INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, 'PricediffrenceInvDateLogindateDiff', '180' FROM SndHoLocation L
   WHERE L.LOC_ID IN ('HDOF', 'PNDP') AND NOT EXISTS (SELECT 1 FROM SndIbisParameter X WHERE X.LOC_ID = L.LOC_ID AND X.PARAM_ID = 'PricediffrenceInvDateLogindateDiff');
+-- The price difference menu items of FrmCRDENew and FrmCRDE_InstNew that 01_core.sql lacks, with the rights
+-- every user has on mnuCNPriceDiffInsti.
+INSERT OR IGNORE INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('mnuCNPriceDiffNew', 'Credit Note(Price Difference(NEW))'),
+  ('mnuCNPDRequestNew', 'Credit Note(Price Difference Request(NEW))'), ('mnuCNPDRequestInsti', 'Credit Note(Price Difference Request Institution(NEW))');
+INSERT INTO SndHoUserRights SELECT R.COM_ID, R.LOC_ID, R.LOB_ID, R.USER_ID, M.MENU_ITEM, R.CANADD, R.CANEDIT, R.CANFIND, R.CANDELETE, R.CANPRINT
+  FROM SndHoUserRights R, (SELECT 'mnuCNPriceDiffNew' AS MENU_ITEM UNION ALL SELECT 'mnuCNPDRequestNew' UNION ALL SELECT 'mnuCNPDRequestInsti') M
+  WHERE R.MENU_ITEM = 'mnuCNPriceDiffInsti'
+    AND NOT EXISTS (SELECT 1 FROM SndHoUserRights X WHERE X.COM_ID = R.COM_ID AND X.LOC_ID = R.LOC_ID AND X.LOB_ID = R.LOB_ID AND X.USER_ID = R.USER_ID AND X.MENU_ITEM = M.MENU_ITEM);
