@@ -257,8 +257,9 @@ Partial Public Class bsOrderApproval
     ''' </summary>
     Friend Shared Function ApproveDocRequest(ByVal cn As SqliteConnection, ByVal strDocId As String, ByVal strStatus As String, ByVal strNo As String, ByVal objDate As Object, _
                                              ByVal strBy As String, ByVal strRemarks As String, ByVal strUserId As String, ByVal dtNote As Date) As String
-        Dim dtReq As DataTable = Query(cn, "SELECT D.* FROM SndDocument D LEFT JOIN SndDocRequestApproval A ON A.DOC_ID = D.DOC_ID " & _
-            "WHERE D.DOC_ID = ? AND IFNULL(A.APPROVAL_STATUS, 'N') = 'N'", strDocId)
+        ' A note request keeps its customer in SndCNDN (its SndDocument row has none).
+        Dim dtReq As DataTable = Query(cn, "SELECT D.*, IFNULL(D.ACC_ID, C.ACC_ID) AS REQ_ACC_ID FROM SndDocument D LEFT JOIN SndDocRequestApproval A ON A.DOC_ID = D.DOC_ID " & _
+            "LEFT JOIN SndCNDN C ON C.DOC_ID = D.DOC_ID WHERE D.DOC_ID = ? AND IFNULL(A.APPROVAL_STATUS, 'N') = 'N'", strDocId)
         If dtReq.Rows.Count = 0 Then Return ""
         Dim dr As DataRow = dtReq.Rows(0)
         Dim strNoteId As String = "", strNoteNo As String = ""
@@ -266,11 +267,13 @@ Partial Public Class bsOrderApproval
         If strStatus = "Y" AndAlso strSub <> "PQ" Then
             Dim strNoteType As String = If(strType = "CNRQ", "CRNT", "DBNT")
             If strType = "DBNT" AndAlso strSub = "DA" Then strSub = "JI"
-            strNoteId = bsBilling.NewDocument(cn, CStr(dr("COM_ID")), CStr(dr("LOC_ID")), CStr(dr("LOB_ID")), strNoteType, strSub, dtNote, CStr(dr("ACC_ID")), _
+            strNoteId = bsBilling.NewDocument(cn, CStr(dr("COM_ID")), CStr(dr("LOC_ID")), CStr(dr("LOB_ID")), strNoteType, strSub, dtNote, CStr(dr("REQ_ACC_ID")), _
                 If(IsDBNull(dr("DOC_AMT")), 0, CDbl(dr("DOC_AMT"))), strDocId, If(IsDBNull(dr("REMARKS")), "", CStr(dr("REMARKS"))), strUserId, strNoteNo)
             Db.Execute(cn, "INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER, TAX_AMT, AMOUNT) " & _
                 "SELECT ?, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER, TAX_AMT, AMOUNT FROM SndDocDetail WHERE DOC_ID = ?", strNoteId, strDocId)
+            bsCDMiscelleanous.PostApprovedRequest(cn, strDocId, strNoteId, strUserId, dtNote)
         End If
+        Db.Execute(cn, "UPDATE SndCNDN SET APPROVAL_STATUS = ?, APPROVED_BY = ?, APPROVED_DATE = ? WHERE DOC_ID = ?", strStatus, strUserId, Now, strDocId)
         Db.Execute(cn, "DELETE FROM SndDocRequestApproval WHERE DOC_ID = ?", strDocId)
         Db.Execute(cn, "INSERT INTO SndDocRequestApproval (DOC_ID, APPROVAL_STATUS, APPROVAL_NO, APPROVAL_DATE, APPROVED_BY, REMARKS, NOTE_DOC_ID, USER_ID, LOG_DATE) " & _
             "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?)", strDocId, strStatus, strNo, objDate, strBy, strRemarks, strNoteId, strUserId, Now)

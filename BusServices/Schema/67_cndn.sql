@@ -6,20 +6,7 @@
 -- SndTransact (notes only, not requests), its elements in SndDocElement (tax and price difference
 -- notes) and its product lines in SndCNDNDetail (price difference, claim settlement, job work).
 -- A request's SndDocument row has no ACC_ID, so it never stands in a customer's ledger.
-CREATE TABLE IF NOT EXISTS SndCNDN (DOC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT,
-  REASON_ID TEXT, MISC_REASON_ID TEXT, GL_ACC_ID TEXT, MAIN_ID TEXT, REF_NO TEXT, REF_DATE DATETIME,
-  TAX_BASE TEXT, BASE_AMOUNT REAL DEFAULT 0, CGST REAL DEFAULT 0, SGST REAL DEFAULT 0, IGST REAL DEFAULT 0,
-  CGST_AMT REAL DEFAULT 0, SGST_AMT REAL DEFAULT 0, IGST_AMT REAL DEFAULT 0, RNDOFF REAL DEFAULT 0, HSN_CODE TEXT,
-  DOC_VALUE REAL DEFAULT 0, STATUS TEXT, APPROVAL_STATUS TEXT, APPROVED_BY TEXT, APPROVED_DATE DATETIME,
-  REQUEST_ID TEXT, DISC_REASON_ID TEXT, CURRENCY TEXT, EXCHANGE_RATE REAL DEFAULT 1,
-  CREATED_BY TEXT, CREATED_DATE DATETIME);
--- The product lines of a note: the invoice (INV_ID) and product/batch it is raised on, the doctor
--- or institution (DOCTOR_ID) and special price reference (SP_DOC_ID) of institution notes.
-CREATE TABLE IF NOT EXISTS SndCNDNDetail (DOC_ID TEXT, SEQ_ID INTEGER, INV_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT,
-  QTY REAL DEFAULT 0, FREE_QTY REAL DEFAULT 0, INV_RATE REAL DEFAULT 0, NEW_RATE REAL DEFAULT 0, RATE_DIFF REAL DEFAULT 0,
-  VALUE REAL DEFAULT 0, TAX_PER REAL DEFAULT 0, TAX_AMT REAL DEFAULT 0, CGST_AMT REAL DEFAULT 0, SGST_AMT REAL DEFAULT 0,
-  IGST_AMT REAL DEFAULT 0, NET_VALUE REAL DEFAULT 0, DOCTOR_ID TEXT, SP_DOC_ID TEXT, REMARKS TEXT,
-  MRP REAL DEFAULT 0, PTS REAL DEFAULT 0, CGST REAL DEFAULT 0, SGST REAL DEFAULT 0, IGST REAL DEFAULT 0);
+-- SndCNDN and SndCNDNDetail (one definition for all the note forms) are created in 66_crde.sql.
 
 -- Reasons of notes: SOURCE_ID C credit note / D debit note, IS_MISC Y the miscellaneous ones
 -- (FrmCNDN lists them), FRM_TYPE JI those of job-work service invoices; SOURCE_ID L the claims settled with suppliers;
