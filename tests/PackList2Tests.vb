@@ -202,14 +202,33 @@ Public Class PackList2Tests
         frm.cmbOrderNo.SelectedValue = "HDOF/SO/000307"
         frm.cmdViewOrder.PerformClick()
         Ui.Pump()
+        ' Yes to "execute this order", No to the credit limit question. Ui's timer gives one answer to
+        ' every box, and a timer switching it after the first box races it to the second; so while
+        ' allocating, this test's own timer answers each box by its text and Ui's timer rests.
+        Dim tmrUi As Timer = CType(GetType(Ui).GetField("_mtmrBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Timer)
         Dim tmr As New Timer With {.Interval = 20}
         AddHandler tmr.Tick, Sub()
-                                 If Ui.Messages.Count > 0 Then Ui.Answer("No") : tmr.Stop()
+                                 For Each box As Form In Application.OpenForms
+                                     If Not box.GetType().Name.Contains("MessageBox") OrElse Not box.Visible Then Continue For
+                                     Dim strText As String = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                                     Ui.Messages.Add(strText)
+                                     Dim strButton As String = If(strText.Contains("Credit Limit Exceed"), "No", "Yes")
+                                     For Each ctl As Control In box.Controls
+                                         If TypeOf ctl Is Button AndAlso ctl.Text.Replace("&", "") = strButton Then CType(ctl, Button).PerformClick() : Exit Sub
+                                     Next
+                                     box.Close()
+                                     Exit Sub
+                                 Next
                              End Sub
-        Ui.Answer("Yes")
+        tmrUi.Stop()
         tmr.Start()
-        frm.CmdAllocate.PerformClick()
-        Ui.Pump()
+        Try
+            frm.CmdAllocate.PerformClick()
+            Ui.Pump()
+        Finally
+            tmr.Stop() : tmr.Dispose()
+            tmrUi.Start()
+        End Try
         Assert.Contains(Ui.Messages, Function(s) s.Contains("Credit Limit Exceed"))
         Assert.Equal(0, Rows("SELECT * FROM SndPackList").Count)
         Ui.Messages.Clear()
