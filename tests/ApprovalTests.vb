@@ -9,14 +9,6 @@ Public Class ApprovalTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
-        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
-    End Sub
-
     ''' <summary>Two customers; an order of the first waiting for credit limit approval, one of the second for overdue approval.</summary>
     Private Shared Sub SeedOrders()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, ACTIVE) VALUES ('APC01', 'C01', 'HDOF', 'L01', 'APC01', 'APPROVAL CHEMISTS', 'D', 'Y'), ('APC02', 'C01', 'HDOF', 'L01', 'APC02', 'BETA MEDICALS', 'D', 'Y')")

@@ -8,14 +8,6 @@ Public Class Batch2Tests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
     ''' <summary>A product of its own (ZB2 TEST TAB, PB2) and a branch BR02; batches X1 and X2 at HDOF and X1 at BR02, with stock.</summary>
     Private Shared Sub SeedBatches(Optional ByVal blnStock As Boolean = True)
         Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, BATCH_ITEM, UCP) VALUES ('C01', 'L01', 'PB2', 'ZB2', 'ZB2 TEST TAB', 'Y', 'N')")

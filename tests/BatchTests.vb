@@ -9,11 +9,6 @@ Public Class BatchTests
         Ui.NewDatabase()
     End Sub
 
-    ''' <summary>Raises a control's protected On… event method (Validated, Leave …), as the user's moving on does.</summary>
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
-        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
     Private Shared Sub ClickCell(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
         Dim typ As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
@@ -23,10 +18,6 @@ Public Class BatchTests
         grd.Col = intCol
         Raise(grd, "OnClick")
     End Sub
-
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
 
     Private Shared Function OpenBatchMaster() As frmBatchMaster
         Dim frm As New frmBatchMaster

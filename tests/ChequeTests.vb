@@ -16,15 +16,6 @@ Public Class ChequeTests
         Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, ORDER_NO, ORDER_DATE) VALUES ('HDOF/IN/000001', 'C01', 'HDOF', 'L01', 'IN', 1, '1', ?, 'C0001', 10000, ?, 'SO-1', ?)", gStrLoginDate.Date, gStrLoginDate.Date.AddDays(30), gStrLoginDate.Date)
     End Sub
 
-    ''' <summary>Runs a statement (through GetDataSet, the one Db call without a connection overload).</summary>
-    Private Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.GetDataSet("T", strSql, objValues)
-    End Sub
-
-    Private Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     Private Shared Function DMY(ByVal dtm As Date) As String
         Return dtm.Day & "/" & dtm.Month & "/" & dtm.Year
     End Function
@@ -32,10 +23,6 @@ Public Class ChequeTests
     ''' <summary>A user's click on a control (a check box toggles).</summary>
     Private Sub ClickOn(ByVal ctl As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
-    Private Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
-        GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
     ''' <summary>A mouse click on a cell of a grid.</summary>

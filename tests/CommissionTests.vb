@@ -8,10 +8,6 @@ Public Class CommissionTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     Private Shared Sub AddAgent(ByVal strId As String, ByVal strName As String)
         BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOC_ID, LOB_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE, ACTIVE) VALUES ('C01', 'HDOF', 'L01', ?, ?, ?, 'D', 'Y')", strId, strId, strName)
     End Sub

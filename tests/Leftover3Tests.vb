@@ -9,33 +9,6 @@ Public Class Leftover3Tests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
-        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
-    End Sub
-
-    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
-    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms
-                                     If TypeOf frm Is T AndAlso frm.Visible Then
-                                         tmr.Stop()
-                                         act(CType(frm, T))
-                                         Exit Sub
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-    End Sub
-
     ''' <summary>Ticks a grid row and ends the edit, as the user's click in the tick box does.</summary>
     Private Shared Sub Tick(ByVal dgrd As DataGridView, ByVal intRow As Integer)
         dgrd.Rows(intRow).Cells("Chk").Value = True

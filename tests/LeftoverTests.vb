@@ -123,11 +123,6 @@ Public Class LeftoverTests
         frm.Close()
     End Sub
 
-    ''' <summary>Raises a protected event method of a control (OnValidated …), as focus moves do.</summary>
-    Private Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
-        GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     ''' <summary>A double click on a data cell of the grid, as the mouse gives it.</summary>
     Private Sub DoubleClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
         flx.Row = intRow

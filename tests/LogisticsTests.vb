@@ -8,14 +8,6 @@ Public Class LogisticsTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
     ''' <summary>A customer (in the given state) and an invoice to it at the head office, dated the login date.</summary>
     Private Shared Sub Invoice(ByVal strDocId As String, ByVal strNo As String, Optional ByVal strState As String = "MH", Optional ByVal strLrNo As String = Nothing)
         Exec("INSERT OR IGNORE INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, STATE_ID) VALUES (?, 'C01', 'HDOF', 'L01', ?, ?, 'D', ?)", _

@@ -13,16 +13,6 @@ Public Class Masters2Tests
         Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0)
     End Function
 
-    ''' <summary>A user's double-click on a cell of the grid.</summary>
-    Private Shared Sub DblClick(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
-        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
-        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
-        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
-        If intRow > 0 Then flx.Row = intRow
-        flx.Col = intCol
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
-    End Sub
-
 #Region "Doctor"
 
     Private Function OpenDoctor() As frmDoctor

@@ -9,15 +9,6 @@ Public Class MastersTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables("T").Rows
-    End Function
-
-    ''' <summary>A double click on the grid's current row, as the user's mouse gives it.</summary>
-    Private Shared Sub DoubleClick(ByVal ctl As Control)
-        ctl.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     ''' <summary>A left mouse press on a grid cell, as a user's first click gives it (sets MouseRow and MouseCol).</summary>
     Private Shared Sub ClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
         flx.Row = intRow

@@ -13,19 +13,6 @@ Public Class MisTests
         Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0)
     End Function
 
-    Private Shared Sub DblClick(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
-        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
-        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
-        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
-        If intRow > 0 Then flx.Row = intRow
-        flx.Col = intCol
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
-    End Sub
-
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
-        GetType(Control).GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
     Private Shared Sub Products()
         BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME) VALUES ('C01', 'L01', 'P1', 'AMX', 'AMOXY 500'), ('C01', 'L01', 'P2', 'PCM', 'PARACET 650')")
     End Sub

@@ -11,40 +11,12 @@ Public Class PaymentTests
 
     ''' <summary>Makes a branch with the head office's period, rights and parameters, logs in there (payments are not entered at head office) and seeds a customer and a bank book.</summary>
     Private Sub LoginAtBranch()
-        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('PAY1', 'PAYMENTS BRANCH', 'C01', 'MH')")
-        Exec("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'PAY1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
-        Exec("INSERT INTO SndHoUser VALUES ('PYC', 'PAYMENTS CLERK', 'admin123', 'PAY1', 'C01', 'ADMIN', 'Y')")
-        Exec("INSERT INTO SndHoUserRights SELECT COM_ID, 'PAY1', LOB_ID, 'PYC', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
-        Exec("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'PAY1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PAYMENTS BRANCH")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "PAYMENTS CLERK")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "admin123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
+        Ui.NewBranch("PAY1", "PAYMENTS BRANCH", "PYC", "PAYMENTS CLERK")
+        Ui.Login("admin123", "PAYMENTS BRANCH", "PAYMENTS CLERK")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, ACTIVE) VALUES ('PC001', 'C01', 'PAY1', 'L01', 'PCUS01', 'SUNRISE MEDICALS', 'D', 'PUNE', 'L', 'Y')")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, ACTIVE) VALUES ('PC002', 'C01', 'PAY1', 'L01', 'PCUS02', 'LOTUS PHARMACY', 'D', 'PUNE', 'L', 'Y')")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, ACTIVE) VALUES ('GP001', 'C01', NULL, 'L01', 'GPEXP1', 'OFFICE EXPENSES', 'G', 'PUNE', 'L', 'Y')")
         Exec("INSERT INTO SndCashBank (BANKCODE, COM_ID, LOC_ID, ACC_ID, BANKNAME, BANK_ACC, CASHBANK) VALUES ('PB1', 'C01', 'PAY1', 'GB100', 'HDFC PAYMENTS A/C', '0077', 'B')")
-    End Sub
-
-    Private Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.GetDataSet("T", strSql, objValues)
-    End Sub
-
-    Private Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    Private Shared Sub DoubleClick(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
     End Sub
 
 #Region " Bank payments "
@@ -201,16 +173,6 @@ Public Class PaymentTests
         flx.Col = intCol
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, flx.CellLeft \ 15 + 3, flx.CellTop \ 15 + 3, 0)
         GetType(AxMSFlexGridLib.AxMSFlexGrid).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {e})
-    End Sub
-
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal e As EventArgs)
-        Dim t As Type = ctl.GetType()
-        Dim mi As MethodInfo = Nothing
-        While mi Is Nothing And t IsNot Nothing
-            mi = t.GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
-            t = t.BaseType
-        End While
-        mi.Invoke(ctl, New Object() {e})
     End Sub
 
     ''' <summary>A customer document of another area (invoice IN, credit note CN) at the branch.</summary>

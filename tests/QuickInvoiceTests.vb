@@ -8,56 +8,6 @@ Public Class QuickInvoiceTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
-    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms
-                                     If TypeOf frm Is T AndAlso frm.Visible Then
-                                         tmr.Stop()
-                                         act(CType(frm, T))
-                                         Exit Sub
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-    End Sub
-
-    ''' <summary>
-    ''' Quick invoices are refused at the head office: the depot user logs in at the seeded depot,
-    ''' which has two retail customers (type 02, in the state) and batches with stock and prices.
-    ''' </summary>
-    Private Shared Sub LoginAtDepot()
-        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, CUST_TYPE_ID, TAX_BASE, TRADE_DISC, ACTIVE) VALUES " & _
-             "('QC001', 'C01', 'PNDP', 'L01', 'QCARE', 'QUICK CARE PHARMACY', 'D', 'PUNE', 'MH', 2, 'L', 0, 'Y'), " & _
-             "('QC002', 'C01', 'PNDP', 'L01', 'SHIV', 'SHIV MEDICALS', 'D', 'PUNE', 'MH', 2, 'L', 10, 'Y')")
-        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES " & _
-             "('C01', 'L01', 'PNDP', 'P00001', 'QB101', '2026-01-01', '2028-12-31', 100), ('C01', 'L01', 'PNDP', 'P00002', 'QB201', '2026-02-01', '2028-06-30', 50)")
-        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2) VALUES " & _
-             "('C01', 'L01', 'PNDP', 'P00001', 'QB101', 'MH', 56, 50, 45, 35, 38, 40), ('C01', 'L01', 'PNDP', 'P00002', 'QB201', 'MH', 90, 80, 70, 56, 60, 62)")
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "DEPOT")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "depot123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
-    End Sub
-
     ''' <summary>Opens the form as the FrmMDI handlers (mnuRetailInvoice, mnuQuickSales) do.</summary>
     Private Shared Function OpenQuickInvoice() As FrmQuickInvoice
         Dim frm As New FrmQuickInvoice

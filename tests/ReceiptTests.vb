@@ -11,36 +11,12 @@ Public Class ReceiptTests
 
     ''' <summary>Makes a branch with the head office's period, rights and parameters and logs in there (receipts are not entered at head office) and seeds a customer, a bank book and an invoice of 1500.</summary>
     Private Sub LoginAtBranch()
-        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('KTH1', 'KOTHRUD BRANCH', 'C01', 'MH')")
-        Exec("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'KTH1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
-        Exec("INSERT INTO SndHoUser VALUES ('RCA', 'RECEIPTS CLERK', 'admin123', 'KTH1', 'C01', 'ADMIN', 'Y')")
-        Exec("INSERT INTO SndHoUserRights SELECT COM_ID, 'KTH1', LOB_ID, 'RCA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
-        Exec("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'KTH1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "KOTHRUD BRANCH")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "RECEIPTS CLERK")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "admin123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
+        Ui.NewBranch("KTH1", "KOTHRUD BRANCH", "RCA", "RECEIPTS CLERK")
+        Ui.Login("admin123", "KOTHRUD BRANCH", "RECEIPTS CLERK")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('RC001', 'C01', 'KTH1', 'L01', 'RCUS01', 'NOBLE CHEMISTS', 'D', 'PUNE', 'L')")
         Exec("INSERT INTO SndCashBank (BANKCODE, COM_ID, LOC_ID, ACC_ID, BANKNAME, BANK_ACC, CASHBANK) VALUES ('RB1', 'C01', 'KTH1', 'RG100', 'SBI RECEIPTS A/C', '0099', 'B')")
         Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE) VALUES ('KTH1/IN/000901', 'C01', 'KTH1', 'L01', 'IN', 901, '901', ?, 'RC001', 1500, ?)", gStrLoginDate.Date, gStrLoginDate.Date.AddDays(30))
     End Sub
-
-    Private Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.GetDataSet("T", strSql, objValues)
-    End Sub
-
-    Private Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
 
     ''' <summary>Opens the bank receipt form as FrmMDI's handler for the menu item does.</summary>
     Private Function OpenReceipts(ByVal strKind As String, ByVal strMnu As String, ByVal strCaption As String, Optional ByVal strChequeType As String = "") As FrmBankReceipts
@@ -121,10 +97,6 @@ Public Class ReceiptTests
     Private Function ReceiptRows() As DataRowCollection
         Return Rows("SELECT d.DOC_ID, d.USER_DOC_NO, d.DOC_SUB_TYPE, d.DOC_AMT, d.STATUS, d.IS_RTGS, p.CHQ_NO, p.BC_PD_DD, p.PDC_DOC_ID, p.PAY_IN_SLIP_NO FROM SndDocument d JOIN SndPayInSlipData p ON p.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'BR' AND d.LOC_ID = 'KTH1' ORDER BY d.DOC_NO")
     End Function
-
-    Private Shared Sub DoubleClick(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
 
     <Fact>
     Public Sub TwoProperChequesAreListedByFind()

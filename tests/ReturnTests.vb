@@ -9,10 +9,6 @@ Public Class ReturnTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     <Fact>
     Public Sub TaxDialogShowsTheElementsOfADocumentAndTheirTotal()
         Ui.Login()
@@ -33,11 +29,6 @@ Public Class ReturnTests
         frm.cmdOk.PerformClick()
         Ui.Pump()
         Assert.True(frm.IsDisposed)
-    End Sub
-
-    ''' <summary>Raises a control's protected On… event method, as the user's typing or moving on does.</summary>
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
-        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
     End Sub
 
     ''' <summary>A second team at the head office and a batch of its own with stock.</summary>
@@ -91,23 +82,6 @@ Public Class ReturnTests
         Ui.Pump()
         Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Can not do Division Transfer,Product available in Batch"))
         Assert.Equal(0, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'DVTR'").Count)
-    End Sub
-
-    ''' <summary>Transactions are refused at the head office: the depot user logs in at the seeded depot.</summary>
-    Private Shared Sub LoginAtDepot()
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "DEPOT")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "depot123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
     End Sub
 
     ''' <summary>Non-saleable stock of a customer's return at a location.</summary>

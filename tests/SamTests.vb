@@ -8,10 +8,6 @@ Public Class SamTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     Private Shared Function BatchQty(ByVal strBatch As String) As Double
         Return CDbl(BusServices.Db.Scalar("SELECT QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'P00001' AND BATCH_ID = ?", strBatch))
     End Function

@@ -69,22 +69,79 @@ Public Module Ui
         GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cmb, New Object() {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Logs in through the real login form with the seeded company, team, location and user.</summary>
-    Public Function Login(Optional ByVal strPassword As String = "admin123") As CALDEMEX.FrmLogin
+    ''' <summary>Logs in through the real login form with the seeded company and team, at the location as the user (by default the head office's ADMIN).</summary>
+    Public Function Login(Optional ByVal strPassword As String = "admin123", Optional ByVal strLocation As String = "HEAD OFFICE", Optional ByVal strUser As String = "ADMIN") As CALDEMEX.FrmLogin
         Dim frm As New CALDEMEX.FrmLogin()
         frm.Show()
         Pump()
         Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Pick(frm.CmbLocation, "HEAD OFFICE")
+        Pick(frm.CmbLocation, strLocation)
         Commit(frm.CmbLocation)
         Pick(frm.CmbTeam, "PHARMA")
         Commit(frm.CmbTeam)
-        Pick(frm.CmbUserName, "ADMIN")
+        Pick(frm.CmbUserName, strUser)
         Pick(frm.cmbCurrency, "INDIAN RUPEE")
         frm.TxtPwd.Text = strPassword
         frm.CmdLogin.PerformClick()
         Pump()
         Return frm
     End Function
+
+    ''' <summary>Transactions are refused at the head office: the seeded depot user logs in at the seeded depot.</summary>
+    Public Sub LoginAtDepot()
+        Login("depot123", "PUNE DEPOT", "DEPOT")
+    End Sub
+
+    ''' <summary>A branch with the head office's periods, parameters and ADMIN's rights, and a user of it (password admin123).</summary>
+    Public Sub NewBranch(ByVal strLocId As String, ByVal strLocName As String, ByVal strUserId As String, ByVal strUserName As String)
+        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES (?, ?, 'C01', 'MH')", strLocId, strLocName)
+        Exec("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, ?, YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'", strLocId)
+        Exec("INSERT INTO SndHoUser VALUES (?, ?, 'admin123', ?, 'C01', 'ADMIN', 'Y')", strUserId, strUserName, strLocId)
+        Exec("INSERT INTO SndHoUserRights SELECT COM_ID, ?, LOB_ID, ?, MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'", strLocId, strUserId)
+        Exec("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, ?, PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'", strLocId)
+    End Sub
+
+    Public Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
+        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
+    End Function
+
+    Public Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
+        BusServices.Db.Execute(strSql, objValues)
+    End Sub
+
+    ''' <summary>Raises a control's protected On… event method, as the user's typing, clicking or moving on does.</summary>
+    Public Sub Raise(ByVal ctl As Control, ByVal strMethod As String, Optional ByVal objArgs As EventArgs = Nothing)
+        If objArgs Is Nothing Then objArgs = EventArgs.Empty
+        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
+    End Sub
+
+    Public Sub DoubleClick(ByVal ctl As Control)
+        Raise(ctl, "OnDoubleClick")
+    End Sub
+
+    ''' <summary>A user's double-click on a cell of the grid.</summary>
+    Public Sub DblClick(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
+        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
+        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
+        If intRow > 0 Then flx.Row = intRow
+        flx.Col = intCol
+        DoubleClick(flx)
+    End Sub
+
+    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
+    Public Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is T AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         act(CType(frm, T))
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
 
 End Module
