@@ -1,5 +1,6 @@
 ''' <summary>
-''' Inter-depot receipts: the stock transfer notes (SndDocument rows whose type ends in STN)
+''' Inter-depot receipts: the stock transfer notes (SndDocument rows whose type ends in STN, or ST
+''' as the STN pack list posts them, with the LR the order process adds in SndDocDispatch)
 ''' that another location sent to this one (their ACC_ID is this location's account) and that no
 ''' GRN has received yet, and the lines the sender posted (SndStockLedger, as issues).
 ''' </summary>
@@ -8,13 +9,19 @@ Partial Public Class bsIntDeptGRN
     ''' <summary>The in-transit note with the reference number (first table, header columns as the GRN screen reads them).</summary>
     Public Function OpenGrnInTransit(ByVal strLocId As String, ByVal strCompId As String, ByVal strRefNo As String, ByVal strTransferMode As String) As DataSet
         Try
-            Return Db.GetDataSet("InTransit", "SELECT D.DOC_ID AS Doc_Id, D.USER_DOC_NO AS User_Doc_No, D.USER_DOC_NO AS Ref_No, D.DOC_DATE, D.DOC_DATE AS REF_DATE, " & _
-                "IFNULL(G.GP_NO, D.USER_DOC_NO) AS GP_NO, IFNULL(G.GP_DATE, D.DOC_DATE) AS GP_DATE, IFNULL(G.LR_NO, IFNULL(D.ORDER_REF_NO, '')) AS LR_NO, " & _
-                "IFNULL(G.LR_DATE, IFNULL(D.ORDER_REF_DATE, D.DOC_DATE)) AS LR_DATE, IFNULL(G.CARRIER, '') AS CARRIER, IFNULL(D.DOC_AMT, 0) AS DOC_VALUE, " & _
-                "IFNULL(G.NO_OF_SHIPPERS, 1) AS NO_OF_SHIPPERS, IFNULL(D.REMARKS, '') AS Remarks, 0 AS TAX_AMOUNT, 0 AS OTHER_CHARGES, 0 AS TAXABLE_CHARGES, '' AS Reason_Name, " & _
+            ' The gate pass and LR dates come from IFNULL(...), which SQLite gives untyped: the table
+            ' holds them as dates so that the form's LR date filter compares dates, not texts.
+            Dim ds As New DataSet
+            ds.Tables.Add("InTransit").Columns.Add("GP_DATE", GetType(Date))
+            ds.Tables("InTransit").Columns.Add("LR_DATE", GetType(Date))
+            Return Db.Fill(ds, "InTransit", "SELECT D.DOC_ID AS Doc_Id, D.USER_DOC_NO AS User_Doc_No, D.USER_DOC_NO AS Ref_No, D.DOC_DATE, D.DOC_DATE AS REF_DATE, " & _
+                "IFNULL(G.GP_NO, D.USER_DOC_NO) AS GP_NO, IFNULL(G.GP_DATE, D.DOC_DATE) AS GP_DATE, IFNULL(G.LR_NO, IFNULL(DX.LR_NO, IFNULL(D.ORDER_REF_NO, ''))) AS LR_NO, " & _
+                "IFNULL(G.LR_DATE, IFNULL(DX.LR_DATE, IFNULL(D.ORDER_REF_DATE, D.DOC_DATE))) AS LR_DATE, IFNULL(G.CARRIER, IFNULL(T.TRANSPORTER_NAME, '')) AS CARRIER, IFNULL(D.DOC_AMT, 0) AS DOC_VALUE, " & _
+                "IFNULL(G.NO_OF_SHIPPERS, IFNULL(DX.PACKAGES, 1)) AS NO_OF_SHIPPERS, IFNULL(D.REMARKS, '') AS Remarks, 0 AS TAX_AMOUNT, 0 AS OTHER_CHARGES, 0 AS TAXABLE_CHARGES, '' AS Reason_Name, " & _
                 "IFNULL(S.LOC_ACC_ID, S.LOC_ID) AS ACC_ID, S.LOC_NAME AS ACC_NAME, D.LOB_ID FROM SndDocument D JOIN SndHoLocation S ON S.LOC_ID = D.LOC_ID " & _
                 "JOIN SndHoLocation R ON R.LOC_ID = ? LEFT JOIN SndFGRN G ON G.DOC_ID = D.DOC_ID " & _
-                "WHERE D.COM_ID = ? AND D.DOC_TYPE LIKE '%STN' AND D.ACC_ID = IFNULL(R.LOC_ACC_ID, R.LOC_ID) AND UPPER(D.USER_DOC_NO) = UPPER(?) " & _
+                "LEFT JOIN SndDocDispatch DX ON DX.DOC_ID = D.DOC_ID LEFT JOIN SndTransporter T ON T.TRANSPORTER_ID = DX.TRANSPORTER_ID " & _
+                "WHERE D.COM_ID = ? AND (D.DOC_TYPE LIKE '%STN' OR D.DOC_TYPE = 'ST') AND D.ACC_ID = IFNULL(R.LOC_ACC_ID, R.LOC_ID) AND UPPER(D.USER_DOC_NO) = UPPER(?) " & _
                 "AND NOT EXISTS (SELECT 1 FROM SndFGRN X WHERE X.STN_ID = D.DOC_ID AND X.LOC_ID = ?)", strLocId, strCompId, Trim(strRefNo), strLocId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)

@@ -215,4 +215,56 @@ Public Class PurchaseTests
         Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'AB001'")(0)(0)))
     End Sub
 
+    ''' <summary>Mumbai depot sends 12 of batch PB001 to the Pune depot: a stock transfer note (DOC_TYPE ST) posted as the STN pack list posts it.</summary>
+    Private Shared Function SendTransferFromMumbai() As String
+        BusServices.Db.Execute("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_CITY, LOC_ACC_ID) VALUES ('MBDP', 'MUMBAI DEPOT', 'C01', 'MH', 'D', 'MUMBAI', 'LMBDP')")
+        BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES ('C01', 'L01', 'MBDP', 'P00001', 'PB001', '2026-01-01', '2028-12-31', 50)")
+        BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF) VALUES ('C01', 'L01', 'MBDP', 'P00001', 'PB001', 'MH', 50, 45, 40, 35)")
+        Dim dtLines As DataTable = BusServices.bsPackList.NewPostLines()
+        dtLines.Rows.Add("P00001", "PB001", 12, 0, 35, 0, 12)
+        Dim objLogin As New BusServices.WsPackList.fnaLoginData With {.CompCode = "C01", .LOB = "L01", .LocCode = "MBDP", .LogDate = ModGlobal.gStrLoginDate, .UserId = "ADM"}
+        Dim objInfo As New BusServices.WsPackList.fnaPackList With {.StrPklCustBillBase = ""}
+        BusServices.bsPackList.PostDocument(objInfo, objLogin, "ST", "", "LPNDP", "", dtLines, Nothing, Nothing, Nothing)
+        ' Its dispatch (LR, packages, transporter) as the order process records it.
+        BusServices.Db.Execute("INSERT INTO SndTransporter (TRANSPORTER_ID, TRANSPORTER_NAME) VALUES ('T901', 'DECCAN ROADWAYS')")
+        BusServices.Db.Execute("INSERT INTO SndDocDispatch (DOC_ID, COM_ID, LOC_ID, LR_NO, LR_DATE, PACKAGES, TRANSPORTER_ID) VALUES ('MBDP/ST/000001', 'C01', 'MBDP', 'LR-5501', ?, 3, 'T901')", BusServices.bsBilling.LoginDate(ModGlobal.gStrLoginDate))
+        Return objInfo.DocId
+    End Function
+
+    <Fact>
+    Public Sub InterDepotGrnReceivesTheTransferAnotherDepotSent()
+        LoginAtDepot()
+        Dim strStnNo As String = SendTransferFromMumbai()
+        Dim frm As FrmPurchase = OpenGrn("T", "TGRN", "mnuInterDepot", "Goods Reciept Note(Inter Depot)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm.txtRefNo.Text = strStnNo
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("MUMBAI DEPOT", frm.cmbSource.Text)
+        Assert.Equal("PB001", frm.grdGrn.get_TextMatrix(1, 10))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("GRN No. 1 Saved Successfully"))
+        Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'TGRN' AND LOC_ID = 'PNDP'")(0)
+        Assert.Equal("LMBDP", drDoc("ACC_ID"))
+        Dim drGrn As DataRow = Rows("SELECT * FROM SndFGRN WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)
+        Assert.Equal("MBDP/ST/000001", drGrn("STN_ID"))
+        Assert.Equal("LR-5501 DECCAN ROADWAYS", drGrn("LR_NO") & " " & drGrn("CARRIER"))
+        Assert.Equal(12.0, CDbl(Rows("SELECT IN_QTY FROM SndFGRNDetail WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0)))
+        Assert.Equal(12.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        Assert.Equal(12.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0)))
+        Assert.Equal(38.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE LOC_ID = 'MBDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        ' The same note cannot be received twice.
+        Dim frm2 As FrmPurchase = OpenGrn("T", "TGRN", "mnuInterDepot", "Goods Reciept Note(Inter Depot)")
+        frm2.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm2.txtRefNo.Text = strStnNo
+        frm2.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Invalid STN Number"))
+        Assert.Equal(1, Rows("SELECT * FROM SndFGRN WHERE STN_ID = 'MBDP/ST/000001'").Count)
+    End Sub
+
 End Class
