@@ -51,4 +51,19 @@ Partial Public Class bsPurchaseGrn
         End Try
     End Function
 
+    ''' <summary>The prices of a barcode's batch at the location (table Batchrate): the batch's own, or for a batch new there those of the product's latest batch.</summary>
+    Public Function OpenBarcodeRate(ByVal strLocId As String, ByVal strProdId As String, ByVal strBatchId As String) As DataSet
+        Try
+            Dim dt As DataTable = BatchRates(strLocId, strProdId, strBatchId)
+            If dt.Rows.Count = 0 Then dt = BatchRates(strLocId, strProdId, LatestBatch(strLocId, strProdId, strBatchId))
+            Dim ds As New DataSet
+            Dim dtRate As DataTable = dt.Copy()
+            dtRate.TableName = "Batchrate"
+            ds.Tables.Add(dtRate)
+            Return ds
+        Catch ex As Exception
+            Throw New ApplicationException(ex.Message)
+        End Try
+    End Function
+
 End Class

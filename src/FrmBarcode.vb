@@ -136,6 +136,9 @@ Public Class FrmBarcode
                             strExpdate = Mid(NxtMfgdate, InStr(1, NxtMfgdate, "/") + 1)
                         End If
                     End If
+                    strBatchId = itemLines(i)
+                    dtblProduct = objGrn.OpenBarcodeRate(gStrLocCode, strProdId, strBatchId)
+                    AddDatatodst(dtblProduct, dstProduct, strProdCode, strprodName, strMfgdate, strExpdate, strBatchId)
 
                 End If
             End If
@@ -195,13 +198,16 @@ Public Class FrmBarcode
             .Columns.Add("MFG_DATE", Type.GetType("System.String"))
             .Columns.Add("EXP_DATE", Type.GetType("System.String"))
             .Columns.Add("BATCH_ITEM", Type.GetType("System.String"))
-            .Columns.Add("DOC_ID", Type.GetType("System.String"))
+            .Columns.Add("DOC_ID", Type.GetType("System.String")).DefaultValue = ""
             .Columns.Add("PROD_VAL", Type.GetType("System.String"))
             .Columns.Add("GRA_Units", Type.GetType("System.String"))
             .Columns.Add("MFG_NAME", Type.GetType("System.String"))
             .Columns.Add("UCP", Type.GetType("System.String"))
             .Columns.Add("LOB_ID", Type.GetType("System.String"))
             .Columns.Add("IS_BARCODE", Type.GetType("System.String"))
+            .Columns.Add("DISC_RATE", Type.GetType("System.String")).DefaultValue = "0"
+            .Columns.Add("CARTONS", Type.GetType("System.String")).DefaultValue = "0"
+            .Columns.Add("LOOSES", Type.GetType("System.String")).DefaultValue = "0"
         End With
         ' Only the first table gets the name PurchaseGrn. Later lookups by "PurchaseGRN" still
         ' find it, because DataSet table lookup falls back to a case-insensitive match.

@@ -503,6 +503,12 @@ Partial Public Class FrmPurchase
             Case Is = 18 ' Ctrl+R
                 CmdCancel_Click(sender, e)
 
+            Case Is = 2 ' Ctrl+B: the batch barcodes (FrmBarcode writes Barcode.xml, BarcodeEntry fills the grid from it)
+                If mblnAddFlag Then
+                    Call New FrmBarcode().ShowDialog()
+                    BarcodeEntry()
+                End If
+
         End Select
     End Sub
 

@@ -267,4 +267,30 @@ Public Class PurchaseTests
         Assert.Equal(1, Rows("SELECT * FROM SndFGRN WHERE STN_ID = 'MBDP/ST/000001'").Count)
     End Sub
 
+    <Fact>
+    Public Sub CtrlBOpensTheBarcodeDialogWhoseBatchesFillTheGrnLines()
+        LoginAtDepot()
+        BusServices.Db.Execute("INSERT INTO SndHoBrand (BRAND_CODE, COM_ID, BRAND_ID, BRAND_NAME, LOB_ID, LOC_ID) VALUES ('A', 'C01', 'M01', 'ACME', 'L01', 'PNDP')")
+        BusServices.Db.Execute("UPDATE SndHoProduct SET MFG_ID = 'M01', BARCODE_CODE = 'P1' WHERE PROD_ID = 'P00001'")
+        Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        ' Brand A, product P1, made March (C) 2026 (6): two new batches of PARACETAMOL.
+        WhenShown(Of FrmBarcode)(Sub(dlg)
+                                     dlg.txtBarcode.Text = "AP1C6B0012" & vbCrLf & "AP1C6B0013"
+                                     dlg.cmdOk.PerformClick()
+                                 End Sub)
+        Raise(frm, "OnKeyPress", New KeyPressEventArgs(ChrW(2)))
+        Ui.Pump()
+        ' One line a code: the product, the code as the batch, made 03/2026, one unit at the rate of the product's latest batch.
+        For intRow As Integer = 1 To 2
+            Assert.Equal("PARACETAMOL 500MG TAB", frm.grdGrn.get_TextMatrix(intRow, 8))
+            Assert.Equal("03/2026", frm.grdGrn.get_TextMatrix(intRow, 11))
+            Assert.Equal("1", frm.grdGrn.get_TextMatrix(intRow, 13))
+            Assert.Equal("35", frm.grdGrn.get_TextMatrix(intRow, 22))
+        Next
+        Assert.Equal("AP1C6B0012 AP1C6B0013", frm.grdGrn.get_TextMatrix(1, 10) & " " & frm.grdGrn.get_TextMatrix(2, 10))
+        frm.Close()
+    End Sub
+
 End Class
