@@ -51,9 +51,13 @@ Public Class Order2Tests
     ''' <summary>
     ''' Enters an order line: a row with the product, quantity and delivery date goes into the
     ''' grid's table, then the product cell's edit ends, so the form fills the team and cartons.
-    ''' Mono's DataGridView cannot add through its bound new row (it calls AddNew twice and ends the
-    ''' first, empty row), and its combo cells in edit mode (EditOnEnter) commit their display text
-    ''' as the value, so the grid's new row and edit-on-enter are switched off here.
+    ''' Mono's DataGridView cannot add through its bound new row: its OnUserAddedRow calls
+    ''' CurrencyManager.AddNew; into an empty list the CurrencyManager raises PositionChanged before
+    ''' the grid has added the bound row, the grid moves its current cell to (-1, -1), which cancels
+    ''' its new-row state, and it calls OnUserAddedRow again, whose DataView.AddNew ends the first,
+    ''' empty row (PROD_ID, which the form's FillOrderDetails makes non-null, fails). Its combo cells
+    ''' in edit mode (EditOnEnter) commit their display text as the value. So the grid's new row and
+    ''' edit-on-enter are switched off here.
     ''' </summary>
     Private Shared Sub AddLine(ByVal frm As frmOrderEntryNew, ByVal strProdId As String, ByVal intQty As Integer)
         Dim grd As DataGridView = frm.dgrdOrder

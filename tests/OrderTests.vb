@@ -122,6 +122,55 @@ Public Class OrderTests
         frm.Close()
     End Sub
 
+    ''' <summary>
+    ''' The other menu jobs of FrmOrderEntry, each opened as its FrmMDI handler does: a one-line order
+    ''' to a customer (stock transfers: to a location of the state, "G" notes: of another state) is
+    ''' saved with the job's kind.
+    ''' </summary>
+    <Theory>
+    <InlineData("mnuSTNOrder", "INV", "GS", "SOIN", "mnuSTNOrder", "Order Entry(New Stock Transfer Note)")>
+    <InlineData("mnuSTNGSOrderEntry", "INV", "GS", "SOIN", "mnuSTNOrder", "Order Entry(New Stock Transfer Note)")>
+    <InlineData("mnuSTN01OrderEntry", "INV", "G1", "SOIN", "mnuSTNOrder", "Order Entry(Non-Scheduled Stock Transfer Note)")>
+    <InlineData("mnuNSOrderEntry", "INV", "GN", "SOIN", "mnuNSSaleOrder", "Order Entry(Non Salebale STN)")>
+    <InlineData("mnuTrfOrder", "STN", "ST", "SOST", "mnuTrfOrder", "Order Entry(Stock Transfer)")>
+    <InlineData("mnuOrderEntryForStockist", "INV", "02", "SOIN", "mnuSaleOrder", "Order Entry For Stockist (Invoice)")>
+    <InlineData("mnuOrderEntryForRetailer", "INV", "01", "SOIN", "mnuSaleOrder", "Order Entry For Retailor (Invoice)")>
+    <InlineData("mnusi", "INV", "SI", "SOIN", "mnuSaleOrder", "Order Entry(Invoice)")>
+    <InlineData("mnuCMOrderEntry", "INV", "CM", "SOCM", "mnuCMOrderEntry", "Order Entry(Invoice-CashMemo)")>
+    Public Sub MenuJobSavesItsKindOfOrder(ByVal strJob As String, ByVal strTranType As String, ByVal strSubType As String, ByVal strDocType As String, ByVal strMnuItem As String, ByVal strText As String)
+        LoginAtBranch()
+        Seed()
+        ' Customers of the job's type (stockist 02, cash memo CM) and a depot in another state, where "G" notes go.
+        BusServices.Db.Execute("UPDATE SndAccounts SET CUST_TYPE_ID = ? WHERE ACC_ID = 'DT001'", If(strSubType = "SI", "1", strSubType))
+        BusServices.Db.Execute("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('GOA1', 'GOA DEPOT', 'C01', 'GA')")
+        Dim blnTransfer As Boolean = strTranType = "STN" Or strSubType.Contains("G")
+        Dim frm As New FrmOrderEntry
+        frm.TranType = strTranType
+        frm.gstrSubTranType = strSubType
+        frm.gstrDocType = strDocType
+        frm.strMnuItem = strMnuItem
+        frm.Text = strText
+        frm.Show()
+        Ui.Pump()
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCustName, If(blnTransfer, If(strTranType = "STN", "HEAD OFFICE", "GOA DEPOT"), "SHAH MEDICALS"))
+        If blnTransfer Then frm.CmdGetProducts.PerformClick()
+        frm.grdOrder.Row = 1
+        frm.grdOrder.Col = 4
+        Ui.Pump()
+        AddLine(frm, "PARACETAMOL 500MG TAB", "10")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim rowsHead As DataRowCollection = Rows("SELECT DOC_TYPE, DOC_SUB_TYPE, TRAN_TYPE FROM SndSalesOrder WHERE LOC_ID = 'SAT1'")
+        Assert.True(1 = rowsHead.Count, strJob & ": " & String.Join(" | ", Ui.Messages))
+        Assert.Equal(strDocType, rowsHead(0)("DOC_TYPE"))
+        Assert.Equal(strSubType, rowsHead(0)("DOC_SUB_TYPE"))
+        Assert.Equal(strTranType, rowsHead(0)("TRAN_TYPE"))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub OrderWithoutCustomerIsRefused()
         LoginAtBranch()
