@@ -10,35 +10,11 @@ Public Class CndnTests
 
     ''' <summary>A branch with the head office's period, rights and parameters (notes are not entered at head office), logged in there, with two customers.</summary>
     Private Sub LoginAtBranch()
-        Exec("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('CND1', 'CNDN BRANCH', 'C01', 'MH')")
-        Exec("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'CND1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
-        Exec("INSERT INTO SndHoUser VALUES ('CNU', 'NOTES CLERK', 'admin123', 'CND1', 'C01', 'ADMIN', 'Y')")
-        Exec("INSERT INTO SndHoUserRights SELECT COM_ID, 'CND1', LOB_ID, 'CNU', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
-        Exec("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'CND1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "CNDN BRANCH")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "NOTES CLERK")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "admin123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
+        Ui.NewBranch("CND1", "CNDN BRANCH", "CNU", "NOTES CLERK")
+        Ui.Login("admin123", "CNDN BRANCH", "NOTES CLERK")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('CN001', 'C01', 'CND1', 'L01', 'CNC01', 'APOLLO MEDICALS', 'D', 'PUNE', 'L')")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('CN002', 'C01', 'CND1', 'L01', 'CNC02', 'GOA PHARMA HOUSE', 'D', 'PANAJI', 'O')")
     End Sub
-
-    Private Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.GetDataSet("T", strSql, objValues)
-    End Sub
-
-    Private Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
 
     ''' <summary>Opens FrmCNDN as FrmMDI's handler of the menu item does.</summary>
     Private Function OpenCNDN(ByVal strMnu As String, ByVal strCaption As String, ByVal strReason As String, ByVal blnCN As Boolean, ByVal strSub As String, Optional ByVal blnRequest As Boolean = False, Optional ByVal blnJobWork As Boolean = False) As FrmCNDN

@@ -9,27 +9,6 @@ Public Class Order2Tests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    ''' <summary>Logs in at the seeded depot PNDP (order entry refuses the head office).</summary>
-    Private Shared Sub LoginAtDepot()
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "DEPOT")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "depot123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
-    End Sub
-
     ''' <summary>Two customers of the depot (the depot's seeded batches give the rates).</summary>
     Private Shared Sub Seed()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, CUST_TYPE_ID, TAX_BASE) VALUES " & _

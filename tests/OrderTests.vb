@@ -9,33 +9,13 @@ Public Class OrderTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     ''' <summary>
     ''' Makes a branch (order entry refuses the head office) with its period, a user with the head
     ''' office's rights and the head office's parameters, and logs in there.
     ''' </summary>
     Private Shared Sub LoginAtBranch()
-        BusServices.Db.Execute("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE) VALUES ('SAT1', 'SATARA BRANCH', 'C01', 'MH')")
-        BusServices.Db.Execute("INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'SAT1', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, NULL FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF'")
-        BusServices.Db.Execute("INSERT INTO SndHoUser VALUES ('BRA', 'BRANCH ADMIN', 'admin123', 'SAT1', 'C01', 'ADMIN', 'Y')")
-        BusServices.Db.Execute("INSERT INTO SndHoUserRights SELECT COM_ID, 'SAT1', LOB_ID, 'BRA', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM'")
-        BusServices.Db.Execute("INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'SAT1', PARAM_ID, PARAM_VALUE FROM SndIbisParameter WHERE LOC_ID = 'HDOF'")
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "SATARA BRANCH")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "BRANCH ADMIN")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "admin123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
+        Ui.NewBranch("SAT1", "SATARA BRANCH", "BRA", "BRANCH ADMIN")
+        Ui.Login("admin123", "SATARA BRANCH", "BRANCH ADMIN")
     End Sub
 
     ''' <summary>Two customers of the branch and a batch of each seeded product with stock and rates.</summary>

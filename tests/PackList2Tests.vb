@@ -8,14 +8,6 @@ Public Class PackList2Tests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     ''' <summary>Two products (tax 12% and 5%) with a batch each in stock (100 and 50) and rates, and a customer.</summary>
     Private Shared Sub SeedStock()
         Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, UOM) VALUES ('C01', 'L01', 'PN001', 'CETRI10', 'CETIRIZINE 10MG TAB', 'STRIP'), ('C01', 'L01', 'PN002', 'AZI500', 'AZITHROMYCIN 500MG TAB', 'STRIP')")

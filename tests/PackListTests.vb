@@ -9,14 +9,6 @@ Public Class PackListTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     ''' <summary>A customer, two batches with stock (100 and 50), and a sales order of both products for the customer.</summary>
     Private Shared Sub SeedOrder()
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, TRADE_DISC) VALUES ('C0101', 'C01', 'HDOF', 'L01', 'CUS101', 'WELLNESS CHEMISTS', 'D', 'PUNE', 'L', 'MH', 0)")

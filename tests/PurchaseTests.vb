@@ -9,15 +9,6 @@ Public Class PurchaseTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    ''' <summary>Raises a control's protected On… event method, as the user's typing or moving on does.</summary>
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String, ByVal objArgs As EventArgs)
-        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
-    End Sub
-
     ''' <summary>The row of the grid whose cell in the column holds the text.</summary>
     Private Shared Function FindRow(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intCol As Integer, ByVal strText As String) As Integer
         For i As Integer = 0 To grd.Rows - 1
@@ -34,38 +25,6 @@ Public Class PurchaseTests
         grd.Row = intRow
         grd.Col = intCol
         Raise(grd, "OnClick", EventArgs.Empty)
-    End Sub
-
-    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
-    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms
-                                     If TypeOf frm Is T AndAlso frm.Visible Then
-                                         tmr.Stop()
-                                         act(CType(frm, T))
-                                         Exit Sub
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
-    End Sub
-
-    ''' <summary>GRNs are refused at the head office: the depot user logs in at the seeded depot.</summary>
-    Private Shared Sub LoginAtDepot()
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "DEPOT")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "depot123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
     End Sub
 
     Private Shared Function OpenGrn(ByVal strMode As String, ByVal strDocType As String, ByVal strMenu As String, ByVal strText As String) As FrmPurchase

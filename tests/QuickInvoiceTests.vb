@@ -8,6 +8,21 @@ Public Class QuickInvoiceTests
         Ui.NewDatabase()
     End Sub
 
+    ''' <summary>
+    ''' Quick invoices are refused at the head office: the depot user logs in at the seeded depot,
+    ''' which has two retail customers (type 02, in the state) and batches with stock and prices.
+    ''' </summary>
+    Private Shared Sub LoginAtDepot()
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, CUST_TYPE_ID, TAX_BASE, TRADE_DISC, ACTIVE) VALUES " & _
+             "('QC001', 'C01', 'PNDP', 'L01', 'QCARE', 'QUICK CARE PHARMACY', 'D', 'PUNE', 'MH', 2, 'L', 0, 'Y'), " & _
+             "('QC002', 'C01', 'PNDP', 'L01', 'SHIV', 'SHIV MEDICALS', 'D', 'PUNE', 'MH', 2, 'L', 10, 'Y')")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES " & _
+             "('C01', 'L01', 'PNDP', 'P00001', 'QB101', '2026-01-01', '2028-12-31', 100), ('C01', 'L01', 'PNDP', 'P00002', 'QB201', '2026-02-01', '2028-06-30', 50)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2) VALUES " & _
+             "('C01', 'L01', 'PNDP', 'P00001', 'QB101', 'MH', 56, 50, 45, 35, 38, 40), ('C01', 'L01', 'PNDP', 'P00002', 'QB201', 'MH', 90, 80, 70, 56, 60, 62)")
+        Ui.LoginAtDepot()
+    End Sub
+
     ''' <summary>Opens the form as the FrmMDI handlers (mnuRetailInvoice, mnuQuickSales) do.</summary>
     Private Shared Function OpenQuickInvoice() As FrmQuickInvoice
         Dim frm As New FrmQuickInvoice

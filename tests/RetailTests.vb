@@ -8,6 +8,17 @@ Public Class RetailTests
         Ui.NewDatabase()
     End Sub
 
+    ''' <summary>Retail sales are entered at a depot: bar codes and batches with stock and prices at PNDP, then the depot user logs in.</summary>
+    Private Shared Sub LoginAtDepot()
+        Exec("UPDATE SndHoProduct SET BAR_CODE = '8901111000011' WHERE PROD_ID = 'P00001'")
+        Exec("UPDATE SndHoProduct SET BAR_CODE = '8902222000021' WHERE PROD_ID = 'P00002'")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES " & _
+             "('C01', 'L01', 'PNDP', 'P00001', 'RB101', '2026-01-01', '2028-12-31', 100), ('C01', 'L01', 'PNDP', 'P00002', 'RB201', '2026-02-01', '2028-06-30', 50)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2) VALUES " & _
+             "('C01', 'L01', 'PNDP', 'P00001', 'RB101', 'MH', 56, 50, 45, 35, 38, 40), ('C01', 'L01', 'PNDP', 'P00002', 'RB201', 'MH', 105, 80, 70, 56, 60, 62)")
+        Ui.LoginAtDepot()
+    End Sub
+
     ''' <summary>Opens the form as FrmMDI's mnuRetailSales handler does.</summary>
     Private Shared Function OpenRetail() As FrmRetailOrderEntry
         Dim frm As New FrmRetailOrderEntry
