@@ -242,4 +242,162 @@ Public Class OrderProcessTests
         Assert.True(New BusServices.bsOrderProcess().IsAttached(strInv, "INV", New BusServices.WsOrdProcess.OrdProcPar))
     End Sub
 
+    ''' <summary>Opened from the main window (MdiParent set), an invoice listed and a tax discount typed, then closed: the main window goes on and opens the next form.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_ClosedInMainWindow_MainWindowGoesOn()
+        Ui.Login()
+        SeedMasters()
+        Post("OPC01", 10)
+        Dim mdi As New FrmMDI()
+        mdi.Show()
+        Ui.Pump()
+        mdi.mnuOrderProcessINV.PerformClick()
+        Ui.Pump()
+        Dim frm As FrmOrderProcess = CType(mdi.MdiChildren.Single(), FrmOrderProcess)
+        Assert.Equal("Order Process(Invoice)", frm.Text)
+        Ui.Pick(frm.CmbLob, "PHARMA")
+        Leave(frm.CmbLob)
+        Ui.Pick(frm.cmbCustType, "OP STOCKIST")
+        Ui.Pick(frm.CmbCustName, "OP MEDICALS")
+        frm.CmdView.PerformClick()
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        frm.txtCSTDiscount.Focus()
+        frm.txtCSTDiscount.Text = "5"
+        frm.Close()
+        Ui.Pump()
+        Assert.Empty(mdi.MdiChildren)
+        Assert.True(mdi.mnuOrderProcessINV.Enabled)
+        mdi.mnuOrderProcessINV.PerformClick()
+        Ui.Pump()
+        Assert.Equal("Order Process(Invoice)", mdi.MdiChildren.Single().Text)
+        mdi.Dispose()
+    End Sub
+
+    ''' <summary>Clicks the main window's menu item (its FrmMDI handler opens the form) and lists the customer's (or branch's) documents.</summary>
+    Private Shared Function OpenFromMenu(ByVal strMnu As String, ByVal strCust As String) As FrmOrderProcess
+        Dim mdi As New FrmMDI()
+        mdi.Show()
+        Ui.Pump()
+        CType(GetType(FrmMDI).GetProperty(strMnu, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(mdi), MenuItem).PerformClick()
+        Ui.Pump()
+        Dim frm As FrmOrderProcess = CType(mdi.MdiChildren.Single(), FrmOrderProcess)
+        Ui.Pick(frm.CmbLob, "PHARMA")
+        Leave(frm.CmbLob)
+        If strCust <> "OP BRANCH" Then Ui.Pick(frm.cmbCustType, "OP STOCKIST")
+        Ui.Pick(frm.CmbCustName, strCust)
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    ''' <summary>Types LR number, date, packages (and vehicle) on the current row and saves them.</summary>
+    Private Shared Sub SaveLr(ByVal frm As FrmOrderProcess, ByVal strLr As String)
+        CType(GetType(FrmOrderProcess).GetField("_TxtLrNo", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), TextBox).Text = strLr
+        frm.DtpLr.Checked = True
+        frm.DtpLr.Value = CDate(gStrLoginDate)
+        Leave(frm.DtpLr)
+        frm.TxtShiper.Text = "4"
+        Leave(frm.TxtShiper)
+        frm.TxtVehicleNo.Text = "MH31CD" & strLr.Length
+        Ui.Pick(frm.CmbTransport, "OP ROADWAYS")
+        Ui.Answer("Yes")
+        frm.BtnSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>The invoice kinds (stockist, retailer, invoice, no tax, cash memo): each lists only the invoices of its sub type and saves the LR of one.</summary>
+    <Theory>
+    <InlineData("mnuOrderProcessStockistInv", "02", "Order Process(Stockist Invoice)")>
+    <InlineData("mnuOrderProcessRetailorInv", "01", "Order Process(Retailor Invoice)")>
+    <InlineData("mnuIN", "IN", "Order Process(Invoice)")>
+    <InlineData("mnuNoTaxSalesOrderProcess", "NT", "Order Process (No Tax Invoice)")>
+    <InlineData("mnuCMOrderProcess", "IC", "Order Process(Invoice-CashMemo)")>
+    Public Sub OrderProcess_InvoiceKind_ListsItsOwnAndSavesLr(ByVal strMnu As String, ByVal strSub As String, ByVal strCaption As String)
+        Ui.Login()
+        SeedMasters()
+        Dim strInv As String = Post("OPC01", 10, "IN", strSub)
+        Post("OPC01", 5, "IN", If(strSub = "02", "01", "02"))
+        Dim frm As FrmOrderProcess = OpenFromMenu(strMnu, "OP MEDICALS")
+        Assert.Equal(strCaption, frm.Text)
+        Assert.Equal(2, frm.FgrInvoice.Rows)
+        Assert.Equal(strInv, frm.FgrInvoice.TextMatrix(1, 0))
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        SaveLr(frm, "LR-" & strSub)
+        Assert.Equal("LR-" & strSub, Rows("SELECT LR_NO FROM SndDocDispatch WHERE DOC_ID = ?", strInv)(0)(0))
+        frm.MdiParent.Dispose()
+    End Sub
+
+    ''' <summary>Order Process (Retail Invoice): a retail invoice is listed with nothing to edit on its row, and prints.</summary>
+    <Fact>
+    Public Sub OrderProcessRT_ListsWithoutEditorsAndPrints()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv As String = Post("OPC01", 7, "IN", "RT")
+        Dim frm As FrmOrderProcess = OpenFromMenu("mnuRetailOrderProcess", "OP MEDICALS")
+        Assert.Equal("Order Process (Retail Invoice)", frm.Text)
+        Assert.Equal(strInv, frm.FgrInvoice.TextMatrix(1, 0))
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        Assert.False(frm.TxtShiper.Visible)
+        Assert.False(frm.txtCSTDiscount.Visible)
+        frm.FgrInvoice.TextMatrix(1, 34) = "Y"
+        frm.CmdPrint.PerformClick()
+        Ui.Pump()
+        Dim strText As String = IO.File.ReadAllText(IO.Directory.GetFiles(mstrFolder)(0))
+        Assert.Contains("OPCILLIN 250 CAP", strText)
+        frm.MdiParent.Dispose()
+    End Sub
+
+    ''' <summary>The branch transfer kinds (STN, the same under Stock Transfer, non-scheduled STN): each lists its transfers to the branch and saves LR and vehicle.</summary>
+    <Theory>
+    <InlineData("mnuSTNOrderProcess", "GS", "Order Process(STN)")>
+    <InlineData("mnuSTNGSOrderProcess", "GS", "Order Process(STN)")>
+    <InlineData("mnuSTN01OrderProcess", "G1", "Order Process(Non-Scheduled STN)")>
+    Public Sub OrderProcess_TransferKind_ListsAndSavesLrAndVehicle(ByVal strMnu As String, ByVal strSub As String, ByVal strCaption As String)
+        Ui.Login()
+        SeedMasters()
+        Dim strStn As String = Post("LOPBR", 12, "IN", strSub)
+        Post("LOPBR", 3, "IN", If(strSub = "GS", "G1", "GS"))
+        Dim frm As FrmOrderProcess = OpenFromMenu(strMnu, "OP BRANCH")
+        Assert.Equal(strCaption, frm.Text)
+        Assert.Equal(2, frm.FgrInvoice.Rows)
+        Assert.Equal("OP BRANCH", frm.FgrInvoice.TextMatrix(1, 4))
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        SaveLr(frm, "T-" & strSub)
+        Dim dr As DataRowCollection = Rows("SELECT LR_NO, VEHICLE_NO FROM SndDocDispatch WHERE DOC_ID = ?", strStn)
+        Assert.Equal("T-" & strSub, dr(0)("LR_NO"))
+        Assert.Equal("MH31CD4", dr(0)("VEHICLE_NO"))
+        frm.MdiParent.Dispose()
+    End Sub
+
+    ''' <summary>Order Process (Non Saleable STN): the transfer is reversed with a reason picked in the reversal panel; its stock comes back.</summary>
+    <Fact>
+    Public Sub OrderProcessGN_ReverseWithReason_ReturnsStock()
+        Ui.Login()
+        SeedMasters()
+        Exec("INSERT INTO SndHoReason (REASON_ID, REASON_NAME, SOURCE_ID) VALUES ('OPR1', 'WRONG BRANCH', 'I')")
+        Dim strStn As String = Post("LOPBR", 20, "IN", "GN")
+        Dim frm As FrmOrderProcess = OpenFromMenu("mnuNSOrderProcess", "OP BRANCH")
+        Assert.Equal("Order Process (Non Saleable STN)", frm.Text)
+        Assert.Equal(strStn, frm.FgrInvoice.TextMatrix(1, 0))
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.BtnRev.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.grpReverseInvoice.Visible)
+        Ui.Pick(frm.cmbReason, "WRONG BRANCH")
+        Ui.Answer("OK")
+        frm.cmdRevInvOK.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT STATUS, REMARKS FROM SndDocument WHERE DOC_ID = ?", strStn)
+        Assert.Equal("C", dr(0)("STATUS"))
+        Assert.Contains("OPR1", CStr(dr(0)("REMARKS")))
+        Assert.Equal(100.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE BATCH_ID = 'OB1'")(0)(0)))
+        frm.MdiParent.Dispose()
+    End Sub
+
 End Class
