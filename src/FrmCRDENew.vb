@@ -371,6 +371,7 @@ Public Class FrmCRDENew
             ' dtInvDetails has no primary key, so Merge appends the returned rows rather than
             ' matching them, and the removal loop above is what prevents duplicates. AcceptChanges
             ' then marks every row unchanged.
+            dgView.DataSource = Nothing
             dtInvDetails.Merge(FrmDetail.dtInvDetails.Copy)
             dtInvDetails.AcceptChanges()
             dgView.Refresh()
@@ -1084,6 +1085,7 @@ Public Class FrmCRDENew
                             End If
                         Next
                     Next
+                    dgView.DataSource = Nothing
                     dtInvDetails.Merge(FrmDetail.dtInvDetails.Copy)
                     dtInvDetails.AcceptChanges()
                     dgView.Refresh()

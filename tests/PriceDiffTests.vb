@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Price difference credit notes for institutions (issue 20, FrmCRDE_InstNew).</summary>
+''' <summary>Price difference credit notes (issue 20): for institutions (FrmCRDE_InstNew) and the new form with its details dialog (FrmCRDENew, FrmCRDEDetails).</summary>
 <Collection("UI")>
 Public Class PriceDiffTests
 
@@ -137,6 +137,167 @@ Public Class PriceDiffTests
         Ui.Pump()
         Assert.Contains("Please enter SP Price", Ui.Messages)
         Assert.Equal(0, Rows("SELECT * FROM SndCNDN WHERE ACC_ID = 'PDC01'").Count)
+        frm.Close()
+    End Sub
+
+    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
+    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim tmr As New Timer With {.Interval = 100}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms
+                                     If TypeOf frm Is T AndAlso frm.Visible Then
+                                         tmr.Stop()
+                                         Try
+                                             act(CType(frm, T))
+                                         Catch ex As Exception
+                                             frm.Close()
+                                         End Try
+                                         Exit Sub
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+    End Sub
+
+    ''' <summary>Opens FrmCRDENew as FrmMDI's handler does, Add, customer PDC01 and the invoice dates.</summary>
+    Private Shared Function NewNote(ByVal strMnu As String, ByVal strText As String, ByVal blnRequest As Boolean) As FrmCRDENew
+        Dim frm As New FrmCRDENew
+        frm.gstrCDReasonType = "C000017"
+        frm.gblnCN = True
+        frm.strMnuItem = strMnu
+        frm.Text = strText
+        If blnRequest Then frm.gblnCNDNRequest = True
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbCustCode, "PDC01")
+        frm.dtpFromDate.Value = gStrLoginDate.AddDays(-10)
+        frm.dtpFromDate.Checked = True
+        frm.dtpToDate.Value = gStrLoginDate
+        frm.dtpToDate.Checked = True
+        Return frm
+    End Function
+
+    ''' <summary>Find (every note of the kind), then a double-click on the first note found opens it.</summary>
+    Private Shared Sub FindFirst(ByVal frm As FrmCRDENew)
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        frm.dgFind.CurrentCell = frm.dgFind.Rows(0).Cells("USER_DOC_NO")
+        Raise(frm.dgFind, "OnDoubleClick")
+        Ui.Pump()
+    End Sub
+
+    ''' <summary>In FrmCRDEDetails: product P00001, batch PB001, invoice 91, one line typed in the grid (qty, special rate, party), Add To List.</summary>
+    Private Shared Sub PickLine(ByVal intQty As Integer, ByVal dblSpRate As Double, ByVal strParty As String)
+        WhenShown(Of FrmCRDEDetails)(Sub(d)
+                                         For i As Integer = 0 To d.cmbProduct.Items.Count - 1
+                                             If CStr(CallByName(d.cmbProduct.Items(i), "col3", CallType.Get)) = "P00001" Then d.cmbProduct.SelectedIndex = i
+                                         Next
+                                         Ui.Commit(d.cmbProduct)
+                                         d.txtBatch.Text = "PB001"
+                                         d.btnBatch.PerformClick()
+                                         Ui.Pick(d.CmbInvoice, "91")
+                                         Ui.Commit(d.CmbInvoice)
+                                         ' The line the user types in the grid (Mono's grid takes its own new row back as a second,
+                                         ' blank row, so the typed values go into the table); the end of the qty's edit fills its ids.
+                                         d.dgDetails.AllowUserToAddRows = False
+                                         Dim dt As DataTable = CType(d.dgDetails.DataSource, DataTable)
+                                         dt.Rows.Add(dt.NewRow())
+                                         Dim intRow As Integer = dt.Rows.Count - 1
+                                         dt.Rows(intRow)("QTY") = intQty
+                                         dt.Rows(intRow)("SP_RATE") = dblSpRate
+                                         dt.Rows(intRow)("PARTY_NO") = strParty
+                                         dt.Rows(intRow)("PARTY_NAME") = "CITY HOSPITAL"
+                                         dt.Rows(intRow)("PARTY_DATE") = gStrLoginDate.ToString("dd/MM/yyyy")
+                                         d.dgDetails.CurrentCell = d.dgDetails.Rows(intRow).Cells("QTY")
+                                         d.dgDetails.GetType().GetMethod("OnCellEndEdit", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.dgDetails, New Object() {New DataGridViewCellEventArgs(d.dgDetails.Columns("QTY").Index, intRow)})
+                                         Ui.Answer("Yes")
+                                         d.btnAdd.PerformClick()
+                                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PriceDifferenceNoteNewShowsThePickedLineAndSaves()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDENew = NewNote("mnuCNPriceDiffNew", "Credit Note(Price Difference(NEW))", False)
+        PickLine(4, 30, "SP-9")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.dgView.Rows.Count - If(frm.dgView.AllowUserToAddRows, 1, 0) = 1, frm.dgView.Rows.Count & " " & String.Join(" | ", Ui.Messages))
+        Assert.Equal("PARACETAMOL 500MG TAB", frm.dgView.Rows(0).Cells("PROD_NAME").Value)
+        frm.CmdCalculate.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 4 at (40 - 30) = 40, with CGST 6 % + SGST 6 % = 44.80.
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, X.SP_PRICE, X.QTY, X.PARTY_NO FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID " & _
+            "JOIN SndCNDNDetail X ON X.DOC_ID = D.DOC_ID WHERE H.ACC_ID = 'PDC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CRNT", dr(0)("DOC_TYPE"))
+        Assert.Equal(44.8, Math.Round(CDbl(dr(0)("DOC_AMT")), 2))
+        Assert.Equal(4.0, CDbl(dr(0)("QTY")))
+        Assert.Equal("SP-9", dr(0)("PARTY_NO"))
+        ' Found again: the note's lines and elements come back.
+        FindFirst(frm)
+        Assert.Equal(CStr(Rows("SELECT USER_DOC_NO FROM SndDocument WHERE DOC_ID = ?", dr(0)("DOC_ID"))(0)(0)), frm.txtDocNo.Text)
+        Assert.True(frm.dgView.Rows.Count > 0 AndAlso frm.dgElement.Rows.Count > 0, String.Join(" | ", Ui.Messages))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PriceDifferenceRequestNewIsSentForApproval()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDENew = NewNote("mnuCNPDRequestNew", "Credit Note(Price Difference Request(NEW))", True)
+        PickLine(10, 35, "SP-10")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("PB001", frm.dgView.Rows(0).Cells("BATCH_NAME").Value)
+        frm.CmdCalculate.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 10 at (40 - 35) = 50 + 12 % = 56, pending at HO, nothing posted.
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_TYPE, D.DOC_AMT, A.APPROVAL_STATUS FROM SndDocument D JOIN SndCNDNApprovalData A ON A.DOC_ID = D.DOC_ID WHERE A.ACC_ID = 'PDC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("CNRQ", dr(0)("DOC_TYPE"))
+        Assert.Equal(56.0, Math.Round(CDbl(dr(0)("DOC_AMT")), 2))
+        Assert.Equal("N", dr(0)("APPROVAL_STATUS"))
+        Assert.Equal(0, Rows("SELECT * FROM SndTransact WHERE TRANSACT_ID = ?", dr(0)("DOC_ID")).Count)
+        FindFirst(frm)
+        Assert.Equal("Sent For HO Approval!!!", frm.txtInformation.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PriceDifferenceNoteNewWithoutCustomerShowsTheFormsMessage()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDENew = NewNote("mnuCNPriceDiffNew", "Credit Note(Price Difference(NEW))", False)
+        frm.cmbCustCode.SelectedIndex = -1
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select Customer", Ui.Messages)
+        Assert.False(frm.CmdCalculate.Enabled)
+        Assert.False(frm.CmdSave.Enabled)
+        Assert.Equal(0, Rows("SELECT * FROM SndCNDN WHERE ACC_ID = 'PDC01'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PriceDifferenceNoteNewRangeAfterLoginDateShowsTheFormsMessage()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDENew = NewNote("mnuCNPriceDiffNew", "Credit Note(Price Difference(NEW))", False)
+        frm.dtpToDate.Value = gStrLoginDate.AddDays(2)
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains(" To Date cannot be greater than Login Date. ", Ui.Messages)
+        Assert.Equal(0, frm.dgView.Rows.Count - If(frm.dgView.AllowUserToAddRows AndAlso frm.dgView.DataSource IsNot Nothing, 1, 0))
         frm.Close()
     End Sub
 
