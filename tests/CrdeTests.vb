@@ -9,27 +9,6 @@ Public Class CrdeTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    ''' <summary>Notes are refused at the head office: the depot user logs in at the seeded depot.</summary>
-    Private Shared Sub LoginAtDepot()
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "DEPOT")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "depot123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
-    End Sub
-
     ''' <summary>A customer and an invoice of 10 PARACETAMOL (batch PB001) at 40 (GST 12), as the pack list posts it.</summary>
     Private Shared Sub SeedInvoice(Optional ByVal strAcc As String = "CRC01", Optional ByVal strName As String = "CRDE TEST CHEMISTS", Optional ByVal intNo As Integer = 81, Optional ByVal dblRate As Double = 40)
         Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)

@@ -17,14 +17,6 @@ Public Class OrderProcessTests
         If IO.Directory.Exists(mstrFolder) Then IO.Directory.Delete(mstrFolder, True)
     End Sub
 
-    Private Shared Sub Exec(ByVal strSql As String, ByVal ParamArray objValues() As Object)
-        BusServices.Db.Execute(strSql, objValues)
-    End Sub
-
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
     ''' <summary>Raises a control's Validated event, as leaving the field does.</summary>
     Private Shared Sub Leave(ByVal ctl As Control)
         GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})

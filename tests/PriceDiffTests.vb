@@ -9,31 +9,6 @@ Public Class PriceDiffTests
         Ui.NewDatabase()
     End Sub
 
-    Private Shared Function Rows(ByVal strSql As String, ByVal ParamArray objValues() As Object) As DataRowCollection
-        Return BusServices.Db.GetDataSet("T", strSql, objValues).Tables(0).Rows
-    End Function
-
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal strMethod As String)
-        ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {GetType(EventArgs)}, Nothing).Invoke(ctl, New Object() {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>Notes are refused at the head office: the depot user logs in at the seeded depot.</summary>
-    Private Shared Sub LoginAtDepot()
-        Dim frm As New FrmLogin()
-        frm.Show()
-        Ui.Pump()
-        Ui.Pick(frm.CmbCompany, "CALDEMEX PHARMA DISTRIBUTION")
-        Ui.Pick(frm.CmbLocation, "PUNE DEPOT")
-        Ui.Commit(frm.CmbLocation)
-        Ui.Pick(frm.CmbTeam, "PHARMA")
-        Ui.Commit(frm.CmbTeam)
-        Ui.Pick(frm.CmbUserName, "DEPOT")
-        Ui.Pick(frm.cmbCurrency, "INDIAN RUPEE")
-        frm.TxtPwd.Text = "depot123"
-        frm.CmdLogin.PerformClick()
-        Ui.Pump()
-    End Sub
-
     ''' <summary>A customer (code PDC01, in the depot's state) and an invoice of 10 PARACETAMOL (batch PB001) at 40 with GST 12.</summary>
     Private Shared Sub SeedInvoice()
         Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
@@ -138,25 +113,6 @@ Public Class PriceDiffTests
         Assert.Contains("Please enter SP Price", Ui.Messages)
         Assert.Equal(0, Rows("SELECT * FROM SndCNDN WHERE ACC_ID = 'PDC01'").Count)
         frm.Close()
-    End Sub
-
-    ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
-    Private Shared Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms
-                                     If TypeOf frm Is T AndAlso frm.Visible Then
-                                         tmr.Stop()
-                                         Try
-                                             act(CType(frm, T))
-                                         Catch ex As Exception
-                                             frm.Close()
-                                         End Try
-                                         Exit Sub
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
     End Sub
 
     ''' <summary>Opens FrmCRDENew as FrmMDI's handler does, Add, customer PDC01 and the invoice dates.</summary>
