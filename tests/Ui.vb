@@ -10,11 +10,21 @@ Public Module Ui
     Public Messages As New List(Of String)
     Private mstrAnswer As String = "OK"
     Private WithEvents mtmrBox As Timer
+    Private ReadOnly mForms As New HashSet(Of Form)
 
     ''' <summary>Points the program at a new, empty database file.</summary>
     Public Sub NewDatabase()
         Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-test-" & Guid.NewGuid().ToString("N") & ".db")
         Environment.SetEnvironmentVariable("CALDEMEX_DB", strFile)
+        ' The forms the last test opened are disposed here, on this thread: left to Mono's
+        ' finalizer thread they would free their fonts and layouts beside the next test's drawing.
+        For Each frm As Form In mForms
+            Try
+                frm.Dispose()
+            Catch
+            End Try
+        Next
+        mForms.Clear()
         Messages.Clear()
         mstrAnswer = "OK"
         If mtmrBox Is Nothing Then
@@ -29,6 +39,9 @@ Public Module Ui
     End Sub
 
     Private Sub mtmrBox_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mtmrBox.Tick
+        For Each frm As Form In Application.OpenForms
+            mForms.Add(frm)
+        Next
         For Each frm As Form In Application.OpenForms
             If frm.GetType().Name.Contains("MessageBox") AndAlso frm.Visible Then
                 Dim fld As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -48,6 +61,9 @@ Public Module Ui
     ''' <summary>Lets the forms handle their pending events (loads, timers, message boxes).</summary>
     Public Sub Pump(Optional ByVal intTimes As Integer = 20)
         For i As Integer = 1 To intTimes
+            For Each frm As Form In Application.OpenForms
+                mForms.Add(frm)
+            Next
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         Next
