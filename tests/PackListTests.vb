@@ -96,17 +96,7 @@ Public Class PackListTests
 
     ''' <summary>Presses OK in the billing dialog once it is shown (modally, by the pack list's Invoice button).</summary>
     Private Shared Sub OkBillingWhenShown()
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 For Each frm As Form In Application.OpenForms
-                                     If TypeOf frm Is FrmBilling AndAlso frm.Visible Then
-                                         tmr.Stop()
-                                         CType(frm, FrmBilling).CmdOK.PerformClick()
-                                         Exit Sub
-                                     End If
-                                 Next
-                             End Sub
-        tmr.Start()
+        WhenShown(Of FrmBilling)(Sub(frm) frm.CmdOK.PerformClick())
     End Sub
 
     Private Shared Function OpenPackList(ByVal strTranType As String, ByVal strSub As String, ByVal strDocType As String, ByVal strMnu As String, ByVal strText As String) As FrmPackList
