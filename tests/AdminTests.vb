@@ -121,7 +121,7 @@ Public Class AdminTests
         Assert.Equal("Y", frm.flxLocation.TextMatrix(intLoc, 3))
 
         ' The groups of the location, in the dialog that "Show" opens.
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.flxLocation, New Object() {EventArgs.Empty})
+        Raise(frm.flxLocation, "OnClick")
         Assert.True(frm.cmdShow.Visible)
         Dim tmr As New Timer With {.Interval = 100}
         Dim blnSeen As Boolean = False

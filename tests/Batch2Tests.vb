@@ -125,7 +125,7 @@ Public Class Batch2Tests
     Private Shared Sub TypeCell(ByVal grd As DataGridView, ByVal intRow As Integer, ByVal strColumn As String, ByVal objValue As Object)
         grd.CurrentCell = grd.Rows(intRow).Cells(strColumn)
         grd.CurrentCell.Value = objValue
-        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grd, New Object() {New DataGridViewCellEventArgs(grd.Columns(strColumn).Index, intRow)})
+        Raise(grd, "OnCellEndEdit", New DataGridViewCellEventArgs(grd.Columns(strColumn).Index, intRow))
         Ui.Pump(2)
     End Sub
 

@@ -22,7 +22,7 @@ Public Class ChequeTests
 
     ''' <summary>A user's click on a control (a check box toggles).</summary>
     Private Sub ClickOn(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+        Raise(ctl, "OnClick")
     End Sub
 
     ''' <summary>A mouse click on a cell of a grid.</summary>

@@ -258,7 +258,7 @@ Public Class CndnTests
         Dim dtView As DataTable = CType(frm.dgview.DataSource, DataTable)
         Assert.Equal(1, dtView.Rows.Count)
         frm.dgview.CurrentCell = frm.dgview.Rows(0).Cells("USER_DOC_NO")
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgview, New Object() {EventArgs.Empty})
+        Raise(frm.dgview, "OnClick")
         Assert.Equal("224.00", frm.txtAmount.Text)
         Assert.Equal(1, CType(frm.dgInvoicedtls.DataSource, DataTable).Rows.Count)
         frm.Close()

@@ -75,7 +75,7 @@ Public Class CommissionTests
         frm.CmdFind.PerformClick()
         Assert.Equal(1, frm.dgrdComDetails.Rows.Count)
         frm.dgrdComDetails.CurrentCell = frm.dgrdComDetails.Rows(0).Cells("ACC_NAME")
-        GetType(DataGridView).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.dgrdComDetails, New Object() {EventArgs.Empty})
+        DoubleClick(frm.dgrdComDetails)
         Assert.Equal("30", frm.txtCreditPeriod.Text)
         Assert.Equal(2, frm.dgrdComision.Rows.Count)
         frm.CmdEdit.PerformClick()
@@ -108,9 +108,6 @@ Public Class CommissionTests
 
     ' ---------------------------------------------------------------- Order BDSS
 
-    Private Shared Sub RaiseEvent_(ByVal ctl As Object, ByVal strMethod As String, ByVal objArgs As EventArgs)
-        ctl.GetType().GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
-    End Sub
 
     ''' <summary>Terms for the agent over a long period: order BDS 2 %, invoice BDS 3 %, TDS 10 %, service tax 5 %.</summary>
     Private Shared Sub AddTerms(ByVal strAcc As String)
@@ -167,7 +164,7 @@ Public Class CommissionTests
         frm.CmdFind.PerformClick()
         Assert.Equal(1, frm.dgrdOrderComDetails.Rows.Count)
         frm.dgrdOrderComDetails.CurrentCell = frm.dgrdOrderComDetails.Rows(0).Cells("ACC_NAME")
-        RaiseEvent_(frm.dgrdOrderComDetails, "OnDoubleClick", EventArgs.Empty)
+        DoubleClick(frm.dgrdOrderComDetails)
         Assert.Equal(2, frm.dgrdOrderCom.Rows.Count)
         Assert.Equal("AGENT ONE", frm.cmbPartyName.Text)
         frm.Close()
@@ -212,7 +209,7 @@ Public Class CommissionTests
         Dim intRow As Integer = If(frm.dgrdCommission.Rows(0).Cells("ORDER_NO").Value.ToString = "ORD2", 0, 1)
         Assert.Equal(2.0, CDbl(frm.dgrdCommission.Rows(intRow).Cells("BDS_AMT").Value))
         frm.dgrdCommission.Rows(intRow).Cells("CHK").Value = True
-        RaiseEvent_(frm.dgrdCommission, "OnCellEndEdit", New DataGridViewCellEventArgs(0, intRow))
+        Raise(frm.dgrdCommission, "OnCellEndEdit", New DataGridViewCellEventArgs(0, intRow))
         Assert.Equal("2", frm.txtBDSAmt.Text)
         Save(frm.CmdSave)
         Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
@@ -231,7 +228,7 @@ Public Class CommissionTests
         frm.CmdFind.PerformClick()
         Assert.Equal(1, frm.dgrdPayCommDetails.Rows.Count)
         frm.dgrdPayCommDetails.CurrentCell = frm.dgrdPayCommDetails.Rows(0).Cells("ACC_NAME")
-        RaiseEvent_(frm.dgrdPayCommDetails, "OnDoubleClick", EventArgs.Empty)
+        DoubleClick(frm.dgrdPayCommDetails)
         Assert.Equal("2", frm.txtBDSAmt.Text)
         Assert.Equal(1, frm.dgrdCommission.Rows.Count)
         frm.Close()
@@ -283,9 +280,9 @@ Public Class CommissionTests
         frm.cmbPartyName.SelectedValue = "AG1"
         frm.dtFromDate.Value = #5/1/2026#
         frm.dtToDate.Value = #5/31/2026#
-        RaiseEvent_(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
         frm.CMBINVOICE.SelectedValue = "INVA1"
-        RaiseEvent_(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+        Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
         Assert.Equal(2, frm.ChkProductName.Items.Count)
         For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
             If frm.ChkProductName.GetItemText(frm.ChkProductName.Items(i)) = "PARACETAMOL 500MG TAB" Then frm.ChkProductName.SetItemChecked(i, True)
@@ -303,13 +300,13 @@ Public Class CommissionTests
         frm.CmdFind.PerformClick()
         Assert.Equal(1, frm.dgrdAdvPaymentDetails.Rows.Count)
         frm.dgrdAdvPaymentDetails.CurrentCell = frm.dgrdAdvPaymentDetails.Rows(0).Cells("ACC_NAME")
-        RaiseEvent_(frm.dgrdAdvPaymentDetails, "OnDoubleClick", EventArgs.Empty)
+        DoubleClick(frm.dgrdAdvPaymentDetails)
         Assert.Equal("982.2", frm.TxtTotalAdvanceAmt.Text)
         frm.CmdAdd.PerformClick()
         frm.cmbPartyName.SelectedValue = "AG1"
         frm.dtFromDate.Value = #5/1/2026#
         frm.dtToDate.Value = #5/31/2026#
-        RaiseEvent_(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
         Assert.Equal(0, frm.CMBINVOICE.Items.Count)
         frm.Close()
     End Sub
@@ -339,7 +336,7 @@ Public Class CommissionTests
         frm.cmbPartyName.SelectedValue = "AG1"
         frm.dtFromDate.Value = #5/1/2026#
         frm.dtToDate.Value = #5/31/2026#
-        RaiseEvent_(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
         For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
             frm.ChkProductName.SetItemChecked(i, True)
         Next
@@ -368,7 +365,7 @@ Public Class CommissionTests
         frm.CmdFind.PerformClick()
         Assert.Equal(1, frm.dgrdIncentiveDetails.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         frm.dgrdIncentiveDetails.CurrentCell = frm.dgrdIncentiveDetails.Rows(0).Cells("ACC_NAME")
-        RaiseEvent_(frm.dgrdIncentiveDetails, "OnDoubleClick", EventArgs.Empty)
+        DoubleClick(frm.dgrdIncentiveDetails)
         Assert.Equal("48", frm.TxtTotalIncAmt.Text)
         Assert.Equal(2, frm.dgrdIncentive.Rows.Count)
         frm.Close()

@@ -53,7 +53,7 @@ Public Class CrdeTests
         frm.flxCNDN.Col = intCol
         frm.flxCNDN.RowSel = intRow
         frm.flxCNDN.ColSel = intCol
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.flxCNDN, New Object() {EventArgs.Empty})
+        DoubleClick(frm.flxCNDN)
         Ui.Pump()
     End Sub
 
@@ -67,7 +67,7 @@ Public Class CrdeTests
         GetType(FrmCRDE).GetMethod("mapDstToTable", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
         frm.dgView.SetDataBinding(ds, "OpenCD")
         frm.dgView.CurrentRowIndex = 0
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgView, New Object() {EventArgs.Empty})
+        Raise(frm.dgView, "OnClick")
         Ui.Pump()
     End Sub
 
@@ -396,12 +396,12 @@ Public Class CrdeTests
         frmApp.Show()
         Ui.Pump()
         Ui.Pick(frmApp.CmbLocation, "PUNE DEPOT")
-        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmApp.CmbLocation, New Object() {EventArgs.Empty})
+        Raise(frmApp.CmbLocation, "OnValidated")
         frmApp.CmdView.PerformClick()
         Ui.Pump()
         Assert.True(frmApp.FlxOrderApp.Rows = 2, String.Join(" | ", Ui.Messages))
         frmApp.FlxOrderApp.Row = 1
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmApp.FlxOrderApp, New Object() {EventArgs.Empty})
+        DoubleClick(frmApp.FlxOrderApp)
         Ui.Answer("Yes")
         frmApp.cmdApproveOK.PerformClick()
         Ui.Pump()

@@ -75,7 +75,7 @@ Public Class CustomerTests
 
     Private Sub DoubleClickRow(ByVal frm As FrmCustomer, ByVal intRow As Integer)
         frm.flxCustomerList.Row = intRow
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.flxCustomerList, New Object() {EventArgs.Empty})
+        DoubleClick(frm.flxCustomerList)
         Ui.Pump()
     End Sub
 

@@ -128,8 +128,8 @@ Public Class LeftoverTests
         flx.Row = intRow
         flx.Col = intCol
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, flx.CellLeft \ 15 + 3, flx.CellTop \ 15 + 3, 0)
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {e})
-        flx.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
+        Raise(flx, "OnMouseDown", e)
+        DoubleClick(flx)
     End Sub
 
     Private Function OpenRateInsti() As frmRateInsti

@@ -255,7 +255,7 @@ Public Class Masters2Tests
         Assert.True(intRow >= 0)
         Assert.DoesNotContain(frm.dglist.Rows.Cast(Of DataGridViewRow)(), Function(r) CStr(r.Cells("txtLocId").Value & "") = "NSK1")
         frm.dglist.CurrentCell = frm.dglist.Rows(intRow).Cells("txtLocName")
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dglist, New Object() {EventArgs.Empty})
+        DoubleClick(frm.dglist)
         Assert.Equal("PUNE DEPOT", frm.txtLoc_Name.Text)
         Assert.Equal("Godown 7, MIDC", frm.txtLOC_ADD1_D.Text)
         Assert.Equal("MR JOSHI", frm.txtBusinessContactPerson.Text)

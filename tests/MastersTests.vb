@@ -15,7 +15,7 @@ Public Class MastersTests
         flx.Col = intCol
         Dim intX As Integer = flx.CellLeft \ 15 + 3
         Dim intY As Integer = flx.CellTop \ 15 + 3
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {New MouseEventArgs(MouseButtons.Left, 1, intX, intY, 0)})
+        Raise(flx, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, intX, intY, 0))
     End Sub
 
     Private Shared Function OpenState() As FrmState

@@ -252,7 +252,7 @@ Public Class MisTests
         frm.txtName.Text = "MEERA"
         frm.CmdFind.PerformClick()
         Assert.Equal(1, frm.dgList.Rows.Count)
-        GetType(DataGridView).GetMethod("OnCellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgList, New Object() {New DataGridViewCellEventArgs(1, 0)})
+        Raise(frm.dgList, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
         Assert.Equal("E02", frm.txtCode.Text)
         Assert.Equal("MUMBAI WEST", frm.cmbHQ.Text)
         frm.CmdEdit.PerformClick()
@@ -305,7 +305,7 @@ Public Class MisTests
 
     ''' <summary>Right-clicks the node and picks Add; the dialog is filled and confirmed by a timer.</summary>
     Private Shared Sub AddOnNode(ByVal frm As FrmHierarchy, ByVal tvNode As TreeNode, ByVal fill As Action(Of FrmMarketingHierarchy))
-        GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.tvwHierarchy, New Object() {New TreeNodeMouseClickEventArgs(tvNode, MouseButtons.Right, 1, 0, 0)})
+        Raise(frm.tvwHierarchy, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(tvNode, MouseButtons.Right, 1, 0, 0))
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
                                  Dim dlg As FrmMarketingHierarchy = Application.OpenForms.OfType(Of FrmMarketingHierarchy)().FirstOrDefault()
@@ -382,7 +382,7 @@ Public Class MisTests
         Assert.Equal(2, frm.dgList.Rows.Count)
         Assert.Equal("LIFE PHARMA", frm.dgList.Rows(0).Cells("ACC_NAME").Value)
         ' EDIT on the first row, then the territory in the drop-down over its cell.
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgList, New Object() {New DataGridViewCellEventArgs(frm.dgList.Columns("EDIT").Index, 0)})
+        Raise(frm.dgList, "OnCellClick", New DataGridViewCellEventArgs(frm.dgList.Columns("EDIT").Index, 0))
         frm.dgList.CurrentCell = frm.dgList.Rows(0).Cells("MKTH_ANAL_NAME")
         Ui.Pump()
         Assert.True(frm.cmbTerritory.Visible)

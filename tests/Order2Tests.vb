@@ -61,7 +61,7 @@ Public Class Order2Tests
 
     Private Shared Sub DoubleClickFound(ByVal frm As frmOrderEntryNew, ByVal intRow As Integer)
         frm.dgrdFind.CurrentCell = frm.dgrdFind.Rows(intRow).Cells("ACC_NAME")
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgrdFind, New Object() {EventArgs.Empty})
+        DoubleClick(frm.dgrdFind)
         Ui.Pump()
     End Sub
 

@@ -19,7 +19,7 @@ Public Class OrderProcessTests
 
     ''' <summary>Raises a control's Validated event, as leaving the field does.</summary>
     Private Shared Sub Leave(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+        Raise(ctl, "OnValidated")
     End Sub
 
     ''' <summary>A customer type, a customer of it, a transporter, and a product with a batch.</summary>

@@ -45,7 +45,7 @@ Public Class OrderTests
     Private Shared Sub AddLine(ByVal frm As FrmOrderEntry, ByVal strProduct As String, ByVal strQty As String)
         Ui.Pick(frm.CmbProduct, strProduct)
         frm.TxtQty.Text = strQty
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.TxtSpPrice, New Object() {New KeyEventArgs(Keys.Enter)})
+        Raise(frm.TxtSpPrice, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Ui.Pump()
     End Sub
 
@@ -88,7 +88,7 @@ Public Class OrderTests
         Assert.Equal("SHAH MEDICALS", frm.flxFind.TextMatrix(1, 9))
         Assert.Equal("Pending", frm.flxFind.TextMatrix(1, 13))
         frm.flxFind.Row = 1
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.flxFind, New Object() {EventArgs.Empty})
+        DoubleClick(frm.flxFind)
         Ui.Pump()
         Assert.Equal("PO-77", frm.txtRefNo.Text)
         Assert.Equal("AMOXYCILLIN 250MG CAP", frm.grdOrder.TextMatrix(2, 4))

@@ -172,7 +172,7 @@ Public Class PaymentTests
         flx.Row = intRow
         flx.Col = intCol
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, flx.CellLeft \ 15 + 3, flx.CellTop \ 15 + 3, 0)
-        GetType(AxMSFlexGridLib.AxMSFlexGrid).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {e})
+        Raise(flx, "OnMouseDown", e)
     End Sub
 
     ''' <summary>A customer document of another area (invoice IN, credit note CN) at the branch.</summary>

@@ -167,7 +167,7 @@ Public Class PriceDiffTests
                                          dt.Rows(intRow)("PARTY_NAME") = "CITY HOSPITAL"
                                          dt.Rows(intRow)("PARTY_DATE") = gStrLoginDate.ToString("dd/MM/yyyy")
                                          d.dgDetails.CurrentCell = d.dgDetails.Rows(intRow).Cells("QTY")
-                                         d.dgDetails.GetType().GetMethod("OnCellEndEdit", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.dgDetails, New Object() {New DataGridViewCellEventArgs(d.dgDetails.Columns("QTY").Index, intRow)})
+                                         Raise(d.dgDetails, "OnCellEndEdit", New DataGridViewCellEventArgs(d.dgDetails.Columns("QTY").Index, intRow))
                                          Ui.Answer("Yes")
                                          d.btnAdd.PerformClick()
                                      End Sub)

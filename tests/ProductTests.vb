@@ -52,7 +52,7 @@ Public Class ProductTests
         Dim e As New MouseEventArgs(MouseButtons.Left, 1, flx.CellLeft \ 15 + 3, flx.CellTop \ 15 + 3, 0)
         Dim tp As Type = GetType(Control)
         tp.GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {e})
-        flx.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(flx, New Object() {EventArgs.Empty})
+        DoubleClick(flx)
     End Sub
 
     <Fact>
@@ -148,7 +148,7 @@ Public Class ProductTests
         frm.cmdTeamDataView.PerformClick()
         Assert.Equal(3, frm.fgrProdAnal.Rows)
         frm.fgrProdAnal.Row = 1
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.fgrProdAnal, New Object() {EventArgs.Empty})
+        Raise(frm.fgrProdAnal, "OnClick")
         Assert.Equal("ANALGESIC", frm.txtprod_anal_name.Text)
         frm.CmdEdit.PerformClick()
         frm.txtprod_anal_name.Text = "ANALGESICS"

@@ -11,7 +11,7 @@ Public Class ReportTests
     End Sub
 
     Private Shared Sub DoubleClick(ByVal ctl As Control)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, New Object() {EventArgs.Empty})
+        Ui.DoubleClick(ctl)
         Ui.Pump()
     End Sub
 

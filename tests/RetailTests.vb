@@ -32,7 +32,7 @@ Public Class RetailTests
     ''' <summary>Types the bar code in the item box and presses Enter, as a scanner does.</summary>
     Private Shared Sub Scan(ByVal frm As FrmRetailOrderEntry, ByVal strBarCode As String)
         frm.txtProduct.Text = strBarCode
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtProduct, New Object() {New KeyEventArgs(Keys.Enter)})
+        Raise(frm.txtProduct, "OnKeyDown", New KeyEventArgs(Keys.Enter))
         Ui.Pump()
     End Sub
 
@@ -41,7 +41,7 @@ Public Class RetailTests
         Dim grd As DataGridView = frm.grdProduct
         grd.CurrentCell = grd.Rows(intRow).Cells("QTY")
         grd.Rows(intRow).Cells("QTY").Value = strQty
-        GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grd, New Object() {New DataGridViewCellEventArgs(grd.Columns("QTY").Index, intRow)})
+        Raise(grd, "OnCellEndEdit", New DataGridViewCellEventArgs(grd.Columns("QTY").Index, intRow))
         Ui.Pump()
     End Sub
 

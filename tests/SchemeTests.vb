@@ -300,7 +300,7 @@ Public Class SchemeTests
         Ui.Pump()
         Assert.True(1 = frm.dgSchemeList.Rows.Count - If(frm.dgSchemeList.AllowUserToAddRows, 1, 0), String.Join(" | ", Ui.Messages))
         frm.dgSchemeList.CurrentCell = frm.dgSchemeList.Rows(0).Cells("SCHEME_NO")
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgSchemeList, New Object() {EventArgs.Empty})
+        DoubleClick(frm.dgSchemeList)
         Ui.Pump()
         Assert.Equal("SC000001", frm.txtSchemeNo.Text)
         Assert.Equal("TABS BONUS AND DISCOUNT", frm.txtSchemeDesc.Text)
