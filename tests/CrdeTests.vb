@@ -9,15 +9,8 @@ Public Class CrdeTests
         Ui.NewDatabase()
     End Sub
 
-    ''' <summary>A customer and an invoice of 10 PARACETAMOL (batch PB001) at 40 (GST 12), as the pack list posts it.</summary>
-    Private Shared Sub SeedInvoice(Optional ByVal strAcc As String = "CRC01", Optional ByVal strName As String = "CRDE TEST CHEMISTS", Optional ByVal intNo As Integer = 81, Optional ByVal dblRate As Double = 40)
-        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
-        If Rows("SELECT 1 FROM SndAccounts WHERE ACC_ID = ?", strAcc).Count = 0 Then
-            BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) VALUES (?, 'C01', 'PNDP', 'L01', ?, ?, 'D', 'PUNE', 'L', 'MH', 'Y')", strAcc, strAcc, strName)
-        End If
-        Dim strId As String = "PNDP/IN/" & Format(intNo, "000000")
-        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, STATUS) VALUES (?, 'C01', 'PNDP', 'L01', 'IN', 'IN', ?, ?, ?, ?, ?, ?, 'A')", strId, intNo, CStr(intNo), dt, strAcc, Math.Round(dblRate * 10 * 1.12), dt.AddDays(-30))
-        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES (?, 1, 'P00001', 'PB001', 10, 0, ?, 12, ?, 50)", strId, dblRate, dblRate * 10)
+    Private Shared Sub SeedInvoice()
+        Ui.SeedInvoice("CRC01", "CRDE TEST CHEMISTS", 81)
     End Sub
 
     Private Shared Function OpenCrde(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
@@ -146,7 +139,7 @@ Public Class CrdeTests
     Public Sub PriceUnderchargeDebitNoteDebitsTheCustomer()
         LoginAtDepot()
         SeedInvoice()
-        SeedInvoice("CRC02", "SECOND CHEMISTS", 82, 44)
+        Ui.SeedInvoice("CRC02", "SECOND CHEMISTS", 82, 44)
         Dim frm As FrmCRDE = PriceNote("D000002", False, "mnuDNPU", "Debit Note(Price Undercharge)", "45")
         ' Both invoices are below 45; the first line (invoice 81 at 40) is picked: 10 x 5 + 12% = 56.
         Assert.True(frm.flxCNDN.Rows = 4, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)

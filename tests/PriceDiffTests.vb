@@ -11,12 +11,7 @@ Public Class PriceDiffTests
 
     ''' <summary>A customer (code PDC01, in the depot's state) and an invoice of 10 PARACETAMOL (batch PB001) at 40 with GST 12.</summary>
     Private Shared Sub SeedInvoice()
-        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
-        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) " & _
-            "SELECT 'PDC01', 'C01', 'PNDP', 'L01', 'PDC01', 'PRICE DIFF CHEMISTS', 'D', 'PUNE', 'L', LOC_STATE, 'Y' FROM SndHoLocation WHERE LOC_ID = 'PNDP'")
-        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, STATUS) " & _
-            "VALUES ('PNDP/IN/000091', 'C01', 'PNDP', 'L01', 'IN', 'IN', 91, '91', ?, 'PDC01', 448, ?, 'A')", dt, dt)
-        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES ('PNDP/IN/000091', 1, 'P00001', 'PB001', 10, 0, 40, 12, 400, 50)")
+        Ui.SeedInvoice("PDC01", "PRICE DIFF CHEMISTS", 91)
     End Sub
 
     ''' <summary>Opens FrmCRDE_InstNew as FrmMDI's handler does, Add, and picks customer, product, batch and invoice.</summary>

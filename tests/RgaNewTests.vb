@@ -14,10 +14,7 @@ Public Class RgaNewTests
 
     ''' <summary>A customer and an invoice (no. 81) of 10 PARACETAMOL (batch PB001) at 40, as the pack list posts it.</summary>
     Private Shared Sub SeedInvoice()
-        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
-        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) VALUES ('RNC01', 'C01', 'PNDP', 'L01', 'RNC01', 'NEW RGA CHEMISTS', 'D', 'PUNE', 'L', 'MH', 'Y')")
-        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES ('PNDP/IN/000081', 'C01', 'PNDP', 'L01', 'IN', 'IN', 81, '81', ?, 'RNC01', 448, 'A')", dt)
-        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT) VALUES ('PNDP/IN/000081', 1, 'P00001', 'PB001', 10, 0, 40, 12, 400)")
+        Ui.SeedInvoice("RNC01", "NEW RGA CHEMISTS", 81)
         BusServices.Db.Execute("UPDATE SndBatch SET QTY = 20 WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")
     End Sub
 

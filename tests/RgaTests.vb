@@ -11,10 +11,7 @@ Public Class RgaTests
 
     ''' <summary>A customer and an invoice of 10 PARACETAMOL (batch PB001) at 40, as the pack list posts it.</summary>
     Private Shared Sub SeedInvoice()
-        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
-        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) VALUES ('RGC01', 'C01', 'PNDP', 'L01', 'RGC01', 'RGA TEST CHEMISTS', 'D', 'PUNE', 'L', 'MH', 'Y')")
-        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES ('PNDP/IN/000071', 'C01', 'PNDP', 'L01', 'IN', 'IN', 71, '71', ?, 'RGC01', 448, 'A')", dt)
-        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT) VALUES ('PNDP/IN/000071', 1, 'P00001', 'PB001', 10, 0, 40, 12, 400)")
+        Ui.SeedInvoice("RGC01", "RGA TEST CHEMISTS", 71)
         BusServices.Db.Execute("UPDATE SndBatch SET QTY = 20 WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")
     End Sub
 

@@ -160,4 +160,15 @@ Public Module Ui
         tmr.Start()
     End Sub
 
+    ''' <summary>A depot customer (made once) and its invoice no. intNo of 10 PARACETAMOL (batch PB001) at the rate with GST 12, three days before the login date, due 30 days before that, as the pack list posts it.</summary>
+    Public Sub SeedInvoice(ByVal strAcc As String, ByVal strName As String, ByVal intNo As Integer, Optional ByVal dblRate As Double = 40)
+        Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
+        If Rows("SELECT 1 FROM SndAccounts WHERE ACC_ID = ?", strAcc).Count = 0 Then
+            BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE) VALUES (?, 'C01', 'PNDP', 'L01', ?, ?, 'D', 'PUNE', 'L', 'MH', 'Y')", strAcc, strAcc, strName)
+        End If
+        Dim strId As String = "PNDP/IN/" & Format(intNo, "000000")
+        BusServices.Db.Execute("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, STATUS) VALUES (?, 'C01', 'PNDP', 'L01', 'IN', 'IN', ?, ?, ?, ?, ?, ?, 'A')", strId, intNo, CStr(intNo), dt, strAcc, Math.Round(dblRate * 10 * 1.12), dt.AddDays(-30))
+        BusServices.Db.Execute("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES (?, 1, 'P00001', 'PB001', 10, 0, ?, 12, ?, 50)", strId, dblRate, dblRate * 10)
+    End Sub
+
 End Module
