@@ -108,43 +108,6 @@ Namespace WsUserRights
         End Function
 
         ''' <summary>
-        ''' Table Rights: every menu item (MENU_ITEM, MENU_CAPTION) with the user's CANADD … CANPRINT
-        ''' in one division at one location, N where he has none.
-        ''' </summary>
-        Public Function fill_SingleDivision(ByVal strCompId As String, ByVal strLocId As String, ByVal strLobId As String, ByVal strUserId As String) As DataSet
-            Try
-                Return Db.GetDataSet("Rights", "SELECT M.MENU_ITEM, CASE WHEN IFNULL(M.MENU_CAPTION, '') = '' THEN M.MENU_ITEM ELSE M.MENU_CAPTION END AS MENU_CAPTION, IFNULL(R.CANADD, 'N') AS CANADD, IFNULL(R.CANEDIT, 'N') AS CANEDIT, IFNULL(R.CANFIND, 'N') AS CANFIND, IFNULL(R.CANDELETE, 'N') AS CANDELETE, IFNULL(R.CANPRINT, 'N') AS CANPRINT " &
-                    "FROM SndHoMenu M LEFT JOIN SndHoUserRights R ON R.MENU_ITEM = M.MENU_ITEM AND R.COM_ID = ? AND R.LOC_ID = ? AND R.LOB_ID = ? AND R.USER_ID = ? ORDER BY M.MENU_ITEM", strCompId, strLocId, strLobId, strUserId)
-            Catch ex As Exception
-                Throw New ApplicationException(ex.Message)
-            End Try
-        End Function
-
-        ''' <summary>
-        ''' Replaces the user's rights in one division at one location with the rows of table Rights
-        ''' that grant anything. (Saving the user or one of his groups works them out again.)
-        ''' </summary>
-        Public Function SaveSingleDivision(ByVal dsRights As DataSet, ByVal strCompId As String, ByVal strLocId As String, ByVal strLobId As String, ByVal strUserId As String) As String
-            Try
-                Using cn = Db.Open()
-                    Using tx = cn.BeginTransaction()
-                        Db.Execute(cn, "DELETE FROM SndHoUserRights WHERE COM_ID = ? AND LOC_ID = ? AND LOB_ID = ? AND USER_ID = ?", strCompId, strLocId, strLobId, strUserId)
-                        For Each dtrRight As DataRow In dsRights.Tables("Rights").Rows
-                            If (dtrRight("CANADD") & dtrRight("CANEDIT") & dtrRight("CANFIND") & dtrRight("CANDELETE") & dtrRight("CANPRINT")).Contains("Y") Then
-                                Db.Execute(cn, "INSERT INTO SndHoUserRights (COM_ID, LOC_ID, LOB_ID, USER_ID, MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                                           strCompId, strLocId, strLobId, strUserId, dtrRight("MENU_ITEM").ToString, dtrRight("CANADD").ToString, dtrRight("CANEDIT").ToString, dtrRight("CANFIND").ToString, dtrRight("CANDELETE").ToString, dtrRight("CANPRINT").ToString)
-                            End If
-                        Next
-                        tx.Commit()
-                    End Using
-                End Using
-                Return "Rights of " & strUserId & " saved sucessfully"
-            Catch ex As Exception
-                Throw New ApplicationException(ex.Message)
-            End Try
-        End Function
-
-        ''' <summary>
         ''' Rewrites the user's rows of SndHoUserRights: for each of his locations and divisions,
         ''' each menu item that one of his groups there holds, with every right that any of those
         ''' groups grants ('Y' sorts after 'N').

@@ -195,27 +195,6 @@ Public Class AdminTests
         frm.Close()
     End Sub
 
-    <Fact>
-    Public Sub SingleDivisionRightsOfAUserAreChanged()
-        Ui.Login()
-        Dim frm As New frmuserrights_singledivision
-        frm.strMnuItem = "mnuUserRights"
-        frm.Show()
-        Ui.Pump()
-        frm.cmbUser.SelectedValue = "ADM"
-        Ui.Commit(frm.cmbUser)
-        Dim intRow As Integer = RowOf(frm.flxRights, 1, "mnuCustomer")
-        Assert.Equal("Y", frm.flxRights.TextMatrix(intRow, 6))
-        DblClick(frm.flxRights, intRow, 6)
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
-        Assert.Contains("Rights of ADM saved sucessfully", Ui.Messages)
-        Dim dtb As DataTable = Q("SELECT CANDELETE, CANADD FROM SndHoUserRights WHERE USER_ID = 'ADM' AND LOC_ID = 'HDOF' AND LOB_ID = 'L01' AND MENU_ITEM = 'mnuCustomer'")
-        Assert.Equal("N", dtb.Rows(0)("CANDELETE")) : Assert.Equal("Y", dtb.Rows(0)("CANADD"))
-        frm.Close()
-    End Sub
-
     Private Shared Function OpenMonthCloseController() As FrmMonthCloseController
         Dim frm As New FrmMonthCloseController
         frm.strMnuItem = "mnuMonthCloseController"
