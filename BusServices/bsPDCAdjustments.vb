@@ -58,6 +58,29 @@ Partial Public Class bsPDCAdjustments
                         Db.Execute(cn, "UPDATE SndBlankcheque SET STATUS = 'Y', BANK_ID = IFNULL(?, BANK_ID), PAY_IN_SLIP_NO = IFNULL(?, PAY_IN_SLIP_NO), PAY_IN_SLIP_DATE = IFNULL(?, PAY_IN_SLIP_DATE), " & _
                             "MODIFIED_BY = ?, MODIFIED_DATE = ? WHERE DOC_ID = ?", strBank, objSlipNo, objSlipDate, objLog.UserId, Now, strPdc)
                         ChequeRegister.SyncPDC(cn, strPdc)
+                        ' Posted as the bank receipts post: the customer credited (SEQ_ID 1), the bank
+                        ' book debited (SEQ_ID 0), the receipt set against the invoices the PDC names.
+                        Dim dblAmt As Double = Math.Round(Val(dr("CHQAMT") & ""), 2)
+                        Dim strAcc As String = Trim(dr("AccId") & "")
+                        Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION) VALUES (?, 1, ?, ?, ?, ?, ?, 0, ?, ?)", _
+                            strDocId, strCompId, strLocId, strLob, strAcc, objLog.LogDate.Date, dblAmt, "Cheque No " & Trim(dr("CHQNO") & ""))
+                        Db.Execute(cn, "INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT, NARRATION) VALUES (?, 0, ?, ?, ?, ?, ?, ?, 0, 'Bank')", _
+                            strDocId, strCompId, strLocId, strLob, strBank, objLog.LogDate.Date, dblAmt)
+                        Dim lstEntries As New List(Of bsARAP.ArapEntry)
+                        lstEntries.Add(New bsARAP.ArapEntry(strDocId, 1, False, dblAmt))
+                        Dim dtInv As New DataTable
+                        Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT l.TRANSACT_ID, l.SEQ_ID, MIN(i.ADJAMT, l.DR_AMT - IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' " & _
+                            "AND a.DR_ID = l.TRANSACT_ID AND a.DR_SEQ = l.SEQ_ID), 0)) AS AMT FROM SndPDCInvoice i JOIN SndArapLedger l ON l.TRANSACT_ID = i.INV_ID AND l.DR_AMT <> 0 " & _
+                            "WHERE i.DOC_ID = @p ORDER BY i.SEQ_ID", cn)
+                            cmd.Parameters.AddWithValue("@p", strPdc)
+                            Using da As New Mono.Data.Sqlite.SqliteDataAdapter(cmd)
+                                da.Fill(dtInv)
+                            End Using
+                        End Using
+                        For Each drInv As DataRow In dtInv.Rows
+                            lstEntries.Add(New bsARAP.ArapEntry(drInv("TRANSACT_ID") & "", CInt(drInv("SEQ_ID")), True, Val(drInv("AMT") & "")))
+                        Next
+                        bsARAP.Match(cn, strDocId, strAcc, strLob, lstEntries, strCompId, strLocId, objLog.LogDate.Date, objLog.UserId)
                         strReceipts.Add(CStr(intNo))
                     Next
                     tx.Commit()
