@@ -84,8 +84,16 @@ Public Class bsLoginData
         End Try
     End Function
 
+    ''' <summary>
+    ''' The login's period (FROM_DATE, UPTO_DATE): the month of the month close controller
+    ''' (SndHoMonthClose) that holds the login date, whose end the month close asks the login date
+    ''' to be; the accounting year when the location keeps no such month.
+    ''' </summary>
     Public Function GetFromToDate(ByVal strLocId As String, ByVal strCompId As String, ByVal strPeriodName As String, ByVal strLoginDate As String, ByVal strLobId As String) As DataSet
         Try
+            Dim dsMonth As DataSet = Db.GetDataSet("PERIOD", "SELECT MONTH_FROM AS FROM_DATE, END_DATE AS UPTO_DATE FROM SndHoMonthClose WHERE LOC_ID = ? AND COM_ID = ? " & _
+                "AND date(MONTH_FROM) <= date(?) AND date(END_DATE) >= date(?)", strLocId, strCompId, CDate(strLoginDate), CDate(strLoginDate))
+            If dsMonth.Tables(0).Rows.Count > 0 Then Return dsMonth
             Return Db.GetDataSet("PERIOD", "SELECT FROM_DATE, UPTO_DATE FROM SndHoAccPeriod WHERE LOC_ID = ? AND COM_ID = ? AND PERIOD_NAME = ? AND LOB_ID = ?", strLocId, strCompId, strPeriodName, strLobId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
