@@ -5,7 +5,7 @@ Namespace WsBankReceipt
 
         ''' <summary>
         ''' The customer's bank receipt cheques at the location; strWhere is the form's " AND
-        ''' SndDocument.… / SndPayInSlipData.…" conditions. Columns Checked, DOC_ID, BC_PD_DD,
+        ''' SndDocument.… / SndPayInSlipData.…" conditions (their 'MM/dd/yyyy' dates read as the stored dates). Columns Checked, DOC_ID, BC_PD_DD,
         ''' OLD_CHQ_NO, Chq No., Chq Date, Chq Amt, Pay In Slip No, Pay In Slip Date, Rec. No., Rec. Date.
         ''' </summary>
         Public Function GetChequeDetails(ByVal strLocId As String, ByVal strCompId As String, ByVal strAccId As String, ByVal strWhere As String) As DataSet
@@ -14,7 +14,7 @@ Namespace WsBankReceipt
                     "SndPayInSlipData.CHQ_DT AS [Chq Date], SndPayInSlipData.CHQ_AMT AS [Chq Amt], SndPayInSlipData.PAY_IN_SLIP_NO AS [Pay In Slip No], " & _
                     "SndPayInSlipData.PAY_IN_SLIP_DATE AS [Pay In Slip Date], SndDocument.USER_DOC_NO AS [Rec. No.], SndDocument.DOC_DATE AS [Rec. Date] " & _
                     "FROM SndDocument JOIN SndPayInSlipData ON SndPayInSlipData.DOC_ID = SndDocument.DOC_ID " & _
-                    "WHERE SndDocument.LOC_ID = ? AND SndDocument.COM_ID = ? AND SndDocument.ACC_ID = ? AND SndDocument.DOC_TYPE = 'BR'" & strWhere, strLocId, strCompId, strAccId)
+                    "WHERE SndDocument.LOC_ID = ? AND SndDocument.COM_ID = ? AND SndDocument.ACC_ID = ? AND SndDocument.DOC_TYPE = 'BR'" & bsJournalEntry.SqlDates(strWhere), strLocId, strCompId, strAccId)
                 Dim dc As DataColumn = ds.Tables(0).Columns.Add("Checked", GetType(Boolean))
                 dc.SetOrdinal(0)
                 For Each dr As DataRow In ds.Tables(0).Rows

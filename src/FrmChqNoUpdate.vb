@@ -40,10 +40,9 @@ Public Class FrmChqNoUpdate
             Me.cmdUpdate.Enabled = False
             Dim objTransferDetails As New BusServices.WsQueryBuilder.WsQueryParameter
             Dim objDsGetDetails As New DataSet
-            ' The location list is only requested when gStrLocCode is "HDOF".
-            If gStrLocCode = "HDOF" Then
-                objDsGetDetails = objTransferDetails.GetLocationInfo(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId)
-            End If
+            ' The service lists every location at head office ("HDOF") and the login's own location
+            ' elsewhere; asked only at head office, a depot had no table 0 to read.
+            objDsGetDetails = objTransferDetails.GetLocationInfo(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId)
             If objDsGetDetails.Tables(0).Rows.Count > 0 Then
                 Me.cmbLocation.DataSource = objDsGetDetails.Tables(0)
                 Me.cmbLocation.ValueMember = "LOC_ID"
