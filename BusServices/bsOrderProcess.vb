@@ -182,10 +182,15 @@ Partial Public Class bsOrderProcess
         End Try
     End Function
 
-    ''' <summary>The loading rate a shipper of the location costs (LOADING_RATE); no row when none is set.</summary>
+    ''' <summary>
+    ''' The loading rate a shipper of the location costs (LOADING_RATE): the plan's, else the
+    ''' location master's (null when neither is set). The location's row is always returned: on no
+    ''' row the form cancels its LR save without a word.
+    ''' </summary>
     Public Function GetPlanLoadingRate(ByVal strLocId As String, ByVal strCompId As String, ByVal objPar As WsOrdProcess.OrdProcPar) As DataSet
         Try
-            Return Db.GetDataSet("LOADING", "SELECT LOADING_RATE FROM SndPlanLoadingRate WHERE LOC_ID = ? AND COM_ID = ?", strLocId, strCompId)
+            Return Db.GetDataSet("LOADING", "SELECT IFNULL(p.LOADING_RATE, l.LOADING_RATE) AS LOADING_RATE FROM SndHoLocation l " & _
+                "LEFT JOIN SndPlanLoadingRate p ON p.LOC_ID = l.LOC_ID AND p.COM_ID = l.COM_ID WHERE l.LOC_ID = ? AND l.COM_ID = ?", strLocId, strCompId)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
         End Try
