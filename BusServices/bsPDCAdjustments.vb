@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Cheque deposit (FrmPDCAdjustments): the post-dated cheques due in a period are turned into bank
-''' receipts (SndDocument DOC_TYPE BR, sub type PD, with the cheque line in SndPayInSlipData); the
-''' PDC is then used (STATUS Y) and its invoices count as settled.
+''' receipts (SndDocument DOC_TYPE BR, sub type PD, with the cheque line in SndPayInSlipData and the
+''' account lines in SndTransact); the PDC is then used (STATUS Y) and its invoices are settled (SndArap).
 ''' </summary>
 Partial Public Class bsPDCAdjustments
 
