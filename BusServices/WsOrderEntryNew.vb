@@ -64,7 +64,7 @@ Namespace WsOrderEntryNew
                 Dim strLocId As String = Text(dr("LOC_ID")), strCompId As String = Text(dr("COM_ID")), strDocType As String = Text(dr("DOC_TYPE"))
                 Dim ds As New DataSet
                 If strDocType = "SOST" Then
-                    Db.Fill(ds, "ACC", "SELECT 'L' || LOC_ID AS ACC_ID, LOC_ID AS ACC_CODE, LOC_NAME AS ACC_NAME, LOC_NAME || IFNULL(', ' || LOC_CITY, '') AS ACC_NAME_CITY " & _
+                    Db.Fill(ds, "ACC", "SELECT IFNULL(LOC_ACC_ID, LOC_ID) AS ACC_ID, LOC_ID AS ACC_CODE, LOC_NAME AS ACC_NAME, LOC_NAME || IFNULL(', ' || LOC_CITY, '') AS ACC_NAME_CITY " & _
                         "FROM SndHoLocation WHERE COM_ID = ? AND LOC_ID <> ? ORDER BY LOC_ID", strCompId, strLocId)
                     Db.Fill(ds, "StnTypeTaxForm", "SELECT 'N' AS ID, 'NORMAL STN' AS NAME, '' AS TAX_BASE UNION ALL SELECT 'Y', 'SERVICE STN', ''")
                     Db.Fill(ds, "PfCustInst", "SELECT ACC_ID, ACC_NAME FROM SndAccounts WHERE COM_ID = ? AND ACC_TYPE = 'D' AND IFNULL(ACTIVE, 'Y') = 'Y' ORDER BY ACC_NAME", strCompId)
@@ -317,7 +317,7 @@ Namespace WsOrderEntryNew
                     "CASE WHEN H.SO_STATUS = 'P' AND (SELECT IFNULL(SUM(D.ALLOCATED_QTY), 0) FROM SndSOD D WHERE D.COMP_DOC_ID = H.COMP_DOC_ID) > 0 THEN 'PE' ELSE IFNULL(H.SO_STATUS, 'P') END AS STATUSID, " & _
                     "H.IF_SP_PRICE, H.IF_OCTROI, H.IF_CASHDISC, H.CASH_DISCPER, H.CHQ_NO, H.CHQ_AMT, T.TAX_FORM_NAME, I.ACC_NAME AS INST_NAME, PF.ACC_NAME AS PF_NAME, " & _
                     "CASE H.IS_SERVICE_STN WHEN 'Y' THEN 'SERVICE STN' WHEN 'N' THEN 'NORMAL STN' END AS STN_TYPE, H.CREDIT_DAYS, H.REMARKS " & _
-                    "FROM SndSalesOrder H LEFT JOIN SndAccounts A ON A.ACC_ID = H.ACC_ID LEFT JOIN SndHoLocation L ON 'L' || L.LOC_ID = H.ACC_ID " & _
+                    "FROM SndSalesOrder H LEFT JOIN SndAccounts A ON A.ACC_ID = H.ACC_ID LEFT JOIN SndHoLocation L ON IFNULL(L.LOC_ACC_ID, L.LOC_ID) = H.ACC_ID " & _
                     "LEFT JOIN SndTaxForm T ON T.TAX_FORM_ID = H.TAX_FORM_ID LEFT JOIN SndInstitution I ON I.ACC_ID = H.INST_ID LEFT JOIN SndAccounts PF ON PF.ACC_ID = H.PF_ACC_ID " & _
                     "WHERE H.LOC_ID = ? AND H.COM_ID = ? AND H.DOC_TYPE = ? AND H.DOC_SUB_TYPE = ? AND (? = '' OR CAST(H.COMP_DOC_NO AS TEXT) = ? OR H.DOC_NO = ?) " & _
                     "AND (? = '' OR date(H.DOC_DATE) = ?) AND (? = '' OR H.ACC_ID = ?) AND (? = '' OR H.ORDER_NO LIKE ?) AND (? = '' OR date(H.ORDER_DT) = ?) " & _

@@ -50,7 +50,7 @@ Namespace WsPackListNew
         ''' <summary>Table PendingAccOrder: the parties with pending orders of the kind (ACC_ID, ACC_CODE, ACC_NAME, CUST_TYPE_ID, TAX_BASE, LOB_ID).</summary>
         Public Function FillPendingOrdAccounts(ByVal dsParam As DataSet) As DataSet
             Try
-                Return Db.GetDataSet("PendingAccOrder", SQL_PARTY & "FROM SndSalesOrder o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON l.LOC_ID = o.ACC_ID " & _
+                Return Db.GetDataSet("PendingAccOrder", SQL_PARTY & "FROM SndSalesOrder o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON IFNULL(l.LOC_ACC_ID, l.LOC_ID) = o.ACC_ID " & _
                     "WHERE o.COM_ID = ? AND o.LOC_ID = ? AND o.DOC_TYPE = 'SOIN' AND o.DOC_SUB_TYPE = ? AND o.SO_STATUS = 'P' " & _
                     "AND EXISTS (SELECT 1 FROM SndSOD d WHERE d.COMP_DOC_ID = o.COMP_DOC_ID AND d.QTY > IFNULL(d.ALLOCATED_QTY, 0))", _
                     Param(dsParam, "COM_ID"), Param(dsParam, "LOC_ID"), OrderSubType(Param(dsParam, "DOC_SUB_TYPE")))
@@ -74,7 +74,7 @@ Namespace WsPackListNew
         ''' <summary>Table PendingAccPkl: the parties with open pack lists of the kind.</summary>
         Public Function FillPendingPklAccounts(ByVal dsParam As DataSet) As DataSet
             Try
-                Return Db.GetDataSet("PendingAccPkl", SQL_PARTY & "FROM SndPackList o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON l.LOC_ID = o.ACC_ID " & _
+                Return Db.GetDataSet("PendingAccPkl", SQL_PARTY & "FROM SndPackList o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON IFNULL(l.LOC_ACC_ID, l.LOC_ID) = o.ACC_ID " & _
                     "WHERE o.COM_ID = ? AND o.LOC_ID = ? AND o.TRAN_TYPE = 'ININ' AND o.DOC_SUB_TYPE = ? AND o.STATUS = 'P'", _
                     Param(dsParam, "COM_ID"), Param(dsParam, "LOC_ID"), PklSubType(Param(dsParam, "DOC_SUB_TYPE")))
             Catch ex As Exception

@@ -8,10 +8,10 @@ Partial Public Class bsOrderEntry
 
 #Region " Lists "
 
-    ''' <summary>Other locations of the company (table 0: LOC_ID, LOC_NAME, LOC_ACC_ID, LOC_STATE) and the login location's state (SND_LOC_STATE).</summary>
+    ''' <summary>Other locations of the company (table 0: LOC_ID, LOC_NAME, LOC_ACC_ID (the location's account, else its id), LOC_STATE) and the login location's state (SND_LOC_STATE).</summary>
     Public Function GetLocMaster(ByVal strLobId As String, ByVal strLocId As String, ByVal strCompId As String) As DataSet
         Try
-            Dim ds As DataSet = Db.GetDataSet("LOCATION", "SELECT LOC_ID, LOC_NAME, 'L' || LOC_ID AS LOC_ACC_ID, LOC_STATE FROM SndHoLocation WHERE COM_ID = ? AND LOC_ID <> ? ORDER BY LOC_ID", strCompId, strLocId)
+            Dim ds As DataSet = Db.GetDataSet("LOCATION", "SELECT LOC_ID, LOC_NAME, IFNULL(LOC_ACC_ID, LOC_ID) AS LOC_ACC_ID, LOC_STATE FROM SndHoLocation WHERE COM_ID = ? AND LOC_ID <> ? ORDER BY LOC_ID", strCompId, strLocId)
             Db.Fill(ds, "SND_LOC_STATE", "SELECT LOC_STATE FROM SndHoLocation WHERE LOC_ID = ?", strLocId)
             Return ds
         Catch ex As Exception
@@ -228,7 +228,7 @@ Partial Public Class bsOrderEntry
             Dim intType As Integer = CInt(Val(dsCust.Tables(0).Rows(0)("CUST_TYPE_ID")))
             If intType >= 1 And intType <= 9 Then strRate = "IFNULL(RATE" & intType & ", NRP)"
         Else
-            Dim objState As Object = Db.Scalar("SELECT LOC_STATE FROM SndHoLocation WHERE 'L' || LOC_ID = ?", strAccId)
+            Dim objState As Object = Db.Scalar("SELECT LOC_STATE FROM SndHoLocation WHERE IFNULL(LOC_ACC_ID, LOC_ID) = ?", strAccId)
             If objState IsNot Nothing AndAlso Not IsDBNull(objState) Then strState = CStr(objState) : strRate = "IFNULL(TRF, NRP)"
         End If
         Dim objRate As Object = Db.Scalar("SELECT " & strRate & " FROM SndBatchRate WHERE LOC_ID = ? AND PROD_ID = ? ORDER BY CASE WHEN STATE_ID = ? THEN 0 ELSE 1 END, LOG_DATE DESC LIMIT 1", strLocId, strProdId, strState)
@@ -357,7 +357,7 @@ Partial Public Class bsOrderEntry
                 "IFNULL(A.ACC_CODE, L.LOC_ID) AS ACC_CODE, IFNULL(A.ACC_NAME, L.LOC_NAME) AS ACC_NAME, IFNULL(A.ACC_NAME || IFNULL(', ' || A.CITY, ''), L.LOC_NAME) AS ACC_NAME_CITY, " & _
                 "H.IF_OCTROI, H.IF_SP_PRICE, P.PROD_ANAL_NAME, H.REMARKS, H.SMAN_ID, M.MKTH_ANAL_NAME, H.SO_STATUS, H.SO_VALUE, T.TAX_FORM_NAME, H.CHQ_NO, " & _
                 "H.IF_INST_VIA_STK, IFNULL(I.ACC_NAME, PF.ACC_NAME) AS CUST_NAME, H.IF_CASHDISC, H.CASH_DISCPER, H.CHQ_AMT, H.IS_SERVICE_STN, H.IS_BILLTOAGENCY, '' AS Cancel " & _
-                "FROM SndSalesOrder H LEFT JOIN SndAccounts A ON A.ACC_ID = H.ACC_ID LEFT JOIN SndHoLocation L ON 'L' || L.LOC_ID = H.ACC_ID " & _
+                "FROM SndSalesOrder H LEFT JOIN SndAccounts A ON A.ACC_ID = H.ACC_ID LEFT JOIN SndHoLocation L ON IFNULL(L.LOC_ACC_ID, L.LOC_ID) = H.ACC_ID " & _
                 "LEFT JOIN SndHoProdAnalysis P ON P.PROD_ANAL_ID = H.PROD_ANAL_ID LEFT JOIN SndHoMkthAnalysis M ON M.MKTH_ANAL_ID = H.SMAN_ID " & _
                 "LEFT JOIN SndTaxForm T ON T.TAX_FORM_ID = H.TAX_FORM_ID LEFT JOIN SndInstitution I ON I.ACC_ID = H.INST_ID LEFT JOIN SndAccounts PF ON PF.ACC_ID = H.PF_ACC_ID " & _
                 "WHERE H.LOC_ID = ? AND H.COM_ID = ? AND H.TRAN_TYPE = ? AND H.DOC_TYPE = ? AND H.DOC_SUB_TYPE = ? " & _

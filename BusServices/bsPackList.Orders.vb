@@ -34,7 +34,7 @@ Partial Public Class bsPackList
     ''' <summary>The parties with pending orders of the transaction (ACC_NAME, ACC_ID, ACC_CODE, TAX_BASE, CUST_TYPE_ID, LOB_ID, CQ_DD).</summary>
     Public Function FillLocCodeName(ByVal strCompId As String, ByVal strLocId As String, ByVal dtLogin As Object, ByVal strTranType As String, ByVal strDocType As String, ByVal strSubType As String, ByVal strExtra As String) As DataSet
         Try
-            Return Db.GetDataSet("Party", "SELECT DISTINCT " & SQL_PARTY & "FROM SndSalesOrder o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON l.LOC_ID = o.ACC_ID " & _
+            Return Db.GetDataSet("Party", "SELECT DISTINCT " & SQL_PARTY & "FROM SndSalesOrder o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON IFNULL(l.LOC_ACC_ID, l.LOC_ID) = o.ACC_ID " & _
                 "WHERE o.COM_ID = ? AND o.LOC_ID = ? AND o.TRAN_TYPE = ? AND o.DOC_TYPE = ? AND o.DOC_SUB_TYPE = ? AND o.SO_STATUS = 'P' " & _
                 "AND EXISTS (SELECT 1 FROM SndSOD d WHERE d.COMP_DOC_ID = o.COMP_DOC_ID AND d.QTY > IFNULL(d.ALLOCATED_QTY, 0)) ORDER BY 1", _
                 strCompId, strLocId, strTranType, strDocType, strSubType)
@@ -341,7 +341,7 @@ Partial Public Class bsPackList
     ''' <summary>Parties with open pack lists of the pack-list type (ACC_NAME, ACC_ID, ACC_CODE, TAX_BASE, CUST_TYPE_ID).</summary>
     Public Function FillCmbPklCustomer(ByVal strCompId As String, ByVal strLocId As String, ByVal strTranType As String, ByVal strPklDocType As String, ByVal strSubType As String) As DataSet
         Try
-            Return Db.GetDataSet("Party", "SELECT DISTINCT " & SQL_PARTY & "FROM SndPackList o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON l.LOC_ID = o.ACC_ID " & _
+            Return Db.GetDataSet("Party", "SELECT DISTINCT " & SQL_PARTY & "FROM SndPackList o LEFT JOIN SndAccounts a ON a.ACC_ID = o.ACC_ID LEFT JOIN SndHoLocation l ON IFNULL(l.LOC_ACC_ID, l.LOC_ID) = o.ACC_ID " & _
                 "WHERE o.COM_ID = ? AND o.LOC_ID = ? AND o.TRAN_TYPE = ? AND o.PKL_DOC_TYPE = ? AND o.STATUS = 'P' ORDER BY 1", strCompId, strLocId, strTranType, strPklDocType)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)
