@@ -10,9 +10,9 @@ Imports System.Globalization
 ''' </summary>
 Partial Public Class bsOrderProcess
 
-    ''' <summary>The SndDocument type of a transaction type: STN is a stock transfer (ST), else an invoice (IN).</summary>
-    Private Shared Function DocType(ByVal strTranType As String) As String
-        Return If(UCase(Trim(strTranType & "")) = "STN", "ST", "IN")
+    ''' <summary>The SndDocument type of a transaction type: STN, or a "G" sub type of INV (the STN notes), is a stock transfer (ST), else an invoice (IN).</summary>
+    Private Shared Function DocType(ByVal strTranType As String, ByVal strSub As String) As String
+        Return If(UCase(Trim(strTranType & "")) = "STN" Or strSub.Contains("G"), "ST", "IN")
     End Function
 
     ''' <summary>A team id as a LIKE pattern: "%" when blank or not a team (document ids carry none).</summary>
@@ -93,7 +93,7 @@ Partial Public Class bsOrderProcess
                 "AND (? = '%' OR IFNULL(CAST(a.CUST_TYPE_ID AS TEXT), '') LIKE ?) " & _
                 "AND (? = 0 OR IFNULL(x.LR_NO, '') = '') "
             Dim strCustPattern As String = IIf(Trim(strCustType & "") = "", "%", Trim(strCustType & ""))
-            Dim lstValues As New List(Of Object) From {strCompId, strLocId, DocType(strTranType), strSub, strSub, _
+            Dim lstValues As New List(Of Object) From {strCompId, strLocId, DocType(strTranType, strSub), strSub, strSub, _
                 IIf(Trim(strAccId & "") = "", "%", Trim(strAccId & "")), LobPattern(strLobId), strCustPattern, strCustPattern, IIf(blnPending, 1, 0)}
             If intNoOfDocs > 0 Then
                 strSql &= "ORDER BY d.DOC_DATE DESC, d.DOC_NO DESC LIMIT " & CInt(intNoOfDocs)
