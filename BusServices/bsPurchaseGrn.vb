@@ -109,7 +109,8 @@ Partial Public Class bsPurchaseGrn
     ''' BatchRate; blnHaveExpDate when it carries its dates; strMessage set when it is held).
     ''' False when it does not: with blnExists and strMessage asking to create it, and BatchRate
     ''' holding the prices of the product's latest batch, which the new batch takes; or with
-    ''' blnExists False when the product is unknown.
+    ''' blnExists False when the product is unknown. A line checked with its dates passes when another
+    ''' location holds the batch.
     ''' </summary>
     Public Function Check_Batch(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strProdId As String, ByVal objLoginDate As Object, ByRef dsBatch As DataSet, ByVal strStateId As String, ByVal strBatchId As String, ByVal strMfgName As String, ByVal strMfgType As String, ByRef blnExists As Boolean, ByVal objExpDate As Object, ByVal objMfgDate As Object, ByRef blnHaveExpDate As Boolean, ByRef strMessage As String) As Boolean
         Try
@@ -130,6 +131,8 @@ Partial Public Class bsPurchaseGrn
                 Return False
             End If
             blnExists = True
+            ' The inter-depot GRN's save checks each line with its dates (a lookup passes #1/1/1899#): a batch that the sender holds passes, the save creates it here.
+            If CStr(objExpDate) <> "#1/1/1899#" AndAlso CInt(Db.Scalar("SELECT COUNT(*) FROM SndBatch WHERE PROD_ID = ? AND BATCH_ID = ?", strProdId, strBatchId)) > 0 Then Return True
             dsBatch.Tables.Add(BatchRates(strLocId, strProdId, LatestBatch(strLocId, strProdId, strBatchId)).Copy())
             strMessage = "Batch " & strBatchId & " does not exist." & vbCrLf & "Create New Batch ?"
             Return False
