@@ -21,7 +21,7 @@ Namespace WsDispatchConfirmation
 
         ''' <summary>The party of a document: the account, else the location it went to.</summary>
         Friend Const PARTY_NAME As String = "COALESCE(A.ACC_NAME, L.LOC_NAME, D.ACC_ID, '')"
-        Friend Const PARTY_JOIN As String = " LEFT JOIN SndAccounts A ON A.ACC_ID = D.ACC_ID LEFT JOIN SndHoLocation L ON L.LOC_ID = D.ACC_ID "
+        Friend Const PARTY_JOIN As String = " LEFT JOIN SndAccounts A ON A.ACC_ID = D.ACC_ID LEFT JOIN SndHoLocation L ON IFNULL(L.LOC_ACC_ID, L.LOC_ID) = D.ACC_ID "
 
         ''' <summary>
         ''' The combos: Location (every location at the head office, else only the login location),
