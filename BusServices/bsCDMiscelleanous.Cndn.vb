@@ -13,6 +13,8 @@ Partial Public Class bsCDMiscelleanous
     Public Property SubDocType As String
     Public Property CDDocType As String
     Public Property Status As String
+    ''' <summary>The DOC_IDs of the notes the last InsertCNDN/InsertCNDNRequest saved, comma-separated, for the forms' DOS print.</summary>
+    Public Property DocIds As String
 
     ''' <summary>The document codes of a note or request: CRNT/CNRQ on the credit side, DBNT/DNRQ on the debit side.</summary>
     Public Function setbsProperties(ByVal blnCN As Boolean, ByVal blnRequest As Boolean) As bsCDMiscelleanous
@@ -187,7 +189,7 @@ Partial Public Class bsCDMiscelleanous
                 lstNotes.Add(obj)
             End If
 
-            Dim lstNos As New List(Of String)
+            Dim lstNos As New List(Of String), lstIds As New List(Of String)
             Using cn = Db.Open()
                 Using tx = cn.BeginTransaction()
                     For Each objNote As WSCDMiscelleanous.CustomerDetails In lstNotes
@@ -225,11 +227,13 @@ Partial Public Class bsCDMiscelleanous
                         End If
                         WritePrintRows(cn, strDocId)
                         lstNos.Add(strLocId & "/" & strDocNo)
+                        lstIds.Add(strDocId)
                     Next
                     If lstNos.Count = 0 Then Throw New ApplicationException("Amount must be greater than zero")
                     tx.Commit()
                 End Using
             End Using
+            DocIds = String.Join(",", lstIds.ToArray())
             Dim strWhat As String = If(blnRequest, If(blnCN, "Credit Note Request", "Debit Note Request"), If(blnCN, "Credit Note", "Debit Note"))
             Return strWhat & " No(s). " & String.Join(", ", lstNos.ToArray()) & " Saved Successfully."
         Catch ex As Exception
@@ -298,18 +302,22 @@ Partial Public Class bsCDMiscelleanous
         Next
     End Sub
 
-    ''' <summary>The rows the DOS print of the note reads (SndRptCNDNMiscellaneous), built from the saved note.</summary>
+    ''' <summary>The rows the DOS print of the note reads (SndRptCNDNMiscellaneous), built from the saved note: one a line
+    ''' of the note (SndCNDNDetail: product, batch and invoice, its value), or one for the note when it has no lines.</summary>
     Friend Shared Sub WritePrintRows(ByVal cn As Mono.Data.Sqlite.SqliteConnection, ByVal strDocId As String)
         Db.Execute(cn, "DELETE FROM SndRptCNDNMiscellaneous WHERE DOC_ID = ?", strDocId)
         Db.Execute(cn, "INSERT INTO SndRptCNDNMiscellaneous (DOC_ID, DOC_NO, DOC_DATE, COM_ID, LOC_ID, LOB_ID, PARTY_CODE, PARTY_NAME, PARTY_ADD1, PARTY_ADD2, PARTY_CITY, " & _
             "PARTY_STATE, PARTY_TIN, DOC_TYPE, REF_NO, REF_DATE, SR_NO, PARTICULARS, GL_CODE, GL_NAME, AMOUNT, TAX_AMT, GROSS_AMT, TOTAL_TAX, NET_AMT, NARRATION) " & _
             "SELECT d.DOC_ID, d.USER_DOC_NO, d.DOC_DATE, d.COM_ID, d.LOC_ID, d.LOB_ID, a.ACC_CODE, a.ACC_NAME, a.ADD1, a.ADD2, a.CITY, a.STATE_ID, a.GSTNO, " & _
-            "CASE WHEN d.DOC_TYPE IN ('CRNT', 'CNRQ') THEN 'CN' ELSE 'DN' END, c.REF_NO, c.REF_DATE, 1, " & _
-            "IFNULL(r.REASON_NAME, IFNULL(t.REASON_NAME, '')) || CASE WHEN IFNULL(i.USER_DOC_NO, '') = '' THEN '' ELSE ' (Invoice ' || i.USER_DOC_NO || ')' END, " & _
-            "c.GL_ACC_ID, g.ACC_NAME, c.BASE_AMOUNT, c.CGST_AMT + c.SGST_AMT + c.IGST_AMT, c.BASE_AMOUNT, c.CGST_AMT + c.SGST_AMT + c.IGST_AMT, c.DOC_VALUE, d.REMARKS " & _
+            "CASE WHEN d.DOC_TYPE IN ('CRNT', 'CNRQ') THEN 'CN' ELSE 'DN' END, c.REF_NO, c.REF_DATE, IFNULL(x.SEQ_ID, 1), " & _
+            "CASE WHEN x.DOC_ID IS NULL THEN IFNULL(r.REASON_NAME, IFNULL(t.REASON_NAME, '')) || CASE WHEN IFNULL(i.USER_DOC_NO, '') = '' THEN '' ELSE ' (Invoice ' || i.USER_DOC_NO || ')' END " & _
+            "ELSE LTRIM(IFNULL((SELECT PROD_NAME FROM SndHoProduct WHERE PROD_ID = x.PROD_ID LIMIT 1) || ' ' || x.BATCH_ID, IFNULL(t.REASON_NAME, '')) || " & _
+            "IFNULL(' (Invoice ' || (SELECT USER_DOC_NO FROM SndDocument WHERE DOC_ID = x.INV_ID) || ')', '')) END, c.GL_ACC_ID, g.ACC_NAME, " & _
+            "CASE WHEN x.DOC_ID IS NULL THEN c.BASE_AMOUNT ELSE IFNULL(NULLIF(x.DOC_VALUE, 0), IFNULL(NULLIF(x.NET_VALUE, 0), x.VALUE)) END, " & _
+            "CASE WHEN x.DOC_ID IS NULL THEN c.CGST_AMT + c.SGST_AMT + c.IGST_AMT ELSE x.CGST_AMT + x.SGST_AMT + x.IGST_AMT END, c.BASE_AMOUNT, c.CGST_AMT + c.SGST_AMT + c.IGST_AMT, c.DOC_VALUE, d.REMARKS " & _
             "FROM SndDocument d JOIN SndCNDN c ON c.DOC_ID = d.DOC_ID LEFT JOIN SndAccounts a ON a.ACC_ID = c.ACC_ID LEFT JOIN SndAccounts g ON g.ACC_ID = c.GL_ACC_ID " & _
             "LEFT JOIN SndHoReason r ON r.REASON_ID = c.MISC_REASON_ID LEFT JOIN SndHoReason t ON t.REASON_ID = c.REASON_ID LEFT JOIN SndDocument i ON i.DOC_ID = c.MAIN_ID " & _
-            "WHERE d.DOC_ID = ?", strDocId)
+            "LEFT JOIN SndCNDNDetail x ON x.DOC_ID = d.DOC_ID WHERE d.DOC_ID = ?", strDocId)
     End Sub
 
     ''' <summary>

@@ -198,6 +198,8 @@ Partial Public Class FrmCNDN
                         ' other text leaves the entries on screen for correction.
                         If strMessage.Contains("Successfully") = True Then
                             ClearForm()
+                            ' The note just saved is the DOS print's until another is found or saved.
+                            txtDocNo.Tag = objMisc.DocIds
                         End If
                     End If
                     ' Also reached when validation fails, because ValidateField returns before
@@ -400,8 +402,10 @@ Partial Public Class FrmCNDN
                 ' The table style is installed before binding so the grid shows its chosen
                 ' columns, order and widths instead of default ones.
                 mapDstToTable()
-                dgView.SetDataBinding(dtsFind, "OpenCD")
+                ' Mono's DataGrid drops the DataMember when DataSource is set, and then shows the
+                ' DataSet's "+" node instead of the notes: the DataSource comes first, the binding last.
                 dgView.DataSource = dtsFind
+                dgView.SetDataBinding(dtsFind, "OpenCD")
                 tbCNDN.SelectedTab = tbView
 
                 ' The Print column is added after binding and its values are never set, so it

@@ -192,8 +192,9 @@ Partial Public Class FrmCNDN
                     mapDstToTable()
                     ' The same DataSet feeds both dgView and FlxSettingLoad, so the two views show
                     ' one result set.
-                    dgView.SetDataBinding(dsFindSND, "OpenCD")
+                    ' DataSource first: under Mono it drops the DataMember that SetDataBinding sets.
                     dgView.DataSource = dsFindSND
+                    dgView.SetDataBinding(dsFindSND, "OpenCD")
                     tbCNDN.SelectedTab = tbView
                     FlxSettingLoad(dsFindSND)
                 Else

@@ -273,6 +273,8 @@ Partial Public Class FrmCRDE
                         Directory.Delete(strFolderName, True)
                         '***********************************************
                         ClearForm()
+                        ' The notes just saved are the DOS print's until another is found or saved.
+                        txtDocNo.Tag = objbsCDMisceleanous.DocIds
                     Else
                         MsgBox("Fail to Save Records!!! Please check whether data is already saved", MsgBoxStyle.Information, "Message")
                         txtInformation.Text = strMsg

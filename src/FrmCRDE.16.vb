@@ -58,6 +58,64 @@ Partial Public Class FrmCRDE
 #End Region
 
     ''' <summary>
+    ''' Prints on the DOS printer, as FrmCNDN's CmdDosPrint_Click does, the open note (or the notes the
+    ''' last save made, kept in txtDocNo.Tag), or on the view tab the notes ticked in the Print column,
+    ''' through the credit or debit note layout of gstrPrintingCompCode, from the rows the save wrote
+    ''' for the print (spSndRptCNDNMiscellaneous).
+    ''' </summary>
+    Private Sub CmdDosPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDosPrint.Click
+        Dim objPrint As Object
+        Dim strDocIds As String = ""
+        Try
+            If MsgBox("Do You Wish To Dos Print..", MsgBoxStyle.YesNo, "Message") = MsgBoxResult.No Then Exit Sub
+            If tbCNDN.SelectedTab.Name = tbView.Name Then
+                If Not dgView.DataSource Is Nothing Then
+                    For Each drRow As DataRow In CType(dgView.DataSource, DataSet).Tables(0).Select("PRINT = 'Y'")
+                        strDocIds = strDocIds & "," & drRow("DOC_ID")
+                    Next
+                    strDocIds = Mid(strDocIds, 2)
+                End If
+            Else
+                strDocIds = txtDocNo.Tag & ""
+            End If
+            If strDocIds = "" Then
+                MsgBox("No " & IIf(gblnCN, "Credit", "Debit") & " Note Selected For Print", MsgBoxStyle.Information, "Message")
+                Exit Sub
+            End If
+
+            ' The company's layout, the credit one or the debit one (AREX prints debit notes on its credit layout).
+            Select Case gstrPrintingCompCode
+                Case "ZENP" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditZen), New DosPrinting.bsCNDNMiscDebitZen)
+                Case "HEXN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditHexagon), New DosPrinting.bsCNDNMiscDebitHexagon)
+                Case "TBLT", "TBHP" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditTablet), New DosPrinting.bsCNDNMiscDebitTablet)
+                Case "MOLE" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditMolekule), New DosPrinting.bsCNDNMiscDebitMolekule)
+                Case "ELAN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditElan), New DosPrinting.bsCNDNMiscDebitElan)
+                Case "AREX" : objPrint = New DosPrinting.bsCNDNMiscCreditArex
+                Case "CHFL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditMicroCherrishFlorrish), New DosPrinting.bsCNDNMiscDebitMicroCherrishFlorrish)
+                Case "MASH" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditMas), New DosPrinting.bsCNDNMisDebitMas)
+                Case "ADGL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditAdd), New DosPrinting.bsCNDNMiscDebitAdd)
+                Case "PCIL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCREDITPCIL), New DosPrinting.bsCNDNMiscDebit)
+                Case "BSVL" : objPrint = New DosPrinting.bsCreditMis
+                Case "BESN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCreditMisBesins), New DosPrinting.bsDebitMisBesins)
+                Case "SDMN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMisCreditSted), New DosPrinting.bsCNDNMiscDebit)
+                Case "MDMR" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMisCreditMed), New DosPrinting.bsDebitMisMed)
+                Case "PLTI" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditPlethico), New DosPrinting.bsCNDNMiscDebitPlethico)
+                Case "FDLT" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCreditMisFidelity), New DosPrinting.bsDebitMisFidelity)
+                Case "VSCN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditWiscon), New DosPrinting.bsCNDNMiscDebitWison)
+                Case "EMNX" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditEmenox), New DosPrinting.bsCNDNMiscDebitEmenox)
+                Case "SLPL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditShreya), New DosPrinting.bsCNDNMiscDebitShreya)
+                Case "SNPL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditSunrise), New DosPrinting.bsCNDNMiscDebitSunrise)
+                Case Else : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCredit), New DosPrinting.bsCNDNMiscDebit)
+            End Select
+            objPrint.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, "'(''" & Replace(strDocIds, ",", "'',''") & "'')'", 66, 622, "B", "D", "spSndRptCNDNMiscellaneous", gstrFilePath_IbisParameter, strDocIds, Format(dtpFrmdate.Value, "MM/dd/yyyy"), Format(dtpToDate.Value, "MM/dd/yyyy"))
+            objPrint = Nothing
+        Catch ex As Exception
+            txtInformation.Text = ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Toggling happens whenever focus lands in the flag column, whether by click or keyboard, and
     ''' the reason type picks that column. A null cell or any value other than "Y" becomes "Y", and
     ''' "Y" becomes "N". For example, an empty cell turns "Y" on the first visit and "N" on the

@@ -256,8 +256,9 @@ Partial Public Class FrmCRDE
                     ' the grids.
                     dstViewData.Tables(0).Columns.Add("Print", System.Type.GetType("System.String"))
                     mapDstToTable()
-                    dgView.SetDataBinding(dstViewData, "OpenCD")
+                    ' DataSource first: under Mono it drops the DataMember that SetDataBinding sets.
                     dgView.DataSource = dstViewData
+                    dgView.SetDataBinding(dstViewData, "OpenCD")
 
                     ' Switches to the view tab and then fills flxFind from the same dataset.
                     tbCNDN.SelectedTab = tbView

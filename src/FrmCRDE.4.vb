@@ -408,8 +408,10 @@ Partial Public Class FrmCRDE
                 ' The table style is built before binding so the grid opens with the
                 ' reason-specific columns and widths.
                 mapDstToTable()
-                dgView.SetDataBinding(dsTemp, "OpenCD")
+                ' Mono's DataGrid drops the DataMember when DataSource is set, and then shows the
+                ' DataSet's "+" node instead of the notes: the DataSource comes first, the binding last.
                 dgView.DataSource = dsTemp
+                dgView.SetDataBinding(dsTemp, "OpenCD")
                 tbCNDN.SelectedTab = tbView
                 FlxSettingLoad(dsTemp)
                 ' With the document date unchecked, the range runs from 01/01/2000 to the login
