@@ -46,7 +46,7 @@ Public Class CndnTests
     End Sub
 
     <Fact>
-    Public Sub MiscellaneousCreditNoteWithoutTaxIsSavedPostedAndFound()
+    Public Sub MiscellaneousCreditNoteWithoutTaxIsSavedPostedFoundAndPrinted()
         LoginAtBranch()
         Dim frm As FrmCNDN = OpenCNDN("mnuCNMiscellaneous", "Credit Note(Miscelleanous With No Tax)", "C000001", True, "CN")
         FillAndSave(frm, "APOLLO MEDICALS", "MISC PRICE ADJUSTMENT", "500", "Rate difference April")
@@ -70,8 +70,16 @@ Public Class CndnTests
         Dim ds As DataSet = CType(frm.dgView.DataSource, DataSet)
         Assert.Equal(2, ds.Tables("OpenCD").Rows.Count)
         Assert.Equal(2, frm.flxFind.Rows - 1)
-        ' The DOS print reads the rows the save wrote.
-        Assert.Equal("APOLLO MEDICALS", Rows("SELECT PARTY_NAME FROM SndRptCNDNMiscellaneous WHERE DOC_ID = ?", r(0)("DOC_ID"))(0)(0))
+        ' The grid lists the notes, newest first; picking the first note opens it with its number, which the DOS print prints.
+        Assert.Equal("OpenCD", frm.dgView.DataMember)
+        Ui.NewPrintFolder()
+        frm.dgView.CurrentRowIndex = 1
+        Raise(frm.dgView, "OnClick")
+        Ui.Pump()
+        Assert.Equal("1", frm.txtDocNo.Text)
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Assert.Matches("CREDIT NOTE[\s\S]*Credited To : APOLLO MEDICALS\s+Note No\s+: 1\s[\s\S]*1 MISC PRICE ADJUSTMENT\s+.*\s500\.00[\s\S]*Remarks : Rate difference April", Ui.Printed())
         frm.Close()
     End Sub
 
@@ -97,6 +105,11 @@ Public Class CndnTests
         LoginAtBranch()
         Dim frm As FrmCNDN = OpenCNDN("mnuDNMiscellaneousD", "Debit Note(Miscelleanous With No Tax)", "D000001", False, "DN")
         FillAndSave(frm, "APOLLO MEDICALS", "INTEREST ON LATE PAYMENT", "320", "Interest March")
+        ' Right after the save, the DOS print prints the note.
+        Ui.NewPrintFolder()
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Assert.Matches("DEBIT NOTE[\s\S]*Debited To  : APOLLO MEDICALS\s+Note No\s+: 1\s[\s\S]*1 INTEREST ON LATE PAYMENT\s+.*\s320\.00", Ui.Printed())
         Dim dr As DataRow = Note("DBNT")
         Assert.Equal("DN", dr("DOC_SUB_TYPE"))
         Assert.Equal(320.0, CDbl(dr("DOC_VALUE")))

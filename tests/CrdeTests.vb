@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports CALDEMEX
 
 ''' <summary>Credit and debit notes against invoices (issue 19, FrmCRDE): each job as its FrmMDI handler opens it.</summary>
@@ -50,15 +49,9 @@ Public Class CrdeTests
         Ui.Pump()
     End Sub
 
-    ''' <summary>
-    ''' Clicks the first note of the find list. Mono's DataGrid drops the form's table binding when the
-    ''' form sets DataSource again after SetDataBinding (it resets DataMember), so the form's own
-    ''' binding (mapDstToTable + SetDataBinding to OpenCD) is applied again first.
-    ''' </summary>
+    ''' <summary>Clicks the first note of the find list, which lists the notes (its table OpenCD, not the DataSet's node).</summary>
     Private Shared Sub OpenFirstFound(ByVal frm As FrmCRDE)
-        Dim ds As DataSet = CType(frm.dgView.DataSource, DataSet)
-        GetType(FrmCRDE).GetMethod("mapDstToTable", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
-        frm.dgView.SetDataBinding(ds, "OpenCD")
+        Assert.Equal("OpenCD", frm.dgView.DataMember)
         frm.dgView.CurrentRowIndex = 0
         Raise(frm.dgView, "OnClick")
         Ui.Pump()
@@ -154,6 +147,61 @@ Public Class CrdeTests
         Assert.Equal("D000002", dr(0)("REASON_ID"))
         Assert.Equal(56.0, CDbl(dr(0)("DOC_AMT")))
         Assert.Equal(56.0, CDbl(Rows("SELECT DR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'CRC01'", dr(0)("DOC_ID"))(0)(0)))
+        ' Found and picked, it prints on the DOS printer.
+        Ui.NewPrintFolder()
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        OpenFirstFound(frm)
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Dim strText As String = Ui.Printed()
+        Assert.Matches("DEBIT NOTE[\s\S]*Debited To  : CRDE TEST CHEMISTS\s+Note No\s+: 1\s", strText)
+        Assert.Matches("1 PARACETAMOL 500MG TAB PB001 \(Invoice 81\)\s+.*\s56\.00", strText)
+        Assert.Matches("Net Amount\s+:\s+56\.00", strText)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TwoCreditNotesPrintRightAfterTheirSaveAndWhenTickedInTheList()
+        LoginAtDepot()
+        SeedInvoice()
+        Ui.SeedInvoice("CRC02", "SECOND CHEMISTS", 82)
+        Ui.NewPrintFolder()
+        Dim frm As FrmCRDE = PriceNote("C000002", True, "mnuCNPO", "Credit Note(Price Overcharge)", "35")
+        Dim tmr As Timer = OkBillingWhenShown()
+        PickLine(frm, 2)
+        tmr.Stop()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Credit Note No(s). PNDP/1, PNDP/2 Saved Successfully.", Ui.Messages)
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Dim strText As String = Ui.Printed()
+        Assert.Matches("Credited To : CRDE TEST CHEMISTS\s+Note No\s+: 1\s[\s\S]*\(Invoice 81\)[\s\S]*Credited To : SECOND CHEMISTS\s+Note No\s+: 2\s[\s\S]*\(Invoice 82\)", strText)
+        Assert.Matches("Net Amount\s+:\s+56\.00[\s\S]*Net Amount\s+:\s+56\.00", strText)
+        ' Listed by Find, the note ticked in the Print column prints alone.
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        CType(frm.dgView.DataSource, DataSet).Tables("OpenCD").Select("USER_DOC_NO = '2'")(0)("Print") = "Y"
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        strText = Ui.Printed()
+        Assert.Contains("SECOND CHEMISTS", strText)
+        Assert.DoesNotContain("CRDE TEST CHEMISTS", strText)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DosPrintWithNoNoteChosenShowsTheFormsMessage()
+        LoginAtDepot()
+        Ui.NewPrintFolder()
+        Dim frm As FrmCRDE = OpenCrde("D000002", False, "mnuDNPU", "Debit Note(Price Undercharge)")
+        Ui.Answer("Yes")
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Assert.Contains("No Debit Note Selected For Print", Ui.Messages)
+        Assert.Equal("", Ui.Printed())
         frm.Close()
     End Sub
 

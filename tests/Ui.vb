@@ -160,6 +160,20 @@ Public Module Ui
         tmr.Start()
     End Sub
 
+    ''' <summary>Sends the DOS print jobs (LinePrinter) to a new, empty folder.</summary>
+    Public Sub NewPrintFolder()
+        Environment.SetEnvironmentVariable("CALDEMEX_PRINT", IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-print-" & Guid.NewGuid().ToString("N")))
+    End Sub
+
+    ''' <summary>The text of the print jobs written since the last call, oldest first ("" for none); the folder is emptied.</summary>
+    Public Function Printed() As String
+        Dim strFolder As String = Environment.GetEnvironmentVariable("CALDEMEX_PRINT")
+        If Not IO.Directory.Exists(strFolder) Then Return ""
+        Dim strText As String = String.Join("", IO.Directory.GetFiles(strFolder).OrderBy(Function(f) f).Select(Function(f) IO.File.ReadAllText(f)))
+        IO.Directory.Delete(strFolder, True)
+        Return strText
+    End Function
+
     ''' <summary>A depot customer (made once) and its invoice no. intNo of 10 PARACETAMOL (batch PB001) at the rate with GST 12, three days before the login date, due 30 days before that, as the pack list posts it.</summary>
     Public Sub SeedInvoice(ByVal strAcc As String, ByVal strName As String, ByVal intNo As Integer, Optional ByVal dblRate As Double = 40)
         Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-3)
