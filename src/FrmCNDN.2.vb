@@ -195,6 +195,8 @@ Partial Public Class FrmCNDN
         Dim blnEnabledCommandButton = True
         Try
             txtDocNo.Clear()
+            ' No note is open now: the DOS print has none (txtDocNo.Tag) until one is found or saved.
+            txtDocNo.Tag = Nothing
             dtpDocDate.Checked = False
             dtpDocDate.Enabled = True
 

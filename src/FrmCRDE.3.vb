@@ -166,6 +166,8 @@ Partial Public Class FrmCRDE
             dtpToDate.Value = gStrLoginDate
 
             txtDocNo.Clear()
+            ' No note is open now: the DOS print has none (txtDocNo.Tag) until one is found or saved.
+            txtDocNo.Tag = Nothing
             txtRefNo.Clear()
             txtAmount.Clear()
             txtRemark.Clear()

@@ -80,6 +80,11 @@ Public Class CndnTests
         frm.CmdDosPrint.PerformClick()
         Ui.Pump()
         Assert.Matches("CREDIT NOTE[\s\S]*Credited To : APOLLO MEDICALS\s+Note No\s+: 1\s[\s\S]*1 MISC PRICE ADJUSTMENT\s+.*\s500\.00[\s\S]*Remarks : Rate difference April", Ui.Printed())
+        ' Cleared, the form has no note: its print prints nothing.
+        frm.CmdCancel.PerformClick()
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Assert.Equal("", Ui.Printed())
         frm.Close()
     End Sub
 

@@ -158,6 +158,12 @@ Public Class CrdeTests
         Assert.Matches("DEBIT NOTE[\s\S]*Debited To  : CRDE TEST CHEMISTS\s+Note No\s+: 1\s", strText)
         Assert.Matches("1 PARACETAMOL 500MG TAB PB001 \(Invoice 81\)\s+.*\s56\.00", strText)
         Assert.Matches("Net Amount\s+:\s+56\.00", strText)
+        ' Cleared, the form has no note to print: its message, and nothing printed.
+        frm.CmdCancel.PerformClick()
+        frm.CmdDosPrint.PerformClick()
+        Ui.Pump()
+        Assert.Contains("No Debit Note Selected For Print", Ui.Messages)
+        Assert.Equal("", Ui.Printed())
         frm.Close()
     End Sub
 
@@ -189,19 +195,6 @@ Public Class CrdeTests
         strText = Ui.Printed()
         Assert.Contains("SECOND CHEMISTS", strText)
         Assert.DoesNotContain("CRDE TEST CHEMISTS", strText)
-        frm.Close()
-    End Sub
-
-    <Fact>
-    Public Sub DosPrintWithNoNoteChosenShowsTheFormsMessage()
-        LoginAtDepot()
-        Ui.NewPrintFolder()
-        Dim frm As FrmCRDE = OpenCrde("D000002", False, "mnuDNPU", "Debit Note(Price Undercharge)")
-        Ui.Answer("Yes")
-        frm.CmdDosPrint.PerformClick()
-        Ui.Pump()
-        Assert.Contains("No Debit Note Selected For Print", Ui.Messages)
-        Assert.Equal("", Ui.Printed())
         frm.Close()
     End Sub
 
