@@ -168,8 +168,6 @@ Public Class Order2Tests
 
     <Fact>
     Public Sub StockTransferOrderGoesToAnotherLocation()
-        ' The seeded team L01 is an institution division (gstrInstitutionLobs), where transfer orders are refused.
-        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = '' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gstrInstitutionLobs'")
         LoginAtDepot()
         Seed()
         Dim frm As frmOrderEntryNew = OpenOrder("SOST", "ST", "mnuTrfOrder", "Order Entry(Stock Transfer)")
@@ -201,6 +199,7 @@ Public Class Order2Tests
 
     <Fact>
     Public Sub TransferOrderIsRefusedInAnInstitutionDivision()
+        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = 'L01' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gstrInstitutionLobs'")
         LoginAtDepot()
         Dim frm As frmOrderEntryNew = OpenOrder("SOST", "ST", "mnuTrfOrder", "Order Entry(Stock Transfer)")
         frm.CmdAdd.PerformClick()

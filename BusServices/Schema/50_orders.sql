@@ -53,7 +53,7 @@ INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gstrAllowhundredpercentInFreeQty', 'FALSE'),
   ('C01', 'L01', 'HDOF', 'gstrDisplayOrderValue', 'TRUE'),
   ('C01', 'L01', 'HDOF', 'gblnBlockOrderIfLRPending', 'FALSE'),
-  ('C01', 'L01', 'HDOF', 'gstrInstitutionLobs', 'L01'),
+  ('C01', 'L01', 'HDOF', 'gstrInstitutionLobs', ''),
   ('C01', 'L01', 'HDOF', 'gblnPopupforDD', 'FALSE'),
   ('C01', 'L01', 'HDOF', 'gstrApprovalMandatoryFreeLimit', 'FALSE'),
   ('C01', 'L01', 'HDOF', 'gstrBillToAgency', 'FALSE'),
