@@ -86,6 +86,8 @@ Partial Public Class bsPackList
                 dtLines.ImportRow(dr)
             Next
             Dim strSubType As String = If(objInfo.SUBTRANSTYPE, "")
+            ' A cash memo pack list (CM) makes an invoice-cash memo (IC), the kind its order process lists.
+            If strSubType = "CM" Then strSubType = "IC"
             If blnTransfer Then
                 If objInfo.CONST_SUBDOCTYPE_TRANSFERINVOICE <> "" Then strSubType = objInfo.CONST_SUBDOCTYPE_TRANSFERINVOICE
                 Return PostDocument(objInfo, objLogin, "ST", strSubType, objInfo.StrPklCustID, objInfo.StrPklID, dtLines, Nothing, Nothing, Nothing)

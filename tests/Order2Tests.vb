@@ -273,4 +273,87 @@ Public Class Order2Tests
         frm.Close()
     End Sub
 
+    ''' <summary>
+    ''' Each order-entry kind (FrmOrderEntry for retailer, stockist, cash memo) lists the customers
+    ''' of its seeded type, as the customer master saves it (the type's KEY_ID); a cash-memo order
+    ''' goes through its pack list and order process to a printed cash memo.
+    ''' </summary>
+    <Fact>
+    Public Sub OrderEntryKindsListTheirCustomersAndACashMemoIsPrinted()
+        LoginAtDepot()
+        For Each strType As String In New String() {"RETAILER", "STOCKIST", "CASH MEMO"}
+            Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, TAX_BASE, ACTIVE, CUST_TYPE_ID) " & _
+                "SELECT ?, 'C01', 'PNDP', 'L01', ?, ?, 'D', 'PUNE', 'MH', 'L', 'Y', KEY_ID FROM SndHoCustType WHERE CUST_TYPE = ?", "K" & Left(strType, 3), "K" & Left(strType, 3), strType & " PARTY", strType)
+        Next
+        Exec("UPDATE SndBatch SET QTY = 500 WHERE LOC_ID = 'PNDP'")
+        Dim strFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-cm-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("CALDEMEX_PRINT", strFolder)
+        Dim mdi As New FrmMDI()
+        mdi.Show()
+        Ui.Pump()
+        Dim frm As FrmOrderEntry = Nothing
+        Dim mnus() As MenuItem = {mdi.mnuOrderEntryForRetailer, mdi.mnuOrderEntryForStockist, mdi.mnuCMOrderEntry}
+        For i As Integer = 0 To 2
+            If frm IsNot Nothing Then frm.Close() : Ui.Pump()
+            mnus(i).PerformClick()
+            Ui.Pump()
+            frm = CType(mdi.MdiChildren.Single(), FrmOrderEntry)
+            Assert.Equal(1, frm.CmbCustName.Items.Count)
+            Assert.Equal(New String() {"RETAILER", "STOCKIST", "CASH MEMO"}(i) & " PARTY", CStr(frm.CmbCustName.Items(0).col1))
+        Next
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCustName, "CASH MEMO PARTY")
+        frm.grdOrder.Row = 1
+        frm.grdOrder.Col = 4
+        Ui.Pump()
+        Ui.Pick(frm.CmbProduct, "PARACETAMOL 500MG TAB")
+        frm.TxtQty.Text = "10"
+        Raise(frm.TxtSpPrice, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.Close()
+        mdi.mnuCMPackList.PerformClick()
+        Ui.Pump()
+        Dim frmPkl As FrmPackList = CType(mdi.MdiChildren.Single(), FrmPackList)
+        frmPkl.sstab.SelectedTab = frmPkl.OrderPackList
+        Ui.Pump()
+        Ui.Pick(frmPkl.CmbOrdCustName, "CASH MEMO PARTY")
+        Ui.Pump()
+        Ui.Pick(frmPkl.CmbOrderNo, CStr(Rows("SELECT DOC_NO FROM SndSalesOrder WHERE DOC_TYPE = 'SOCM'")(0)(0)))
+        frmPkl.cmdViewOrder.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frmPkl.CmdAllocate.PerformClick()
+        Ui.Pump()
+        frmPkl.sstab.SelectedTab = frmPkl.PackListInvoice
+        Ui.Pump()
+        Ui.Pick(frmPkl.cmbPklCustName, "CASH MEMO PARTY")
+        Ui.Pump()
+        Ui.Pick(frmPkl.CmbPklNo, "1")
+        frmPkl.CmdViewPkl.PerformClick()
+        Ui.Pump()
+        WhenShown(Of FrmBilling)(Sub(f) f.CmdOK.PerformClick())
+        frmPkl.CmdInvoice.PerformClick()
+        Ui.Pump()
+        frmPkl.Close()
+        mdi.mnuCMOrderProcess.PerformClick()
+        Ui.Pump()
+        Dim frmOp As FrmOrderProcess = CType(mdi.MdiChildren.Single(), FrmOrderProcess)
+        Ui.Pick(frmOp.CmbLob, "PHARMA")
+        Raise(frmOp.CmbLob, "OnValidated")
+        Ui.Pick(frmOp.cmbCustType, "CASH MEMO")
+        Ui.Pick(frmOp.CmbCustName, "CASH MEMO PARTY")
+        frmOp.CmdView.PerformClick()
+        Ui.Pump()
+        Assert.True(2 = frmOp.FgrInvoice.Rows, String.Join(" | ", Ui.Messages))
+        frmOp.FgrInvoice.TextMatrix(1, 34) = "Y"
+        frmOp.CmdPrint.PerformClick()
+        Ui.Pump()
+        Assert.Contains("PARACETAMOL 500MG TAB", IO.File.ReadAllText(IO.Directory.GetFiles(strFolder).Single()))
+        mdi.Dispose()
+        IO.Directory.Delete(strFolder, True)
+    End Sub
+
 End Class

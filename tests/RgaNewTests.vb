@@ -206,7 +206,7 @@ Public Class RgaNewTests
 
     ''' <summary>Two stand alone FRCs (SAMF documents, as the stock adjustment screen posts them) for a stockist.</summary>
     Private Shared Sub SeedFrcs()
-        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE, CUST_TYPE_ID) VALUES ('FRC01', 'C01', 'PNDP', 'L01', 'FRC01', 'FRC TEST STOCKIST', 'D', 'PUNE', 'L', 'MH', 'Y', 1)")
+        BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE, CUST_TYPE_ID) VALUES ('FRC01', 'C01', 'PNDP', 'L01', 'FRC01', 'FRC TEST STOCKIST', 'D', 'PUNE', 'L', 'MH', 'Y', 2)")
         Dim dt As Date = BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-2)
         For i As Integer = 1 To 2
             BusServices.Db.Execute("INSERT INTO SndSamHeader (DOC_ID, COM_ID, LOB_ID, LOC_ID, DOC_TYPE, SAM_TYPE, IS_ENTRY, DOC_NO, DOC_DATE, ACC_ID, STATUS) VALUES (?, 'C01', 'L01', 'PNDP', 'SAMF', 'F', 'N', ?, ?, 'FRC01', 'A')", "PNDP/SAMF/00000" & i, 900 + i, dt)

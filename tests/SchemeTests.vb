@@ -178,7 +178,7 @@ Public Class SchemeTests
         TickProduct(frm, "SCHEME TAB 10", "10", "49", "10", "1")
         TickProduct(frm, "SCHEME SYRUP 100ML", "20", "99", "20", "3")
         DblClick(frm.FlxLocation, RowOf(frm.FlxLocation, 1, "HDOF"), 3)
-        DblClick(frm.FlxCustType, RowOf(frm.FlxCustType, 2, "STOCKIST"), 3)
+        DblClick(frm.FlxCustType, RowOf(frm.FlxCustType, 2, "RETAILER"), 3)
         Assert.Equal("SCHEME MEDICALS", frm.FlxCustomer.TextMatrix(RowOf(frm.FlxCustomer, 2, "SCC1"), 4))
         DblClick(frm.FlxCustomer, RowOf(frm.FlxCustomer, 4, "SCHEME MEDICALS"), 7)
         frm.cmdSave.PerformClick()
