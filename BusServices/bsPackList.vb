@@ -44,6 +44,8 @@ Partial Public Class bsPackList
                     If objSo IsNot Nothing AndAlso Not IsDBNull(objSo) Then strSoId = CStr(objSo)
                 End If
                 Dim strDocId As String = bsBilling.NewDocument(cn, objLogin.CompCode, objLogin.LocCode, objLogin.LOB, strDocType, strSubType, dtDate, strAccId, dblNet, strSoId, strPklId, objLogin.UserId, strDocNo)
+                ' An invoice falls due the customer's credit days (its terms for the team) after its date.
+                If strDocType = "IN" Then Db.Execute(cn, "UPDATE SndDocument SET DUE_DATE = ? WHERE DOC_ID = ?", dtDate.AddDays(Val(Db.Scalar(cn, "SELECT CUST_CREDIT_DAYS FROM SndCustLimit WHERE ACC_ID = ? AND LOB_ID = ?", strAccId, objLogin.LOB) & "")), strDocId)
                 Dim intLine As Integer = 0
                 For Each dr As DataRow In dtLines.Rows
                     intLine += 1

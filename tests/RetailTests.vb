@@ -119,4 +119,30 @@ Public Class RetailTests
         frm.Close()
     End Sub
 
+    ''' <summary>A retail sale's invoice falls due on its date (a walk-in has no credit days), and Master > Due Date moves its due date.</summary>
+    <Fact>
+    Public Sub RetailInvoiceHasADueDateThatDueDateUpdates()
+        LoginAtDepot()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.Close()
+        Dim dr As DataRow = Rows("SELECT DOC_ID, DOC_DATE, DUE_DATE FROM SndDocument WHERE DOC_TYPE = 'IN' AND LOC_ID = 'PNDP'")(0)
+        Assert.Equal(CDate(dr("DOC_DATE")), CDate(dr("DUE_DATE")))
+        Dim frmDue As New FrmDueDate
+        frmDue.strMnuItem = "mnuDueDate"
+        frmDue.Show()
+        Ui.Pump()
+        Ui.Pick(frmDue.cmbLOB, "PHARMA")
+        frmDue.btnView.PerformClick()
+        Ui.Pump()
+        frmDue.dgView.Rows(0).Cells("Due Date").Value = CDate(dr("DOC_DATE")).AddDays(20)
+        frmDue.btnUpdate.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("1 Invoice(s) Due Date Updated Sucessfully"))
+        Assert.Equal(CDate(dr("DOC_DATE")).AddDays(20), CDate(Rows("SELECT DUE_DATE FROM SndDocument WHERE DOC_ID = ?", dr("DOC_ID"))(0)(0)))
+        frmDue.Close()
+    End Sub
+
 End Class
