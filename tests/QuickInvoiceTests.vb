@@ -188,4 +188,18 @@ Public Class QuickInvoiceTests
         frm.Close()
     End Sub
 
+    ''' <summary>A quick invoice falls due the customer's credit days (its terms for the team) after its date.</summary>
+    <Fact>
+    Public Sub InvoiceFallsDueAfterTheCustomersCreditDays()
+        Exec("INSERT INTO SndCustLimit (ACC_ID, LOB_ID, LOC_ID, COM_ID, CUST_CREDIT_DAYS) VALUES ('QC001', 'L01', 'PNDP', 'C01', 30)")
+        LoginAtDepot()
+        Dim frm As FrmQuickInvoice = OpenQuickInvoice()
+        StartInvoice(frm, "QUICK CARE PHARMACY, PUNE")
+        AddProduct(frm, "PARACETAMOL 500MG TAB", "QB101", "10")
+        SaveThroughBilling(frm)
+        Dim dr As DataRow = Rows("SELECT DOC_DATE, DUE_DATE FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'QC001'")(0)
+        Assert.Equal(CDate(dr("DOC_DATE")).AddDays(30), CDate(dr("DUE_DATE")))
+        frm.Close()
+    End Sub
+
 End Class
