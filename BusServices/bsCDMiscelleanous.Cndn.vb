@@ -217,7 +217,8 @@ Partial Public Class bsCDMiscelleanous
                             strDocId, strCompId, strLobId, strLocId, objNote.CustNo, strCDDocType, strReasonType & "", strMiscReason & "", objDisc, strGl, objNote.InvoiceId & "", _
                             Val(strAmount & ""), strRefNo & "", objRef, strTaxBase, dblBase, dblCgstPc, dblSgstPc, dblIgstPc, dblCgst, dblSgst, dblIgst, dblRound, strHsn, dblTotal, _
                             strRemarks & "", strStatus & "", If(blnRequest, "N", "Y"), strCurrency & "", If(Val(strExchangeRate & "") = 0, 1, Val(strExchangeRate & "")), strUserId, Now)
-                        SaveLines(cn, strDocId, objNote.CustNo, dtLines)
+                        ' An interest note is one an invoice (FrmCRDE's calculateDocOld): it keeps that invoice's lines.
+                        SaveLines(cn, strDocId, objNote.CustNo, dtLines, If(strReasonType = "D000004", objNote.InvoiceId & "", ""))
                         If dtChallan IsNot Nothing Then SaveChallanLines(cn, strDocId, dtChallan)
                         SaveElements(cn, strDocId, objNote)
                         If Not blnRequest Then

@@ -94,12 +94,13 @@ Partial Public Class bsCDMiscelleanous
         End Try
     End Function
 
-    ''' <summary>The customer's invoice lines of the grid's table (CustNo; all when it has no such column).</summary>
-    Private Shared Sub SaveLines(ByVal cn As Object, ByVal strDocId As String, ByVal strAccId As String, ByVal dtLines As DataTable)
+    ''' <summary>The customer's invoice lines of the grid's table (CustNo; all when it has no such column), only the invoice's when strInvId is given.</summary>
+    Private Shared Sub SaveLines(ByVal cn As Object, ByVal strDocId As String, ByVal strAccId As String, ByVal dtLines As DataTable, Optional ByVal strInvId As String = "")
         If dtLines Is Nothing Then Exit Sub
         Dim intSeq As Integer = 0
         For Each dr As DataRow In dtLines.Rows
             If dr.Table.Columns.Contains("CustNo") AndAlso Txt(dr, "CustNo") <> strAccId Then Continue For
+            If strInvId <> "" AndAlso Txt(dr, "InvId") <> strInvId Then Continue For
             intSeq += 1
             Dim objInvDate As Object = DBNull.Value
             If dr.Table.Columns.Contains("InvDate") AndAlso Not IsDBNull(dr("InvDate")) AndAlso Not NoDate(ToDate(dr("InvDate"))) Then objInvDate = ToDate(dr("InvDate"))

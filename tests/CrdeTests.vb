@@ -13,7 +13,7 @@ Public Class CrdeTests
         Ui.SeedInvoice("CRC01", "CRDE TEST CHEMISTS", 81)
     End Sub
 
-    Private Shared Function OpenCrde(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
+    Friend Shared Function OpenCrde(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
         Dim frm As New FrmCRDE
         frm.gstrCDReasonType = strReason
         frm.gblnCN = blnCN
@@ -26,7 +26,7 @@ Public Class CrdeTests
     End Function
 
     ''' <summary>Presses OK in the billing dialog each time it is shown (modally, by a double-click on the grid).</summary>
-    Private Shared Function OkBillingWhenShown() As Timer
+    Friend Shared Function OkBillingWhenShown() As Timer
         Dim tmr As New Timer With {.Interval = 100}
         AddHandler tmr.Tick, Sub()
                                  For Each frm As Form In Application.OpenForms
@@ -41,7 +41,7 @@ Public Class CrdeTests
     End Function
 
     ''' <summary>Double-clicks the Y/N column of a grid row, as the user picks a line for the note.</summary>
-    Private Shared Sub PickLine(ByVal frm As FrmCRDE, ByVal intRow As Integer, Optional ByVal intCol As Integer = 49)
+    Friend Shared Sub PickLine(ByVal frm As FrmCRDE, ByVal intRow As Integer, Optional ByVal intCol As Integer = 49)
         frm.flxCNDN.Row = intRow
         frm.flxCNDN.Col = intCol
         frm.flxCNDN.RowSel = intRow
@@ -121,7 +121,7 @@ Public Class CrdeTests
     End Sub
 
     ''' <summary>Add, product and revised price, View, pick line 1 in the billing dialog; returns the form.</summary>
-    Private Shared Function PriceNote(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, ByVal strPrice As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
+    Friend Shared Function PriceNote(ByVal strReason As String, ByVal blnCN As Boolean, ByVal strMnu As String, ByVal strText As String, ByVal strPrice As String, Optional ByVal blnRequest As Boolean = False) As FrmCRDE
         Dim frm As FrmCRDE = OpenCrde(strReason, blnCN, strMnu, strText, blnRequest)
         frm.cmdAdd.PerformClick()
         Ui.Pump()
