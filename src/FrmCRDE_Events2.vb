@@ -110,7 +110,7 @@ Partial Public Class FrmCRDE
                             MyDataRow("NewPTD") = IIf(.get_TextMatrix(intGrid, 20).Trim() = "", "0", .get_TextMatrix(intGrid, 20).Trim()) 'NewPTD
                         Else
                             MyDataRow("Qty") = IIf(.get_TextMatrix(intGrid, 11).Trim() = "", "0", .get_TextMatrix(intGrid, 11).Trim())
-                            MyDataRow("PriceDiff") = "0" 'PriceDiff
+                            MyDataRow("PriceDiff") = IIf(.get_TextMatrix(intGrid, 26).Trim() = "", "0", .get_TextMatrix(intGrid, 26).Trim()) 'PriceDiff
                             MyDataRow("UED") = "0" 'UED
                             MyDataRow("SPPrice") = "0" 'SPPrice
                             MyDataRow("StckMargin") = "0" 'StckMargin

@@ -38,4 +38,25 @@ Public Class Crde2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub PriceOverchargeStoresThePriceDifferencesTheGridShows()
+        LoginAtDepot()
+        Ui.SeedInvoice("CRC01", "CRDE TEST CHEMISTS", 81)
+        Ui.SeedInvoice("CRC01", "CRDE TEST CHEMISTS", 82, 43)
+        Dim frm As FrmCRDE = CrdeTests.PriceNote("C000002", True, "mnuCNPO", "Credit Note(Price Overcharge)", "37")
+        Dim tmr As Timer = CrdeTests.OkBillingWhenShown()
+        CrdeTests.PickLine(frm, 2)
+        tmr.Stop()
+        Assert.True(frm.flxCNDN.get_TextMatrix(2, 26) = "6", String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("3", frm.flxCNDN.get_TextMatrix(1, 26))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT X.INV_ID, X.PRICE_DIFF FROM SndCNDNDetail X JOIN SndCNDN H ON H.DOC_ID = X.DOC_ID WHERE H.ACC_ID = 'CRC01' ORDER BY X.INV_ID")
+        Assert.True(dr.Count = 2, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(3.0, CDbl(dr(0)("PRICE_DIFF")))
+        Assert.Equal(6.0, CDbl(dr(1)("PRICE_DIFF")))
+        frm.Close()
+    End Sub
+
 End Class
