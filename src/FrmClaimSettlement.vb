@@ -498,6 +498,9 @@ Public Class FrmClaimSettlement
                         dtHead = New DataTable
                         dtInv = New DataTable
                         dtHead = dgInvoicedtls.DataSource
+                        ' The user's last tick is still an edit of the grid: it is taken before the filter.
+                        dgInvoicedtls.EndEdit()
+                        Me.BindingContext(dtHead).EndCurrentEdit()
 
                         dtHead.DefaultView.RowFilter = "chk=TRUE"
                         dtInv = dtHead.DefaultView.ToTable.Copy

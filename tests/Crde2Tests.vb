@@ -59,4 +59,41 @@ Public Class Crde2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ClaimSettlementSavesTheLineTheUserTicked()
+        LoginAtDepot()
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('CNM01', 'C01', 'MFG01', 'SUNRISE LABS', 'M')")
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, MFG_ID) VALUES ('C01', 'L01', 'CNP01', 'CNP01', 'CNDN TABLETS', 'CNM01')")
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES ('PNDP/IN/000050', 'C01', 'PNDP', 'L01', 'IN', 50, '50', ?, 'CRC01', 1000)", gStrLoginDate.Date)
+        Exec("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER) VALUES ('PNDP/IN/000050', 1, 'CNP01', 'B1', 100, 10, 20, 12)")
+        Dim frm As New FrmClaimSettlement
+        frm.mstrDocType = "DBNT"
+        frm.gstrSubTranType = "CS"
+        frm.strMnuItem = "mnuDNClaimSettlement"
+        frm.Text = "Debit Note(Claim Settlement)"
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        frm.cmbReason.SelectedValue = "L00001"
+        frm.dtpFromDate.Value = gStrLoginDate : frm.dtpFromDate.Checked = True
+        frm.dtpToDate.Value = gStrLoginDate : frm.dtpToDate.Checked = True
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        ' The user clicks the line's check box: the grid's cell edit, still in progress at Save.
+        Dim grd As DataGridView = frm.dgInvoicedtls
+        Dim rc As Drawing.Rectangle = grd.GetCellDisplayRectangle(grd.Columns("CHK").Index, 0, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, rc.X + rc.Width \ 2, rc.Y + rc.Height \ 2, 0)
+        Raise(grd, "OnMouseDown", e)
+        Raise(grd, "OnMouseUp", e)
+        Raise(grd, "OnMouseClick", e)
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim r As DataRowCollection = Rows("SELECT c.DOC_VALUE FROM SndDocument d JOIN SndCNDN c ON c.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'DBNT' AND c.ACC_ID = 'CNM01'")
+        Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(224.0, CDbl(r(0)("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
 End Class
