@@ -117,6 +117,29 @@ Partial Public Class bsCDMiscelleanous
         Next
     End Sub
 
+    ''' <summary>
+    ''' The credit note of a sales return (bsRGA.InsertTaxes) posted as the other notes are: its
+    ''' SndCNDN row (reason C000004, MAIN_ID the return), the return's lines with their GST in
+    ''' SndCNDNDetail and the account lines, the customer credited with the note's value.
+    ''' </summary>
+    Friend Shared Sub PostReturnNote(ByVal cn As Mono.Data.Sqlite.SqliteConnection, ByVal strDocId As String, ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, _
+                                     ByVal dtDoc As Date, ByVal strAccId As String, ByVal strRgaId As String, ByVal dblTotal As Double, ByVal strRemarks As String, ByVal strUserId As String)
+        Db.Execute(cn, "INSERT INTO SndCNDNDetail (DOC_ID, SEQ_ID, INV_ID, INV_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, PRICE, STAX, DISC_RATE, MRP, CGST, SGST, IGST, " & _
+            "CGST_AMT, SGST_AMT, IGST_AMT, DOC_VALUE) SELECT ?, SEQ_ID, MAIN_ID, OLD_INV_NO, PROD_ID, BATCH_ID, QTY, FQTY, PRICE, STAX_RATE, DISC_PER, MRP, CGST, SGST, IGST, " & _
+            "ROUND(PROD_VALUE * CGST / 100, 2), ROUND(PROD_VALUE * SGST / 100, 2), ROUND(PROD_VALUE * IGST / 100, 2), ROUND(PROD_VALUE * (100 + CGST + SGST + IGST) / 100, 2) " & _
+            "FROM SndRGADetail WHERE DOC_ID = ?", strDocId, strRgaId)
+        Dim dr As DataRow = bsOrderApproval.Query(cn, "SELECT IFNULL(SUM(CGST_AMT), 0) AS CGST_AMT, IFNULL(SUM(SGST_AMT), 0) AS SGST_AMT, IFNULL(SUM(IGST_AMT), 0) AS IGST_AMT, " & _
+            "IFNULL(SUM(DOC_VALUE), 0) AS DOC_VALUE FROM SndCNDNDetail WHERE DOC_ID = ?", strDocId).Rows(0)
+        Dim dblCgst As Double = Num(dr, "CGST_AMT"), dblSgst As Double = Num(dr, "SGST_AMT"), dblIgst As Double = Num(dr, "IGST_AMT")
+        Db.Execute(cn, "INSERT INTO SndCNDN (DOC_ID, COM_ID, LOB_ID, LOC_ID, ACC_ID, CD_TYPE, REASON_ID, GL_ACC_ID, MAIN_ID, BASE_AMOUNT, CGST_AMT, SGST_AMT, IGST_AMT, RNDOFF, " & _
+            "DOC_VALUE, REMARKS, STATUS, APPROVAL_STATUS, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, ?, 'C', 'C000004', ?, ?, ?, ?, ?, ?, ?, ?, ?, 'CN', 'Y', ?, ?)", _
+            strDocId, strCompId, strLobId, strLocId, strAccId, GL_CNDN, strRgaId, dblTotal - dblCgst - dblSgst - dblIgst, dblCgst, dblSgst, dblIgst, _
+            Math.Round(dblTotal - Num(dr, "DOC_VALUE"), 2), dblTotal, strRemarks & "", strUserId, Now)
+        Db.Execute(cn, "UPDATE SndDocument SET DR_CR = 'C' WHERE DOC_ID = ?", strDocId)
+        PostNote(cn, strDocId, True, strCompId, strLobId, strLocId, dtDoc, strAccId, GL_CNDN, dblTotal - dblCgst - dblSgst - dblIgst, dblCgst, dblSgst, dblIgst, dblTotal, strRemarks, strRgaId)
+        WritePrintRows(cn, strDocId)
+    End Sub
+
     ''' <summary>The note's billing elements and tax rows the form worked out (rows without an element id are skipped).</summary>
     Private Shared Sub SaveElements(ByVal cn As Object, ByVal strDocId As String, ByVal objNote As WSCDMiscelleanous.CustomerDetails)
         If objNote.dstTax IsNot Nothing AndAlso objNote.dstTax.Tables.Count > 0 Then

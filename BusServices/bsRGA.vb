@@ -21,8 +21,9 @@ Partial Public Class bsRGA
 
     ''' <summary>
     ''' Posts the credit note of a sales return: a SndDocument row (type CONST_DOCTYPE_CREDIT_NOTE,
-    ''' sub type CONST_SUBDOCTYPE_CREDIT_NOTE, amount CrNoteValue, ORDER_NO the return's id) and its
-    ''' elements. Returns the message shown to the user, "ERR..." on failure.
+    ''' sub type CONST_SUBDOCTYPE_CREDIT_NOTE, amount CrNoteValue, ORDER_NO the return's id), its
+    ''' elements, and its SndCNDN row, lines and account lines (bsCDMiscelleanous.PostReturnNote).
+    ''' Returns the message shown to the user, "ERR..." on failure.
     ''' </summary>
     Public Function InsertTaxes(ByVal objRGA As WsRetGoodAdv.ObjRetGoodAdv, ByVal objLogin As WsRetGoodAdv.fnaLoginInf, ByVal dsElement As DataSet, ByVal dsTax As DataSet, ByVal dsTaxProdWise As DataSet, ByVal strCurrency As String, ByVal strExchangeRate As String) As String
         Try
@@ -33,6 +34,7 @@ Partial Public Class bsRGA
                     Dim strDocId As String = bsBilling.NewDocument(cn, objLogin.CompCode, objLogin.LocCode, objLogin.LOB, strDocType, objRGA.CONST_SUBDOCTYPE_CREDIT_NOTE, _
                         bsBilling.LoginDate(objLogin.LogDate), objRGA.AccId, objRGA.CrNoteValue, objRGA.astrDoc_ID, objRGA.Remarks, objLogin.UserId, strDocNo)
                     bsBilling.SaveElements(cn, strDocId, dsElement, dsTax, dsTaxProdWise)
+                    bsCDMiscelleanous.PostReturnNote(cn, strDocId, objLogin.CompCode, objLogin.LOB, objLogin.LocCode, bsBilling.LoginDate(objLogin.LogDate), objRGA.AccId, If(objRGA.astrDoc_ID, ""), objRGA.CrNoteValue, objRGA.Remarks, objLogin.UserId)
                     Db.Execute(cn, "UPDATE SndRGA SET CN_DOC_ID = ?, ADJ_STATUS = 'Y', IS_CONVERTED = 'Y' WHERE DOC_ID = ?", strDocId, If(objRGA.astrDoc_ID, ""))
                     tx.Commit()
                 End Using

@@ -96,4 +96,30 @@ Public Class Crde2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ReturnsCreditNotePostsOnceInTheCustomersLedger()
+        LoginAtDepot()
+        RgaTests.SeedInvoice()
+        Dim frm As FrmRGA = RgaTests.OpenRga(False)
+        RgaTests.FillReturn(frm, "4", "SALEABLE RETURN")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        frm.sstabMain.SelectedTab = frm.sstabDetails
+        Ui.Pump()
+        Ui.WhenShown(Of FrmBilling)(Sub(f) f.CmdOK.PerformClick())
+        frm.cmdCreditNote.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.DOC_ID, D.DOC_AMT, H.REASON_ID FROM SndDocument D LEFT JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID WHERE D.DOC_TYPE = 'CRNT' AND D.ACC_ID = 'RGC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal("C000004", dr(0)("REASON_ID"))
+        Dim strNote As String = CStr(dr(0)("DOC_ID"))
+        Assert.Equal(4.0, CDbl(Rows("SELECT QTY FROM SndCNDNDetail WHERE DOC_ID = ?", strNote)(0)(0)))
+        Assert.Equal(CDbl(dr(0)("DOC_AMT")), CDbl(Rows("SELECT CR_AMT FROM SndTransact WHERE TRANSACT_ID = ? AND ACC_ID = 'RGC01'", strNote)(0)(0)))
+        Assert.Equal(CDbl(dr(0)("DOC_AMT")), CDbl(Rows("SELECT SUM(CR_AMT) FROM SndArapLedger WHERE ACC_ID = 'RGC01'")(0)(0)))
+        frm.Close()
+    End Sub
+
 End Class

@@ -10,12 +10,12 @@ Public Class RgaTests
     End Sub
 
     ''' <summary>A customer and an invoice of 10 PARACETAMOL (batch PB001) at 40, as the pack list posts it.</summary>
-    Private Shared Sub SeedInvoice()
+    Friend Shared Sub SeedInvoice()
         Ui.SeedInvoice("RGC01", "RGA TEST CHEMISTS", 71)
         BusServices.Db.Execute("UPDATE SndBatch SET QTY = 20 WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")
     End Sub
 
-    Private Shared Function OpenRga(ByVal blnRequest As Boolean) As FrmRGA
+    Friend Shared Function OpenRga(ByVal blnRequest As Boolean) As FrmRGA
         Dim frm As New FrmRGA
         frm.strMnuItem = If(blnRequest, "mnuRgaRequest", "mnuRGA")
         frm.Text = If(blnRequest, "Sales Returns Request", "Sales Returns")
@@ -26,7 +26,7 @@ Public Class RgaTests
     End Function
 
     ''' <summary>Adds a return line: customer, LR, product, batch, the invoice, quantity and reason.</summary>
-    Private Shared Sub FillReturn(ByVal frm As FrmRGA, ByVal strQty As String, ByVal strReason As String)
+    Friend Shared Sub FillReturn(ByVal frm As FrmRGA, ByVal strQty As String, ByVal strReason As String)
         frm.CmdAdd.PerformClick()
         Ui.Pump()
         Ui.Pick(frm.CmbCustName, "RGA TEST CHEMISTS")

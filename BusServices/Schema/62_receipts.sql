@@ -26,7 +26,7 @@ CREATE TABLE BOUNCE_LETTER (LETTER_NO TEXT, LETTER_DATE DATETIME, BOUNCE_DOC_ID 
   REMINDER_DATE1 DATETIME, REMINDER1_NO TEXT, REMINDER_DATE2 DATETIME, REMINDER2_NO TEXT, CREATED_BY TEXT, CREATED_DATE DATETIME,
   MODIFIED_BY TEXT, MODIFIED_DATE DATETIME);
 -- The customer ledger FrmArap lists: the account lines of receipts/payments, and the documents of
--- other areas (invoices, notes) that have none.
+-- other areas (invoices, notes) that have none; a return (RG) converted to a credit note is credited by the note.
 CREATE VIEW SndArapLedger AS
   SELECT t.TRANSACT_ID, t.SEQ_ID, t.COM_ID, t.LOC_ID, t.LOB_ID, t.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO,
     d.DOC_DATE, d.DUE_DATE, IFNULL(t.DR_AMT, 0) AS DR_AMT, IFNULL(t.CR_AMT, 0) AS CR_AMT, IFNULL(d.STATUS, 'N') AS STATUS
@@ -37,7 +37,8 @@ CREATE VIEW SndArapLedger AS
     CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'C' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
     IFNULL(d.STATUS, 'N')
   FROM SndDocument d WHERE d.DOC_TYPE NOT IN ('BR', 'BP', 'CR') AND d.ACC_ID IS NOT NULL
-    AND NOT EXISTS (SELECT 1 FROM SndTransact t WHERE t.TRANSACT_ID = d.DOC_ID);
+    AND NOT EXISTS (SELECT 1 FROM SndTransact t WHERE t.TRANSACT_ID = d.DOC_ID)
+    AND NOT EXISTS (SELECT 1 FROM SndRGA r WHERE r.DOC_ID = d.DOC_ID AND IFNULL(r.CN_DOC_ID, '') <> '');
 
 INSERT INTO SndIbisParameter VALUES
   ('C01', 'L01', 'HDOF', 'gBlnSystemDocDate', 'TRUE'),
