@@ -171,7 +171,7 @@ Partial Public Class FrmMDI
                     ' all cells, measured with the row height held fixed.
                     For intColIndex = 0 To dgrdDashBoard1.Columns.Count - 1
                         If dgrdDashBoard1.Columns(intColIndex).Visible = True Then
-                            dgrdDashBoard1.Columns(intColIndex).Width = dgrdDashBoard1.Columns(intColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard1.AutoResizeColumn(intColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If
@@ -181,7 +181,7 @@ Partial Public Class FrmMDI
                     lblDashBoard2.Visible = True
                     For intBaseColIndex = 0 To dgrdDashBoard2.Columns.Count - 1
                         If dgrdDashBoard2.Columns(intBaseColIndex).Visible = True Then
-                            dgrdDashBoard2.Columns(intBaseColIndex).Width = dgrdDashBoard2.Columns(intBaseColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard2.AutoResizeColumn(intBaseColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If
@@ -191,7 +191,7 @@ Partial Public Class FrmMDI
                     lblDashBoard3.Visible = True
                     For intStkOrderColIndex = 0 To dgrdDashBoard3.Columns.Count - 1
                         If dgrdDashBoard3.Columns(intStkOrderColIndex).Visible = True Then
-                            dgrdDashBoard3.Columns(intStkOrderColIndex).Width = dgrdDashBoard3.Columns(intStkOrderColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard3.AutoResizeColumn(intStkOrderColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If
@@ -201,7 +201,7 @@ Partial Public Class FrmMDI
                     lblDashBoard4.Visible = True
                     For intPurOrderColIndex = 0 To dgrdDashBoard4.Columns.Count - 1
                         If dgrdDashBoard4.Columns(intPurOrderColIndex).Visible = True Then
-                            dgrdDashBoard4.Columns(intPurOrderColIndex).Width = dgrdDashBoard4.Columns(intPurOrderColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard4.AutoResizeColumn(intPurOrderColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If
@@ -211,7 +211,7 @@ Partial Public Class FrmMDI
                     lblDashBoard5.Visible = True
                     For intExpandedStockColIndex = 0 To dgrdDashBoard5.Columns.Count - 1
                         If dgrdDashBoard5.Columns(intExpandedStockColIndex).Visible = True Then
-                            dgrdDashBoard5.Columns(intExpandedStockColIndex).Width = dgrdDashBoard5.Columns(intExpandedStockColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard5.AutoResizeColumn(intExpandedStockColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If
@@ -221,7 +221,7 @@ Partial Public Class FrmMDI
                     lblDashBoard6.Visible = True
                     For intTransferOrderColIndex = 0 To dgrdDashBoard6.Columns.Count - 1
                         If dgrdDashBoard6.Columns(intTransferOrderColIndex).Visible = True Then
-                            dgrdDashBoard6.Columns(intTransferOrderColIndex).Width = dgrdDashBoard6.Columns(intTransferOrderColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard6.AutoResizeColumn(intTransferOrderColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If
@@ -231,7 +231,7 @@ Partial Public Class FrmMDI
                     lblDashBoard7.Visible = True
                     For intInvOutstandingColIndex = 0 To dgrdDashBoard7.Columns.Count - 1
                         If dgrdDashBoard7.Columns(intInvOutstandingColIndex).Visible = True Then
-                            dgrdDashBoard7.Columns(intInvOutstandingColIndex).Width = dgrdDashBoard7.Columns(intInvOutstandingColIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, True)
+                            dgrdDashBoard7.AutoResizeColumn(intInvOutstandingColIndex, DataGridViewAutoSizeColumnMode.AllCells)
                         End If
                     Next
                 End If

@@ -74,4 +74,15 @@ Public Class MenuTests
         mdi.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub TheDashboardsColumnsFitTheirValues()
+        Ui.Login()
+        Dim mdi As New FrmMDI()
+        mdi.Show()
+        Ui.Pump()
+        Assert.True(mdi.dgrdDashBoard1.Rows.Count > 0)
+        Assert.All(mdi.dgrdDashBoard1.Columns.Cast(Of DataGridViewColumn)(), Sub(col) Assert.True(col.Width > col.MinimumWidth, col.HeaderText & " " & col.Width))
+        mdi.Dispose()
+    End Sub
+
 End Class
