@@ -116,7 +116,7 @@ Partial Public Class FrmQuickInvoice
                     dr("NRP") = .Cells("NRP").Value
                     dr("UED") = .Cells("UED").Value
                     dr("TRF") = .Cells("TRF").Value
-                    dr("TAX_RATE") = txtTax.Text
+                    dr("TAX_RATE") = .Cells("TAX_RATE").Value
                     dr("CGST") = .Cells("CGST").Value
                     dr("SGST") = .Cells("SGST").Value
                     dr("IGST") = .Cells("IGST").Value
@@ -124,7 +124,7 @@ Partial Public Class FrmQuickInvoice
                     ' The discounted price is stored as the plain grid rate. DISC_RATE travels
                     ' alongside it without being applied here.
                     dr("DISC_PRICE") = .Cells("RATE").Value
-                    ' Like TAX_RATE, the octroi rate comes from the single text box, not from the
+                    ' Unlike TAX_RATE, the octroi rate comes from the single text box, not from the
                     ' row's own product.
                     dr("OCT_RATE") = txtOctroi.Text
 
@@ -172,7 +172,7 @@ Partial Public Class FrmQuickInvoice
                         dr("NRP") = .Cells("NRP").Value
                         dr("UED") = .Cells("UED").Value
                         dr("TRF") = .Cells("TRF").Value
-                        dr("TAX_RATE") = txtTax.Text
+                        dr("TAX_RATE") = .Cells("TAX_RATE").Value
                         ' The customer's col4 value decides the GST split for free rows. Any value
                         ' other than "O" copies CGST and SGST and zeroes IGST, while "O" keeps
                         ' only IGST. Ordered rows always copy all three cells as they are.
@@ -227,8 +227,8 @@ Partial Public Class FrmQuickInvoice
     ''' <summary>
     ''' Sends one "CustProd" row to the quick-invoice service, built from location, line of
     ''' business, company, customer, product, the customer's col4 value as TAX_BASE, and its col5
-    ''' value as STATE_ID. The returned rates are copied into the tax, GST and octroi boxes that
-    ''' GetDataSet later stamps onto invoice rows.
+    ''' value as STATE_ID. The returned rates are copied into the tax, GST and octroi boxes, from which
+    ''' the grid row being added takes its rates.
     ''' </summary>
     Private Sub GetProdTaxOctroiInfo(ByVal strProd_ID As String)
         Dim objWSLive As New wsQuickInvoice

@@ -71,21 +71,22 @@ Public Class QuickInvoiceTests
         Assert.Equal("648", frm.txtOrderValue.Text)
         SaveThroughBilling(frm)
 
-        ' 10 x 40 and 4 x 62 (648), taxed at the tax box's rate, the last product's 5%: 680.40, 680.
+        ' 10 x 40 at paracetamol's 12% and 4 x 62 at amoxycillin's 5% (issue 39): 448 + 260.40, 708.
         Dim dr As DataRowCollection = Rows("SELECT DOC_ID, DOC_SUB_TYPE, DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'QC001'")
         Assert.Equal(1, dr.Count)
         Assert.Equal("RT", dr(0)("DOC_SUB_TYPE"))
-        Assert.Equal(680.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(708.0, CDbl(dr(0)("DOC_AMT")))
         Dim strDocId As String = CStr(dr(0)("DOC_ID"))
         Dim drLines As DataRowCollection = Rows("SELECT PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER FROM SndDocDetail WHERE DOC_ID = ? ORDER BY LINE_NO", strDocId)
         Assert.Equal(2, drLines.Count)
         Assert.Equal("QB101", drLines(0)("BATCH_ID"))
         Assert.Equal(10.0, CDbl(drLines(0)("QTY")))
-        Assert.Equal(5.0, CDbl(drLines(0)("TAX_PER")))
+        Assert.Equal(12.0, CDbl(drLines(0)("TAX_PER")))
+        Assert.Equal(5.0, CDbl(drLines(1)("TAX_PER")))
         Assert.Equal(62.0, CDbl(drLines(1)("RATE")))
         Assert.Equal(90.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'QB101'")(0)(0)))
         Assert.Equal(-4.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE DOC_ID = ? AND BATCH_ID = 'QB201'", strDocId)(0)(0)))
-        Assert.Equal(680.0, CDbl(Rows("SELECT NET_VAL FROM SndDocElement WHERE DOC_ID = ? AND EL_ID = '20'", strDocId)(0)(0)))
+        Assert.Equal(708.0, CDbl(Rows("SELECT NET_VAL FROM SndDocElement WHERE DOC_ID = ? AND EL_ID = '20'", strDocId)(0)(0)))
         Assert.Contains(Ui.Messages, Function(s) s.StartsWith("Invoice No. 1"))
         ' The screen is ready for the next invoice.
         Assert.Equal(0, frm.dgrdOrder.RowCount)
@@ -155,9 +156,9 @@ Public Class QuickInvoiceTests
         Assert.Equal("PQK01", frm.dgrdOrder.Rows(0).Cells("COMBI_MAIN_ID").Value)
         SaveThroughBilling(frm)
 
-        ' 6 x 40 and 3 x 62 (426) at the tax box's rate, the last product's 5%: 447.30, 447; 3 paid and 3 free amoxycillin leave stock.
+        ' 6 x 40 and 3 x 62 at 12% and 5%: 268.80 + 195.30, 464; 3 paid and 3 free amoxycillin leave stock.
         Dim dr As DataRow = Rows("SELECT DOC_ID, DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'QC001'")(0)
-        Assert.Equal(447.0, CDbl(dr("DOC_AMT")))
+        Assert.Equal(464.0, CDbl(dr("DOC_AMT")))
         Assert.Equal(44.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'QB201'")(0)(0)))
         frm.Close()
     End Sub
