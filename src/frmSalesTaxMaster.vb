@@ -400,7 +400,7 @@ Public Class frmSalesTaxMaster
                     Else
                         ' Updates are keyed by the form ID that the grid double-click put into the
                         ' disabled ID box.
-                        strUpdate = objbsSalesTaxMaster.UpdateData(Trim(txttax_form_id.Text), cmbLocation.SelectedItem.col2, cmbBillingBase.SelectedItem.col2, Trim(txttax_form_name.Text), CInt(Val(txttax_rate.Text)), IIf(chkFormReq.Checked, "Y", "N"), gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress, strChkTaxOnMaster, strChkTaxOnMRP, strChkTaxonFree)
+                        strUpdate = objbsSalesTaxMaster.UpdateData(Trim(txttax_form_id.Text), cmbLocation.SelectedItem.col2, cmbBillingBase.SelectedItem.col2, Trim(txttax_form_name.Text), Val(txttax_rate.Text), IIf(chkFormReq.Checked, "Y", "N"), gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress, strChkTaxOnMaster, strChkTaxOnMRP, strChkTaxonFree)
 
                     End If
 

@@ -398,9 +398,9 @@ Public Class MastersTests
         frm.CmdEdit.PerformClick()
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
         Ui.Pick(frm.cmbBillingBase, "OUTSIDE STATE")
-        frm.txttax_rate.Text = "3"
+        frm.txttax_rate.Text = "14.5"
         frm.CmdSave.PerformClick()
-        Assert.Equal(3.0, CDbl(Rows("SELECT TAX_RATE FROM SndTaxForm WHERE TAX_FORM_ID = 'TF002'")(0)(0)))
+        Assert.Equal(14.5, CDbl(Rows("SELECT TAX_RATE FROM SndTaxForm WHERE TAX_FORM_ID = 'TF002'")(0)(0)))
 
         ' A tax form needs its name and rate.
         frm.CmdAdd.PerformClick()
