@@ -626,10 +626,10 @@ Public Class FrmIncentive
                     .Columns("ACC_ID").Visible = False
                     .Columns("ACC_NAME").HeaderText = "Party Name"
                     .Columns("ACC_NAME").ReadOnly = True
-                    .Columns("Acc_Name").Width = 250
-                    .Columns("Doc_Date").HeaderText = " Incentive Date"
-                    .Columns("Doc_Date").ReadOnly = True
-                    .Columns("Doc_Date").Width = 100
+                    .Columns("ACC_NAME").Width = 250
+                    .Columns("DOC_DATE").HeaderText = " Incentive Date"
+                    .Columns("DOC_DATE").ReadOnly = True
+                    .Columns("DOC_DATE").Width = 100
                     .Columns("CommissionIncentive_ID").Visible = False
                 End With
                 dgrdIncentiveDetails.AllowUserToAddRows = False

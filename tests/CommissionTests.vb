@@ -362,7 +362,9 @@ Public Class CommissionTests
         Assert.Equal(45.6, CDbl(dr("TOTALNETAMT")), 3)
         Assert.Equal(2, Rows("SELECT * FROM SndCommissionIncentiveDtls WHERE COMMISSIONINCENTIVE_ID = ?", dr("COMMISSIONINCENTIVE_ID")).Count)
         frm.cmbPartyName.SelectedValue = "AG1"
+        Ui.Messages.Clear()
         frm.CmdFind.PerformClick()
+        Assert.Empty(Ui.Messages)
         Assert.Equal(1, frm.dgrdIncentiveDetails.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
         frm.dgrdIncentiveDetails.CurrentCell = frm.dgrdIncentiveDetails.Rows(0).Cells("ACC_NAME")
         DoubleClick(frm.dgrdIncentiveDetails)
