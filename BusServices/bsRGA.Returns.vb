@@ -298,6 +298,9 @@ Partial Public Class bsRGA
                         Db.Execute(cn, "INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER, TAX_AMT, AMOUNT, MRP) VALUES (?, ?, ?, ?, ?, ?, ?, 0, ?, ?, ?, ?)", _
                             strDocId, intSeq, strProd, strBatch, dblQty - dblFree, dblFree, dblRate, dblTax, Math.Round(dblAmt * dblTax / 100, 2), dblAmt, Num(dr("Mrp")))
                         If strStock = "Y" Then bsPackList.StockOut(cn, objLogin.CompCode, objLogin.LOB, objLogin.LocCode, strDocId, dtDate, strProd, strBatch, -dblQty)
+                        ' A non-saleable line goes to the location's non-saleable stock (issue to scrap / location, NSTN).
+                        If strStock = "N" Then Db.Execute(cn, "INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, CN_ID, PROD_ID, BATCH_ID, REASON_ID, QTY) " & _
+                            "SELECT COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, CN_DOC_ID, ?, ?, ?, ? FROM SndRGA WHERE DOC_ID = ?", strProd, strBatch, strReason, dblQty, strDocId)
                     End If
                 Next
                 tx.Commit()
@@ -306,8 +309,9 @@ Partial Public Class bsRGA
         Return strDocId
     End Function
 
-    ''' <summary>Takes back out the stock that a return's saleable lines brought in.</summary>
+    ''' <summary>Takes back out the stock that a return's saleable lines brought in, and the non-saleable stock of the others.</summary>
     Private Shared Sub ReverseStock(ByVal cn As Object, ByVal strDocId As String, ByVal objLogin As fnaLoginInf, ByVal dtDate As Date)
+        Db.Execute(cn, "DELETE FROM SndNonSaleableStock WHERE DOC_ID = ?", strDocId)
         Dim dsLines As DataSet = Db.GetDataSet("Lines", "SELECT PROD_ID, BATCH_ID, QTY FROM SndRGADetail WHERE DOC_ID = ? AND UPDATE_STOCK = 'Y'", strDocId)
         For Each dr As DataRow In dsLines.Tables(0).Rows
             bsPackList.StockOut(cn, objLogin.CompCode, objLogin.LOB, objLogin.LocCode, strDocId, dtDate, CStr(dr("PROD_ID")), CStr(dr("BATCH_ID")), Num(dr("QTY")))
@@ -349,7 +353,7 @@ Partial Public Class bsRGA
 
     ''' <summary>True when the returned batch of the (non-saleable) return has been issued to scrap since.</summary>
     Public Function IsCheckScrap(ByVal strProdId As String, ByVal strBatchId As String, ByVal strReasonId As String, ByVal strDocId As String, ByVal strCompId As String, ByVal strLobId As String) As Boolean
-        Return False
+        Return CInt(Db.Scalar("SELECT COUNT(*) FROM SndNonSaleableStock WHERE DOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ? AND OUT_QTY > 0", If(strDocId, ""), strProdId, strBatchId)) > 0
     End Function
 
     ''' <summary>Products and batches of the location for the product help: Prod_code, Prod_Name, Batch_id.</summary>

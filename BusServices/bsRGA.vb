@@ -34,6 +34,7 @@ Partial Public Class bsRGA
                         bsBilling.LoginDate(objLogin.LogDate), objRGA.AccId, objRGA.CrNoteValue, objRGA.astrDoc_ID, objRGA.Remarks, objLogin.UserId, strDocNo)
                     bsBilling.SaveElements(cn, strDocId, dsElement, dsTax, dsTaxProdWise)
                     Db.Execute(cn, "UPDATE SndRGA SET CN_DOC_ID = ?, ADJ_STATUS = 'Y', IS_CONVERTED = 'Y' WHERE DOC_ID = ?", strDocId, If(objRGA.astrDoc_ID, ""))
+                    Db.Execute(cn, "UPDATE SndNonSaleableStock SET CN_ID = ? WHERE DOC_ID = ?", strDocId, If(objRGA.astrDoc_ID, ""))
                     tx.Commit()
                 End Using
             End Using

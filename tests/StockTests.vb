@@ -1,0 +1,82 @@
+Imports CALDEMEX
+
+''' <summary>Non-saleable stock fed by customer returns, batch price edit, finished goods entry (issue 37).</summary>
+<Collection("UI")>
+Public Class StockTests
+
+    Public Sub New()
+        Ui.NewDatabase()
+    End Sub
+
+    ''' <summary>One return line on FrmRGA: product, batch, the invoice, quantity and reason, then Enter on the reason.</summary>
+    Private Shared Sub ReturnLine(ByVal frm As FrmRGA, ByVal strProduct As String, ByVal strBatch As String, ByVal strQty As String)
+        Ui.Pick(frm.CmbProduct, strProduct)
+        frm.txtBatchNumber.Focus()
+        frm.txtBatchNumber.Text = strBatch
+        frm.CmdView.Focus()                                 ' leaving product and batch empties the invoice list
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbInvoice, "71")
+        Raise(frm.CmbInvoice, "OnValidated")
+        frm.TxtRetQty.Text = strQty
+        Ui.Pick(frm.CmbReason, "DAMAGED IN TRANSIT")
+        Raise(frm.CmbReason, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Ui.Pump()
+    End Sub
+
+    Private Shared Function OpenIssue(ByVal strTranType As String, ByVal strMenu As String) As frmIssueToScrap
+        Dim frm As New frmIssueToScrap With {.TranType = strTranType, .strMnuItem = strMenu}
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbReason, "DAMAGED IN TRANSIT")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub DamagedReturnFeedsNonSaleableStockThatIsIssuedToScrapAndToALocation()
+        LoginAtDepot()
+        Ui.SeedInvoice("RGC01", "RGA TEST CHEMISTS", 71)
+        Exec("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES ('PNDP/IN/000071', 2, 'P00002', 'AB001', 10, 0, 60, 5, 600, 80)")
+        Dim frm As New FrmRGA With {.strMnuItem = "mnuRGA", .Text = "Sales Returns"}
+        frm.Show()
+        Ui.Pump()
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbCustName, "RGA TEST CHEMISTS")
+        Ui.Pump()
+        frm.txtLRNo.Text = "LR-601"
+        ReturnLine(frm, "PARACETAMOL 500MG TAB", "PB001", "4")
+        ReturnLine(frm, "AMOXYCILLIN 250MG CAP", "AB001", "3")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim strRga As String = CStr(Rows("SELECT DOC_ID FROM SndRGA WHERE ACC_ID = 'RGC01'")(0)(0))
+        Assert.Equal(7.0, CDbl(Rows("SELECT SUM(QTY) FROM SndNonSaleableStock WHERE DOC_ID = ? AND REASON_ID = 'R000005'", strRga)(0)(0)))
+        frm.Close()
+
+        Dim frmScrap As frmIssueToScrap = OpenIssue("I", "mnuIssueToScrap")
+        Assert.Equal(3, frmScrap.FlxDet.Rows)
+        Assert.Equal("AMOXYCILLIN 250MG CAP", frmScrap.FlxDet.get_TextMatrix(1, 3))
+        frmScrap.FlxDet.set_TextMatrix(1, 7, "3")
+        frmScrap.txtRemark.Text = "crushed cartons"
+        Ui.Answer("Yes")
+        frmScrap.CmdSave.PerformClick()
+        Ui.Pump()
+        frmScrap.Close()
+        Dim frmLoc As frmIssueToScrap = OpenIssue("L", "mnuIssueToLocation")
+        Assert.Equal(2, frmLoc.FlxDet.Rows)
+        frmLoc.FlxDet.set_TextMatrix(1, 7, "4")
+        frmLoc.txtRemark.Text = "to head office"
+        Ui.Pick(frmLoc.cmbToLoc, "HEAD OFFICE")
+        frmLoc.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(3.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = ? AND PROD_ID = 'P00002'", strRga)(0)(0)))
+        Assert.Equal(4.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = ? AND PROD_ID = 'P00001'", strRga)(0)(0)))
+        Assert.Equal("HDOF", Rows("SELECT TO_LOC_ID FROM SndNSTransfer WHERE TRAN_TYPE = 'L'")(0)(0))
+    End Sub
+
+End Class
