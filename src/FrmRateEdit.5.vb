@@ -39,14 +39,15 @@ Partial Public Class FrmRateEdit
                     End If
                     If .fgrBatch.TextMatrix(.fgrBatch.Row, 5) <> "" Then
                         ' The picker's Checked flag marks whether a manufacturing date exists; an
-                        ' empty cell clears it instead of writing a date.
-                        medmfg_date.Text = IIf(Trim(.fgrBatch.TextMatrix(.fgrBatch.Row, 5)) <> "", .fgrBatch.TextMatrix(.fgrBatch.Row, 5), "")
+                        ' empty cell clears it instead of writing a date. The cell's dd/MM/yyyy text
+                        ' goes in as a date: Mono's MM/yyyy pickers parse their Text in that format only.
+                        medmfg_date.Value = CDate(.fgrBatch.TextMatrix(.fgrBatch.Row, 5))
                         medmfg_date.Checked = True
                     Else
                         medmfg_date.Checked = False
                     End If
                     If .fgrBatch.TextMatrix(.fgrBatch.Row, 6) <> "" Then
-                        medexp_date.Text = IIf(Trim(.fgrBatch.TextMatrix(.fgrBatch.Row, 6)) <> "", .fgrBatch.TextMatrix(.fgrBatch.Row, 6), "")
+                        medexp_date.Value = CDate(.fgrBatch.TextMatrix(.fgrBatch.Row, 6))
                     Else
                         medexp_date.Checked = False
                     End If

@@ -162,8 +162,7 @@ Public Class BatchTests
         frm.CmdEdit.PerformClick()
         Assert.Equal("Editing", frm.txtInformation.Text)
         ClickCell(frm.fgrBatch, 1, 1)
-        ' (A double-click would copy the row into the boxes; under Mono the MM/yyyy date pickers
-        ' refuse the dd/MM/yyyy text it sets, so the values are typed as a user would.)
+        ' (The values are typed as a user would; StockTests loads them by a double-click.)
         frm.txtmrp.Text = "70"
         frm.txtnrp.Text = "45"
         frm.txttrf.Text = "35"

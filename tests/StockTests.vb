@@ -79,4 +79,72 @@ Public Class StockTests
         Assert.Equal("HDOF", Rows("SELECT TO_LOC_ID FROM SndNSTransfer WHERE TRAN_TYPE = 'L'")(0)(0))
     End Sub
 
+    ''' <summary>Batch Price Edit with the product's batches at the location listed.</summary>
+    Private Shared Function OpenRateEdit(ByVal strLocation As String) As FrmRateEdit
+        Dim frm As New FrmRateEdit With {.strMnuItem = "mnuBatchPriceEdit", .Text = "Edit Batch Price Master"}
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.icmbprod_name, "PARACETAMOL 500MG TAB")
+        frm.ActiveControl = frm.IbisLocation     ' leaving the product validates it: the locations are listed
+        Ui.Pick(frm.IbisLocation, strLocation)
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub RateEditListsTheSeededBatchesAtADepot()
+        LoginAtDepot()
+        Dim frm As FrmRateEdit = OpenRateEdit("PUNE DEPOT")
+        Assert.Empty(Ui.Messages)
+        Assert.Equal("PB001", frm.fgrBatch.get_TextMatrix(1, 4))
+        Assert.Equal("36.00", frm.fgrBatch.get_TextMatrix(1, 13))
+        Assert.Equal(".00", frm.fgrBatch.get_TextMatrix(1, 20))
+    End Sub
+
+    <Fact>
+    Public Sub RateEditLoadsABatchAndSavesAChangedMrpKeepingItsOtherRatesAndDates()
+        Ui.Login()
+        Dim frmMaster As New frmBatchMaster With {.strMnuItem = "mnuBatchRate", .Text = "Batch Master"}
+        frmMaster.Show()
+        Ui.Pump()
+        Ui.Pick(frmMaster.icmbprod_name, "PARACETAMOL 500MG TAB")
+        frmMaster.ActiveControl = frmMaster.IbisLocation
+        Ui.Pick(frmMaster.IbisLocation, "HEAD OFFICE")
+        frmMaster.CmdAdd.PerformClick()
+        Ui.Pump()
+        frmMaster.txtbatch_id.Text = "B301"
+        frmMaster.medmfg_date.Value = New Date(2026, 1, 15)
+        frmMaster.medexp_date.Value = New Date(2028, 6, 1)
+        frmMaster.txtmrp.Text = "50"
+        frmMaster.txtnrp.Text = "40"
+        frmMaster.txttrf.Text = "35"
+        frmMaster.txtrate.Text = "38"
+        frmMaster.txtrate1.Text = "36"
+        Ui.Answer("Yes")
+        frmMaster.CmdSave.PerformClick()
+        Ui.Pump()
+        frmMaster.Close()
+        Dim drBefore As DataRow = Rows("SELECT * FROM SndBatch WHERE LOC_ID = 'HDOF' AND BATCH_ID = 'B301'")(0)
+        Dim frm As FrmRateEdit = OpenRateEdit("HEAD OFFICE")
+        Assert.Equal("B301", frm.fgrBatch.get_TextMatrix(1, 4))
+        Dim strState As String = frm.fgrBatch.get_TextMatrix(1, 3)
+        frm.CmdEdit.PerformClick()
+        Ui.DblClick(frm.fgrBatch, 1, 1)
+        Assert.Equal("50.00", frm.txtmrp.Text)
+        Assert.Equal("36.00", frm.txtrate1.Text)
+        Assert.Equal(New Date(2028, 6, 30), frm.medexp_date.Value.Date)
+        Raise(frm.fgrBatch, "OnClick")            ' ticks the batch
+        frm.txtmrp.Text = "55"
+        Ui.Messages.Clear()
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("Updated Sucessfully"))
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE LOC_ID = 'HDOF' AND BATCH_ID = 'B301' AND STATE_ID = ?", strState)(0)
+        Assert.Equal("55 40 35 38 36", String.Join(" ", dr("MRP"), dr("NRP"), dr("TRF"), dr("RATE1"), dr("RATE2")))
+        Dim drAfter As DataRow = Rows("SELECT * FROM SndBatch WHERE LOC_ID = 'HDOF' AND BATCH_ID = 'B301'")(0)
+        Assert.Equal(CDate(drBefore("MFG_DATE")), CDate(drAfter("MFG_DATE")))
+        Assert.Equal(CDate(drBefore("EXP_DATE")), CDate(drAfter("EXP_DATE")))
+    End Sub
+
 End Class
