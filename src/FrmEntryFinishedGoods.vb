@@ -267,6 +267,11 @@ Public Class FrmEntryFinishedGoods
                 _CurRowIndex = grdFGoods.CurrentCell.ColumnIndex
                 If _CurRowIndex = grdFGoods.Columns("Prod_Code").Index Then
                     grdFGoods.Refresh()
+                    ' Mono's combo cell keeps the text picked (the code, or the name below) as its value where
+                    ' .NET keeps the ValueMember: the product id is put back from the column's list.
+                    For Each drProd As DataRow In DirectCast(DirectCast(grdFGoods.Columns("Prod_Code"), DataGridViewComboBoxColumn).DataSource, DataTable).Select("ProductCode = '" & Replace(grdFGoods.CurrentRow.Cells("Prod_Code").Value & "", "'", "''") & "'")
+                        grdFGoods.CurrentRow.Cells("Prod_Code").Value = drProd("ProductID")
+                    Next
                     grdFGoods.CurrentRow.Cells("Prod_Name").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value
                     grdFGoods.CurrentRow.Cells("Prod_ID").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value
                     If Me.grdFGoods.CurrentRow.Cells("Prod_ID").Value <> "" Then
@@ -275,6 +280,9 @@ Public Class FrmEntryFinishedGoods
                     End If
                 ElseIf _CurRowIndex = grdFGoods.Columns("Prod_Name").Index Then
                     grdFGoods.Refresh()
+                    For Each drProd As DataRow In DirectCast(DirectCast(grdFGoods.Columns("Prod_Name"), DataGridViewComboBoxColumn).DataSource, DataTable).Select("ProductName = '" & Replace(grdFGoods.CurrentRow.Cells("Prod_Name").Value & "", "'", "''") & "'")
+                        grdFGoods.CurrentRow.Cells("Prod_Name").Value = drProd("ProductID")
+                    Next
                     Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Name").Value
                     grdFGoods.CurrentRow.Cells("Prod_ID").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Name").Value
                     If Me.grdFGoods.CurrentRow.Cells("Prod_ID").Value <> "" Then

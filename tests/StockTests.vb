@@ -147,4 +147,25 @@ Public Class StockTests
         Assert.Equal(CDate(drBefore("EXP_DATE")), CDate(drAfter("EXP_DATE")))
     End Sub
 
+    <Fact>
+    Public Sub FinishedGoodsEntrySavesTheIdOfTheProductPickedByCode()
+        Ui.Login()
+        Dim frm As New FrmEntryFinishedGoods With {.strMnuItem = "menuFGoodsEntry"}
+        frm.Show()
+        Ui.Pump()
+        frm.CmdAdd.PerformClick()
+        frm.txtRefNo.Text = "SUPINV-9"
+        Dim g As DataGridView = frm.grdFGoods
+        g.Rows.Add()
+        g.CurrentCell = g.Rows(0).Cells("Prod_Code")
+        ' A pick commits the editing combo's text, the code: Mono's combo cell does not turn it into the id.
+        g.CurrentCell.Value = g.CurrentCell.ParseFormattedValue("PARA500", g.CurrentCell.InheritedStyle, Nothing, Nothing)
+        Raise(g, "OnCellEndEdit", New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0))
+        g.Rows(0).Cells("Batch").Value = "FG09"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal("P00001 FG09", String.Join(" ", Rows("SELECT PROD_ID, BATCH_ID FROM SndFinishedGoodsDetail")(0).ItemArray))
+    End Sub
+
 End Class
