@@ -231,9 +231,11 @@ Partial Public Class bsPurchaseGrn
                     Dim strDocId As String = strLocId & strDocType & strYear & Format(intDocNo, "000000")
                     Db.Execute(cn, "INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, ORDER_REF_NO, ORDER_REF_DATE, REMARKS, STATUS, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, 'A', ?, ?)", _
                         strDocId, strCompId, strLocId, strLobId, strDocType, strDocSubType, intDocNo, CStr(intDocNo), dtDoc, Txt(objAccId), Math.Round(dblDocAmt, 2), Txt(objRefNo), bsBatchMaster.ToDate(objRefDate), Txt(objRemark), strUserId, Now)
+                    ' The reference box's tag names its field (REF_NO) until a note is viewed (then the note's id):
+                    ' a receipt without a note keeps the reference number the form passes there.
                     Db.Execute(cn, "INSERT INTO SndFGRN (DOC_ID, COM_ID, LOC_ID, LOB_ID, TRF_MODE, ACC_ID, SOURCE_NAME, REF_NO, REF_DATE, GP_NO, GP_DATE, LR_NO, LR_DATE, CARRIER, STN_VALUE, NO_OF_SHIPPERS, TAXABLE_CHARGES, TAX_AMOUNT, OTHER_CHARGES, REASON_ID, STN_ID, LOC_ACC_ID, CURRENCY_ID, EXCHANGE_RATE, USER_ID, LOG_DATE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
                         strDocId, strCompId, strLocId, strLobId, strTransferMode, Txt(objAccId), Txt(objSource), Trim(Txt(objRefNo)), bsBatchMaster.ToDate(objRefDate), Txt(objGpNo), bsBatchMaster.ToDate(objGpDate), Txt(objLrNo), bsBatchMaster.ToDate(objLrDate), Txt(objTransporter), _
-                        Num(objStnValue), Num(objShippers), Num(objTaxableCharges), Num(objUnloadingRate), Num(objOtherCharges), Txt(objReasonId), Txt(objStnId), Txt(objLocAccId), strCurrency, If(Num(objExchangeRate) = 0, 1, Num(objExchangeRate)), strUserId, Now)
+                        Num(objStnValue), Num(objShippers), Num(objTaxableCharges), Num(objUnloadingRate), Num(objOtherCharges), Txt(objReasonId), If(Txt(objStnId) = "REF_NO", Trim(Txt(objRefNo)), Txt(objStnId)), Txt(objLocAccId), strCurrency, If(Num(objExchangeRate) = 0, 1, Num(objExchangeRate)), strUserId, Now)
 
                     Dim intSeq As Integer = 0
                     For Each drLine As DataRow In dsDetail.Tables(0).Rows

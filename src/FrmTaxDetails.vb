@@ -268,7 +268,7 @@ Public Class FrmTaxDetails
     End Sub
 
     ''' <summary>
-    ''' Builds the grid in one of two modes. In add mode with transfer mode "P", it merges
+    ''' Builds the grid in one of two modes. In add mode with transfer mode "P" or "N", it merges
     ''' product-wise taxes into one row per element and rate, adds the editable elements, computes a
     ''' running net with a rounding row and unlocks editable values. Otherwise FillDetails shows the
     ''' saved taxes read-only and OK is hidden.
@@ -278,7 +278,9 @@ Public Class FrmTaxDetails
 
             Dim objClbs As New WsPurchaseGrn.WsPurchaseGrn
 
-            If AddFlag = True And gstrTransferMode = "P" Then
+            ' A non-saleable purchase (N) is saved only through this dialog, as a purchase is: it takes the
+            ' purchase's billing elements (the read-only path below hides OK and finds no taxes to show).
+            If AddFlag = True And (gstrTransferMode = "P" Or gstrTransferMode = "N") Then
                 Dim strSupp As String
                 ' ACCID from the header is the supplier account passed to BillingElements.
                 strSupp = Me.HeaderDst.Tables(0).Rows(0)("ACCID")
@@ -646,7 +648,7 @@ Public Class FrmTaxDetails
             Dim dblprodvalue As Double = 0
             ' Header cells report row -1 and are ignored.
             If e.RowIndex < 0 Then Exit Sub
-            If AddFlag = True And gstrTransferMode = "P" Then
+            If AddFlag = True And (gstrTransferMode = "P" Or gstrTransferMode = "N") Then
                 Dim dvtax As New DataView
                 Dim dvViewTax As New DataView
                 ' LoadForm binds the grid to the merged table's DefaultView, so

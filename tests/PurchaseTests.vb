@@ -103,7 +103,7 @@ Public Class PurchaseTests
         Assert.Equal("S0001", drDoc("ACC_ID"))
         ' (20 - 2) x 35 + 10 x 35 = 980, input tax 12 % = 117.60, round off 0.40.
         Assert.Equal(1098.0, CDbl(drDoc("DOC_AMT")))
-        Assert.Equal("INV-101", Rows("SELECT REF_NO FROM SndFGRN WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0))
+        Assert.Equal("INV-101 INV-101", String.Join(" ", Rows("SELECT REF_NO, STN_ID FROM SndFGRN WHERE DOC_ID = ?", drDoc("DOC_ID"))(0).ItemArray))
         Assert.Equal(2, Rows("SELECT * FROM SndFGRNDetail WHERE DOC_ID = ?", drDoc("DOC_ID")).Count)
         Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)(0)))
         Dim drNew As DataRow = Rows("SELECT * FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB777'")(0)
@@ -153,6 +153,7 @@ Public Class PurchaseTests
         frm.cmbReason.SelectedValue = "N901"
         SaveThroughTaxDetails(frm)
         Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'NGRN'")(0)
+        Assert.DoesNotContain(Ui.Messages, Function(m) m.Contains("FrmTaxDetails"))
         Assert.Equal("N901", Rows("SELECT REASON_ID FROM SndFGRN WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0))
         Assert.Equal(10.0, CDbl(Rows("SELECT QTY FROM SndStockLedger WHERE DOC_ID = ?", drDoc("DOC_ID"))(0)(0)))
         Assert.Equal(0.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'AB001'")(0)(0)))
