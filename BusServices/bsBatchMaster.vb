@@ -184,8 +184,8 @@ Partial Public Class bsBatchMaster
 
     ''' <summary>
     ''' Edits the ticked batches (table Batch) at every location of dsLoc that holds them: dates,
-    ''' manufacturer, type and tax-paid flag, and the rates for each state of dsState (or for ALL
-    ''' when the batch is priced alike everywhere). Returns what was done.
+    ''' manufacturer, type and tax-paid flag, and the rates for each state of dsState (or its one rate
+    ''' row, ALL or the state a GRN gave it, when the batch is priced alike everywhere). Returns what was done.
     ''' </summary>
     Public Function UpdateData(ByVal strCompId As String, ByVal strLobId As String, ByVal strUserId As String, ByVal strYear As String, ByVal dtmLoginDate As Date, ByVal dsData As DataSet, ByVal dsLoc As DataSet, ByVal dsState As DataSet, ByVal strLocId As String, ByVal strIPAddress As String) As String
         Try
@@ -206,7 +206,8 @@ Partial Public Class bsBatchMaster
                                     SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, CStr(drState("STATE_ID")), drBatch, strUserId, strIPAddress)
                                 Next
                             Else
-                                SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, "ALL", drBatch, strUserId, strIPAddress)
+                                ' Priced alike everywhere: its one rate row is rewritten (ALL, or the state a GRN gave it).
+                                SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, CStr(Nz(Db.Scalar(cn, "SELECT STATE_ID FROM SndBatchRate WHERE LOC_ID = ? AND PROD_ID = ? AND BATCH_ID = ? ORDER BY STATE_ID = 'ALL' DESC LIMIT 1", strLoc, strProdId, strBatchId), "ALL")), drBatch, strUserId, strIPAddress)
                             End If
                             intUpdated += 1
                         Next

@@ -93,13 +93,23 @@ Public Class StockTests
     End Function
 
     <Fact>
-    Public Sub RateEditListsTheSeededBatchesAtADepot()
+    Public Sub RateEditListsTheSeededBatchesAtADepotAndChangesTheirOneRateRow()
         LoginAtDepot()
         Dim frm As FrmRateEdit = OpenRateEdit("PUNE DEPOT")
         Assert.Empty(Ui.Messages)
         Assert.Equal("PB001", frm.fgrBatch.get_TextMatrix(1, 4))
-        Assert.Equal("36.00", frm.fgrBatch.get_TextMatrix(1, 13))
         Assert.Equal(".00", frm.fgrBatch.get_TextMatrix(1, 20))
+        frm.CmdEdit.PerformClick()
+        Ui.DblClick(frm.fgrBatch, 1, 1)
+        Raise(frm.fgrBatch, "OnClick")            ' ticks the batch
+        frm.txtmrp.Text = "52"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' The batch (priced alike everywhere, its rates under MH as a GRN writes them) keeps one rate row.
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")(0)
+        Assert.Equal("MH 52 45 40 35 38 36 0", String.Join(" ", dr("STATE_ID"), dr("MRP"), dr("UED"), dr("NRP"), dr("TRF"), dr("RATE1"), dr("RATE2"), dr("RATE9")))
+        Assert.Equal(1, Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'PB001'").Count)
     End Sub
 
     <Fact>
