@@ -36,6 +36,7 @@ Partial Public Class bsRGA
                     bsBilling.SaveElements(cn, strDocId, dsElement, dsTax, dsTaxProdWise)
                     bsCDMiscelleanous.PostReturnNote(cn, strDocId, objLogin.CompCode, objLogin.LOB, objLogin.LocCode, bsBilling.LoginDate(objLogin.LogDate), objRGA.AccId, If(objRGA.astrDoc_ID, ""), objRGA.CrNoteValue, objRGA.Remarks, objLogin.UserId)
                     Db.Execute(cn, "UPDATE SndRGA SET CN_DOC_ID = ?, ADJ_STATUS = 'Y', IS_CONVERTED = 'Y' WHERE DOC_ID = ?", strDocId, If(objRGA.astrDoc_ID, ""))
+                    Db.Execute(cn, "UPDATE SndNonSaleableStock SET CN_ID = ? WHERE DOC_ID = ?", strDocId, If(objRGA.astrDoc_ID, ""))
                     tx.Commit()
                 End Using
             End Using
