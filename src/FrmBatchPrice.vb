@@ -397,8 +397,9 @@ Public Class FrmBatchPrice
         Try
             Dim CutOffDate As Date
             ' Auto-fills expiry only for products whose entry carries "Y" in its fourth column,
-            ' and only when the fifth column, the shelf life in months, is not empty.
-            If cmbprod_name.SelectedItem.col4 = "Y" Then
+            ' and only when the fifth column, the shelf life in months, is not empty. Mono validates
+            ' every control when the form closes, so no product picked is passed over.
+            If Not cmbprod_name.SelectedItem Is Nothing AndAlso cmbprod_name.SelectedItem.col4 = "Y" Then
                 CutOffDate = Mid(gStrLoginDate, 4, Len(Trim(gStrLoginDate)))
                 If cmbprod_name.SelectedItem.col5 <> "" Then
                     If Not dtpMfgDate.Text = "" Then

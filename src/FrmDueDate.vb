@@ -295,6 +295,10 @@ Public Class FrmDueDate
                     ' Get Invoices again. An empty reply shows an empty critical message.
                     If strResult <> "" Then
                         MsgBox(strResult, MsgBoxStyle.Information, "Message")
+                        ' Mono's grid counts the hidden columns when it scrolls to a cell and keeps
+                        ' that scroll when unbound, then throws while painting: the first cell,
+                        ' shown, made current scrolls it back.
+                        Me.dgView.Columns(0).Visible = True : Me.dgView.CurrentCell = Me.dgView(0, 0)
                         Me.dgView.DataSource = Nothing
                         mskDueDate.Visible = False
 

@@ -360,6 +360,9 @@ Partial Public Class FrmProductMaster
     End Function
 
     Private Sub txtFreeQty_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFreeQty.Validated
+        ' Mono validates every control when the form closes, hidden ones too: the box is left only
+        ' while it is shown on the grid.
+        If Not txtFreeQty.Visible Then Exit Sub
         With Me.FlxProductDetails
             ' Moves on only when all rows are valid and the current row has a product ID.
             If Validate_Row() Then

@@ -13,6 +13,9 @@ Module Main
     <STAThread()> _
     Public Sub main()
 		Try
+            ' Mono ends the program when an exception escapes an event handler (.NET shows it and
+            ' goes on); the forms rethrow theirs for this top-level reporter, shown as below.
+            AddHandler Application.ThreadException, Sub(sender, e) MsgBox(e.Exception.Message)
             ' Defaults to LOCAL so that a missing settings file still runs the single-instance
             ' check below.
             gstrApplicationRunAt = "LOCAL"

@@ -285,7 +285,8 @@ Partial Public Class frmBatchMaster
            Dim m_dDefault As Date
            Dim strmsg As String
            Try
-               If icmbprod_name.SelectedItem.col4 = "Y" Then
+               ' Mono validates every control when the form closes: no product picked is passed over.
+               If Not icmbprod_name.SelectedItem Is Nothing AndAlso icmbprod_name.SelectedItem.col4 = "Y" Then
                    ' Mid from position 4 drops the first three characters of gStrLoginDate. With
                    ' a dd/MM/yyyy login string only the month and year remain, so CDate yields
                    ' the first day of that month, which becomes the upper bound.
