@@ -453,6 +453,9 @@ Public Class FrmPayment
             txtAdvanceAmt.Text = ""
             txtCreditPeriod.Text = ""
             txtInformation.Text = "Payment"
+            ' Mono's grid keeps its scroll to the current cell when unbound and then throws while
+            ' painting: the first cell made current scrolls it back.
+            If dgrdPayment.RowCount > 0 Then dgrdPayment.CurrentCell = dgrdPayment(0, 0)
             dgrdPayment.DataSource = Nothing
             dgrdPaymentDetails.DataSource = Nothing
             ' The rows are cleared but the tables are kept, so the ADD branch of the next save

@@ -155,6 +155,24 @@ Public Class Leftover3Tests
     End Sub
 
     <Fact>
+    Public Sub Payment_TwoPaymentsInARowWithACellCurrent()
+        Ui.Login()
+        SeedAgent("AGP4", "SAI AGENCIES")
+        SeedLinkedInvoice("AGP4", "8005", "555555")
+        SeedLinkedInvoice("AGP4", "8006", "666666")
+        Dim frm As FrmPayment = OpenPayment()
+        For i As Integer = 1 To 2
+            ViewAgent(frm, "AGP4")
+            Tick(frm.dgrdPayment, 0)
+            frm.dgrdPayment.CurrentCell = frm.dgrdPayment.Rows(0).Cells("NO_OF_DAYS")
+            Save(frm)
+            Ui.Paint(frm.dgrdPayment)
+        Next
+        Assert.Equal(2, Rows("SELECT * FROM SndPayment WHERE ACC_ID = 'AGP4'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Payment_NoPartyOrNoChequeShowsMessageAndSavesNothing()
         Ui.Login()
         SeedAgent("AGP3", "RAVI AGENCIES")

@@ -131,6 +131,13 @@ Public Module Ui
         ctl.GetType().GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {objArgs.GetType()}, Nothing).Invoke(ctl, New Object() {objArgs})
     End Sub
 
+    ''' <summary>Paints the control as a WM_PAINT does, so that an exception there fails the test (Ui.Pump's are only printed).</summary>
+    Public Sub Paint(ByVal ctl As Control)
+        Using bmp As New Drawing.Bitmap(ctl.Width, ctl.Height), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+            Raise(ctl, "OnPaint", New PaintEventArgs(g, ctl.ClientRectangle))
+        End Using
+    End Sub
+
     Public Sub DoubleClick(ByVal ctl As Control)
         Raise(ctl, "OnDoubleClick")
     End Sub
