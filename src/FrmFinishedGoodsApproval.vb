@@ -181,6 +181,9 @@ Public Class FrmFinishedGoodsApproval
         cmbStatus.Items.Add("Approved")
         cmbStatus.Items.Add("Rejected")
         cmbCNFName.DataSource = Nothing
+        ' Mono's grid fails to clear its columns while a cell is being edited (and the form's reset
+        ' stops there): the edit is ended first.
+        grdDetails.CurrentCell = Nothing
         grdDetails.Columns.Clear()
         cmdApproveOK.Enabled = False
         cmdReject.Enabled = False
@@ -537,7 +540,7 @@ Public Class FrmFinishedGoodsApproval
                     mstream = New System.IO.FileStream(dsImport.Tables(0).Rows(intCnt)("COA_PATH"), IO.FileMode.Open, IO.FileAccess.Read)
 
                     intFileSize = Convert.ToInt32(mstream.Length)
-                    ReDim arrImage(intFileSize)
+                    ReDim arrImage(intFileSize - 1)
 
                     mstream.Read(arrImage, 0, intFileSize)
                     mstream.Close()

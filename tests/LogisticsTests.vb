@@ -393,6 +393,8 @@ Public Class LogisticsTests
         row.Cells("COA_PATH").Value = strCoa
         row.Cells("REMARKS").Value = "passed QC"
         row.Cells("UPLOAD_EMAIL").Value = "qc@example.com"
+        frm.grdDetails.CurrentCell = row.Cells("UPLOAD_EMAIL")
+        frm.grdDetails.BeginEdit(True)
         Ui.Answer("Yes")
         frm.cmdApproveOK.PerformClick()
         Ui.Pump()
@@ -401,7 +403,7 @@ Public Class LogisticsTests
         Assert.Equal("A", dr("FG_STATUS"))
         Assert.Equal("passed QC", dr("APPROVAL_REMARKS"))
         Assert.Equal("ADM", dr("APPROVED_BY"))
-        Assert.False(IsDBNull(dr("COA_FILE")))
+        Assert.Equal(23, CType(dr("COA_FILE"), Byte()).Length)
         Assert.Equal("N", Rows("SELECT FG_STATUS FROM SndFinishedGoods WHERE DOC_ID = 'HDOF/FGEN/A2'")(0)(0))
         ' reject the other one
         frm.cmbCNFName.SelectedValue = "HDOF"
