@@ -303,6 +303,10 @@ Public Class FrmBatchMfgExpUpdate
                 ' status is shown as a critical message.
                 If strStatus <> "" Then
                     MsgBox(strStatus, MsgBoxStyle.Information, "Message")
+                    ' Mono's grid counts the hidden columns when it scrolls to a cell and keeps
+                    ' that scroll when unbound, then throws while painting: the first cell,
+                    ' shown, made current scrolls it back.
+                    dgView.Columns(0).Visible = True : dgView.CurrentCell = dgView(0, 0)
                     dgView.DataSource = Nothing
                     mskExpDate.Visible = False
                     mskMfgDate.Visible = False

@@ -25,6 +25,13 @@ Public Class FrmChqNoUpdate
     Dim mblnCanDelete As Boolean
     Dim mblnCanRefresh As Boolean
     Dim mblnCanPrint As Boolean
+    ' Set once the form is closing: Mono validates the location box again as the closed form
+    ' leaves the main window, and the box then asks for a location no more.
+    Dim mblnClosing As Boolean
+
+    Private Sub FrmChqNoUpdate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        mblnClosing = Not e.Cancel
+    End Sub
 
     Private Sub FrmChqNoUpdate_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' Runs whenever the form closes, however it was closed.
@@ -226,6 +233,7 @@ Public Class FrmChqNoUpdate
     ''' </summary>
     Private Sub cmbLocation_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLocation.Validated
         Try
+            If mblnClosing Then Exit Sub
             If Me.cmbLocation.SelectedItem Is Nothing Then
                 MsgBox("Select Location", MsgBoxStyle.Information, "Message")
                 ' Refocusing keeps the user in the location box until a location is chosen.

@@ -13,9 +13,7 @@ Module Main
     <STAThread()> _
     Public Sub main()
 		Try
-            ' Mono ends the program when an exception escapes an event handler (.NET shows it and
-            ' goes on); the forms rethrow theirs for this top-level reporter, shown as below.
-            AddHandler Application.ThreadException, Sub(sender, e) MsgBox(e.Exception.Message)
+            AddHandler Application.ThreadException, AddressOf ShowException
             ' Defaults to LOCAL so that a missing settings file still runs the single-instance
             ' check below.
             gstrApplicationRunAt = "LOCAL"
@@ -73,6 +71,14 @@ Module Main
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Mono ends the program when an exception escapes an event handler (.NET shows it and goes
+    ''' on); the forms rethrow theirs for this top-level reporter, shown as Main's Catch shows its own.
+    ''' </summary>
+    Friend Sub ShowException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
+        MsgBox(e.Exception.Message)
     End Sub
 
     ''' <summary>

@@ -67,4 +67,24 @@ Public Class StartTests
         Assert.Equal("ADM", gstrUserId)
     End Sub
 
+    <Fact>
+    Public Sub AnExceptionEscapingAHandlerIsShownAndTheProgramGoesOn()
+        Main.main()     ' under the test runner it stops at the version check, its reporter set
+        Dim frm As New FrmLogin
+        frm.Show()
+        Ui.Pump()
+        ' A handler that rethrows, as the forms' handlers do, run by Mono's validation of a closing window.
+        Dim h As EventHandler = Sub() Throw New ApplicationException("Object variable or With block variable not set.")
+        AddHandler frm.TxtPwd.Validated, h
+        Try
+            frm.Close()
+            Assert.Contains("Object variable or With block variable not set.", Ui.Messages)
+            Assert.True(frm.Visible)
+        Finally
+            RemoveHandler Application.ThreadException, AddressOf Main.ShowException
+            RemoveHandler frm.TxtPwd.Validated, h
+            frm.Close()
+        End Try
+    End Sub
+
 End Class
