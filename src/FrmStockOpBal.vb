@@ -726,7 +726,10 @@ Public Class FrmStockOpBal
                     ' The combo cell's value is the PROD_ID, so this is an id, not a name. Writing
                     ' it into the code cell makes that combo show the matching PROD_CODE. For id
                     ' 42, both cells end up holding 42 and display that product's code and name.
-                    strProdId = dgdetails.CurrentRow.Cells("Prod_Name").Value.ToString
+                    ' Mono's grid stores a pick as the shown text, and hides it in the new row until
+                    ' this event ends: the id is the editing combo's value, put into the cell.
+                    strProdId = cmbEditingControlProdName.SelectedValue.ToString
+                    dgdetails.CurrentRow.Cells("Prod_Name").Value = strProdId
                     dsUCP = ObjFinAcc.GetUCP(strProdId)
                     ' Only row 0 of the UCP table is used; an empty table throws and the Catch
                     ' shows the message.
@@ -736,7 +739,8 @@ Public Class FrmStockOpBal
                 End If
                 If e.ColumnIndex = dgdetails.Columns("PROD_CODE").Index Then
                     txtInformation.Text = "Product Code"
-                    strProdId = dgdetails.CurrentRow.Cells("Prod_Code").Value.ToString
+                    strProdId = cmbEditingControlProdName.SelectedValue.ToString
+                    dgdetails.CurrentRow.Cells("Prod_Code").Value = strProdId
                     dsUCP = ObjFinAcc.GetUCP(strProdId)
                     strUCP = dsUCP.Tables("UCP").Rows(0).Item("UCP")
                     strLocState = cmbloc_state.Text
@@ -1145,6 +1149,7 @@ Public Class FrmStockOpBal
     Private Sub dgdetails_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgdetails.EditingControlShowing
         Try
             Dim txtEdit As TextBox = TryCast(e.Control, TextBox)
+            cmbEditingControlProdName = TryCast(e.Control, DataGridViewComboBoxEditingControl)
             If txtEdit IsNot Nothing Then
                 RemoveHandler txtEdit.KeyPress, AddressOf TextBox_KeyPress
             End If

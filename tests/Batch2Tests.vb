@@ -196,6 +196,29 @@ Public Class Batch2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub StockOpeningBalanceTakesAProductPickedInTheNewRowAndAsksForItsQuantity()
+        Ui.Login()
+        SeedBatches(False)
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdAdd.PerformClick()
+        ' As a user does: the product picked in the grid's new row, the batch typed, the quantity left empty.
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("PROD_NAME")
+        frm.dgdetails.BeginEdit(True)
+        CType(frm.dgdetails.EditingControl, ComboBox).SelectedValue = "PB2"
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Batch_Id")
+        frm.dgdetails.BeginEdit(True)
+        frm.dgdetails.EditingControl.Text = "X1"
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Op_Bal")
+        Ui.Pump(2)
+        Assert.Equal("31/12/2028", frm.dgdetails.Rows(0).Cells("EXP_Date").Value)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(New String() {"Save ", "Please Enter Quantity"}, Ui.Messages.ToArray())
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenMfgExpUpdate() As FrmBatchMfgExpUpdate
         Dim frm As New FrmBatchMfgExpUpdate
         frm.strMnuItem = "mnuMfgExpDateUpdation"
