@@ -1251,6 +1251,8 @@ Public Class FrmStockOpBal
             For Each cell_s In dgdetails.Rows
                 cell_s.Cells("OP_BAL").ReadOnly = False
             Next
+            ' Mono's BeginEdit reads the column's ReadOnly, which the cells' own False does not clear.
+            .Columns("Op_Bal").ReadOnly = False
         End With
         CmdEdit.Enabled = False
         CmdSave.Enabled = True

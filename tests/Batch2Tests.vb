@@ -219,6 +219,25 @@ Public Class Batch2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub StockOpeningBalanceEditAsksForAQuantityTypedAsZero()
+        Ui.Login()
+        SeedBatches(False)
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_TYPE, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'OP1', 'OPBAL', '2026-04-01 00:00:00', 'PB2', 'X1', 5)")
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdView.PerformClick()
+        frm.CmdEdit.PerformClick()
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Op_Bal")
+        Assert.True(frm.dgdetails.BeginEdit(True))
+        frm.dgdetails.EditingControl.Text = "0"
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Batch_Id")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Insert Quantity", Ui.Messages)
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenMfgExpUpdate() As FrmBatchMfgExpUpdate
         Dim frm As New FrmBatchMfgExpUpdate
         frm.strMnuItem = "mnuMfgExpDateUpdation"
