@@ -196,6 +196,48 @@ Public Class Batch2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub StockOpeningBalanceTakesAProductPickedInTheNewRowAndAsksForItsQuantity()
+        Ui.Login()
+        SeedBatches(False)
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdAdd.PerformClick()
+        ' As a user does: the product picked in the grid's new row, the batch typed, the quantity left empty.
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("PROD_NAME")
+        frm.dgdetails.BeginEdit(True)
+        CType(frm.dgdetails.EditingControl, ComboBox).SelectedValue = "PB2"
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Batch_Id")
+        frm.dgdetails.BeginEdit(True)
+        frm.dgdetails.EditingControl.Text = "X1"
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Op_Bal")
+        Ui.Pump(2)
+        Assert.Equal("31/12/2028", frm.dgdetails.Rows(0).Cells("EXP_Date").Value)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(New String() {"Save ", "Please Enter Quantity"}, Ui.Messages.ToArray())
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StockOpeningBalanceEditAsksForAQuantityTypedAsZero()
+        Ui.Login()
+        SeedBatches(False)
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_TYPE, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'OP1', 'OPBAL', '2026-04-01 00:00:00', 'PB2', 'X1', 5)")
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdView.PerformClick()
+        frm.CmdEdit.PerformClick()
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Op_Bal")
+        Assert.True(frm.dgdetails.BeginEdit(True))
+        frm.dgdetails.EditingControl.Text = "0"
+        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Batch_Id")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Insert Quantity", Ui.Messages)
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenMfgExpUpdate() As FrmBatchMfgExpUpdate
         Dim frm As New FrmBatchMfgExpUpdate
         frm.strMnuItem = "mnuMfgExpDateUpdation"
