@@ -3,17 +3,10 @@ Imports CALDEMEX
 ''' <summary>Stock transfers (issue 36): order, pack list, order process and the receiving location's inter-depot GRN.</summary>
 <Collection("UI")>
 Public Class TransferTests
-    Implements IDisposable
-
-    Private ReadOnly mstrFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-trf-print-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
         Ui.NewDatabase()
-        Environment.SetEnvironmentVariable("CALDEMEX_PRINT", mstrFolder)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If IO.Directory.Exists(mstrFolder) Then IO.Directory.Delete(mstrFolder, True)
+        Ui.NewPrintFolder()
     End Sub
 
     ''' <summary>
@@ -126,7 +119,7 @@ Public Class TransferTests
         frmOp.FgrInvoice.TextMatrix(1, 34) = "Y"
         frmOp.CmdPrint.PerformClick()
         Ui.Pump()
-        Dim strText As String = IO.File.ReadAllText(IO.Directory.GetFiles(mstrFolder)(0))
+        Dim strText As String = Ui.Printed()
         Assert.Contains("RECEIVING DEPOT", strText)
         Assert.Contains("AMOXYCILLIN 250MG CAP        10X10  AB001      12/27       4     56.00      224.00", strText)   ' the order's transfer rates
         Assert.Contains("PARACETAMOL 500MG TAB        10X10  PB001      12/28      10     35.00      350.00", strText)
