@@ -23,6 +23,7 @@ Public Class FrmEntryFinishedGoods
     Dim DSLoadGrid As New DataSet
     Dim DSOpenGDtls As New DataSet
     Public strParam As String
+    Private cmbEditingControlProd As DataGridViewComboBoxEditingControl
 
     Private Sub FrmEntryFinishedGoods_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Call EnableMenus(Me)
@@ -267,25 +268,19 @@ Public Class FrmEntryFinishedGoods
                 _CurRowIndex = grdFGoods.CurrentCell.ColumnIndex
                 If _CurRowIndex = grdFGoods.Columns("Prod_Code").Index Then
                     grdFGoods.Refresh()
-                    ' Mono's combo cell keeps the text picked (the code, or the name below) as its value where
-                    ' .NET keeps the ValueMember: the product id is put back from the column's list.
-                    For Each drProd As DataRow In DirectCast(DirectCast(grdFGoods.Columns("Prod_Code"), DataGridViewComboBoxColumn).DataSource, DataTable).Select("ProductCode = '" & Replace(grdFGoods.CurrentRow.Cells("Prod_Code").Value & "", "'", "''") & "'")
-                        grdFGoods.CurrentRow.Cells("Prod_Code").Value = drProd("ProductID")
-                    Next
-                    grdFGoods.CurrentRow.Cells("Prod_Name").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value
-                    grdFGoods.CurrentRow.Cells("Prod_ID").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value
-                    If Me.grdFGoods.CurrentRow.Cells("Prod_ID").Value <> "" Then
+                    ' Mono's grid reads the new row's cells as empty until this event ends, so a pick there
+                    ' (the code, or the name below) is taken from the editing combo, whose value is the id.
+                    grdFGoods.CurrentRow.Cells("Prod_Name").Value = cmbEditingControlProd.SelectedValue
+                    grdFGoods.CurrentRow.Cells("Prod_ID").Value = cmbEditingControlProd.SelectedValue
+                    If cmbEditingControlProd.SelectedValue <> "" Then
                         Me.grdFGoods.CurrentRow.Cells("Qty").Value = 1
                         Me.grdFGoods.CurrentRow.Cells("Smpl_Qty").Value = 0
                     End If
                 ElseIf _CurRowIndex = grdFGoods.Columns("Prod_Name").Index Then
                     grdFGoods.Refresh()
-                    For Each drProd As DataRow In DirectCast(DirectCast(grdFGoods.Columns("Prod_Name"), DataGridViewComboBoxColumn).DataSource, DataTable).Select("ProductName = '" & Replace(grdFGoods.CurrentRow.Cells("Prod_Name").Value & "", "'", "''") & "'")
-                        grdFGoods.CurrentRow.Cells("Prod_Name").Value = drProd("ProductID")
-                    Next
-                    Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Name").Value
-                    grdFGoods.CurrentRow.Cells("Prod_ID").Value = Me.grdFGoods.CurrentRow.Cells("Prod_Name").Value
-                    If Me.grdFGoods.CurrentRow.Cells("Prod_ID").Value <> "" Then
+                    Me.grdFGoods.CurrentRow.Cells("Prod_Code").Value = cmbEditingControlProd.SelectedValue
+                    grdFGoods.CurrentRow.Cells("Prod_ID").Value = cmbEditingControlProd.SelectedValue
+                    If cmbEditingControlProd.SelectedValue <> "" Then
                         Me.grdFGoods.CurrentRow.Cells("Qty").Value = 1
                         Me.grdFGoods.CurrentRow.Cells("Smpl_Qty").Value = 0
                     End If
@@ -309,6 +304,10 @@ Public Class FrmEntryFinishedGoods
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+    End Sub
+
+    Private Sub grdFGoods_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles grdFGoods.EditingControlShowing
+        cmbEditingControlProd = TryCast(e.Control, DataGridViewComboBoxEditingControl)
     End Sub
 
     Private Sub grdFGoods_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles grdFGoods.DataError

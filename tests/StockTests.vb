@@ -160,17 +160,18 @@ Public Class StockTests
     <Fact>
     Public Sub FinishedGoodsEntrySavesTheIdOfTheProductPickedByCode()
         Ui.Login()
-        Dim frm As New FrmEntryFinishedGoods With {.strMnuItem = "menuFGoodsEntry"}
+        ' The main window's binding context, so that the grid's first edit does not rebind and end itself.
+        Dim frm As New FrmEntryFinishedGoods With {.strMnuItem = "menuFGoodsEntry", .BindingContext = New BindingContext}
         frm.Show()
         Ui.Pump()
         frm.CmdAdd.PerformClick()
         frm.txtRefNo.Text = "SUPINV-9"
         Dim g As DataGridView = frm.grdFGoods
-        g.Rows.Add()
+        ' The code picked in the new row's editing combo: Mono reads that row's cells as empty until its end-edit ends.
         g.CurrentCell = g.Rows(0).Cells("Prod_Code")
-        ' A pick commits the editing combo's text, the code: Mono's combo cell does not turn it into the id.
-        g.CurrentCell.Value = g.CurrentCell.ParseFormattedValue("PARA500", g.CurrentCell.InheritedStyle, Nothing, Nothing)
-        Raise(g, "OnCellEndEdit", New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, 0))
+        g.BeginEdit(True)
+        CType(g.EditingControl, ComboBox).SelectedIndex = CType(g.EditingControl, ComboBox).FindStringExact("PARA500")
+        g.CurrentCell = g.Rows(0).Cells("Batch")
         g.Rows(0).Cells("Batch").Value = "FG09"
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
