@@ -260,7 +260,8 @@ Public Class LogisticsTests
     '---------------------------------------------------------------- finished goods entry
 
     Private Shared Function OpenEntry() As FrmEntryFinishedGoods
-        Dim frm As New FrmEntryFinishedGoods
+        ' The main window's binding context, so that the grid's first edit does not rebind and end itself.
+        Dim frm As New FrmEntryFinishedGoods With {.BindingContext = New BindingContext}
         frm.strMnuItem = "menuFGoodsEntry"
         frm.Show()
         Ui.Pump()
@@ -271,11 +272,11 @@ Public Class LogisticsTests
     Private Shared Sub AddLine(ByVal frm As FrmEntryFinishedGoods, ByVal strProd As String, ByVal strBatch As String, ByVal intQty As Integer, ByVal intSample As Integer)
         Dim g As DataGridView = frm.grdFGoods
         Dim i As Integer = g.Rows.Add()
-        g.Rows(i).Cells("Prod_Code").Value = strProd
         g.CurrentCell = g.Rows(i).Cells("Prod_Code")
-        RaiseEndEdit(g, "Prod_Code", i)                    ' copies the product to Prod_ID and Prod_Name, Qty 1
+        g.BeginEdit(True)
+        CType(g.EditingControl, ComboBox).SelectedIndex = CType(g.EditingControl, ComboBox).FindStringExact(strProd)
+        g.CurrentCell = g.Rows(i).Cells("Batch")               ' ends the pick: the product goes to Prod_ID and Prod_Name, Qty 1
         g.Rows(i).Cells("Batch").Value = strBatch
-        g.CurrentCell = g.Rows(i).Cells("Batch")
         RaiseEndEdit(g, "Batch", i)                        ' upper case
         g.Rows(i).Cells("Qty").Value = CStr(intQty)
         g.Rows(i).Cells("Smpl_Qty").Value = CStr(intSample)
@@ -297,8 +298,8 @@ Public Class LogisticsTests
         frm.txtRefNo.Text = "SUPINV-1"
         frm.txtSupplierName.Text = "ACME LABS"
         frm.txtRemarks.Text = "first lot"
-        AddLine(frm, "P00001", "fg01", 100, 5)
-        AddLine(frm, "P00002", "FG02", 50, 0)
+        AddLine(frm, "PARA500", "fg01", 100, 5)
+        AddLine(frm, "AMOX250", "FG02", 50, 0)
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
@@ -309,7 +310,7 @@ Public Class LogisticsTests
         Assert.Equal("first lot", dr("DOC_REMARKS"))
         Dim drs As DataRowCollection = Rows("SELECT * FROM SndFinishedGoodsDetail WHERE DOC_ID = ? ORDER BY SEQ_ID", dr("DOC_ID"))
         Assert.Equal(2, drs.Count)
-        Assert.Equal("FG01", drs(0)("BATCH_ID"))
+        Assert.Equal("P00001 FG01", drs(0)("PROD_ID") & " " & drs(0)("BATCH_ID"))
         Assert.Equal(100.0, CDbl(drs(0)("QTY")))
         Assert.Equal(5.0, CDbl(drs(0)("SAMPLING_QTY")))
         ' find it by its supplier and open it
@@ -337,7 +338,7 @@ Public Class LogisticsTests
         Dim frm As FrmEntryFinishedGoods = OpenEntry()
         frm.CmdAdd.PerformClick()
         frm.txtRefNo.Text = "SUPINV-2"
-        AddLine(frm, "P00001", "FG03", 5, 10)
+        AddLine(frm, "PARA500", "FG03", 5, 10)
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
