@@ -68,15 +68,9 @@ Partial Public Class bsPDCAdjustments
                             strDocId, strCompId, strLocId, strLob, strBank, objLog.LogDate.Date, dblAmt)
                         Dim lstEntries As New List(Of bsARAP.ArapEntry)
                         lstEntries.Add(New bsARAP.ArapEntry(strDocId, 1, False, dblAmt))
-                        Dim dtInv As New DataTable
-                        Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT l.TRANSACT_ID, l.SEQ_ID, MIN(i.ADJAMT, l.DR_AMT - IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' " & _
+                        Dim dtInv As DataTable = bsOrderApproval.Query(cn, "SELECT l.TRANSACT_ID, l.SEQ_ID, MIN(i.ADJAMT, l.DR_AMT - IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' " & _
                             "AND a.DR_ID = l.TRANSACT_ID AND a.DR_SEQ = l.SEQ_ID), 0)) AS AMT FROM SndPDCInvoice i JOIN SndArapLedger l ON l.TRANSACT_ID = i.INV_ID AND l.DR_AMT <> 0 " & _
-                            "WHERE i.DOC_ID = @p ORDER BY i.SEQ_ID", cn)
-                            cmd.Parameters.AddWithValue("@p", strPdc)
-                            Using da As New Mono.Data.Sqlite.SqliteDataAdapter(cmd)
-                                da.Fill(dtInv)
-                            End Using
-                        End Using
+                            "WHERE i.DOC_ID = ? ORDER BY i.SEQ_ID", strPdc)
                         For Each drInv As DataRow In dtInv.Rows
                             lstEntries.Add(New bsARAP.ArapEntry(drInv("TRANSACT_ID") & "", CInt(drInv("SEQ_ID")), True, Val(drInv("AMT") & "")))
                         Next
