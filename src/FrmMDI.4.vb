@@ -168,7 +168,7 @@ Partial Public Class FrmMDI
                     lblDashBoard1.Text = dsDashBoard.Tables(0).Rows(0).Item("CAPTION")
                     lblDashBoard1.Visible = True
                     ' Only visible columns are resized, each to the width that fits its header and
-                    ' all cells, measured with the row height held fixed.
+                    ' all cells.
                     For intColIndex = 0 To dgrdDashBoard1.Columns.Count - 1
                         If dgrdDashBoard1.Columns(intColIndex).Visible = True Then
                             dgrdDashBoard1.AutoResizeColumn(intColIndex, DataGridViewAutoSizeColumnMode.AllCells)
