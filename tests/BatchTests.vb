@@ -9,16 +9,6 @@ Public Class BatchTests
         Ui.NewDatabase()
     End Sub
 
-    ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
-    Private Shared Sub ClickCell(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
-        Dim typ As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
-        typ.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intRow)
-        typ.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intCol)
-        grd.Row = intRow
-        grd.Col = intCol
-        Raise(grd, "OnClick")
-    End Sub
-
     Private Shared Function OpenBatchMaster() As frmBatchMaster
         Dim frm As New frmBatchMaster
         frm.strMnuItem = "mnuBatchRate"

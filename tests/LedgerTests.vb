@@ -23,15 +23,6 @@ Public Class LedgerTests
         Assert.StartsWith("PDC No", New BusServices.bsPDCMaster().Insert(obj, ds))
     End Sub
 
-    ''' <summary>A user's click on a cell of the grid.</summary>
-    Private Shared Sub ClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
-        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
-        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
-        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
-        flx.Row = intRow
-        Raise(flx, "OnClick")
-    End Sub
-
     <Fact>
     Public Sub DepositedChequesPostTheLedgerAndSettleTheirInvoices()
         Ui.LoginAtDepot()

@@ -17,16 +17,6 @@ Public Class PurchaseTests
         Throw New Xunit.Sdk.XunitException(strText & " is not listed")
     End Function
 
-    ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
-    Private Shared Sub ClickCell(ByVal grd As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
-        Dim typ As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
-        typ.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intRow)
-        typ.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(grd, intCol)
-        grd.Row = intRow
-        grd.Col = intCol
-        Raise(grd, "OnClick", EventArgs.Empty)
-    End Sub
-
     Private Shared Function OpenGrn(ByVal strMode As String, ByVal strDocType As String, ByVal strMenu As String, ByVal strText As String) As FrmPurchase
         Dim frm As New FrmPurchase
         frm.gstrTransferMode = strMode

@@ -144,12 +144,24 @@ Public Module Ui
 
     ''' <summary>A user's double-click on a cell of the grid.</summary>
     Public Sub DblClick(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
-        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
-        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
-        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
+        MouseOver(flx, intRow, intCol)
         If intRow > 0 Then flx.Row = intRow
         flx.Col = intCol
         DoubleClick(flx)
+    End Sub
+
+    ''' <summary>A click on a grid cell: the mouse over it, the cell current, then the Click event.</summary>
+    Public Sub ClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        MouseOver(flx, intRow, intCol)
+        flx.Row = intRow
+        flx.Col = intCol
+        Raise(flx, "OnClick")
+    End Sub
+
+    Private Sub MouseOver(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
+        Dim t As Type = GetType(AxMSFlexGridLib.AxMSFlexGridBase)
+        t.GetField("m_mouseRow", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intRow)
+        t.GetField("m_mouseCol", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(flx, intCol)
     End Sub
 
     ''' <summary>Runs the action on the first open form of the type once it shows (for dialogs shown modally).</summary>
