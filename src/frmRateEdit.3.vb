@@ -253,7 +253,7 @@ LblExit:
                                             ' Val(CStr(col5)) turns a non-numeric col5 into 0
                                             ' months, which makes the expiry equal to the
                                             ' manufacturing date.
-                                            If IsDate(.medmfg_date.Text) Then medexp_date.Text = DateAdd(DateInterval.Month, Val(CStr(.icmbprod_name.SelectedItem.col5)), .medmfg_date.Value)
+                                            If IsDate(.medmfg_date.Text) Then medexp_date.Value = DateAdd(DateInterval.Month, Val(CStr(.icmbprod_name.SelectedItem.col5)), .medmfg_date.Value)
                                         End If
                                     End If
                                 End If

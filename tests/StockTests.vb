@@ -158,6 +158,19 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub RateEditFillsTheExpiryFromTheMfgDateAndShelfLifeAndClosesWithoutError()
+        Ui.Login()
+        Dim frm As FrmRateEdit = OpenRateEdit("HEAD OFFICE")
+        frm.CmdEdit.PerformClick()
+        frm.medmfg_date.Value = New Date(2026, 3, 15)
+        Raise(frm.medmfg_date, "OnValidated")     ' PARACETAMOL's shelf life: 36 months
+        Assert.Equal(New Date(2029, 3, 15), frm.medexp_date.Value.Date)
+        frm.Close()
+        Ui.Pump()
+        Assert.Empty(Ui.Messages)
+    End Sub
+
+    <Fact>
     Public Sub FinishedGoodsEntrySavesTheIdOfTheProductPickedByCode()
         Ui.Login()
         ' The main window's binding context, so that the grid's first edit does not rebind and end itself.
