@@ -406,9 +406,10 @@ Public Class FrmPerformance
     ''' Runs whenever a cell loses focus, not only after an edit. When the current cell is the
     ''' achieved or target column and the target is above zero, ACH is recomputed from both values.
     ''' For example, 450 over 600 gives 75.00. With a zero or blank target, ACH is left as it was,
-    ''' so division by zero never happens.
+    ''' so division by zero never happens. Mono raises CellValidated before it commits the edited
+    ''' value, so CellEndEdit works ACH out again from the committed one.
     ''' </summary>
-    Private Sub dgDetails_CellValidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgDetails.CellValidated
+    Private Sub dgDetails_CellValidated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgDetails.CellValidated, dgDetails.CellEndEdit
         Try
             Dim ach As Double = 0
             If e.ColumnIndex = dgDetails.Columns("NET_VALUE").Index Then
@@ -474,6 +475,10 @@ Public Class FrmPerformance
             ' Whatever text the service returns is shown as information, and the form is then
             ' cleared even if that text reports a problem.
             MsgBox(strerrmsg, MsgBoxStyle.Information, "Message")
+            ' Mono's grid counts the hidden columns when it scrolls to a cell and keeps that
+            ' scroll when unbound, then throws while painting: the first cell, shown, made
+            ' current scrolls it back.
+            dgDetails.Columns(0).Visible = True : dgDetails.CurrentCell = dgDetails(0, 0)
             ClearForm()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")

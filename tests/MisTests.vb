@@ -438,6 +438,41 @@ Public Class MisTests
     End Sub
 
     <Fact>
+    Public Sub PerformanceWorksOutAchFromTypedFiguresAndSavesTwoMonthsInOneWindow()
+        Ui.Login()
+        Employees()
+        Exec("UPDATE SndHoEmployee SET HQ_ID = 'T001'")
+        Dim frm As New FrmPerformance
+        frm.strMnuItem = "mnuDueDate"
+        frm.Show()
+        Ui.Pump()
+        ' A figure typed into the cell's editor and ended with Enter, as a user does.
+        Dim TypeIn = Sub(intRow As Integer, strCol As String, strText As String)
+                         frm.dgDetails.CurrentCell = frm.dgDetails(strCol, intRow)
+                         frm.dgDetails.BeginEdit(True)
+                         frm.dgDetails.EditingControl.Text = strText
+                         frm.dgDetails.EndEdit()
+                     End Sub
+        For Each strMonth As String In {"APR-2026", "MAY-2026"}
+            Ui.Pick(frm.cmbLOB, "PHARMA")
+            Ui.Pick(frm.cmbYear, "2026-2027")
+            Ui.Pick(frm.cmbMonth, strMonth)
+            Ui.Pick(frm.cmbZoneCode, "Z01")
+            Ui.Pick(frm.cmbHQCode, "T001")
+            frm.btnView.PerformClick()
+            frm.CmdEdit.PerformClick()
+            TypeIn(0, "TARGET_VALUE", "700") : TypeIn(0, "NET_VALUE", "560") : TypeIn(1, "TARGET_VALUE", "800") : TypeIn(1, "NET_VALUE", "920")
+            Assert.Equal(80.0, CDbl(frm.dgDetails("ACH", 0).Value))
+            frm.CmdSave.PerformClick()
+            Ui.Pump()
+            Ui.Paint(frm.dgDetails)
+        Next
+        Assert.Equal(2, Ui.Messages.Where(Function(m) m = "Performance Saved Successfully").Count())
+        Assert.Equal({80.0, 115.0, 80.0, 115.0}, Q("SELECT ACH FROM SndPerformance ORDER BY PERIOD_ID, EMPLOYEE_ID").Rows.Cast(Of DataRow)().Select(Function(r) CDbl(r(0))))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub DoctorFreeLimitsAreSavedPerTeamAndLocation()
         Ui.Login()
         BusServices.Db.Execute("INSERT INTO SndInstitution (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, STATUS) VALUES ('DR1', 'C01', 'PNB1', 'D001', 'DR. KULKARNI', 'Y'), ('DR2', 'C01', 'PNB1', 'D002', 'DR. MEHTA', 'Y')")
