@@ -25,13 +25,9 @@ Public Class FrmChqNoUpdate
     Dim mblnCanDelete As Boolean
     Dim mblnCanRefresh As Boolean
     Dim mblnCanPrint As Boolean
-    ' Set once the form is closing: Mono validates the location box again as the closed form
-    ' leaves the main window, and the box then asks for a location no more.
-    Dim mblnClosing As Boolean
-
-    Private Sub FrmChqNoUpdate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        mblnClosing = Not e.Cancel
-    End Sub
+    ' The location whose customers are loaded (Nothing once the pick changes): Mono runs the location
+    ' box's Validated again long after it was left (on opening, closing, a grid's EndEdit).
+    Dim mstrLocId As String
 
     Private Sub FrmChqNoUpdate_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' Runs whenever the form closes, however it was closed.
@@ -151,6 +147,7 @@ Public Class FrmChqNoUpdate
             ' Also fires when the list is bound or reset to -1, so any rebinding of locations
             ' empties the grid.
             dgrdDetails.DataSource = Nothing
+            mstrLocId = Nothing
         Catch Excep As Exception
             MsgBox(Excep.Message, MsgBoxStyle.Critical, "Message")
         End Try
@@ -232,7 +229,7 @@ Public Class FrmChqNoUpdate
     ''' </summary>
     Private Sub cmbLocation_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLocation.Validated
         Try
-            If mblnClosing Then Exit Sub
+            If CStr(Me.cmbLocation.SelectedValue) = mstrLocId Then Exit Sub
             If Me.cmbLocation.SelectedItem Is Nothing Then
                 MsgBox("Select Location", MsgBoxStyle.Information, "Message")
                 ' Refocusing keeps the user in the location box until a location is chosen.
@@ -252,6 +249,7 @@ Public Class FrmChqNoUpdate
                 Me.cmbCustomer.DisplayMember = "ACC_NAME"
             End If
             Me.cmbCustomer.SelectedIndex = -1
+            mstrLocId = CStr(Me.cmbLocation.SelectedValue)
         Catch Excep As Exception
             MsgBox(Excep.Message, MsgBoxStyle.Critical, "Message")
         End Try

@@ -273,18 +273,21 @@ Public Class ChequeTests
         frm.Close()
     End Sub
 
-    ''' <summary>A deposited PDC: one bank receipt dated the login date.</summary>
-    Private Sub SeedReceipt()
+    ''' <summary>Deposited PDCs (by default one, 567890): bank receipts dated the login date.</summary>
+    Private Sub SeedReceipt(ByVal ParamArray strChqNos() As String)
         SeedCustomer()
-        SeedPDC("567890", gStrLoginDate)
+        For Each strNo In If(strChqNos.Length = 0, {"567890"}, strChqNos)
+            SeedPDC(strNo, gStrLoginDate)
+        Next
         Dim ds = New BusServices.bsPDCAdjustments().GetPDCDetails("C01", "HDOF", gStrLoginDate.ToString("MM/dd/yyyy"), gStrLoginDate.ToString("MM/dd/yyyy"), "FALSE")
         Dim dsGrid As New DataSet
         Dim dt = dsGrid.Tables.Add("dsDetails")
         For Each strCol In New String() {"doc_id", "CHQNO", "CHQAMT", "AccId", "LOB_ID", "BANKID", "REMARKS", "PAYINSLIPID", "PAY_IN_SLIP_NO", "PAY_IN_SLIP_DATE"}
             dt.Columns.Add(strCol)
         Next
-        Dim r = ds.Tables(0).Rows(0)
-        dt.Rows.Add(r("DOC_ID"), r("CHQ_NO"), r("CHQ_AMT"), r("ACC_ID"), r("LOB_ID"), r("BANK_ID"), "", "1", "", "")
+        For Each r As DataRow In ds.Tables(0).Rows
+            dt.Rows.Add(r("DOC_ID"), r("CHQ_NO"), r("CHQ_AMT"), r("ACC_ID"), r("LOB_ID"), r("BANK_ID"), "", "1", "", "")
+        Next
         Dim log As New BusServices.WsPDCAdjustments.LogData With {.CompCode = "C01", .LOB = "L01", .LocCode = "HDOF", .LogDate = gStrLoginDate, .UserId = "ADM"}
         Assert.StartsWith("Bank Receipt No(s) 1", New BusServices.bsPDCAdjustments().InsertData("C01", "L01", "HDOF", dsGrid, log))
     End Sub
@@ -336,6 +339,32 @@ Public Class ChequeTests
         Assert.Contains("1 Cheque No(s) Updated Successfully", Ui.Messages)
         Assert.Equal("567899", Rows("SELECT CHQ_NO FROM SndPayInSlipData")(0)(0))
         Assert.Equal("567899", Rows("SELECT CHQ_NO FROM SndBlankcheque")(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChequeNumbersTypedAndEndedWithEnterAreUpdated()
+        Ui.Login()
+        SeedReceipt("567890", "567891")
+        Dim frm As New FrmChqNoUpdate
+        frm.strMnuItem = "mnuChequeUpdation"
+        frm.Show()
+        Ui.Pump()
+        frm.cmbLocation.Focus()
+        frm.cmbLocation.SelectedValue = "HDOF"
+        frm.cmbCustomer.Focus()
+        frm.cmbCustomer.SelectedValue = "C0001"
+        frm.cmdView.PerformClick()
+        For i = 0 To 1
+            frm.dgrdDetails.CurrentCell = frm.dgrdDetails.Rows(i).Cells("Chq No.")
+            frm.dgrdDetails.BeginEdit(True)
+            frm.dgrdDetails.EditingControl.Text = "66660" & i
+            GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgrdDetails, New Object() {Keys.Enter})
+            frm.dgrdDetails.Rows(i).Cells("Checked").Value = True
+        Next
+        frm.cmdUpdate.PerformClick()
+        Assert.Contains("2 Cheque No(s) Updated Successfully", Ui.Messages)
+        Assert.Equal(2, Rows("SELECT 1 FROM SndPayInSlipData WHERE CHQ_NO IN ('666600', '666601')").Count)
         frm.Close()
     End Sub
 
