@@ -75,22 +75,37 @@ Namespace WsCommissionLink
             End Try
         End Function
 
-        ''' <summary>Links the ticked order lines (first table, their Allocated_Qty) to the invoice. Returns the message shown.</summary>
+        ''' <summary>Links the ticked order lines (first table, their Allocated_Qty) to the invoices' lines (second table): one link an
+        ''' invoice, each order line's quantity shared out over the invoice lines of its product in turn. Returns the message shown.</summary>
         Public Function cmdOk_Click(ByVal dsLink As DataSet, ByVal strAccId As String, ByVal dtmLinkDate As Date, ByVal strInvNo As String, ByVal strUserInvNo As String, ByVal dtmInvDate As Object) As String
             Try
                 Dim dtOrder As DataTable = dsLink.Tables(0)
                 If dtOrder.Rows.Count = 0 Then Return "Select the order lines to link."
+                Dim dblLeft(dtOrder.Rows.Count - 1) As Double
+                For i As Integer = 0 To dtOrder.Rows.Count - 1
+                    If dtOrder.Columns.Contains("Allocated_Qty") Then dblLeft(i) = Val(dtOrder.Rows(i)("Allocated_Qty").ToString)
+                    If dblLeft(i) = 0 AndAlso dtOrder.Columns.Contains("ALLOCATE_QTY") Then dblLeft(i) = Val(dtOrder.Rows(i)("ALLOCATE_QTY").ToString)
+                Next
+                Dim dicLink As New Dictionary(Of String, Long)
                 Using cn = Db.Open()
                     Using tx = cn.BeginTransaction()
-                        Db.Execute(cn, "INSERT INTO SndCommissionLink (ACC_ID, LINK_DATE, DOC_ID, USER_DOC_NO, DOC_DATE) VALUES (?, ?, ?, ?, ?)", _
-                            strAccId, dtmLinkDate.Date, strInvNo, strUserInvNo, If(IsDate(dtmInvDate), CDate(dtmInvDate), Nothing))
-                        Dim lngId As Long = CLng(Db.Scalar(cn, "SELECT last_insert_rowid()"))
-                        For Each dr As DataRow In dtOrder.Rows
-                            Dim dblQty As Double = 0
-                            If dtOrder.Columns.Contains("Allocated_Qty") Then dblQty = Val(dr("Allocated_Qty").ToString)
-                            If dblQty = 0 AndAlso dtOrder.Columns.Contains("ALLOCATE_QTY") Then dblQty = Val(dr("ALLOCATE_QTY").ToString)
-                            Db.Execute(cn, "INSERT INTO SndCommissionLinkDtls (COMMISSIONLINK_ID, DOC_ID, ORDERBDS_ID, ORDERBDSDETAILS_ID, PROD_ID, ALLOCATED_QTY) VALUES (?, ?, ?, ?, ?, ?)", _
-                                lngId, strInvNo, dr("ORDERBDS_ID"), dr("ORDERBDSDETAILS_ID"), dr("PROD_ID"), dblQty)
+                        For Each drInv As DataRow In dsLink.Tables(1).Rows
+                            Dim strDoc As String = drInv("DOC_ID").ToString
+                            Dim dblInv As Double = Val(drInv("QTY").ToString)
+                            For i As Integer = 0 To dtOrder.Rows.Count - 1
+                                Dim dr As DataRow = dtOrder.Rows(i)
+                                Dim dblQty As Double = Math.Min(dblLeft(i), dblInv)
+                                If dblQty <= 0 OrElse dr("PROD_ID").ToString <> drInv("PROD_ID").ToString Then Continue For
+                                If Not dicLink.ContainsKey(strDoc) Then
+                                    Db.Execute(cn, "INSERT INTO SndCommissionLink (ACC_ID, LINK_DATE, DOC_ID, USER_DOC_NO, DOC_DATE) VALUES (?, ?, ?, ?, ?)", _
+                                        strAccId, dtmLinkDate.Date, strDoc, drInv("User_Doc_no"), drInv("Doc_Date"))
+                                    dicLink(strDoc) = CLng(Db.Scalar(cn, "SELECT last_insert_rowid()"))
+                                End If
+                                Db.Execute(cn, "INSERT INTO SndCommissionLinkDtls (COMMISSIONLINK_ID, DOC_ID, ORDERBDS_ID, ORDERBDSDETAILS_ID, PROD_ID, ALLOCATED_QTY) VALUES (?, ?, ?, ?, ?, ?)", _
+                                    dicLink(strDoc), strDoc, dr("ORDERBDS_ID"), dr("ORDERBDSDETAILS_ID"), dr("PROD_ID"), dblQty)
+                                dblLeft(i) -= dblQty
+                                dblInv -= dblQty
+                            Next
                         Next
                         tx.Commit()
                     End Using
@@ -110,12 +125,11 @@ Namespace WsCommissionLink
                 Dim ds As DataSet = Db.GetDataSet("Header", "SELECT l.COMMISSIONLINK_ID, l.ACC_ID, a.ACC_NAME AS Acc_Name, l.LINK_DATE AS Link_Date FROM SndCommissionLink l " & _
                     "LEFT JOIN SndAccounts a ON a.ACC_ID = l.ACC_ID WHERE l.DOC_ID IN " & Marks(lst.Count) & " ORDER BY l.COMMISSIONLINK_ID DESC", lst.ToArray())
                 If ds.Tables("Header").Rows.Count = 0 Then Return Nothing
-                Dim objLink As Object = ds.Tables("Header").Rows(0)("COMMISSIONLINK_ID")
                 Dim dt As DataTable = ds.Tables.Add("Order")
                 dt.Columns.Add("CHK", GetType(Boolean))
                 Db.Fill(ds, "Order", "SELECT l.DOC_ID, l.ORDERBDS_ID, l.ORDERBDSDETAILS_ID, d.ORDER_NO, d.ORDER_DATE, l.PROD_ID, p.PROD_CODE, p.PROD_NAME, d.QTY, " & _
                     "l.ALLOCATED_QTY AS ALLOCATE_QTY, l.ALLOCATED_QTY AS Allocated_Qty, d.COMMISSIONTYPE AS CommissionType FROM SndCommissionLinkDtls l " & _
-                    "LEFT JOIN SndOrderBDSDetails d ON d.ORDERBDSDETAILS_ID = l.ORDERBDSDETAILS_ID LEFT JOIN SndHoProduct p ON p.PROD_ID = l.PROD_ID WHERE l.COMMISSIONLINK_ID = ?", objLink)
+                    "LEFT JOIN SndOrderBDSDetails d ON d.ORDERBDSDETAILS_ID = l.ORDERBDSDETAILS_ID LEFT JOIN SndHoProduct p ON p.PROD_ID = l.PROD_ID WHERE l.DOC_ID IN " & Marks(lst.Count), lst.ToArray())
                 For Each dr As DataRow In dt.Rows
                     dr("CHK") = True
                 Next

@@ -92,7 +92,7 @@ Namespace WsPayment
         Public Function CmdView_Click(ByVal strAccId As Object) As DataSet
             Try
                 Dim dsRaw As DataSet = Db.GetDataSet("Raw", "SELECT l.DOC_ID AS Doc_Id, CAST(l.COMMISSIONLINKDTLS_ID AS TEXT) AS CommissionLinkDtls_id, " & _
-                    "CAST(l.ORDERBDSDETAILS_ID AS TEXT) AS Orderbdsdetails_id, m.USER_DOC_NO AS inv_no, m.DOC_DATE AS inv_date, IFNULL(m.LR_DT, m.DOC_DATE) AS lr_dt, " & _
+                    "CAST(l.ORDERBDSDETAILS_ID AS TEXT) AS Orderbdsdetails_id, m.USER_DOC_NO AS inv_no, m.DOC_DATE AS inv_date, COALESCE(m.LR_DT, (SELECT x.LR_DATE FROM SndDocDispatch x WHERE x.DOC_ID = m.DOC_ID), m.DOC_DATE) AS lr_dt, " & _
                     "l.PROD_ID AS prod_id, p.PROD_CODE AS prod_code, p.PROD_NAME AS prod_name, l.ALLOCATED_QTY AS Allocated_Qty, IFNULL(d.RATE, 0) AS rate, " & _
                     "ROUND(l.ALLOCATED_QTY * IFNULL(d.RATE, 0), 2) AS value, " & Term("cd.PAYMENTCOMM") & " AS PaymentComm, IFNULL(m.DOC_AMT, 0) AS Net_Amt, " & _
                     "IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE a.DR_ID = m.DOC_ID AND IFNULL(a.REVERSED, 'N') = 'N'), 0) AS Recevied_Amt, " & _

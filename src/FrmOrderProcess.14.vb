@@ -446,6 +446,7 @@ Partial Public Class FrmOrderProcess
             ' Swaps the invoice and product tabs out for the commission tab, so the commission
             ' view replaces the document lists on screen.
             tabOrderProcess.TabPages.Add(TabCommission)
+            tabOrderProcess.SelectedTab = TabCommission
             tabOrderProcess.TabPages.Remove(tpInvoice)
 
             tabOrderProcess.TabPages.Remove(tpProduct)

@@ -204,8 +204,7 @@ Partial Public Class FrmOrderProcess
         Me.Cursor = Cursors.Default
     End Sub
     ''' <summary>
-    ''' Lays out the order grid. Column names must match the service's "Order" table. Name lookup
-    ''' ignores case, so "PROD_Code" reaches the same column as "PROD_CODE".
+    ''' Lays out the order grid. Column names must match the service's "Order" table.
     ''' </summary>
     Private Sub SetOrderList()
         With dgrdOrderList
@@ -225,7 +224,7 @@ Partial Public Class FrmOrderProcess
 
             .Columns("PROD_ID").Visible = False
             .Columns("PROD_CODE").HeaderText = "Product Code"
-            .Columns("PROD_Code").Width = 60
+            .Columns("PROD_CODE").Width = 60
             .Columns("PROD_NAME").HeaderText = "Product Name"
             .Columns("PROD_NAME").Width = 150
             .Columns("PROD_NAME").ReadOnly = True
@@ -288,7 +287,7 @@ Partial Public Class FrmOrderProcess
             .Columns("Prod_Code").ReadOnly = True
 
             .Columns("Prod_name").HeaderText = "Product Name"
-            .Columns("PROD_NAME").Width = 150
+            .Columns("Prod_name").Width = 150
             .Columns("Prod_name").ReadOnly = True
 
             .Columns("QTY").HeaderText = "Invoice Qty"
@@ -352,6 +351,7 @@ Partial Public Class FrmOrderProcess
             ' Returns to the invoice tab: tpInvoice is added back, then the product and commission
             ' pages are removed.
             tabOrderProcess.TabPages.Add(tpInvoice)
+            tabOrderProcess.SelectedTab = tpInvoice
             tabOrderProcess.TabPages.Remove(tpProduct)
             tabOrderProcess.TabPages.Remove(TabCommission)
 
@@ -406,6 +406,7 @@ Partial Public Class FrmOrderProcess
             Dim dblProductQty As Double
             Dim dblAllocatedQuy As Double
             Dim dblChkAllocatedQty As Double
+            Dim dvInvoice As DataView
 
             objComm = New BusServices.WsCommissionLink.WsCommissionLink
             dtChkProdGrid = New DataTable
@@ -421,10 +422,9 @@ Partial Public Class FrmOrderProcess
                     'Day62-In invoice and order have same product then allocated qty second time value does not change.
                     For Each dgrow As DataGridViewRow In dgrdInvoice.Rows
                         If dgrdOrderList.CurrentRow.Cells("PROD_ID").Value = dgrow.Cells("PROD_ID").Value Then
-                            ' The filter also narrows the invoice grid, which shows this table's
-                            ' default view. It is cleared again at the end of each pass.
-                            dstdata.Tables("Invoice").DefaultView.RowFilter = "PROD_ID='" & dgrdOrderList.CurrentRow.Cells("PROD_ID").Value & "'"
-                            If dstdata.Tables("Invoice").DefaultView.Count > 0 Then
+                            ' A view of its own: filtering the grid's default view would change the rows walked here.
+                            dvInvoice = New DataView(dstdata.Tables("Invoice"), "PROD_ID='" & dgrdOrderList.CurrentRow.Cells("PROD_ID").Value & "'", "", DataViewRowState.CurrentRows)
+                            If dvInvoice.Count > 0 Then
                                 ' Allocated_Qty starts as the sum of QTY over every invoice line
                                 ' for the product.
                                 dblInvProdQty = dstdata.Tables("Invoice").Compute("Sum(QTY)", "[PROD_ID]='" & dgrdOrderList.CurrentRow.Cells("PROD_ID").Value & "'")
@@ -478,6 +478,7 @@ Partial Public Class FrmOrderProcess
     ''' </summary>
     Private Sub cmdCommissionClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCommissionClose.Click
         tabOrderProcess.TabPages.Add(tpInvoice)
+        tabOrderProcess.SelectedTab = tpInvoice
         tabOrderProcess.TabPages.Remove(tpProduct)
         tabOrderProcess.TabPages.Remove(TabCommission)
 

@@ -13,7 +13,7 @@ Public Class Leftover3Tests
     Private Shared Sub Tick(ByVal dgrd As DataGridView, ByVal intRow As Integer)
         dgrd.Rows(intRow).Cells("Chk").Value = True
         dgrd.CurrentCell = dgrd.Rows(intRow).Cells("Chk")
-        Raise(dgrd, "OnCellEndEdit", New DataGridViewCellEventArgs(dgrd.Columns("Chk").Index, intRow))
+        Raise(dgrd, "OnCellEndEdit", New DataGridViewCellEventArgs(dgrd.CurrentCell.ColumnIndex, intRow))
     End Sub
 
     ' ---------------------------------------------------------------- Payment
@@ -27,7 +27,7 @@ Public Class Leftover3Tests
 
     ''' <summary>
     ''' An invoice of the agent (10 of P00001, LR dated 2 days after it) linked to an order BDSS line at 100, and,
-    ''' when a cheque number is given, the receipt that settled it on 22/05/2026.
+    ''' when a cheque number is given, the receipt that settled it.
     ''' </summary>
     Private Shared Sub SeedLinkedInvoice(ByVal strAcc As String, ByVal strNo As String, ByVal strChqNo As String)
         Dim strDoc As String = "HDOF/IN/" & strNo
@@ -37,7 +37,11 @@ Public Class Leftover3Tests
         Exec("INSERT INTO SndCommissionLink (ACC_ID, LINK_DATE, DOC_ID, USER_DOC_NO, DOC_DATE) VALUES (?, '2026-04-15 00:00:00', ?, ?, '2026-04-10 00:00:00')", strAcc, strDoc, strNo)
         Exec("INSERT INTO SndCommissionLinkDtls (COMMISSIONLINK_ID, DOC_ID, ORDERBDS_ID, ORDERBDSDETAILS_ID, PROD_ID, ALLOCATED_QTY) " & _
              "SELECT (SELECT MAX(COMMISSIONLINK_ID) FROM SndCommissionLink), ?, (SELECT MAX(ORDERBDS_ID) FROM SndOrderBDS), (SELECT MAX(ORDERBDSDETAILS_ID) FROM SndOrderBDSDetails), 'P00001', 10", strDoc)
-        If strChqNo = "" Then Exit Sub
+        If strChqNo <> "" Then SeedReceipt(strAcc, strDoc, strNo, strChqNo)
+    End Sub
+
+    ''' <summary>The receipt no. strNo that settled the agent's invoice on 22/05/2026 by the cheque.</summary>
+    Private Shared Sub SeedReceipt(ByVal strAcc As String, ByVal strDoc As String, ByVal strNo As String, ByVal strChqNo As String)
         Dim strRec As String = "HDOF/BR/" & strNo
         Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, IS_RTGS) VALUES (?, 'C01', 'HDOF', 'L01', 'BR', ?, ?, '2026-05-22 00:00:00', ?, 1120, 'N')", strRec, CInt(strNo), strNo, strAcc)
         Exec("INSERT INTO SndPayInSlipData (DOC_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, BC_PD_DD, CHQ_NO, CHQ_DT, CHQ_AMT) VALUES (?, 'C01', 'HDOF', 'L01', ?, 'B', ?, '2026-05-20 00:00:00', 1120)", strRec, strAcc, strChqNo)
@@ -71,33 +75,63 @@ Public Class Leftover3Tests
         Ui.Answer("OK")
     End Sub
 
+    ''' <summary>Two invoices linked to the agent's order BDSS line (20 at 100) in Order Process: each link line carries its invoice, and the payment lists, pays and finds them.</summary>
     <Fact>
-    Public Sub Payment_PaysTheLinkedInvoiceLineAndFindsItAgain()
-        Ui.Login()
+    Public Sub Payment_PaysTheInvoicesLinkedInOrderProcessAndFindsThemAgain()
+        Ui.LoginAtDepot()
         SeedAgent("AGP1", "PRAKASH AGENCIES")
-        SeedLinkedInvoice("AGP1", "8001", "123456")
+        Exec("INSERT INTO SndOrderBDS (ACC_ID, ORDERBDS_DATE) VALUES ('AGP1', '2026-04-05 00:00:00')")
+        Exec("INSERT INTO SndOrderBDSDetails (ORDERBDS_ID, ORDER_NO, ORDER_DATE, PROD_ID, QTY, RATE, VALUE, COMMISSIONTYPE) SELECT MAX(ORDERBDS_ID), 'ORD1', '2026-04-05 00:00:00', 'P00001', 20, 100, 2000, '3' FROM SndOrderBDS")
+        For i As Integer = 1 To 2
+            Ui.SeedInvoice("AGP1", "", i)
+            Exec("INSERT INTO SndDocDispatch (DOC_ID, LR_NO, LR_DATE) VALUES (?, 'LR', '2026-05-12 00:00:00')", "PNDP/IN/00000" & i)
+            SeedReceipt("AGP1", "PNDP/IN/00000" & i, "900" & i, "12345" & i)
+        Next
+        Dim frmOp As New FrmOrderProcess With {.TranType = "INV", .gstrSubTranType = "IN", .strMnuItem = "mnuOrderProcessINV", .Text = "Order Process(Invoice)"}
+        frmOp.Show()
+        Ui.Pump()
+        Ui.Pick(frmOp.CmbLob, "PHARMA")
+        Raise(frmOp.CmbLob, "OnValidated")
+        frmOp.DtpFrom.Value = CDate(gStrLoginDate).AddDays(-3)
+        frmOp.optAllDCInv.Checked = True
+        frmOp.CmdView.PerformClick()
+        frmOp.FgrInvoice.TextMatrix(1, 34) = "Y"
+        frmOp.FgrInvoice.TextMatrix(2, 34) = "Y"
+        frmOp.CmdCommission.PerformClick()
+        Ui.Pump()
+        Assert.True(frmOp.CmdCommissionView.Visible)
+        frmOp.cmbPartyName.SelectedValue = "AGP1"
+        frmOp.CmdCommissionView.PerformClick()
+        Assert.Equal(2, frmOp.dgrdInvoice.Rows.Count)
+        Ui.Paint(frmOp.dgrdInvoice)
+        Tick(frmOp.dgrdOrderList, 0)
+        Assert.Equal(20.0, CDbl(frmOp.dgrdOrderList.Rows(0).Cells("Allocated_Qty").Value))
+        Ui.Answer("Yes")
+        frmOp.CmdCommissionSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Commission Link Successfully.", Ui.Messages)
+        Assert.True(frmOp.FgrInvoice.Visible)
+        Assert.Equal("PNDP/IN/000001 10.0|PNDP/IN/000002 10.0", Rows("SELECT group_concat(DOC_ID || ' ' || ALLOCATED_QTY, '|') FROM SndCommissionLinkDtls")(0)(0))
+        frmOp.Close()
+
         Dim frm As FrmPayment = OpenPayment()
         ViewAgent(frm, "AGP1")
-        Assert.True(1 = frm.dgrdPayment.Rows.Count, String.Join(" | ", Ui.Messages))
-        With frm.dgrdPayment.Rows(0)
-            Assert.Equal("123456", .Cells("DDCHEQ_NO").Value)
+        Assert.True(2 = frm.dgrdPayment.Rows.Count, String.Join(" | ", Ui.Messages))
+        With frm.dgrdPayment.Rows(1)
+            Assert.Equal("123452", .Cells("DDCHEQ_NO").Value)
             Assert.Equal(20.0, CDbl(.Cells("Payment_AMT").Value))
-            Assert.Equal(40.0, CDbl(.Cells("NO_OF_DAYS").Value))
+            Assert.Equal(10.0, CDbl(.Cells("NO_OF_DAYS").Value))
         End With
         Tick(frm.dgrdPayment, 0)
-        Assert.Equal("20", frm.txtBDSAmt.Text)
+        Tick(frm.dgrdPayment, 1)
+        Assert.Equal("40", frm.txtBDSAmt.Text)
         Save(frm)
 
         Assert.Contains("Payment Saved Successfully. Payment No : 1", Ui.Messages)
-        Dim drPay As DataRow = Rows("SELECT * FROM SndPayment WHERE ACC_ID = 'AGP1'")(0)
-        Assert.Equal(20.0, CDbl(drPay("TOTALBDS_AMT")))
-        Assert.Equal(30.0, CDbl(drPay("CREDIT_PERIOD")))
-        Dim drLine As DataRow = Rows("SELECT * FROM SndPaymentDtls WHERE PAY_ID = ?", drPay("PAY_ID"))(0)
-        Assert.Equal("HDOF/IN/8001", drLine("DOC_ID"))
-        Assert.Equal("123456", drLine("DDCHEQ_NO"))
-        Assert.Equal(10.0, CDbl(drLine("INTEREST_DAYS")))
+        Assert.Equal(40.0, CDbl(Rows("SELECT TOTALBDS_AMT FROM SndPayment WHERE ACC_ID = 'AGP1'")(0)(0)))
+        Assert.Equal("PNDP/IN/000001", Rows("SELECT DOC_ID FROM SndPaymentDtls WHERE PAY_ID = 1 ORDER BY DOC_ID")(0)(0))
 
-        ' The paid line is not offered again.
+        ' The paid lines are not offered again.
         ViewAgent(frm, "AGP1")
         Assert.Contains("Data not available for selected Suppiler", Ui.Messages)
 
@@ -110,7 +144,7 @@ Public Class Leftover3Tests
         Ui.Pump()
         Assert.Equal("1", frm.TxtPaymentId.Text)
         Assert.Equal("30", frm.txtCreditPeriod.Text)
-        Assert.Equal("8001", frm.dgrdPayment.Rows(0).Cells("inv_no").Value)
+        Assert.Equal("1", frm.dgrdPayment.Rows(0).Cells("inv_no").Value)
         frm.Close()
     End Sub
 
