@@ -220,6 +220,7 @@ Partial Public Class FrmOrderProcess
             ' Runs whether or not the user chose to save: the invoice tab is restored and the
             ' product tab removed.
             tabOrderProcess.TabPages.Add(tpInvoice)
+            tabOrderProcess.SelectedTab = tpInvoice
             tabOrderProcess.TabPages.Remove(tpProduct)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")

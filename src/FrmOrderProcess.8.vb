@@ -361,6 +361,7 @@ Partial Public Class FrmOrderProcess
             ' The product tab is added before the others are removed, so the control always has at
             ' least one page.
             tabOrderProcess.TabPages.Add(tpProduct)
+            tabOrderProcess.SelectedTab = tpProduct
             tabOrderProcess.TabPages.Remove(tpInvoice)
             tabOrderProcess.TabPages.Remove(TabCommission)
         Catch ex As Exception
