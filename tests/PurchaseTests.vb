@@ -167,7 +167,6 @@ Public Class PurchaseTests
 
     ''' <summary>Mumbai depot sends 12 of batch PB001 to the Pune depot: a stock transfer note (DOC_TYPE ST) posted as the STN pack list posts it.</summary>
     Private Shared Function SendTransferFromMumbai() As String
-        BusServices.Db.Execute("INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_CITY, LOC_ACC_ID) VALUES ('MBDP', 'MUMBAI DEPOT', 'C01', 'MH', 'D', 'MUMBAI', 'LMBDP')")
         BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES ('C01', 'L01', 'MBDP', 'P00001', 'PB001', '2026-01-01', '2028-12-31', 50)")
         BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF) VALUES ('C01', 'L01', 'MBDP', 'P00001', 'PB001', 'MH', 50, 45, 40, 35)")
         Dim dtLines As DataTable = BusServices.bsPackList.NewPostLines()

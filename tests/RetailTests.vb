@@ -8,10 +8,8 @@ Public Class RetailTests
         Ui.NewDatabase()
     End Sub
 
-    ''' <summary>Retail sales are entered at a depot: bar codes and batches with stock and prices at PNDP, then the depot user logs in.</summary>
+    ''' <summary>Retail sales are entered at a depot: batches with stock and prices at PNDP, then the depot user logs in.</summary>
     Private Shared Sub LoginAtDepot()
-        Exec("UPDATE SndHoProduct SET BAR_CODE = '8901111000011' WHERE PROD_ID = 'P00001'")
-        Exec("UPDATE SndHoProduct SET BAR_CODE = '8902222000021' WHERE PROD_ID = 'P00002'")
         Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES " & _
              "('C01', 'L01', 'PNDP', 'P00001', 'RB101', '2026-01-01', '2028-12-31', 100), ('C01', 'L01', 'PNDP', 'P00002', 'RB201', '2026-02-01', '2028-06-30', 50)")
         Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2) VALUES " & _

@@ -18,10 +18,8 @@ Public Class TransferTests
     <InlineData("ST", "MH")>
     <InlineData("GS", "GA")>
     Public Sub TransferOrderIsPackedProcessedAndReceived(ByVal strSub As String, ByVal strState As String)
-        Ui.NewBranch("RCV1", "RECEIVING DEPOT", "RCU", "RECEIVING USER")
-        Exec("UPDATE SndHoLocation SET LOC_STATE = ? WHERE LOC_ID = 'RCV1'", strState)
+        Exec("UPDATE SndHoLocation SET LOC_STATE = ? WHERE LOC_ID = 'MBDP'", strState)
         Exec("UPDATE SndBatch SET QTY = 100 WHERE LOC_ID = 'PNDP'")
-        Exec("INSERT INTO SndHoProductTax (COM_ID, LOC_ID, PROD_ID, TAX_PER, LTAX_RATE, CST_RATE) SELECT COM_ID, 'RCV1', PROD_ID, TAX_PER, LTAX_RATE, CST_RATE FROM SndHoProductTax WHERE LOC_ID = 'PNDP'")
         Ui.LoginAtDepot()
         Dim blnSt As Boolean = (strSub = "ST")
 
@@ -31,7 +29,7 @@ Public Class TransferTests
         Ui.Pump()
         frmOrd.CmdAdd.PerformClick()
         Ui.Pump()
-        Ui.Pick(frmOrd.CmbCustName, "RECEIVING DEPOT")
+        Ui.Pick(frmOrd.CmbCustName, "MUMBAI DEPOT")
         frmOrd.CmdGetProducts.PerformClick()
         frmOrd.grdOrder.Row = 1
         frmOrd.grdOrder.Col = 4
@@ -57,7 +55,7 @@ Public Class TransferTests
             Ui.Pump()
             frm.sstab.SelectedTab = frm.OrderPackList
             Ui.Pump()
-            Ui.Pick(frm.CmbOrdCustName, "RECEIVING DEPOT")
+            Ui.Pick(frm.CmbOrdCustName, "MUMBAI DEPOT")
             Ui.Pump()
             Ui.Pick(frm.CmbOrderNo, CStr(drOrd(0)("DOC_NO")))
             frm.cmdViewOrder.PerformClick()
@@ -68,7 +66,7 @@ Public Class TransferTests
             Assert.Equal(2, Rows("SELECT * FROM SndPackListDetail d JOIN SndPackList p ON p.PKL_ID = d.PKL_ID WHERE p.ACC_ID = ?", strAcc).Count)
             frm.sstab.SelectedTab = frm.PackListInvoice
             Ui.Pump()
-            Ui.Pick(frm.cmbPklCustName, "RECEIVING DEPOT")
+            Ui.Pick(frm.cmbPklCustName, "MUMBAI DEPOT")
             Ui.Pump()
             Ui.Pick(frm.CmbPklNo, "1")
             frm.CmdViewPkl.PerformClick()
@@ -82,7 +80,7 @@ Public Class TransferTests
             Ui.Pump()
             frm.cmbOrderAccName.SelectedValue = strAcc
             Ui.Pump()
-            Assert.Equal("RECEIVING DEPOT", frm.cmbOrderAccName.Text)
+            Assert.Equal("MUMBAI DEPOT", frm.cmbOrderAccName.Text)
             frm.cmbOrderNo.SelectedValue = drOrd(0)("COMP_DOC_ID")
             frm.cmdViewOrder.PerformClick()
             Ui.Pump()
@@ -110,24 +108,24 @@ Public Class TransferTests
         Ui.Pump()
         Ui.Pick(frmOp.CmbLob, "PHARMA")
         Raise(frmOp.CmbLob, "OnValidated")
-        Ui.Pick(frmOp.CmbCustName, "RECEIVING DEPOT")
+        Ui.Pick(frmOp.CmbCustName, "MUMBAI DEPOT")
         Ui.Pump()
         frmOp.CmdView.PerformClick()
         Ui.Pump()
         Assert.True(2 = frmOp.FgrInvoice.Rows, String.Join(" | ", Ui.Messages))
-        Assert.Equal("RECEIVING DEPOT", frmOp.FgrInvoice.TextMatrix(1, 4))
+        Assert.Equal("MUMBAI DEPOT", frmOp.FgrInvoice.TextMatrix(1, 4))
         frmOp.FgrInvoice.TextMatrix(1, 34) = "Y"
         frmOp.CmdPrint.PerformClick()
         Ui.Pump()
         Dim strText As String = Ui.Printed()
-        Assert.Contains("RECEIVING DEPOT", strText)
+        Assert.Contains("MUMBAI DEPOT", strText)
         Assert.Contains("AMOXYCILLIN 250MG CAP        10X10  AB001      12/27       4     56.00      224.00", strText)   ' the order's transfer rates
         Assert.Contains("PARACETAMOL 500MG TAB        10X10  PB001      12/28      10     35.00      350.00", strText)
         Assert.Contains("Net Value       :         627.00", strText)
         frmOp.Close()
 
         ' The receiving location's inter-depot GRN finds the transfer by its number and takes it into stock.
-        Ui.Login("admin123", "RECEIVING DEPOT", "RECEIVING USER")
+        Ui.Login("mumbai123", "MUMBAI DEPOT", "MUMBAI")
         Dim frmGrn As New FrmPurchase With {.gstrTransferMode = "T", .gDocType = "TGRN", .gblnLocalsap = True, .strMnuItem = "mnuInterDepot", .Text = "Goods Reciept Note(Inter Depot)"}
         frmGrn.Show()
         Ui.Pump()
@@ -143,9 +141,9 @@ Public Class TransferTests
         frmGrn.CmdSave.PerformClick()
         Ui.Pump()
         Assert.True(Ui.Messages.Exists(Function(m) m.StartsWith("GRN No. 1 Saved Successfully")), String.Join(" | ", Ui.Messages))
-        Assert.Equal(627.0, CDbl(Rows("SELECT DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'TGRN' AND LOC_ID = 'RCV1' AND ACC_ID = 'LPNDP'")(0)(0)))
-        Assert.Equal(10.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'RCV1' AND BATCH_ID = 'PB001'")(0)(0)))
-        Assert.Equal(4.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'RCV1' AND BATCH_ID = 'AB001'")(0)(0)))
+        Assert.Equal(627.0, CDbl(Rows("SELECT DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'TGRN' AND LOC_ID = 'MBDP' AND ACC_ID = 'LPNDP'")(0)(0)))
+        Assert.Equal(10.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'MBDP' AND BATCH_ID = 'PB001'")(0)(0)))
+        Assert.Equal(4.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'MBDP' AND BATCH_ID = 'AB001'")(0)(0)))
         frmGrn.Close()
     End Sub
 

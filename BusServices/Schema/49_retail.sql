@@ -28,3 +28,6 @@ INSERT INTO SndHoLocElement SELECT COM_ID, 'PNDP', ELE_ID, ELE_NAME, ELE_POSITIO
 INSERT INTO SndHoMenu (MENU_ITEM, MENU_CAPTION) VALUES ('mnuRetailSaleOrder', 'Retail Sales');
 INSERT INTO SndHoUserRights SELECT COM_ID, LOC_ID, LOB_ID, USER_ID, 'mnuRetailSaleOrder', CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
   FROM SndHoUserRights WHERE MENU_ITEM = 'mnuRetailSales';
+-- The seeded products' bar codes (no form writes them).
+UPDATE SndHoProduct SET BAR_CODE = '8901111000011' WHERE PROD_ID = 'P00001';
+UPDATE SndHoProduct SET BAR_CODE = '8902222000021' WHERE PROD_ID = 'P00002';

@@ -3,8 +3,9 @@
 -- form's gDocType, DOC_SUB_TYPE 'GR'), its header in SndFGRN (the name the find filter uses),
 -- its lines in SndFGRNDetail and its tax elements in SndGrnTaxData; the received quantity is
 -- posted to SndStockLedger and added to SndBatch.QTY, and a new batch gets SndBatch/SndBatchRate.
--- GRNs are refused at the head office (HDOF), so a depot is seeded: PUNE DEPOT (PNDP), user
--- DEPOT (DEP, password depot123), with the head office's rights, period and parameters.
+-- GRNs are refused at the head office (HDOF), so depots are seeded: PUNE DEPOT (PNDP), user
+-- DEPOT (DEP, password depot123), and MUMBAI DEPOT (MBDP), user MUMBAI (MUM, password mumbai123),
+-- which receives PUNE DEPOT's transfers; each with the head office's rights, period and parameters.
 
 -- Location settings the GRN reads through GetLocationColumn.
 ALTER TABLE SndHoLocation ADD COLUMN GRNRATE_PER REAL DEFAULT 0;
@@ -31,14 +32,17 @@ CREATE TABLE SndGrnTaxData (DOC_ID TEXT, PROD_ID TEXT DEFAULT '', BATCH_ID TEXT 
 INSERT INTO SndHoElement (ELE_ID, ELE_NAME, ELE_POSITION, EFFECT, BASIS4CAL, ACC_ID, IS_EDITABLE) VALUES ('01', 'GOODS VALUE', 1, 'A', 'V', '', 'N'), ('02', 'TRADE DISCOUNT', 2, 'D', 'P', '', 'N'),
   ('05', 'INPUT TAX', 5, 'A', 'P', '', 'N'), ('06', 'FREIGHT', 6, 'A', 'V', '', 'Y'), ('98', 'ROUND OFF', 98, 'A', 'V', '', 'N');
 
--- The depot.
+-- The depots.
 INSERT INTO SndHoLocation (LOC_ID, LOC_NAME, COM_ID, LOC_STATE, LOC_TYPE_ID, LOC_ADD1, LOC_CITY, LOC_PIN, LOC_ACC_ID)
-  VALUES ('PNDP', 'PUNE DEPOT', 'C01', 'MH', 'D', '4 Depot Lane', 'PUNE', '411014', 'LPNDP');
-INSERT INTO SndHoUser VALUES ('DEP', 'DEPOT', 'depot123', 'PNDP', 'C01', 'ADMIN', 'Y');
-INSERT INTO SndHoAccPeriod SELECT COM_ID, LOB_ID, 'PNDP', YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, LAST_LOGIN_DATE
-  FROM SndHoAccPeriod WHERE LOC_ID = 'HDOF';
-INSERT INTO SndHoUserRights SELECT COM_ID, 'PNDP', LOB_ID, 'DEP', MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
-  FROM SndHoUserRights WHERE LOC_ID = 'HDOF' AND USER_ID = 'ADM';
+  VALUES ('PNDP', 'PUNE DEPOT', 'C01', 'MH', 'D', '4 Depot Lane', 'PUNE', '411014', 'LPNDP'),
+  ('MBDP', 'MUMBAI DEPOT', 'C01', 'MH', 'D', '9 Dock Road', 'MUMBAI', '400001', 'LMBDP');
+INSERT INTO SndHoUser VALUES ('DEP', 'DEPOT', 'depot123', 'PNDP', 'C01', 'ADMIN', 'Y'), ('MUM', 'MUMBAI', 'mumbai123', 'MBDP', 'C01', 'ADMIN', 'Y');
+INSERT INTO SndHoAccPeriod SELECT P.COM_ID, LOB_ID, U.LOC_ID, YEAR_ID, PERIOD_ID, PERIOD_NAME, FROM_DATE, UPTO_DATE, PARAM_VALUE, LAST_LOGIN_DATE
+  FROM SndHoAccPeriod P JOIN SndHoUser U ON U.LOC_ID <> 'HDOF' WHERE P.LOC_ID = 'HDOF';
+INSERT INTO SndHoUserRights SELECT R.COM_ID, U.LOC_ID, LOB_ID, U.USER_ID, MENU_ITEM, CANADD, CANEDIT, CANFIND, CANDELETE, CANPRINT
+  FROM SndHoUserRights R JOIN SndHoUser U ON U.LOC_ID <> 'HDOF' WHERE R.LOC_ID = 'HDOF' AND R.USER_ID = 'ADM';
+INSERT INTO SndHoLocElement SELECT COM_ID, 'MBDP', ELE_ID, ELE_NAME, ELE_POSITION, EFFECT, BASIS4CAL, ROUNDING, ACC_ID, PRODUCT_DEPENDENT
+  FROM SndHoLocElement WHERE LOC_ID = 'HDOF';
 
 -- Parameters the GRN screens read (both locations), then the head office's others for the depot.
 INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, P.PARAM_ID, P.PARAM_VALUE FROM SndHoLocation L,
@@ -55,10 +59,11 @@ INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, P.PARAM_ID, P.PARAM_
 INSERT INTO SndIbisParameter SELECT COM_ID, LOB_ID, 'PNDP', PARAM_ID, PARAM_VALUE FROM SndIbisParameter H
   WHERE H.LOC_ID = 'HDOF' AND NOT EXISTS (SELECT 1 FROM SndIbisParameter X WHERE X.LOC_ID = 'PNDP' AND X.PARAM_ID = H.PARAM_ID);
 
--- A supplier and a batch with its prices for each seeded product at the depot.
+-- A supplier and a batch with its prices for each seeded product at PUNE DEPOT; the products' tax at both depots.
 INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, STATE_ID, ACTIVE)
   VALUES ('S0001', 'C01', 'PNDP', 'L01', 'SUP01', 'MEDILINK PHARMA SUPPLIERS', 'C', 'MUMBAI', 'MH', 'Y');
-INSERT INTO SndHoProductTax (COM_ID, LOC_ID, PROD_ID, TAX_PER, LTAX_RATE, CST_RATE) VALUES ('C01', 'PNDP', 'P00001', 12, 12, 2), ('C01', 'PNDP', 'P00002', 5, 5, 2);
+INSERT INTO SndHoProductTax (COM_ID, LOC_ID, PROD_ID, TAX_PER, LTAX_RATE, CST_RATE) VALUES ('C01', 'PNDP', 'P00001', 12, 12, 2), ('C01', 'PNDP', 'P00002', 5, 5, 2),
+  ('C01', 'MBDP', 'P00001', 12, 12, 2), ('C01', 'MBDP', 'P00002', 5, 5, 2);
 INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY)
   VALUES ('C01', 'L01', 'PNDP', 'P00001', 'PB001', '2026-01-01', '2028-12-31', 0), ('C01', 'L01', 'PNDP', 'P00002', 'AB001', '2026-02-01', '2027-12-31', 0);
 INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2, RATE3, RATE4, RATE5, RATE6, RATE7, RATE8, RATE9)

@@ -1,4 +1,4 @@
--- Every location that the seed gives a user (the depot of 54_purchases.sql) gets the head office's
+-- Every location that the seed gives a user (the depots of 54_purchases.sql) gets the head office's
 -- parameters and its user the rights on every menu item that the later schema files added.
 INSERT INTO SndIbisParameter (COM_ID, LOB_ID, LOC_ID, PARAM_ID, PARAM_VALUE)
   SELECT h.COM_ID, h.LOB_ID, u.LOC_ID, h.PARAM_ID, h.PARAM_VALUE FROM SndIbisParameter h
