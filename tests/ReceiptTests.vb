@@ -99,6 +99,17 @@ Public Class ReceiptTests
     End Function
 
     <Fact>
+    Public Sub ReceiptOfMillionsIsReadBackToThePaisa()
+        LoginAtBranch()
+        Dim frm As FrmBankReceipts = OpenReceipts("C", "mnuProperCheques", "Bank Reciepts(Proper Cheque)")
+        FillReceipt(frm, "100401", "1234567.89")
+        Save(frm)
+        frm.Close()
+        Dim dr As DataRow = New BusServices.bsChqClearance().GetChqDetails("C01", "KTH1", gStrLoginDate, gStrLoginDate, False, "%").Tables(0).Rows(0)
+        Assert.Equal(1234567.89, CDbl(dr("DOC_AMT")))
+    End Sub
+
+    <Fact>
     Public Sub TwoProperChequesAreListedByFind()
         LoginAtBranch()
         Dim frm As FrmBankReceipts = OpenReceipts("C", "mnuProperCheques", "Bank Reciepts(Proper Cheque)")

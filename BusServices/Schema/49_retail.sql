@@ -6,8 +6,8 @@
 -- the turnover tax (TOT) and surcharge percentages.
 ALTER TABLE SndHoProduct ADD COLUMN BAR_CODE TEXT;
 ALTER TABLE SndHoProduct ADD COLUMN TAX_ON_MRP TEXT DEFAULT 'N';
-ALTER TABLE SndHoProduct ADD COLUMN TOT_PER REAL DEFAULT 0;
-ALTER TABLE SndHoProduct ADD COLUMN SURCHG_PER REAL DEFAULT 0;
+ALTER TABLE SndHoProduct ADD COLUMN TOT_PER DOUBLE DEFAULT 0;
+ALTER TABLE SndHoProduct ADD COLUMN SURCHG_PER DOUBLE DEFAULT 0;
 
 -- Colour codes: the twelfth character of a scanned bar code (CODE) names the batch (NAME) to sell.
 CREATE TABLE SndHoColorCode (CODE TEXT PRIMARY KEY, NAME TEXT);

@@ -5,7 +5,7 @@ ALTER TABLE SndPackList ADD COLUMN IS_NONSALEABLE TEXT DEFAULT 'N';
 -- Approval requests the stop-supply checks raise for an order and team: APPROVAL_TYPE C credit limit,
 -- O overdue, B bounced cheque, 6 free value, 7 territory free value; STATUS P pending, A approved, R rejected.
 CREATE TABLE SndStopSupplyApproval (COMP_DOC_ID TEXT, COM_ID TEXT, LOC_ID TEXT, LOB_ID TEXT, ACC_ID TEXT, APPROVAL_TYPE TEXT,
-  MESSAGE TEXT, ORDER_VALUE REAL DEFAULT 0, STATUS TEXT DEFAULT 'P', USER_ID TEXT, LOG_DATE DATETIME);
+  MESSAGE TEXT, ORDER_VALUE DOUBLE DEFAULT 0, STATUS TEXT DEFAULT 'P', USER_ID TEXT, LOG_DATE DATETIME);
 -- Products budgeted for free goods (read when gstrApprovalMandatoryFreeLimit is TRUE).
 CREATE TABLE IF NOT EXISTS SndBudProduct (COM_ID TEXT, YEAR_ID TEXT, PROD_ID TEXT);
 -- Settings frmPacklistNew reads (each only if no earlier file set it).

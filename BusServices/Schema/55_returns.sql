@@ -5,7 +5,7 @@
 -- (to another location or to scrap); STORAGE_ID 'NS' non-saleable.
 CREATE TABLE SndNonSaleableStock (COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, DOC_ID TEXT, DOC_NO TEXT, USER_DOC_NO TEXT,
   DOC_DATE DATETIME, ACC_ID TEXT, CN_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, REASON_ID TEXT, STORAGE_ID TEXT DEFAULT 'NS',
-  QTY REAL DEFAULT 0, OUT_QTY REAL DEFAULT 0);
+  QTY DOUBLE DEFAULT 0, OUT_QTY DOUBLE DEFAULT 0);
 -- A non-saleable stock transfer note (TRAN_TYPE L, SndDocument NSTN: TO_LOC_ID the receiving location),
 -- its receipt (R, SndDocument NSRC: TO_LOC_ID the sending location, STN_ID the note received) or an
 -- issue to scrap (I, SndDocument ISCR). STN_STATUS of a note: P pending, R received.
@@ -16,7 +16,7 @@ CREATE TABLE SndNSTransfer (DOC_ID TEXT PRIMARY KEY, COM_ID TEXT, LOB_ID TEXT, L
 -- note's; OUT_QTY sent, REF_QTY the note's quantity and IN_QTY received on a receipt.
 CREATE TABLE SndNSTransferDetail (DOC_ID TEXT, SEQ_ID INTEGER, SRC_DOC_ID TEXT, SRC_DOC_NO TEXT, SRC_USER_DOC_NO TEXT,
   SRC_DOC_DATE DATETIME, ACC_ID TEXT, CN_ID TEXT, PROD_ID TEXT, BATCH_ID TEXT, REASON_ID TEXT,
-  OUT_QTY REAL DEFAULT 0, REF_QTY REAL DEFAULT 0, IN_QTY REAL DEFAULT 0, PRIMARY KEY (DOC_ID, SEQ_ID));
+  OUT_QTY DOUBLE DEFAULT 0, REF_QTY DOUBLE DEFAULT 0, IN_QTY DOUBLE DEFAULT 0, PRIMARY KEY (DOC_ID, SEQ_ID));
 -- The issue-to-scrap screen's scrap quantity starts at 0 (the user enters it), at both locations.
 INSERT INTO SndIbisParameter SELECT 'C01', 'L01', L.LOC_ID, 'gstrScrapQtyasAvlQty', 'FALSE' FROM SndHoLocation L
   WHERE L.LOC_ID IN ('HDOF', 'PNDP') AND NOT EXISTS (SELECT 1 FROM SndIbisParameter X WHERE X.LOC_ID = L.LOC_ID AND X.PARAM_ID = 'gstrScrapQtyasAvlQty');

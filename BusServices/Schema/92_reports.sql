@@ -45,7 +45,7 @@ INSERT INTO ReportHeaderDetails (QUERY_ID, TITLE, GROUP_BY, ORDER_BY, QUERY, CRI
    'Pending post dated cheques by bank', NULL, 80, 66);
 
 -- The work table that the preparatory step of "Cheques Pending As On" fills for its user.
-CREATE TABLE SndRptPDCBankSummary (USER_ID TEXT, BANK_NAME TEXT, CHEQUES INTEGER, AMOUNT REAL);
+CREATE TABLE SndRptPDCBankSummary (USER_ID TEXT, BANK_NAME TEXT, CHEQUES INTEGER, AMOUNT DOUBLE);
 
 -- The main window opens the query builder in process when its path parameter holds this marker,
 -- and the reports screen in process for ONLINE. NetworkCredentials: user,password,domain for the
