@@ -24,8 +24,8 @@ Partial Public Class bsARAP
                 "l.TRANSACT_ID AS Doc_ID, l.ACC_ID AS Acc_ID, IFNULL(b.LOB_NAME, l.LOB_ID) AS LobName, l.LOB_ID AS Lob_Id, " & strDocTypeName & " AS Doc_Type, " & _
                 "strftime('%d/%m/%Y', l.DOC_DATE) AS Doc_Date, strftime('%d/%m/%Y', l.DUE_DATE) AS Due_Date, IFNULL(l.USER_DOC_NO, '') AS user_Doc_No, " & _
                 "IFNULL(l.DOC_SUB_TYPE, '') AS doc_sub_type, l.DR_AMT AS DAmount, l.CR_AMT AS CAmount, " & _
-                "IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' AND a.DR_ID = l.TRANSACT_ID AND a.DR_SEQ = l.SEQ_ID), 0) AS ArapCreditAmt, " & _
-                "IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' AND a.CR_ID = l.TRANSACT_ID AND a.CR_SEQ = l.SEQ_ID), 0) AS ArapDebitAmt, l.DOC_DATE AS SortDate " & _
+                "IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' AND a.DR_ID = l.TRANSACT_ID AND a.DR_SEQ = l.SEQ_ID), 0.0) AS ArapCreditAmt, " & _
+                "IFNULL((SELECT SUM(a.AMOUNT) FROM SndArap a WHERE IFNULL(a.REVERSED, 'N') = 'N' AND a.CR_ID = l.TRANSACT_ID AND a.CR_SEQ = l.SEQ_ID), 0.0) AS ArapDebitAmt, l.DOC_DATE AS SortDate " & _
                 "FROM SndArapLedger l LEFT JOIN SndHoLob b ON b.LOB_ID = l.LOB_ID " & _
                 "WHERE l.ACC_ID = ? AND l.COM_ID = ? AND l.LOC_ID = ? AND IFNULL(l.LOB_ID, '') LIKE ? AND l.STATUS <> 'C' AND (? = '' OR l.TRANSACT_ID = ?)) x " & _
                 "WHERE ROUND(x.DAmount - x.ArapCreditAmt, 2) <> 0 OR ROUND(x.CAmount - x.ArapDebitAmt, 2) <> 0 ORDER BY x.SortDate, x.TransactID, x.SeqID"

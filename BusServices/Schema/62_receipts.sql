@@ -27,14 +27,15 @@ CREATE TABLE BOUNCE_LETTER (LETTER_NO TEXT, LETTER_DATE DATETIME, BOUNCE_DOC_ID 
   MODIFIED_BY TEXT, MODIFIED_DATE DATETIME);
 -- The customer ledger FrmArap lists: the account lines of receipts/payments, and the documents of
 -- other areas (invoices, notes) that have none; a return (RG) converted to a credit note is credited by the note.
+-- Its zeroes are 0.0: Mono types a computed column by its first row, and an integer 0 there rounds the amounts below it.
 CREATE VIEW SndArapLedger AS
   SELECT t.TRANSACT_ID, t.SEQ_ID, t.COM_ID, t.LOC_ID, t.LOB_ID, t.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO,
-    d.DOC_DATE, d.DUE_DATE, IFNULL(t.DR_AMT, 0) AS DR_AMT, IFNULL(t.CR_AMT, 0) AS CR_AMT, IFNULL(d.STATUS, 'N') AS STATUS
+    d.DOC_DATE, d.DUE_DATE, IFNULL(t.DR_AMT, 0.0) AS DR_AMT, IFNULL(t.CR_AMT, 0.0) AS CR_AMT, IFNULL(d.STATUS, 'N') AS STATUS
   FROM SndTransact t JOIN SndDocument d ON d.DOC_ID = t.TRANSACT_ID
   UNION ALL
   SELECT d.DOC_ID, 1, d.COM_ID, d.LOC_ID, d.LOB_ID, d.ACC_ID, d.DOC_TYPE, d.DOC_SUB_TYPE, d.USER_DOC_NO, d.DOC_DATE, d.DUE_DATE,
-    CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'D' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
-    CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'C' THEN IFNULL(d.DOC_AMT, 0) ELSE 0 END,
+    CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'D' THEN IFNULL(d.DOC_AMT, 0.0) ELSE 0.0 END,
+    CASE WHEN IFNULL(d.DR_CR, CASE WHEN d.DOC_TYPE IN ('CN', 'RG', 'SR', 'CRNT') THEN 'C' ELSE 'D' END) = 'C' THEN IFNULL(d.DOC_AMT, 0.0) ELSE 0.0 END,
     IFNULL(d.STATUS, 'N')
   FROM SndDocument d WHERE d.DOC_TYPE NOT IN ('BR', 'BP', 'CR') AND d.ACC_ID IS NOT NULL
     AND NOT EXISTS (SELECT 1 FROM SndTransact t WHERE t.TRANSACT_ID = d.DOC_ID)
