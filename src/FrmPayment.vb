@@ -952,6 +952,9 @@ Public Class FrmPayment
             ' The dstdetails parameter shadows the form field. The caller passes the field itself,
             ' so both refer to the same DataSet.
             With dstdetails.Tables("Header").Rows(0)
+                ' These two boxes rerun GetAmount over the grid, not yet bound: set first, the saved totals below stand.
+                txtOSAmt.Text = .Item("TotalOS_Amt")
+                txtOSReimburse.Text = .Item("TotalOSReimb_Amt")
                 cmbPartyName.Text = .Item("ACC_NAME")
                 dtPaymentDate.Value = CDate(.Item("Payment_DATE"))
                 txtBDSAmt.Text = .Item("TotalBDS_Amt")
@@ -961,11 +964,9 @@ Public Class FrmPayment
                 TxtIntAmt.Text = .Item("TotalInt_Amt")
                 TxtBDSPayAmt.Text = .Item("TotalBDSPayable_Amt")
                 txtCreditPeriod.Text = .Item("Credit_Period")
-                txtOSAmt.Text = .Item("TotalOS_Amt")
                 txtAdvanceAmt.Text = .Item("TotalAdvance_Amt")
                 TxtCashDisc.Text = .Item("TotalCashDisc")
                 TxtPaymentId.Text = .Item("Pay_Id")
-                txtOSReimburse.Text = .Item("TotalOSReimb_Amt")
             End With
 
             dgrdPayment.DataSource = dstdetails.Tables("Payment")

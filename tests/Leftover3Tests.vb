@@ -144,6 +144,7 @@ Public Class Leftover3Tests
         Ui.Pump()
         Assert.Equal("1", frm.TxtPaymentId.Text)
         Assert.Equal("30", frm.txtCreditPeriod.Text)
+        Assert.Equal("40", frm.txtBDSAmt.Text)
         Assert.Equal("1", frm.dgrdPayment.Rows(0).Cells("inv_no").Value)
         frm.Close()
     End Sub
