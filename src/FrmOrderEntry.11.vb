@@ -181,8 +181,9 @@ Partial Public Class FrmOrderEntry
                 End If
             Else
                 ' The prompt appears only while the form is in an add or edit mode, so browsing
-                ' does not raise it.
-                If _StrMode <> "" Then
+                ' does not raise it. Mono validates every control when the form closes: the
+                ' product box is left only while it is shown on the grid.
+                If _StrMode <> "" AndAlso CmbProduct.Visible Then
                     MsgBox("Select Customer Name", MsgBoxStyle.Information, "Message")
                 End If
             End If

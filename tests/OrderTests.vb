@@ -171,6 +171,20 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub StockTransferOrderClosesAfterAddWithoutMessage()
+        Ui.LoginAtDepot()
+        Dim frm As New FrmOrderEntry With {.TranType = "STN", .gstrSubTranType = "ST", .gstrDocType = "SOST", .strMnuItem = "mnuTrfOrder", .Text = "Order Entry(Stock Transfer)"}
+        frm.Show()
+        Ui.Pump()
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        frm.Close()
+        Ui.Pump()
+        Assert.True(frm.IsDisposed)
+        Assert.Empty(Ui.Messages)
+    End Sub
+
+    <Fact>
     Public Sub SchemeStatusListsTheCustomersSchemes()
         LoginAtBranch()
         Seed()
