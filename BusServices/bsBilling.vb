@@ -192,7 +192,7 @@ Partial Public Class bsBilling
         dtEl.Rows.Add(strDocNo, EL_GROSS, "GROSS VALUE", "1", "A", 0, dblGross, "A", "N", 0, dblGross, dblNet)
         dtEl.Rows.Add(strDocNo, EL_DISCOUNT, "TRADE DISCOUNT", "2", "P", dblDiscPc, Math.Round(dblDisc, 2), "L", "Y", 0, Math.Round(dblAfterDisc, 2), dblNet)
         dtEl.Rows.Add(strDocNo, EL_TAX, "GST", "3", "P", 0, Math.Round(dblTax, 2), "A", "Y", 0, Math.Round(dblAfterTax, 2), dblNet)
-        dtEl.Rows.Add(strDocNo, EL_ROUNDING, "ROUND OFF", "4", "A", 0, dblRound, "A", "N", dblRound, dblNet, dblNet)
+        dtEl.Rows.Add(strDocNo, EL_ROUNDING, "ROUNDING OFF", "4", "A", 0, dblRound, "A", "N", dblRound, dblNet, dblNet)
         dtEl.Rows.Add(strDocNo, EL_NET, "NET VALUE", "5", "A", 0, dblNet, "", "N", 0, dblNet, dblNet)
 
         dsElement.Tables.Add(dtEl)

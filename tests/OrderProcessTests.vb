@@ -136,6 +136,21 @@ Public Class OrderProcessTests
         frm.Close()
     End Sub
 
+    ''' <summary>Invoice details show the product page with the invoice's elements, its negative round off among them.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_InvoiceDetailsShowTheRoundOff()
+        Ui.Login()
+        SeedMasters()
+        Post("OPC01", 1)
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessINV", "Order Process(Invoice)", "INV", "IN")
+        frm.FgrInvoice.Row = 1
+        frm.CmdInvDtls.PerformClick()
+        Ui.Pump()
+        Assert.Same(frm.tpProduct, frm.tabOrderProcess.SelectedTab)
+        Assert.Contains(Enumerable.Range(1, frm.GrdTaxDetails.Rows - 1), Function(i) frm.GrdTaxDetails.TextMatrix(i, 1) = "ROUNDING OFF" AndAlso frm.GrdTaxDetails.TextMatrix(i, 3) = "-.20")
+        frm.Close()
+    End Sub
+
     ''' <summary>Order Process(Stock Transfer): lists the transfers to a branch, saves LR and vehicle, prints the STN.</summary>
     <Fact>
     Public Sub OrderProcessSTN_ListsUpdatesLrAndPrints()
