@@ -206,9 +206,7 @@ Public Class Batch2Tests
         frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("PROD_NAME")
         frm.dgdetails.BeginEdit(True)
         CType(frm.dgdetails.EditingControl, ComboBox).SelectedValue = "PB2"
-        frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Batch_Id")
-        frm.dgdetails.BeginEdit(True)
-        frm.dgdetails.EditingControl.Text = "X1"
+        Ui.TypeInCell(frm.dgdetails, 0, "Batch_Id", "X1")
         frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Op_Bal")
         Ui.Pump(2)
         Assert.Equal("31/12/2028", frm.dgdetails.Rows(0).Cells("EXP_Date").Value)

@@ -356,9 +356,7 @@ Public Class ChequeTests
         frm.cmbCustomer.SelectedValue = "C0001"
         frm.cmdView.PerformClick()
         For i = 0 To 1
-            frm.dgrdDetails.CurrentCell = frm.dgrdDetails.Rows(i).Cells("Chq No.")
-            frm.dgrdDetails.BeginEdit(True)
-            frm.dgrdDetails.EditingControl.Text = "66660" & i
+            Ui.TypeInCell(frm.dgrdDetails, i, "Chq No.", "66660" & i)
             GetType(DataGridView).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.dgrdDetails, New Object() {Keys.Enter})
             frm.dgrdDetails.Rows(i).Cells("Checked").Value = True
         Next

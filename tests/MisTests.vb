@@ -448,9 +448,7 @@ Public Class MisTests
         Ui.Pump()
         ' A figure typed into the cell's editor and ended with Enter, as a user does.
         Dim TypeIn = Sub(intRow As Integer, strCol As String, strText As String)
-                         frm.dgDetails.CurrentCell = frm.dgDetails(strCol, intRow)
-                         frm.dgDetails.BeginEdit(True)
-                         frm.dgDetails.EditingControl.Text = strText
+                         Ui.TypeInCell(frm.dgDetails, intRow, strCol, strText)
                          frm.dgDetails.EndEdit()
                      End Sub
         For Each strMonth As String In {"APR-2026", "MAY-2026"}

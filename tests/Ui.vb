@@ -138,6 +138,13 @@ Public Module Ui
         End Using
     End Sub
 
+    ''' <summary>Types the text into the grid cell's editor, as a user does; the caller ends the edit as the user would.</summary>
+    Public Sub TypeInCell(ByVal dgrd As DataGridView, ByVal intRow As Integer, ByVal strCol As String, ByVal strText As String)
+        dgrd.CurrentCell = dgrd.Rows(intRow).Cells(strCol)
+        dgrd.BeginEdit(True)
+        dgrd.EditingControl.Text = strText
+    End Sub
+
     Public Sub DoubleClick(ByVal ctl As Control)
         Raise(ctl, "OnDoubleClick")
     End Sub
