@@ -237,6 +237,26 @@ Public Class ReceiptTests
         Assert.Equal(1000.0, CDbl(ds.Tables(0).Select("Doc_ID = 'KTH1/IN/000901'")(0)("ArapCreditAmt")))
     End Sub
 
+    ''' <summary>The invoice of 1500 less a receipt of 1499.90 set against it: the next receipt's FrmArap shows its balance as 0.10 (1500 - 1499.9 is 0.0999999999999091 in a Double).</summary>
+    <Fact>
+    Public Sub FrmArapShowsAPartlyAdjustedBalanceToThePaisa()
+        LoginAtBranch()
+        Dim frm As FrmBankReceipts = OpenReceipts("C", "mnuProperCheques", "Bank Reciepts(Proper Cheque)")
+        FillReceipt(frm, "100601", "1499.90")
+        AdjustFirstDocument(frm)
+        Save(frm)
+        FillReceipt(frm, "100602", "50")
+        Dim strShown As String = ""
+        WhenShown(Of FrmArap)(Sub(f)
+                                  strShown = f.flxArap.TextMatrix(1, 16) & " " & f.flxArap.TextMatrix(1, 18) & " " & f.txtTotDebitBal.Text
+                                  f.cmdOK.PerformClick()
+                              End Sub)
+        frm.cmdArap.PerformClick()
+        Ui.Pump()
+        frm.Close()
+        Assert.Equal("0.10 0.10 0.10", strShown)
+    End Sub
+
     <Fact>
     Public Sub PayInSlipNumberIsGivenToTheReceipts()
         LoginAtBranch()
