@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.String
 Imports System.Math
 Imports System.Convert
 Imports System.Windows.forms.DataGridView
@@ -99,14 +98,14 @@ Partial Public Class FrmArap
                                     ' works on cell text that VB converts to numbers implicitly.
                                     If Strings.Trim(flxArap.TextMatrix(flxArap.Rows - 1, 12)) <> "" And ds.Tables(0).Rows(IntRows).Item("ArapCreditAmt") <> 0 Then
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = Format(ds.Tables(0).Rows(IntRows).Item("ArapCreditAmt"), "0.00")
-                                        flxArap.TextMatrix(flxArap.Rows - 1, 16) = Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
-                                        flxArap.TextMatrix(flxArap.Rows - 1, 18) = Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
-                                        txtTotDebitBal.Text = Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotDebitBal.Text, "0.00")
+                                        flxArap.TextMatrix(flxArap.Rows - 1, 16) = Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
+                                        flxArap.TextMatrix(flxArap.Rows - 1, 18) = Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
+                                        txtTotDebitBal.Text = Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotDebitBal.Text, "0.00")
                                     Else
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = 0
                                         flxArap.TextMatrix(flxArap.Rows - 1, 16) = flxArap.TextMatrix(flxArap.Rows - 1, 12)
                                         flxArap.TextMatrix(flxArap.Rows - 1, 18) = flxArap.TextMatrix(flxArap.Rows - 1, 12)
-                                        txtTotDebitBal.Text = Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotDebitBal.Text, "0.00")
+                                        txtTotDebitBal.Text = Format(flxArap.TextMatrix(flxArap.Rows - 1, 12) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotDebitBal.Text, "0.00")
                                     End If
                                     ' Column 10 repeats the debit amount as the row's original
                                     ' amount, with its side marked in column 11.
@@ -165,14 +164,14 @@ Partial Public Class FrmArap
                                     ' 300.00 to txtTotCreditBal.
                                     If Strings.Trim(flxArap.TextMatrix(flxArap.Rows - 1, 13)) <> "" And ds.Tables(0).Rows(IntRows).Item("ArapDebitAmt") <> 0 Then
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = Strings.Replace(Format(ds.Tables(0).Rows(IntRows).Item("ArapDebitAmt"), "0.00"), ",", "")
-                                        flxArap.TextMatrix(flxArap.Rows - 1, 15) = Strings.Replace(Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00"), ",", "")
-                                        flxArap.TextMatrix(flxArap.Rows - 1, 18) = Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
-                                        txtTotCreditBal.Text = Strings.Replace(Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
+                                        flxArap.TextMatrix(flxArap.Rows - 1, 15) = Strings.Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00"), ",", "")
+                                        flxArap.TextMatrix(flxArap.Rows - 1, 18) = Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14), "0.00")
+                                        txtTotCreditBal.Text = Strings.Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
                                     Else
                                         flxArap.TextMatrix(flxArap.Rows - 1, 14) = 0
                                         flxArap.TextMatrix(flxArap.Rows - 1, 15) = flxArap.TextMatrix(flxArap.Rows - 1, 13)
                                         flxArap.TextMatrix(flxArap.Rows - 1, 18) = flxArap.TextMatrix(flxArap.Rows - 1, 13)
-                                        txtTotCreditBal.Text = Strings.Replace(Strings.Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
+                                        txtTotCreditBal.Text = Strings.Replace(Format(flxArap.TextMatrix(flxArap.Rows - 1, 13) - flxArap.TextMatrix(flxArap.Rows - 1, 14) + txtTotCreditBal.Text, "0.00"), ",", "")
                                     End If
                                     flxArap.TextMatrix(flxArap.Rows - 1, 10) = flxArap.TextMatrix(flxArap.Rows - 1, 13)
                                     flxArap.TextMatrix(flxArap.Rows - 1, 11) = "Cr"
