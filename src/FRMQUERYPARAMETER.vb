@@ -62,17 +62,17 @@ Public Class frmQueryParameter
 
         '---------- get the path where the Software is installed -------------------
         exePath = Application.ExecutablePath
-        ' Case-insensitive search for "bin" anywhere in the full executable path; the first match
-        ' decides the base folder.
-        pos = InStr(exePath, "bin", CompareMethod.Text)
+        ' Case-insensitive search for a whole "\bin\" folder in the full executable path; the
+        ' first match decides the base folder.
+        pos = InStr(exePath, "\bin\", CompareMethod.Text)
         ' No "bin" in the path: the startup folder is used instead, with a backslash appended so
         ' the file names below join directly.
         If pos = 0 Then
             gstrDefaultFilePathExact = Application.StartupPath & "\"
         Else
-            ' Keeps everything before "bin", e.g. C:\App\bin\Debug\x.exe gives C:\App\ including
+            ' Keeps everything before "bin\", e.g. C:\App\bin\Debug\x.exe gives C:\App\ including
             ' the trailing backslash.
-            gstrDefaultFilePathExact = Mid(exePath, 1, pos - 1)
+            gstrDefaultFilePathExact = Mid(exePath, 1, pos)
         End If
         gstrDefaultFilePath = gstrDefaultFilePathExact
         '---------- get the path where the Software is installed -------------------
@@ -614,8 +614,9 @@ Public Class frmQueryParameter
             End If
         End If
         If lstCriteria2.Items.Count > 0 Then
-            For IntRows = 0 To lstCriteria1.Items.Count - 1
-                If lstCriteria1.Items(IntRows).Checked = True Then
+            intCnt = 0
+            For IntRows = 0 To lstCriteria2.Items.Count - 1
+                If lstCriteria2.Items(IntRows).Checked = True Then
                     intCnt = intCnt + 1
                     Exit For
                 End If
@@ -699,6 +700,7 @@ Public Class frmQueryParameter
             ' Checked against the comma-joined texts, so long lists of long names reach the 6000
             ' limit sooner.
             If Not ValidateStringLenCriteria1(strCheckedList) Then
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -706,7 +708,7 @@ Public Class frmQueryParameter
             If dsHeader.Tables(0).Rows.Count > 0 Then
                 ' Dependent reports fill the second list through CmdView_Click, so its checks are
                 ' only gathered here.
-                If dsHeader.Tables(0).DefaultView(0).Item("list_dependent") = "Y" Then
+                If Not IsDBNull(dsHeader.Tables(0).DefaultView(0).Item("list_dependent")) AndAlso dsHeader.Tables(0).DefaultView(0).Item("list_dependent") = "Y" Then
 
                     Dim decRowIndex As Integer
 
@@ -735,6 +737,7 @@ Public Class frmQueryParameter
 
                     ' The same length cap, now applied to the second list's texts.
                     If Not ValidateStringLenCriteria2(strCheckedList) Then
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                 Else
@@ -1131,6 +1134,7 @@ Public Class frmQueryParameter
     Private Sub icmbQuery_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles icmbQuery.Click
 
         cmdOk.Enabled = False
+        If Not Me.icmbQuery.SelectedItem Is Nothing Then sQueryID = Me.icmbQuery.SelectedItem.col2
         ControlEnableDesable(True)
         cmdGo_Click()
 
