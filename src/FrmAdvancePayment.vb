@@ -323,6 +323,11 @@ Public Class FrmAdvancePayment
             If mblnCanAdd = False Or CmdAdd.Enabled = False Then Exit Sub
             _StrMode = "ADD"
             CmdCancel_Click(sender, e)
+            dstdetails = New DataSet
+            GetHeader()
+            GetDetails()
+            dgrdAdvPayment.DataSource = dstdetails.Tables("Details")
+            SetGrid()
             CmdSave.Enabled = True
             CmdAdd.Enabled = False
             CmdFind.Enabled = False
@@ -388,6 +393,7 @@ Public Class FrmAdvancePayment
                     _DtabdetTable = CType(dgrdAdvPayment.DataSource, DataTable).Copy
                     _DtabdetData = _DtabdetTable.DefaultView.ToTable.Copy
                     If _StrMode = "ADD" Then
+                        dstdetails.Tables("Header").Rows.Clear()
                         edrow = dstdetails.Tables("Header").NewRow
                         edrow("ACC_ID") = cmbPartyName.SelectedValue
                         edrow("Doc_Date") = gStrLoginDate
@@ -550,6 +556,7 @@ Public Class FrmAdvancePayment
 
             End If
         End If
+        dgrdAdvPayment.CurrentRow.Cells("ADVANCE_AMT").Value = Math.Round(Val(dgrdAdvPayment.CurrentRow.Cells("NET_AMT").Value) - Val(dgrdAdvPayment.CurrentRow.Cells("COMMISSION_AMT").Value) - Val(dgrdAdvPayment.CurrentRow.Cells("CASH_DISC").Value), 4)
         If dgrdAdvPayment.CurrentRow.Cells("EXCESS_SHORT_AMT").Value > 0 Then
             If dgrdAdvPayment.CurrentRow.Cells("ADD_SUB").Value.ToString = "+" Then
                 dgrdAdvPayment.CurrentRow.Cells("ADVANCE_AMT").Value = Val(dgrdAdvPayment.CurrentRow.Cells("ADVANCE_AMT").Value) + dgrdAdvPayment.CurrentRow.Cells("EXCESS_SHORT_AMT").Value
