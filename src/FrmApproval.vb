@@ -336,7 +336,7 @@ Public Class FrmApproval
                 cmbLocation.DataSource = ds.Tables("Location").DefaultView.ToTable
                 cmbLocation.DisplayMember = "LOC_NAME"
                 cmbLocation.ValueMember = "LOC_ID"
-                strLEVEL_ID = ds.Tables("Location").Rows(0).Item("LEVEL_ID")
+                strLEVEL_ID = ds.Tables("Location").DefaultView(0).Item("LEVEL_ID")
             End If
             cmbLocation.SelectedIndex = -1
 
@@ -838,7 +838,7 @@ Public Class FrmApproval
                             myFilestream.Write(scanData, 0, scanData.Length)
                             myFilestream.Flush()
                             myFilestream.Close()
-                            PictureBox1.Image = System.Drawing.Image.FromFile(fileName)
+                            ShowScanImage(fileName)
 
                             Panel4.Visible = True
                             Panel4.BringToFront()
@@ -938,6 +938,7 @@ Public Class FrmApproval
             Me.Cursor = Cursors.Default
             cmdView.PerformClick()
         Catch exp As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(exp.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
@@ -965,7 +966,7 @@ Public Class FrmApproval
             ds.Tables.Add(dt)
 
             For intCtr = 0 To dgDetails.Rows.Count - 1
-                If dgDetails.Rows(intCtr).Cells("DOC_ID").Value <> "" And dgDetails.Rows(intCtr).Cells("APPROVAL_NO").Value <> "" And dgDetails.Rows(intCtr).Cells("YN").Value = "Y" Then
+                If dgDetails.Rows(intCtr).Cells("DOC_ID").Value <> "" And dgDetails.Rows(intCtr).Cells("APPROVAL_NO").Value & "" <> "" And dgDetails.Rows(intCtr).Cells("YN").Value = "Y" Then
                     dr = ds.Tables(0).NewRow
                     dr("COM_ID") = gStrCompCode
                     dr("LOB_ID") = dgDetails.Rows(intCtr).Cells("LOB_ID").Value
@@ -1085,8 +1086,9 @@ Public Class FrmApproval
 
     Private Sub dgDetails_EditingControlShowing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgDetails.EditingControlShowing
         Try
+            Dim textBox1 As TextBox = TryCast(e.Control, TextBox)
+            If textBox1 IsNot Nothing Then RemoveHandler textBox1.KeyPress, AddressOf TextBox_KeyPress
             If (dgDetails.CurrentCell.ColumnIndex = dgDetails.Columns("YN").Index) Then
-                Dim textBox1 As TextBox = CType(e.Control, TextBox)
                 AddHandler textBox1.KeyPress, AddressOf TextBox_KeyPress
             End If
         Catch exp As Exception
@@ -1095,6 +1097,15 @@ Public Class FrmApproval
     End Sub
 
     Private Sub dgDetails_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgDetails.KeyDown
+    End Sub
+
+    Private Sub ShowScanImage(ByVal fileName As String)
+        Dim oldImage As System.Drawing.Image = PictureBox1.Image
+        Using img As System.Drawing.Image = System.Drawing.Image.FromFile(fileName)
+            PictureBox1.Image = New System.Drawing.Bitmap(img)
+        End Using
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+        System.IO.File.Delete(fileName)
     End Sub
 
     Private Sub TextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -1147,7 +1158,7 @@ Public Class FrmApproval
                     myFilestream.Write(scanData, 0, scanData.Length)
                     myFilestream.Flush()
                     myFilestream.Close()
-                    PictureBox1.Image = System.Drawing.Image.FromFile(fileName)
+                    ShowScanImage(fileName)
 
                     Panel4.Visible = True
                     Panel4.BringToFront()
@@ -1176,7 +1187,7 @@ Public Class FrmApproval
                     myFilestream.Write(scanData, 0, scanData.Length)
                     myFilestream.Flush()
                     myFilestream.Close()
-                    PictureBox1.Image = System.Drawing.Image.FromFile(fileName)
+                    ShowScanImage(fileName)
 
                     Panel4.Visible = True
                     Panel4.BringToFront()
