@@ -72,7 +72,7 @@ Partial Public Class FrmArap
             'Check Adjustable Amount is Present or Not
 
             'If Adjustable Amount is not Present.then
-            If DblAdjustableAmt = 0 Then
+            If DblAdjustableAmt = 0 And Not HasMarkedDebitRow() Then
                 ' With nothing to adjust, every row's mark and column 21 credit are cleared and
                 ' the totals are zeroed, so all earlier selections are dropped.
                 For i = 1 To flxArap.Rows - 1
@@ -126,9 +126,9 @@ Partial Public Class FrmArap
                 'If Deductions is Checked and User double clicks on Adjust Credit and Debit ,
                 'Adjustable Amount is less the Adjust Credit Amount  
                 'Then Adjust Debit should be Updated based on Adjust Credit Amount 
-                If mstrflxDCRow = "D" And Trim(flxArap.get_TextMatrix(flxArap.Row, 22)) = "" And (mDblAdjCreditAmt > DblAdjustableAmt Or mDblAdjCreditAmt = 0) Then
-                    ' The condition tests the current grid row, not row i, so while it holds the
-                    ' call repeats on every pass of the loop.
+                If i = 1 And mstrflxDCRow = "D" And Trim(flxArap.get_TextMatrix(flxArap.Row, 22)) = "" And (mDblAdjCreditAmt > DblAdjustableAmt Or mDblAdjCreditAmt = 0) Then
+                    ' The condition tests the current grid row, not row i, and is acted on only in
+                    ' the first pass, so the balance is spread once.
                     Adjust_Values_Credit_Deductions()
                 End If
 
@@ -195,13 +195,12 @@ Partial Public Class FrmArap
 
             Next i
 
-            ' lblAmt is not empty here, because an empty label makes the adjustable amount 0 and
-            ' the method leaves earlier.
-            txtTotalAdjustDebits.Text = VB.Format((CDbl(DblTotalDebits) + CDbl(lblAmt.Text)), "0.00")
+            ' An empty lblAmt counts as 0 here, as it does for the adjustable amount above.
+            txtTotalAdjustDebits.Text = VB.Format((CDbl(DblTotalDebits) + CDbl(IIf(Trim(lblAmt.Text) = "", 0, lblAmt.Text))), "0.00")
             txtTotalAdjustCredits.Text = VB.Format(CDbl(DblTotalCredits), "0.00")
-            txtTotAdjustableAmt.Text = VB.Format((CDbl(DblTotalDebits) + CDbl(lblAmt.Text)), "0.00")
+            txtTotAdjustableAmt.Text = VB.Format((CDbl(DblTotalDebits) + CDbl(IIf(Trim(lblAmt.Text) = "", 0, lblAmt.Text))), "0.00")
             ' The adjusted figure is the debit side minus whatever balance remains unspread.
-            txtAdjustedAmt.Text = VB.Format((CDbl(DblTotalDebits) + CDbl(lblAmt.Text) - mDblBalAmt), "0.00")
+            txtAdjustedAmt.Text = VB.Format((CDbl(DblTotalDebits) + CDbl(IIf(Trim(lblAmt.Text) = "", 0, lblAmt.Text)) - mDblBalAmt), "0.00")
             txtTotBalanceAmt.Text = VB.Format(CDbl(mDblBalAmt), "0.00")
 
             ParentForm = Nothing
@@ -210,6 +209,16 @@ Partial Public Class FrmArap
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
+
+    Private Function HasMarkedDebitRow() As Boolean
+        Dim i As Integer
+        For i = 1 To flxArap.Rows - 1
+            If Trim(flxArap.get_TextMatrix(i, 22)) = "Y" And Trim(flxArap.get_TextMatrix(i, 16)) <> "" Then
+                Return True
+            End If
+        Next i
+        Return False
+    End Function
 #End Region
 
     ''' <summary>
