@@ -73,9 +73,9 @@ Partial Public Class FrmArap
             For rowcnt1 = 1 To flxArap.Rows - 1
 
                 ' After the reset above, this test holds only when dblValue is zero. It looks at
-                ' the grid's current row rather than rowcnt1 and is tested on every pass, but
-                ' Adjust_Values_Credit does nothing once the balance has reached zero.
-                If mstrflxDCRow = "C" And Trim(flxArap.TextMatrix(flxArap.Row, 22)) = "" And (dblValue > DblAdjustableAmt Or dblValue = 0) Then
+                ' the grid's current row rather than rowcnt1 and is acted on only in the first
+                ' pass, so the balance is spread once.
+                If rowcnt1 = 1 And mstrflxDCRow = "C" And Trim(flxArap.TextMatrix(flxArap.Row, 22)) = "" And (dblValue > DblAdjustableAmt Or dblValue = 0) Then
                     Adjust_Values_Credit()
                 End If
 
