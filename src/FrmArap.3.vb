@@ -233,11 +233,11 @@ Partial Public Class FrmArap
                     txtTotAdjustableAmt.Text = CDbl(txtTotalAdjustCredits.Text)
                 ElseIf CallArapFromAmtOrDeduc = "Amount" Then
                     ' In the "Amount" case the label amount joins the debits and the credits count
-                    ' as adjusted. txtTotAdjustableAmt is not set here, so the balance below uses
-                    ' whatever it already held.
+                    ' as adjusted. The debits total also becomes the adjustable amount.
                     txtTotalAdjustCredits.Text = DbltotalAdjustCredits
                     txtTotalAdjustDebits.Text = DbltotalAdjustDebits + (Replace(lblAmt.Text, ",", ""))
                     txtAdjustedAmt.Text = DbltotalAdjustCredits
+                    txtTotAdjustableAmt.Text = CDbl(txtTotalAdjustDebits.Text)
                 End If
                 ' The balance is adjustable minus adjusted, for example 1300 - 450 = 850. It is
                 ' taken before the next line overwrites txtTotAdjustableAmt with the label amount.
