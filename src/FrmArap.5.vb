@@ -47,6 +47,7 @@ Partial Public Class FrmArap
                 If ds.Tables(0).Rows.Count > 0 Then
 
                     For IntRows = 0 To ds.Tables(0).Rows.Count - 1
+                        Dim intFirstNewRow As Integer = flxArap.Rows
 
                         ' A debit row is added only when DAmount is not null, not zero and differs
                         ' from ArapCreditAmt. For example, 1000 against 1000 adjusted is skipped,
@@ -178,20 +179,22 @@ Partial Public Class FrmArap
                                 End If
                             End If
                         End If
-                        ' Every InvInPDC row is checked against the Doc_ID of the grid's last row,
-                        ' which is the credit row when both rows were added for this source row.
+                        ' Every InvInPDC row is checked against the Doc_ID of each grid row
+                        ' added for this source row, the debit row and the credit row alike.
                         For Each drs In ds.Tables("InvInPDC").Rows
-                            If flxArap.TextMatrix(flxArap.Rows - 1, 4) = drs("Inv_Id") Then
+                            For intGridRow As Integer = intFirstNewRow To flxArap.Rows - 1
+                            If flxArap.TextMatrix(intGridRow, 4) = drs("Inv_Id") Then
                                 ' The loop variable steps through columns 1 to the last one; each
                                 ' cell is made current through Row and Col so that CellBackColor
                                 ' applies to it.
                                 For row = 1 To flxArap.Cols - 1
-                                    flxArap.Row = flxArap.Rows - 1
+                                    flxArap.Row = intGridRow
                                     flxArap.Col = row
                                     flxArap.CellBackColor = Color.GreenYellow
                                 Next
 
                             End If
+                            Next
                         Next
                     Next
 
