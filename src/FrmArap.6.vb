@@ -69,7 +69,7 @@ Partial Public Class FrmArap
                     ' One extra row is allowed for the header row 0.
                     flxArap.Rows = dstARAP.Tables(0).Rows.Count + 1     'Adjusting the Rows Count in FlexGrid for showing the returned records from dataset in Grid
                     Dim IntLoopRows As Integer
-                    For IntLoopRows = 1 To flxArap.Rows - 1             'For loop used for iterating the rows count
+                    For IntLoopRows = IntRows + 1 To IntRows + 1        'Grid row that holds the current dataset record
                         flxArap.set_TextMatrix(IntLoopRows, 23, dstARAP.Tables(0).Rows(IntRows).Item("ArapTransactID"))
                         flxArap.set_TextMatrix(IntLoopRows, 24, dstARAP.Tables(0).Rows(IntRows).Item("ArapSeqID"))
                         flxArap.set_TextMatrix(IntLoopRows, 3, CType(dstARAP.Tables(0).Rows(IntRows).Item("ArapTransactID"), String))
@@ -126,7 +126,7 @@ Partial Public Class FrmArap
                         ' adjusted 250 put 500.00 into the unadjusted credit balance in column 15
                         ' and the balance in column 18, and 250.00 into adjusted Cr in column 21.
                         If Val(flxArap.get_TextMatrix(IntLoopRows, 13)) <> 0 Then
-                            flxArap.set_TextMatrix(IntLoopRows, 19, "Cr")
+                            flxArap.set_TextMatrix(IntLoopRows, 17, "Cr")
                             flxArap.set_TextMatrix(IntLoopRows, 19, "Cr")
                             flxArap.set_TextMatrix(IntLoopRows, 11, "Cr")
                             flxArap.set_TextMatrix(IntLoopRows, 14, IIf(dstARAP.Tables(0).Rows(IntRows).Item("ArapDebitAmt") = 0, 0, Format(dstARAP.Tables(0).Rows(IntRows).Item("ArapDebitAmt"), "0.00")))
@@ -142,7 +142,7 @@ Partial Public Class FrmArap
                             flxArap.set_TextMatrix(IntLoopRows, 28, IIf(dstARAP.Tables(0).Rows(IntRows).Item("Discount") = 0, "", Format(dstARAP.Tables(0).Rows(IntRows).Item("Discount"), "0.00")))
                         End If
                     Next
-                    flxArap.Rows = flxArap.Rows + 1
+                    If IntRows < dstARAP.Tables(0).Rows.Count - 1 Then flxArap.Rows = flxArap.Rows + 1
                 Next
             End If
         Catch ex As Exception
