@@ -138,14 +138,14 @@ Partial Public Class FrmArap
             Else
                 Me.flxArap.TextMatrix(Me.flxArap.Row, 21) = ""
                 Me.txtCreditAmount.Text = ""
-                ' The marker is cleared only when the debit box and the row's debit column are
-                ' empty too, so a row that still has a debit keeps its "Y".
-                If Me.txtCreditAmount.Text = "" And Me.txtDebitAmount.Text = "" And Me.flxArap.TextMatrix(Me.flxArap.Row, 20) = "" Then
+                ' The marker is cleared only when the row's debit column is empty too, so a row
+                ' that still has a debit keeps its "Y".
+                If Me.txtCreditAmount.Text = "" And Me.flxArap.TextMatrix(Me.flxArap.Row, 20) = "" Then
                     Me.flxArap.TextMatrix(Me.flxArap.Row, 22) = ""
                 End If
             End If
 
-            If Me.txtCreditAmount.Text <> "" Then
+            If Me.txtCreditAmount.Text <> "" Or Me.txtCreditAmount.Focused Then
                 Dim dblCreditAmount As Double
                 Dim dblDebitAmount As Double
                 Dim intLoop As Integer
@@ -195,12 +195,12 @@ Partial Public Class FrmArap
             Else
                 Me.flxArap.TextMatrix(Me.flxArap.Row, 20) = ""
                 Me.txtDebitAmount.Text = ""
-                If Me.txtCreditAmount.Text = "" And Me.txtDebitAmount.Text = "" And Me.flxArap.TextMatrix(Me.flxArap.Row, 21) = "" Then
+                If Me.txtDebitAmount.Text = "" And Me.flxArap.TextMatrix(Me.flxArap.Row, 21) = "" Then
                     Me.flxArap.TextMatrix(Me.flxArap.Row, 22) = ""
                 End If
             End If
 
-            If Me.txtDebitAmount.Text <> "" Then
+            If Me.txtDebitAmount.Text <> "" Or Me.txtDebitAmount.Focused Then
                 Dim dblCreditAmount As Double
                 Dim dblDebitAmount As Double
                 Dim intLoop As Integer
