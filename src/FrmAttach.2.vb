@@ -392,7 +392,7 @@ Partial Public Class FrmAttach
         Dim strBankDetails As String
         Dim StrLastChar As String
 
-        ' The AppStarting cursor is restored to Default only at the end of the Try block.
+        ' The AppStarting cursor is restored to Default at the end of the Try block or in the Catch.
         Me.Cursor = Cursors.AppStarting
         objbsMiscelleanous = New BusServices.bsMiscelleanous
 
@@ -418,11 +418,11 @@ Partial Public Class FrmAttach
                 ShowArapDetails()
             End If
 
-            ' A fresh, empty Details table is built on each load, after the ViewArap branch has
-            ' already run.
-            madoArapInsertDataRs = ArapDataSet()
+            ' An empty Details table is built only when none is held yet, after the ViewArap branch
+            ' has already run.
+            If madoArapInsertDataRs.Tables.Count = 0 Then madoArapInsertDataRs = ArapDataSet()
 
-            gblnSingleInvoice = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSingleInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnSingleInvoice = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSingleInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
             If ViewArap = False Then
 
@@ -481,8 +481,8 @@ Partial Public Class FrmAttach
                     End If
                     ' Only non-empty bank text resizes and moves the grid and shows the label.
                     If strBankDetails <> "" Then
-                        flxArap.Height = 3075
-                        flxArap.Top = 810
+                        flxArap.Height = 3075 \ 15
+                        flxArap.Top = 810 \ 15
                         LblBankDetails.Visible = True
                     End If
 
@@ -502,6 +502,7 @@ Partial Public Class FrmAttach
 
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
             Exit Sub
         End Try
