@@ -247,38 +247,38 @@ Partial Public Class FrmAttach
                 flxArap.Rows = objDs.Tables(0).Rows.Count + 1
                 For K = 1 To flxArap.Rows - 1
 
-                    flxArap.set_TextMatrix(K, 23, objDs.Tables(0).Rows(K).Item("ArapTransactID"))
-                    flxArap.set_TextMatrix(K, 24, objDs.Tables(0).Rows(K).Item("ArapSeqID"))
+                    flxArap.set_TextMatrix(K, 23, objDs.Tables(0).Rows(K - 1).Item("ArapTransactID"))
+                    flxArap.set_TextMatrix(K, 24, objDs.Tables(0).Rows(K - 1).Item("ArapSeqID"))
                     ' Columns 3, 23 and 27 all receive ArapTransactID.
-                    flxArap.set_TextMatrix(K, 3, objDs.Tables(0).Rows(K).Item("ArapTransactID"))
-                    flxArap.set_TextMatrix(K, 27, objDs.Tables(0).Rows(K).Item("ArapTransactID"))
-                    flxArap.set_TextMatrix(K, 4, objDs.Tables(0).Rows(K).Item("Doc_ID"))
-                    flxArap.set_TextMatrix(K, 5, objDs.Tables(0).Rows(K).Item("Acc_ID"))
-                    flxArap.set_TextMatrix(K, 2, objDs.Tables(0).Rows(K).Item("Lob_Id"))
-                    flxArap.set_TextMatrix(K, 6, objDs.Tables(0).Rows(K).Item("TransactLobID"))
+                    flxArap.set_TextMatrix(K, 3, objDs.Tables(0).Rows(K - 1).Item("ArapTransactID"))
+                    flxArap.set_TextMatrix(K, 27, objDs.Tables(0).Rows(K - 1).Item("ArapTransactID"))
+                    flxArap.set_TextMatrix(K, 4, objDs.Tables(0).Rows(K - 1).Item("Doc_ID"))
+                    flxArap.set_TextMatrix(K, 5, objDs.Tables(0).Rows(K - 1).Item("Acc_ID"))
+                    flxArap.set_TextMatrix(K, 2, objDs.Tables(0).Rows(K - 1).Item("Lob_Id"))
+                    flxArap.set_TextMatrix(K, 6, objDs.Tables(0).Rows(K - 1).Item("TransactLobID"))
 
-                    flxArap.set_TextMatrix(K, 1, objDs.Tables(0).Rows(K).Item("Doc_Type"))
-                    flxArap.set_TextMatrix(K, 8, objDs.Tables(0).Rows(K).Item("Doc_Date"))            'VCD_006
+                    flxArap.set_TextMatrix(K, 1, objDs.Tables(0).Rows(K - 1).Item("Doc_Type"))
+                    flxArap.set_TextMatrix(K, 8, objDs.Tables(0).Rows(K - 1).Item("Doc_Date"))            'VCD_006
                     ' A DBNull due date becomes an empty cell rather than failing the string
                     ' assignment.
-                    flxArap.set_TextMatrix(K, 9, IIf(IsDBNull(objDs.Tables(0).Rows(K).Item("Due_Date")), "", objDs.Tables(0).Rows(K).Item("Due_Date")))             'VCD_006
+                    flxArap.set_TextMatrix(K, 9, IIf(IsDBNull(objDs.Tables(0).Rows(K - 1).Item("Due_Date")), "", objDs.Tables(0).Rows(K - 1).Item("Due_Date")))             'VCD_006
                     ' Bank Receipt rows and rows whose doc_sub_type is "OB" keep User_Doc_No as
                     ' stored. Every other row gets a prefix built from gStrLocCode and Lob_Id.
-                    If (flxArap.get_TextMatrix(K, 1) <> "Bank Receipt") And objDs.Tables(0).Rows(K).Item("doc_sub_type") <> "OB" Then
+                    If (flxArap.get_TextMatrix(K, 1) <> "Bank Receipt") And objDs.Tables(0).Rows(K - 1).Item("doc_sub_type") <> "OB" Then
                         ' The prefix joins four parts: the character at index 1 of gStrLocCode,
                         ' the last character of Lob_Id, the last two characters of gStrLocCode,
                         ' then User_Doc_No. For example, gStrLocCode "ABCDE", Lob_Id "L12" and
                         ' User_Doc_No "900" give "B2DE900". gStrLocCode needs at least two
                         ' characters for both Substring calls.
-                        flxArap.set_TextMatrix(K, 7, gStrLocCode.Substring(1, 1) & Mid(objDs.Tables(0).Rows(K).Item("Lob_Id"), Len(objDs.Tables(0).Rows(K).Item("Lob_Id")), 1) & gStrLocCode.Substring(gStrLocCode.Length - 2, 2) & objDs.Tables(0).Rows(K).Item("User_Doc_No"))
+                        flxArap.set_TextMatrix(K, 7, gStrLocCode.Substring(1, 1) & Mid(objDs.Tables(0).Rows(K - 1).Item("Lob_Id"), Len(objDs.Tables(0).Rows(K - 1).Item("Lob_Id")), 1) & gStrLocCode.Substring(gStrLocCode.Length - 2, 2) & objDs.Tables(0).Rows(K - 1).Item("User_Doc_No"))
                     Else
-                        flxArap.set_TextMatrix(K, 7, objDs.Tables(0).Rows(K).Item("User_Doc_No"))
+                        flxArap.set_TextMatrix(K, 7, objDs.Tables(0).Rows(K - 1).Item("User_Doc_No"))
                     End If
                     ' A zero amount is written as an empty cell and any other amount as "0.00"
                     ' text. The checks below rely on Val("") being 0 to tell which side a row is
                     ' on.
-                    flxArap.set_TextMatrix(K, 12, IIf(objDs.Tables(0).Rows(K).Item("DAmount") = 0, "", Format(objDs.Tables(0).Rows(K).Item("DAmount"), "0.00")))
-                    flxArap.set_TextMatrix(K, 13, IIf(objDs.Tables(0).Rows(K).Item("CAmount") = 0, "", Format(objDs.Tables(0).Rows(K).Item("CAmount"), "0.00")))
+                    flxArap.set_TextMatrix(K, 12, IIf(objDs.Tables(0).Rows(K - 1).Item("DAmount") = 0, "", Format(objDs.Tables(0).Rows(K - 1).Item("DAmount"), "0.00")))
+                    flxArap.set_TextMatrix(K, 13, IIf(objDs.Tables(0).Rows(K - 1).Item("CAmount") = 0, "", Format(objDs.Tables(0).Rows(K - 1).Item("CAmount"), "0.00")))
                     ' Debit rows: the adjusted amount comes from ArapCreditAmt, and both balances
                     ' are debit minus adjusted. For example, a debit of 500 with ArapCreditAmt 200
                     ' gives column 14 "200.00", column 10 "500.00", column 16 "300.00", column 18
@@ -287,13 +287,13 @@ Partial Public Class FrmAttach
                         flxArap.set_TextMatrix(K, 17, "Dr")
                         flxArap.set_TextMatrix(K, 19, "Dr")
                         flxArap.set_TextMatrix(K, 11, "Dr")
-                        flxArap.set_TextMatrix(K, 14, IIf(objDs.Tables(0).Rows(K).Item("ArapCreditAmt") = 0, 0, Format(objDs.Tables(0).Rows(K).Item("ArapCreditAmt"), "0.00")))
+                        flxArap.set_TextMatrix(K, 14, IIf(objDs.Tables(0).Rows(K - 1).Item("ArapCreditAmt") = 0, 0, Format(objDs.Tables(0).Rows(K - 1).Item("ArapCreditAmt"), "0.00")))
                         flxArap.set_TextMatrix(K, 10, Format(flxArap.get_TextMatrix(K, 12), "0.00"))
                         flxArap.set_TextMatrix(K, 16, Format(CDbl(flxArap.get_TextMatrix(K, 12)) - CDbl(flxArap.get_TextMatrix(K, 14)), "0.00"))
                         ' A zero balance is written as 0. Otherwise the ".00" format gives no
                         ' leading zero below 1, so 0.5 shows as ".50".
                         flxArap.set_TextMatrix(K, 18, IIf(CDbl(flxArap.get_TextMatrix(K, 12)) - CDbl(flxArap.get_TextMatrix(K, 14)) = 0, 0, Format(CDbl(flxArap.get_TextMatrix(K, 12)) - CDbl(flxArap.get_TextMatrix(K, 14)), ".00")))
-                        flxArap.set_TextMatrix(K, 20, IIf(objDs.Tables(0).Rows(K).Item("ArapCreditAmt") = 0, 0, Format(objDs.Tables(0).Rows(K).Item("ArapCreditAmt"), "0.00")))
+                        flxArap.set_TextMatrix(K, 20, IIf(objDs.Tables(0).Rows(K - 1).Item("ArapCreditAmt") = 0, 0, Format(objDs.Tables(0).Rows(K - 1).Item("ArapCreditAmt"), "0.00")))
                     End If
                     ' Credit rows mirror the debit case using ArapDebitAmt. If a row had both
                     ' amounts, this block runs second and its values replace the shared columns
@@ -302,10 +302,11 @@ Partial Public Class FrmAttach
                         flxArap.set_TextMatrix(K, 17, "Cr")
                         flxArap.set_TextMatrix(K, 19, "Cr")
                         flxArap.set_TextMatrix(K, 11, "Cr")
-                        flxArap.set_TextMatrix(K, 14, IIf(objDs.Tables(0).Rows(K).Item("ArapDebitAmt") = 0, 0, Format(objDs.Tables(0).Rows(K).Item("ArapDebitAmt"), "0.00")))
+                        flxArap.set_TextMatrix(K, 14, IIf(objDs.Tables(0).Rows(K - 1).Item("ArapDebitAmt") = 0, 0, Format(objDs.Tables(0).Rows(K - 1).Item("ArapDebitAmt"), "0.00")))
                         flxArap.set_TextMatrix(K, 10, Format(flxArap.get_TextMatrix(K, 13), "0.00"))
                         flxArap.set_TextMatrix(K, 15, Format(CDbl(flxArap.get_TextMatrix(K, 13)) - CDbl(flxArap.get_TextMatrix(K, 14)), "0.00"))
-                        flxArap.set_TextMatrix(K, 21, IIf(objDs.Tables(0).Rows(K).Item("ArapDebitAmt") = 0, 0, Format(objDs.Tables(0).Rows(K).Item("ArapDebitAmt"), "0.00")))
+                        flxArap.set_TextMatrix(K, 18, IIf(CDbl(flxArap.get_TextMatrix(K, 13)) - CDbl(flxArap.get_TextMatrix(K, 14)) = 0, 0, Format(CDbl(flxArap.get_TextMatrix(K, 13)) - CDbl(flxArap.get_TextMatrix(K, 14)), ".00")))
+                        flxArap.set_TextMatrix(K, 21, IIf(objDs.Tables(0).Rows(K - 1).Item("ArapDebitAmt") = 0, 0, Format(objDs.Tables(0).Rows(K - 1).Item("ArapDebitAmt"), "0.00")))
                     End If
                 Next
                 ' Leaves one empty row below the last document.
