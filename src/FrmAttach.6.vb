@@ -64,10 +64,10 @@ Partial Public Class FrmAttach
                 mDblBalAmt = DblAdjustableAmt - DblPassForCR
                 For K = 1 To flxArap.Rows - 1
 
-                    ' Checked on every pass of K, but it tests the grid's current row, not row K.
-                    ' When it holds, the helper spreads the shared balance over all ticked rows
-                    ' before row K is handled.
-                    If mstrflxDCRow = "C" And flxArap.TextMatrix(flxArap.Row, 22) = "" And (DblPassForCR > DblAdjustableAmt Or DblPassForCR = 0) Then
+                    ' Checked in the first pass only, and it tests the grid's current row, not row
+                    ' K. When it holds, the helper spreads the shared balance over all ticked rows
+                    ' once, before the rows are handled.
+                    If K = 1 And mstrflxDCRow = "C" And flxArap.TextMatrix(flxArap.Row, 22) = "" And (DblPassForCR > DblAdjustableAmt Or DblPassForCR = 0) Then
                         Call Adjust_Values_Credit()
                     End If
                     ' Column 21 always gets the row's full column 15 value, never a partial
@@ -94,7 +94,7 @@ Partial Public Class FrmAttach
                                 Else
                                     ' Continuing the example, a row of 80 with nothing applied
                                     ' takes 80 and leaves 70; a following row of 60 leaves 10.
-                                    flxArap.TextMatrix(K, 20) = Format(CDbl(flxArap.TextMatrix(K, 16)), ".00") 'After processing amount for balance cover that is equal to new amount.
+                                    flxArap.TextMatrix(K, 20) = Format(CDbl(flxArap.TextMatrix(K, 16)), "0.00") 'After processing amount for balance cover that is equal to new amount.
                                     mDblBalAmt = Format(mDblBalAmt - CDbl(flxArap.TextMatrix(K, 16)), "0.00")
                                 End If
                                 flxArap.TextMatrix(K, 22) = "Y" 'Check Box
@@ -168,8 +168,9 @@ Partial Public Class FrmAttach
             ' blank label takes the zero branch below.
             DblAdjustableAmt = Val(LblAmt.Text)
 
-            ' Here the zero case clears the ticks and column 21, leaving column 20 as it is.
-            If DblAdjustableAmt = 0 Then 'If no amount to be adjusted
+            ' Here the zero case clears the ticks and column 21, leaving column 20 as it is; a
+            ' ticked debit row still counts as an amount to adjust.
+            If DblAdjustableAmt = 0 And Not HasMarkedDebitRow() Then 'If no amount to be adjusted
                 For I = 1 To flxArap.Rows - 1
                     flxArap.TextMatrix(I, 22) = "" 'Check Box
                     flxArap.TextMatrix(I, 21) = "" 'New Amt when full or partial adjusment is done
@@ -207,8 +208,8 @@ Partial Public Class FrmAttach
                 For K = 1 To flxArap.Rows - 1
 
                     ' Uses "D" and the grid's current row, not row K, to call the helper that
-                    ' fills column 21 from column 15.
-                    If mstrflxDCRow = "D" And flxArap.TextMatrix(flxArap.Row, 22) = "" And (DblPassForCR > DblAdjustableAmt Or DblPassForCR = 0) Then
+                    ' fills column 21 from column 15, in the first pass only.
+                    If K = 1 And mstrflxDCRow = "D" And flxArap.TextMatrix(flxArap.Row, 22) = "" And (DblPassForCR > DblAdjustableAmt Or DblPassForCR = 0) Then
                         Call Adjust_Values_Credit_Deductions()
                     End If
                     If flxArap.TextMatrix(K, 22) = "Y" And flxArap.TextMatrix(K, 16) <> "" Then 'If check box is ticked
@@ -267,6 +268,14 @@ Partial Public Class FrmAttach
             Throw New ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
         End Try
     End Sub
+
+    Private Function HasMarkedDebitRow() As Boolean
+        Dim I As Integer
+        For I = 1 To flxArap.Rows - 1
+            If flxArap.TextMatrix(I, 22) = "Y" And flxArap.TextMatrix(I, 16) <> "" Then Return True
+        Next
+        Return False
+    End Function
 #End Region
 
     ''' <summary>
