@@ -18,10 +18,10 @@ Partial Public Class FrmAttach
                     Case 20
                         If flxArap.TextMatrix(flxArap.Row, 17) = "Dr" Then
                             txtDebitAmount.Visible = True
-                            txtDebitAmount.Width = flxArap.ColWidth(i) - 20
+                            txtDebitAmount.Width = (flxArap.ColWidth(i) - 20) / 15
 
-                            txtDebitAmount.Top = 40 + Me.flxArap.Top + flxArap.RowPos(fgrow)
-                            txtDebitAmount.Left = 40 + Me.flxArap.Left + flxArap.ColPos(i)
+                            txtDebitAmount.Top = Me.flxArap.Top + (40 + flxArap.RowPos(fgrow)) / 15
+                            txtDebitAmount.Left = Me.flxArap.Left + (40 + flxArap.ColPos(i)) / 15
                             txtDebitAmount.Text = Format(flxArap.TextMatrix(fgrow, i), ".00")
                             txtDebitAmount.SelectionStart = 0
                             txtDebitAmount.SelectionLength = Len(txtDebitAmount.Text)
@@ -32,10 +32,12 @@ Partial Public Class FrmAttach
                                txtDebitAmount.Left + txtDebitAmount.Width > Me.flxArap.Left + Me.flxArap.Width Then
                                 txtDebitAmount.Visible = False
                             End If
-                            If txtDebitAmount.Top < Me.flxArap.Top + flxArap.RowHeight(0) Or _
+                            If txtDebitAmount.Top < Me.flxArap.Top + flxArap.RowHeight(0) / 15 Or _
                                txtDebitAmount.Top > Me.flxArap.Top + Me.flxArap.Height - txtDebitAmount.Height Then
                                 txtDebitAmount.Visible = False
                             End If
+                        Else
+                            txtDebitAmount.Visible = False
                         End If
                         ' Keeps only one editor visible at a time.
                         txtCreditAmount.Visible = False
@@ -73,6 +75,8 @@ Partial Public Class FrmAttach
                             txtCreditAmount.Visible = True
                             txtCreditAmount.Text = flxArap.Text
 
+                        Else
+                            txtCreditAmount.Visible = False
                         End If
                         txtDebitAmount.Visible = False
                 End Select
@@ -151,7 +155,7 @@ Partial Public Class FrmAttach
                 txtDebitAmount.Text = ""
                 ' Column 22 is cleared only when neither adjustment column holds a value for this
                 ' row.
-                If txtCreditAmount.Text = "" And txtDebitAmount.Text = "" And flxArap.TextMatrix(fgrow, 21) = "" Then
+                If txtDebitAmount.Text = "" And flxArap.TextMatrix(fgrow, 21) = "" Then
 
                     flxArap.TextMatrix(fgrow, 22) = ""
                 End If
@@ -207,7 +211,7 @@ Partial Public Class FrmAttach
             Else
                 flxArap.TextMatrix(fgrow, 21) = ""
                 txtCreditAmount.Text = ""
-                If txtCreditAmount.Text = "" And txtDebitAmount.Text = "" And flxArap.TextMatrix(fgrow, 20) = "" Then
+                If txtCreditAmount.Text = "" And flxArap.TextMatrix(fgrow, 20) = "" Then
                     flxArap.TextMatrix(fgrow, 22) = ""
                 End If
             End If
