@@ -104,10 +104,10 @@ Public Class FrmBankBook
             Dim strFileName As String
             Dim objCust As BusServices.bsCustomer
             strFileName = gstrFilePath_IbisParameter & "IbisParameters.xml"
-            ' The parameter value comes back as text and is converted with CBool; it is read from
+            ' The parameter value comes back as text and is True only when TRUE; it is read from
             ' IbisParameters.xml under the global file path for the current company, line of
             ' business and location.
-            gblnCMSAccType = CBool(ObjBus.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCMSAccType", strFileName, ""))
+            gblnCMSAccType = UCase(ObjBus.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCMSAccType", strFileName, "")) = "TRUE"
             objCust = New BusServices.bsCustomer
             ' Passes the permission flags along with the menu item and the form, so the later
             ' Enabled settings reflect this user's rights.
@@ -296,9 +296,9 @@ Public Class FrmBankBook
             ClearControls()
             txtInformation.Text = "Adding"
             tabBankBook.SelectedTab = sstabDetails
-            ' Only HDOF users may choose a location for the new account; other users keep the
-            ' combo in whatever state it already has.
-            If gStrLocCode = "HDOF" Then cmbLocation.Enabled = True
+            ' The location is cleared above, so the combo is enabled for every user to choose
+            ' the location of the new account.
+            cmbLocation.Enabled = True
             CmdAdd.Enabled = False
             CmdEdit.Enabled = False
             CmdSave.Enabled = Builtin And mblnCanAdd
@@ -320,14 +320,14 @@ Public Class FrmBankBook
         'PURPOSE    : Used before saving data to validate the fields entered by the user
         ValidateForm = False
         Try
-            Dim ObjBankBook As BusServices.bsBankBook
+            Dim ObjBankBook As New BusServices.bsBankBook
             Dim mblnChkDupData As Boolean
             Dim lngBankCodeFixed As Integer
             Dim objCust As BusServices.bsCustomer
             Dim strCompName As String
             Dim strSQL As String
 
-            If _StrMode = "ADD" Or _StrMode = "UPDATE" Then
+            If _StrMode = "ADD" Or _StrMode = "EDIT" Then
                 If Trim(txtCode.Text) = "" Then
                     MsgBox("Code is missing", MsgBoxStyle.Information, "Message")
                     txtCode.Focus()
@@ -374,7 +374,7 @@ Public Class FrmBankBook
             If _StrMode = "ADD" Then
                 If Trim(txtCode.Text) <> "" Then
                     ' A True result from BlnExecuteQry is treated as "a matching row exists".
-                    mblnChkDupData = objCust.BlnExecuteQry("SELECT * FROM SndCashBank WHERE Bank_Acc LIKE  '" & Replace(Trim(txtCode.Text), "'", "''") & "' and CashBank='B' and Loc_id='" & Replace(cmbLocation.SelectedItem.col2, "'", "''") & "'")
+                    mblnChkDupData = objCust.BlnExecuteQry("SELECT * FROM SndCashBank WHERE Bank_Acc =  '" & Replace(Trim(txtCode.Text), "'", "''") & "' and CashBank='B' and Loc_id='" & Replace(cmbLocation.SelectedItem.col2, "'", "''") & "'")
                     If mblnChkDupData Then
                         MsgBox("Entered Bank Code already exists.", MsgBoxStyle.Information, "Message")
                         txtCode.Focus()
@@ -382,7 +382,7 @@ Public Class FrmBankBook
                     End If
                 End If
 
-                mblnChkDupData = objCust.BlnExecuteQry("SELECT * FROM SndCashBank WHERE BankName LIKE  '" & Replace(Trim(txtName.Text), "'", "''") & "' and CashBank='B' and Loc_id='" & Replace(cmbLocation.SelectedItem.col2, "'", "''") & "'")
+                mblnChkDupData = objCust.BlnExecuteQry("SELECT * FROM SndCashBank WHERE BankName =  '" & Replace(Trim(txtName.Text), "'", "''") & "' and CashBank='B' and Loc_id='" & Replace(cmbLocation.SelectedItem.col2, "'", "''") & "'")
                 If mblnChkDupData Then
                     MsgBox("Entered Bank Name already exists.", MsgBoxStyle.Information, "Message")
                     txtName.Focus()
