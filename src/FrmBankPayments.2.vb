@@ -57,23 +57,23 @@ Partial Public Class FrmBankPayments
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
 
             ' Every parameter is looked up in IbisParameters.xml by company, line of business and
-            ' location, with an empty default. The value here is converted to an Integer for
-            ' MaxLength. If that conversion throws, the rest of the Load block is abandoned.
-            Me.txtChequeNo.MaxLength = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChequeNoLength", strFilename, "")
+            ' location, and comes back empty when missing: a missing length gives 0 (no length
+            ' set) and a missing flag False, so the rest of the Load block still runs.
+            Me.txtChequeNo.MaxLength = Val(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChequeNoLength", strFilename, ""))
             ' Copies back the length the text box now enforces, so the global and the control hold
             ' the same limit.
             gstrChequeNoLength = Me.txtChequeNo.MaxLength
 
-            gblnAttachorAdjust = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAttachorAdjust", strFilename, "")
-            gblnPayinSlipSyatemGenerated = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPayinslipSyatemGenerated", strFilename, "")
-            gblnCustomerCitywise = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strFilename, "")
-            gBlnSystemDocDate = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", strFilename, "")
+            gblnAttachorAdjust = UCase(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAttachorAdjust", strFilename, "")) = "TRUE"
+            gblnPayinSlipSyatemGenerated = UCase(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPayinslipSyatemGenerated", strFilename, "")) = "TRUE"
+            gblnCustomerCitywise = UCase(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strFilename, "")) = "TRUE"
+            gBlnSystemDocDate = UCase(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", strFilename, "")) = "TRUE"
             gstrCashDiscountGL = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashDiscountGL", strFilename, "")
-            gblnCashDiscountForARAP = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscountForARAP", strFilename, "")
+            gblnCashDiscountForARAP = UCase(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscountForARAP", strFilename, "")) = "TRUE"
             gstrAllRecieptsForSearch = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllRecieptsForSearch", strFilename, "")
             ' The ARAP form gets its own copy of the same cash-discount flag that was stored
             ' globally two lines above.
-            Me.FrmArap.gblnCashDiscountForARAP = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscountForARAP", strFilename, "")
+            Me.FrmArap.gblnCashDiscountForARAP = UCase(ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscountForARAP", strFilename, "")) = "TRUE"
             gstrMulticustomerinBKPY = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMulticustomerinBKPY", strFilename, "")
             gstrGLAccountsInReceipts = ObjMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrGLAccountsInReceipts", strFilename, "")
             ' When gstrBC_PC_DD is "D", only the caption changes; the cheque fields stay enabled.
