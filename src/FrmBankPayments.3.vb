@@ -177,11 +177,11 @@ Partial Public Class FrmBankPayments
             DtpDocReversalDate.Visible = False
             lblChequeReversal.Visible = False
 
-            ' ClearGrdControl clears cmbAccountName's selection first, so on this path
-            ' Delete_XmlFile inside ClearForm skips the All and Adjusted files and deletes only
-            ' the per-row files.
-            ClearGrdControl()
+            ' ClearForm runs before ClearGrdControl clears cmbAccountName's selection, so on this
+            ' path Delete_XmlFile inside ClearForm can still delete the All and Adjusted files
+            ' along with the per-row files.
             ClearForm()
+            ClearGrdControl()
             Set_ControlVisible(False)
 
             ssTabMain.SelectedTab = ssTabDetails
@@ -285,10 +285,10 @@ Partial Public Class FrmBankPayments
                 System.IO.File.Delete(gstrFilePath_IbisParameter & FlxBRBP.get_TextMatrix(IntRowNo, 6) & Val(FlxBRBP.get_TextMatrix(IntRowNo, 9)) & ".xml")
                 System.IO.File.Delete(gstrFilePath_IbisParameter & FlxBRBP.get_TextMatrix(IntRowNo, 6) & "_" & Val(txtDocumentNumber.Text) & ".xml")
             Next
-            ' The All and Adjusted files are deleted only when both a LOB and an account name are
-            ' selected, with names built from col2 of the selected bank account and LOB. Each loop
+            ' The All and Adjusted files are deleted only when a LOB, an account name and a bank
+            ' account are selected, with names built from col2 of the selected bank account and LOB. Each loop
             ' pass uses the current selections, not the loop index.
-            If CmbLob.SelectedItem IsNot Nothing And cmbAccountName.SelectedItem IsNot Nothing Then
+            If CmbLob.SelectedItem IsNot Nothing And cmbAccountName.SelectedItem IsNot Nothing And cmbAccount.SelectedItem IsNot Nothing Then
 
                 For intloop As Integer = 1 To CmbLob.Items.Count
 
@@ -425,19 +425,20 @@ Partial Public Class FrmBankPayments
             End If
 
             Me.Cursor = System.Windows.Forms.Cursors.AppStarting
-            _StrMode = "ADD"
             Dim Dtcheck As Date
             Dim BSOBJ As New BusServices.bsOrderEntry
             Dim objUtil As New Utilities.Utilities
             Dim Dtmsg As String
             ' A non-empty message means the login date is not open for entries. It is shown
-            ' followed by Dtcheck in UI date format, and the add stops with the mode already set
+            ' followed by Dtcheck in UI date format, and the add stops before the mode is set
             ' to ADD.
             Dtmsg = BSOBJ.ValidateTransactDate(gStrCompCode, gStrLocCode, gStrLoginDate, Dtcheck, gStrLOBCode)
             If Dtmsg <> "" Then
                 MsgBox(Dtmsg & "" & objUtil.DateInUIFormat(Dtcheck), MsgBoxStyle.Information, "Error Message")
+                Me.Cursor = System.Windows.Forms.Cursors.Default
                 Exit Sub
             End If
+            _StrMode = "ADD"
             BSOBJ = Nothing
             objUtil = Nothing
             ' AddState clears the form, deleting the temporary files, and aligns the editors to
