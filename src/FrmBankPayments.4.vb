@@ -177,10 +177,10 @@ Partial Public Class FrmBankPayments
                 ' The amount wins over deductions. A row with amount 500 and deductions 20 sends
                 ' 500 as "Amount"; deductions are used only when the amount is 0 or blank.
                 If Not Val(Trim(FlxBRBP.TextMatrix(FlxBRBP.Row, 8))) = 0 Then
-                    FrmArap.AccAmount = Val(FlxBRBP.TextMatrix(FlxBRBP.Row, 8))
+                    FrmArap.AccAmount = Val(Replace(FlxBRBP.TextMatrix(FlxBRBP.Row, 8), ",", ""))
                     FrmArap.CallArapFromAmtOrDeduc = "Amount"
                 ElseIf Not Val(Trim(FlxBRBP.TextMatrix(FlxBRBP.Row, 9))) = 0 Then
-                    FrmArap.AccAmount = Val(FlxBRBP.TextMatrix(FlxBRBP.Row, 9))
+                    FrmArap.AccAmount = Val(Replace(FlxBRBP.TextMatrix(FlxBRBP.Row, 9), ",", ""))
                     FrmArap.CallArapFromAmtOrDeduc = "Deductions"
                 End If
                 ' With a zero amount the dialog is skipped, but the steps below still run.
@@ -201,8 +201,10 @@ Partial Public Class FrmBankPayments
             End If
         Catch Excep As Exception
             ' Rethrown with this form's type name and the failing method's name added.
-            ' cmdArap_Click shows the message, and the cursor is left as set above.
+            ' cmdArap_Click shows the message, and the cursor is reset on the way out.
             Throw New ApplicationException(Excep.Message & vbCrLf & Me.GetType.Name & ":" & Excep.TargetSite.Name)
+        Finally
+            Cursor = Cursors.Default
         End Try
         Cursor = Cursors.Default
     End Function
@@ -281,7 +283,10 @@ Partial Public Class FrmBankPayments
 
                 Case MsgBoxResult.Yes
 
-                    If Not ValidateForm() Then Exit Sub
+                    If Not ValidateForm() Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     Dim strException As String = ""
                     Dim dstItem As New DataSet
                     ' Only new documents build the line data set; an update sends just the header
