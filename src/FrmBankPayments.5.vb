@@ -43,14 +43,13 @@ Partial Public Class FrmBankPayments
                 .DocumentAmount = CDbl(Val(Replace(txtDocumentAmount.Text, ",", "")))
                 .DocumentDate = DtpDocumentDate.Value
                 .DocumentNumber = CStr(txtDocumentNumber.Text)
-                ' Each flag is looked up by company, LOB and location in IbisParameters.xml. If
-                ' the returned text is not convertible by CBool or CDbl, the conversion throws and
-                ' goes through the Catch below.
-                .gblnDirectClearance = CBool(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDirectClearance", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
-                .gBlnSystemDocDate = CBool(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
-                .gblnPayinSlipSyatemGenerated = CBool(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPayinslipSyatemGenerated", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
-                .gblnReversalDBNote = CBool(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnReversalDBNote", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
-                .gdblReversalValue = CDbl(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gdblReversalValue", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                ' Each flag is looked up by company, LOB and location in IbisParameters.xml. A flag
+                ' is True only when its text is TRUE in any case, and a missing value gives False or 0.
+                .gblnDirectClearance = UCase(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDirectClearance", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+                .gBlnSystemDocDate = UCase(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+                .gblnPayinSlipSyatemGenerated = UCase(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPayinslipSyatemGenerated", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+                .gblnReversalDBNote = UCase(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnReversalDBNote", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+                .gdblReversalValue = Val(objBsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gdblReversalValue", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
                 ' The payee is filled only when an item is selected and its col1 is non-empty.
                 ' Otherwise both code and name are sent as empty strings, never null.
                 If cmbReceivedFrom.SelectedItem IsNot Nothing Then
@@ -194,11 +193,11 @@ Partial Public Class FrmBankPayments
                     NewRow("TranSeqID") = FlxBRBP.get_TextMatrix(IntRowNo, 16)
                     DSGrd.Tables(0).Rows.Add(NewRow)
                 End If
-                ' This second block is independent of the first and adds a row when the amount is
-                ' non-zero. A grid line with amount 100 and deduction 5 therefore produces two
-                ' table rows. Each of those rows carries Amount 100 and Deductions 5. A line with
+                ' This second block adds a row when the amount is non-zero and the deduction is
+                ' zero. A grid line with amount 100 and deduction 5 therefore produces one
+                ' table row, from the first block, carrying Amount 100 and Deductions 5. A line with
                 ' both values at 0 produces no row.
-                If FlxBRBP.get_TextMatrix(IntRowNo, 2) <> "" And Val(FlxBRBP.get_TextMatrix(IntRowNo, 8)) <> 0 Then
+                If FlxBRBP.get_TextMatrix(IntRowNo, 2) <> "" And Val(FlxBRBP.get_TextMatrix(IntRowNo, 8)) <> 0 And Val(FlxBRBP.get_TextMatrix(IntRowNo, 9)) = 0 Then
                     NewRow1 = DSGrd.Tables(0).NewRow()
                     NewRow1("lobcode") = FlxBRBP.get_TextMatrix(IntRowNo, 1)
                     NewRow1("LOBID") = FlxBRBP.get_TextMatrix(IntRowNo, 2)
