@@ -62,7 +62,7 @@ Partial Public Class FrmBankPayments
                         txtDocumentNumber.Focus()
                         Exit Function
 
-                    ElseIf Not ClsBankReceipt.Validate_Get_Doc_ID(gStrCompCode, gStrLocCode, gStrLOBCode, "BKRT", cmbAccount.SelectedItem.col3, gStrLOBYear, txtDocumentNumber.Text) Then
+                    ElseIf cmbAccount.SelectedItem IsNot Nothing AndAlso Not ClsBankReceipt.Validate_Get_Doc_ID(gStrCompCode, gStrLocCode, gStrLOBCode, "BKRT", cmbAccount.SelectedItem.col3, gStrLOBYear, txtDocumentNumber.Text) Then
                         ' Reached when Validate_Get_Doc_ID returns False for the typed number,
                         ' looked up with the selected book's col3 and the current company,
                         ' location, LOB and year.
@@ -342,7 +342,7 @@ Partial Public Class FrmBankPayments
             End If
 
             ' A document date later than the login date is rejected in every mode.
-            If gStrLoginDate < DtpDocumentDate.Value Then
+            If DateDiff("d", gStrLoginDate, DtpDocumentDate.Value) > 0 Then
                 MsgBox("Login date should be greater than or equal to document date ", MsgBoxStyle.Information, "Message")
                 If DtpDocReversalDate.Visible = True And DtpDocReversalDate.Enabled = True Then
                     DtpDocReversalDate.Focus()
