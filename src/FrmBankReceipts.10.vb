@@ -87,12 +87,14 @@ Partial Public Class FrmBankReceipts
 				Me.cmbDrawnOnBank.SelectedText = flxBRBPList.TextMatrix(flxBRBPList.Row, 10)
 				Me.txtDrawnonBank.Text = flxBRBPList.TextMatrix(flxBRBPList.Row, 10)
 
-				' The slip number and its label are only shown when column 24 has a value; this
-				' method never hides them.
+				' The slip number and its label are shown when column 24 has a value; otherwise the
+				' number is cleared and their visibility is left as it was.
 				If Not flxBRBPList.TextMatrix(flxBRBPList.Row, 24) = "" Then
 					Me.txtPayinslipNo.Text = flxBRBPList.TextMatrix(flxBRBPList.Row, 24)
 					Me.txtPayinslipNo.Visible = True
 					Me.lblSlipNo.Visible = True
+				Else
+					Me.txtPayinslipNo.Text = ""
 				End If
 
 				' A non-blank column 22 marks a receipt that has already been reversed; that value
@@ -417,6 +419,8 @@ Partial Public Class FrmBankReceipts
 			MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
 			Me.Cursor = System.Windows.Forms.Cursors.Default
 
+		Finally
+			Me.Cursor = System.Windows.Forms.Cursors.Default
 		End Try
 
 	End Sub
