@@ -38,14 +38,14 @@ Partial Public Class FrmBankReceipts
     End Enum
 
     ''' <summary>
-    ''' Copies the chosen account into the current grid row only while _StrMode is "ADD" or "EDIT".
+    ''' Copies the chosen account into the current grid row only while _StrMode is "ADD", "EDIT" or "UPDATE".
     ''' COL3 goes to AccountShortName, COL2 to AccountId and COL1 to AccountCode, read late-bound
     ''' under Option Strict Off. With no selection, the three cells are blanked and the combo is
     ''' reset so the row and the editor agree.
     ''' </summary>
     Private Sub cmbAccountName_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbAccountName.SelectedIndexChanged
         Try
-            If _StrMode = "ADD" Or _StrMode = "EDIT" Then
+            If _StrMode = "ADD" Or _StrMode = "EDIT" Or _StrMode = "UPDATE" Then
                 If cmbAccountName.SelectedItem IsNot Nothing Then
                     flxBRBP.set_TextMatrix(flxBRBP.Row, EnumGridColumns.AccountShortName, CStr(CType(cmbAccountName.SelectedItem, Object).COL3))
                     flxBRBP.set_TextMatrix(flxBRBP.Row, EnumGridColumns.AccountId, CStr(CType(cmbAccountName.SelectedItem, Object).COL2))
@@ -66,14 +66,14 @@ Partial Public Class FrmBankReceipts
 
     ''' <summary>
     ''' Writes the chosen line of business into the current row, but only when the row's lobcode
-    ''' cell differs from the item's COL2, so that re-selecting leaves the row alone. It then
+    ''' cell differs from the item's COL1, so that re-selecting leaves the row alone. It then
     ''' defaults the row's account to the party selected in cmbReceivedFrom, again only when the
     ''' accountname cell differs from that party's COL3.
     ''' </summary>
     Private Sub CmbLob_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmbLob.SelectedIndexChanged
         Try
             If CmbLob.SelectedItem IsNot Nothing Then
-                If flxBRBP.get_TextMatrix(flxBRBP.Row, EnumGridColumns.lobcode) <> CStr(CType(CmbLob.SelectedItem, Object).COL2) Then
+                If flxBRBP.get_TextMatrix(flxBRBP.Row, EnumGridColumns.lobcode) <> CStr(CType(CmbLob.SelectedItem, Object).COL1) Then
                     flxBRBP.set_TextMatrix(flxBRBP.Row, EnumGridColumns.LOBID, CStr(CType(CmbLob.SelectedItem, Object).COL2))
                     flxBRBP.set_TextMatrix(flxBRBP.Row, EnumGridColumns.lobcode, CStr(CType(CmbLob.SelectedItem, Object).COL1))
                     ' Marks the row with the "ARAP" text whenever its line of business is
@@ -380,9 +380,13 @@ Partial Public Class FrmBankReceipts
 
             Dim objUtil As New Utilities.Utilities
 
-            ' Loads the reasons list with the "Q" code. The error string that comes back is not
-            ' examined here.
+            ' Loads the reasons list with the "Q" code. A non-empty error string that comes back
+            ' is shown to the user and the combo is not filled.
             DsReason = oBsCommon.getReasons("Q", strErrorString)
+            If strErrorString <> "" Then
+                MsgBox(strErrorString, MsgBoxStyle.Critical, "Error")
+                Exit Sub
+            End If
             objUtil.Fill_IBISCombo(cmbReason, DsReason, ColumnHeaders)
 
             DsReason = Nothing
@@ -431,6 +435,7 @@ Partial Public Class FrmBankReceipts
             End If
             If DtReverseDate.Value < DtpDocumentDate.Value Then
                 MsgBox("Reversal Date Should not be Less than Document Date", MsgBoxStyle.Information, "Message")
+                grpReverseCheque.Visible = True
                 DtReverseDate.Focus()
             Else
                 ' The reversal date must be either the last-year date returned by the service or
@@ -440,10 +445,12 @@ Partial Public Class FrmBankReceipts
                 If DtReverseDate.Value = dtLastYearDate Then
                     If DtpDocumentDate.Value > dtLastYearDate Then
                         MsgBox("Invalid Reversal Date Enter", MsgBoxStyle.Information, "Message")
+                        grpReverseCheque.Visible = True
                         Exit Sub
                     End If
                 ElseIf DtReverseDate.Value <> gStrLoginDate Then
                     MsgBox("Invalid Reversal Date Enter", MsgBoxStyle.Information, "Message")
+                    grpReverseCheque.Visible = True
                     Exit Sub
                 End If
                 ' The string "TRUE" is converted to Boolean under Option Strict Off. A plain
