@@ -131,7 +131,7 @@ Partial Public Class FrmBankReceipts
                     ' Pay-in slip id 1 selects the first slip option and 2 the second; any other
                     ' value leaves the slip selection unchanged.
                     If Val(lstBlankCheques.Items(intSelectedIndex).SubItems(5).Text) = 1 Then
-                        If Not cmbPayInSlip.SelectedItem Is Nothing Then
+                        If cmbPayInSlip.Items.Count > 0 Then
                             cmbPayInSlip.SelectedIndex = 0
                         End If
                     ElseIf Val(lstBlankCheques.Items(intSelectedIndex).SubItems(5).Text) = 2 Then
@@ -142,8 +142,10 @@ Partial Public Class FrmBankReceipts
                     ' picker to enter the date.
                     If gstrBC_PC_DD = "P" Or gstrBC_PC_DD = "T" Then
                         txtTotalAmount.Text = Val(lstBlankCheques.Items(intSelectedIndex).SubItems(6).Text)
-                        DtpChequeDate.Checked = True
-                        DtpChequeDate.Value = CDate(lstBlankCheques.Items(intSelectedIndex).SubItems(7).Text)
+                        If lstBlankCheques.Items(intSelectedIndex).SubItems(7).Text <> "" Then
+                            DtpChequeDate.Checked = True
+                            DtpChequeDate.Value = CDate(lstBlankCheques.Items(intSelectedIndex).SubItems(7).Text)
+                        End If
                     Else
                         If DtpChequeDate.Visible = True And DtpChequeDate.Enabled = True Then DtpChequeDate.Focus()
                     End If
@@ -388,14 +390,15 @@ Partial Public Class FrmBankReceipts
 
     Private Sub txtAmount_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAmount.TextChanged
         ' With GL accounts allowed, the document amount is the absolute difference between total
-        ' deductions (column 9) and total amounts (column 8) over all data rows. The totals are
-        ' summed before the current row's amount is written to column 8. For bank receipts without
+        ' deductions (column 9) and total amounts (column 8) over all data rows. The current row's
+        ' amount is written to column 8 before the totals are summed. For bank receipts without
         ' GL accounts, the amount is not written to the grid here.
         If UCase(gstrGLAccountsInReceipts) = "TRUE" Then
 
             Dim TotalCR As Double = 0
             Dim TotalDT As Double = 0
             Dim DifferenceAmount As Double = 0
+            flxBRBP.TextMatrix(flxBRBP.Row, 8) = Trim(txtAmount.Text)
             txtDocumentAmount.Text = 0
 
             For IntN As Integer = 1 To flxBRBP.Rows - 1
@@ -403,7 +406,6 @@ Partial Public Class FrmBankReceipts
                 TotalCR = TotalCR + (Val(flxBRBP.TextMatrix(IntN, 8)))
             Next
             txtDocumentAmount.Text = Format((Math.Abs(TotalDT - TotalCR)), ".00")
-            flxBRBP.TextMatrix(flxBRBP.Row, 8) = Trim(txtAmount.Text)
         Else
             If gstrBankRP = "BR" Then
 
