@@ -117,10 +117,10 @@ Partial Public Class FrmBankReceipts
                     ' The amount column takes precedence over the deduction column. If both are
                     ' zero, AccAmount and CallArapFromAmtOrDeduc keep whatever they held before.
                     If Val(Trim(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 8))) <> 0 Then
-                        Me.FrmArap.AccAmount = Val(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 8))
+                        Me.FrmArap.AccAmount = Val(Replace(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 8), ",", ""))
                         Me.FrmArap.CallArapFromAmtOrDeduc = "Amount"
-                    ElseIf Val(Trim(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 9))) <> 0 Then
-                        Me.FrmArap.AccAmount = Val(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 9))
+                    ElseIf Val(Replace(Trim(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 9)), ",", "")) <> 0 Then
+                        Me.FrmArap.AccAmount = Val(Replace(Me.flxBRBP.TextMatrix(Me.flxBRBP.Row, 9), ",", ""))
                         Me.FrmArap.CallArapFromAmtOrDeduc = "Deductions"
                     End If
                     'Set OverDUeDays Value.............
@@ -210,10 +210,10 @@ Partial Public Class FrmBankReceipts
                             If intCount <= 0 Then
                                 If dblCashDiscount > 0 Then
                                     blnIsInEnterCell = False
-                                    ' The row count is set to 2 and then grown by one, so the new
-                                    ' line lands at index 2 and row 1 above it supplies the
-                                    ' column-1 value copied below.
-                                    Me.flxBRBP.Rows = 2
+                                    ' The row count is kept at least 2 and then grown by one, so
+                                    ' the new line lands at the end and the row above it supplies
+                                    ' the column-1 value copied below.
+                                    If Me.flxBRBP.Rows < 2 Then Me.flxBRBP.Rows = 2
                                     Me.flxBRBP.Rows = Me.flxBRBP.Rows + 1
                                     Me.flxBRBP.Row = Me.flxBRBP.Rows - 1
                                     ' The LOB list is filtered to the adjusted LOB id; column 2 is
@@ -291,8 +291,8 @@ Partial Public Class FrmBankReceipts
 
         Catch ex As Exception
             ' Rethrows with the form type and failing method name after the message, for example
-            ' "msg", a line break, then "FrmBankReceipts:OpenArapForm". The cursor reset after End
-            ' Try is skipped on this path.
+            ' "msg", a line break, then "FrmBankReceipts:OpenArapForm". The cursor is reset in
+            ' Finally on this path too.
             ReDim aryMessageString(4)
             aryMessageString(0) = ex.Message
             aryMessageString(1) = vbCrLf
@@ -300,8 +300,9 @@ Partial Public Class FrmBankReceipts
             aryMessageString(3) = ":"
             aryMessageString(4) = ex.TargetSite.Name
             Throw New System.ApplicationException(String.Concat(aryMessageString))
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
-        Me.Cursor = Cursors.Default
     End Function
 
     ''' <summary>
@@ -389,13 +390,12 @@ Partial Public Class FrmBankReceipts
                 End If
                 .DrawnOnBank = txtDrawnonBank.Text
                 ' Each flag is read from IbisParameters.xml under the parameter folder on every
-                ' call, then converted with CType. A value that can't convert to Boolean or Double
-                ' throws and is rewrapped.
-                .gblnDirectClearance = CType(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDirectClearance", gstrFilePath_IbisParameter & "IbisParameters.xml", ""), Boolean)  'THIS VARIABLE FOR TRUE CLEARANCE
-                .gBlnSystemDocDate = CType(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", ""), Boolean) 'THIS VARIABLE FOR GET THE SYSTEM DATE
-                .gblnPayinSlipSyatemGenerated = CType(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPayinslipSyatemGenerated", gstrFilePath_IbisParameter & "IbisParameters.xml", ""), Boolean)
-                .gblnReversalDBNote = CType(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnReversalDBNote", gstrFilePath_IbisParameter & "IbisParameters.xml", ""), Boolean)
-                .gdblReversalValue = CType(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gdblReversalValue", gstrFilePath_IbisParameter & "IbisParameters.xml", ""), Double)
+                ' call, then converted; a missing one (an empty value) gives False or 0.
+                .gblnDirectClearance = UCase(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDirectClearance", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"  'THIS VARIABLE FOR TRUE CLEARANCE
+                .gBlnSystemDocDate = UCase(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE" 'THIS VARIABLE FOR GET THE SYSTEM DATE
+                .gblnPayinSlipSyatemGenerated = UCase(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPayinslipSyatemGenerated", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+                .gblnReversalDBNote = UCase(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnReversalDBNote", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+                .gdblReversalValue = Val(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gdblReversalValue", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
 
                 .PayInSlip = Trim(cmbPayInSlip.SelectedItem.col2)
                 ' ReceivedFrom takes the id (col2) and ReceivedFromName the display name (col1);
