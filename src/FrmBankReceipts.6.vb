@@ -94,10 +94,10 @@ Partial Public Class FrmBankReceipts
                     nRow("TranSeqID") = flxBRBP.TextMatrix(IntRowNo, 16)
                     DSGrd.Tables(0).Rows.Add(nRow)
                 End If
-                ' This check is independent of the one above: a line with amount 100 and deduction
-                ' 5 adds two rows, each carrying both values, while amount 100 with deduction 0
-                ' adds one row.
-                If flxBRBP.TextMatrix(IntRowNo, 2) <> "" And Val(flxBRBP.TextMatrix(IntRowNo, 8)) <> 0 Then
+                ' This check applies only when the one above did not add a row: a line with amount
+                ' 100 and deduction 5 adds one row carrying both values, and amount 100 with
+                ' deduction 0 also adds one row.
+                If flxBRBP.TextMatrix(IntRowNo, 2) <> "" And Val(flxBRBP.TextMatrix(IntRowNo, 8)) <> 0 And Val(flxBRBP.TextMatrix(IntRowNo, 9)) = 0 Then
                     nRow2 = DSGrd.Tables(0).NewRow
                     nRow2("lobcode") = flxBRBP.TextMatrix(IntRowNo, 1)
                     nRow2("LOBID") = flxBRBP.TextMatrix(IntRowNo, 2)
