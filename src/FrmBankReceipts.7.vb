@@ -32,6 +32,10 @@ Partial Public Class FrmBankReceipts
                         MsgBox("Voucher No. is Missing.", MsgBoxStyle.Information, "Message")
                         txtDocumentNumber.Focus()
                         Exit Function
+                    ElseIf cmbAccount.SelectedItem Is Nothing Then
+                        MsgBox("Book Name is Missing.", MsgBoxStyle.Information, "Message")
+                        cmbAccount.Focus()
+                        Exit Function
                     Else
                         ' Validate_Get_Doc_ID returning False is treated as "number already used",
                         ' so the same number can be reused for a different book (col3) or year.
@@ -119,7 +123,7 @@ Partial Public Class FrmBankReceipts
                         End If
                         ' Future-dated receipts are blocked unless the edit-date setting is on or
                         ' mblnCanEdit is set.
-                        If DtpDocumentDate.Value > gStrLoginDate And gstrEditReceiptsDocDate = "FALSE" And mblnCanEdit = False Then
+                        If DateDiff("d", gStrLoginDate, DtpDocumentDate.Value) > 0 And gstrEditReceiptsDocDate = "FALSE" And mblnCanEdit = False Then
                             MsgBox("Transactions Date Should Not Be Greater Than Login Date " & gStrLoginDate, MsgBoxStyle.Information, "Message")
                             DtpDocumentDate.Focus()
                             Exit Function
@@ -432,7 +436,7 @@ Partial Public Class FrmBankReceipts
             ' The rule is the same as the earlier future-date check, but it applies in every mode
             ' and to both sides. It is skipped when the edit-date setting is on or mblnCanEdit is
             ' set.
-            If gStrLoginDate < DtpDocumentDate.Value And gstrEditReceiptsDocDate = "FALSE" And mblnCanEdit = False Then
+            If DateDiff("d", gStrLoginDate, DtpDocumentDate.Value) > 0 And gstrEditReceiptsDocDate = "FALSE" And mblnCanEdit = False Then
                 MsgBox("Login date should be greater than or equal to document date ", MsgBoxStyle.Information, "Message")
                 If DtpDocReversalDate.Visible = True And DtpDocReversalDate.Enabled = True Then DtpDocReversalDate.Focus()
                 Exit Function
