@@ -24,7 +24,10 @@ Partial Public Class FrmBankReceipts
                 Case MsgBoxResult.Yes
                     ' If validation fails, the save is abandoned and the entries stay on screen
                     ' for correction.
-                    If Not ValidateForm() Then Exit Sub
+                    If Not ValidateForm() Then
+                        Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     strMsg = ""
                     Dim dst As DataSet = New DataSet
                     Dim dst2 As DataSet
@@ -66,7 +69,7 @@ Partial Public Class FrmBankReceipts
                                                        dst, dst2, gstrCurrency, gstrExchangeRate, gstrUserId)
                         ElseIf gstrBankRP = "BP" Then
                             'insert bank payments
-                            bsObj.BPInsert(cmbAccount.SelectedItem.col2, Val(txtExchangeRate.Text), cmbAccount.SelectedItem.col3, wsBankObj, logObj, _
+                            strResult = bsObj.BPInsert(cmbAccount.SelectedItem.col2, Val(txtExchangeRate.Text), cmbAccount.SelectedItem.col3, wsBankObj, logObj, _
                                            dst, dst2, gstrCurrency, gstrExchangeRate, gstrUserId)
                         End If
                     ElseIf _StrMode = "UPDATE" Then
@@ -75,7 +78,7 @@ Partial Public Class FrmBankReceipts
                             strResult = bsObj.BRUpdate(txtDocumentNumber.Tag, wsBankObj, logObj)
                         ElseIf gstrBankRP = "BP" Then
                             'update bank payments
-                            bsObj.BPUpdate(txtDocumentNumber.Tag, wsBankObj, logObj)
+                            strResult = bsObj.BPUpdate(txtDocumentNumber.Tag, wsBankObj, logObj)
                         End If
                     End If
 
@@ -132,7 +135,7 @@ Partial Public Class FrmBankReceipts
             Next IntRowNo
             ' These names are built from the bank account's col2 and the line of business's col2
             ' plus "All" or "Adjusted".
-            If Not CmbLob.SelectedItem Is Nothing And Not cmbAccountName.SelectedItem Is Nothing Then
+            If Not CmbLob.SelectedItem Is Nothing And Not cmbAccountName.SelectedItem Is Nothing And Not cmbAccount.SelectedItem Is Nothing Then
                 For i As Integer = 1 To CmbLob.Items.Count
                     System.IO.File.Delete(gstrFilePath_IbisParameter & "BankReciepts" & cmbAccount.SelectedItem.col2 & CmbLob.SelectedItem.col2 & "All.xml")
                     System.IO.File.Delete(gstrFilePath_IbisParameter & "BankReciepts" & cmbAccount.SelectedItem.col2 & CmbLob.SelectedItem.col2 & "Adjusted.xml")
