@@ -37,7 +37,6 @@ Partial Public Class FrmBankReceipts
             End If
 
             Me.Cursor = Cursors.AppStarting
-            _StrMode = "ADD"
             bsdoc = New bsOrderEntry
             objUtil = New Utilities.Utilities
             DtpDocumentDate.Checked = True
@@ -54,8 +53,10 @@ Partial Public Class FrmBankReceipts
                 ' message stops the add before AddState clears the form, so the previous screen
                 ' stays as it was.
                 MsgBox(strValStr & "" & objUtil.DateInUIFormat(dtOpenDate), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error Message")
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
+            _StrMode = "ADD"
             bsdoc = Nothing
             objUtil = Nothing
             ' AddState runs ClearForm, which re-enables the document date and resets it to the
