@@ -284,7 +284,7 @@ Public Class FrmBatchHold
                         ' The remark comes from the first row of the BatchDetails table, whenever
                         ' that table has rows, and overwrites the blank set above.
                         If dsQtyRate.Tables("BatchDetails").Rows.Count > 0 Then
-                            TxtRemarks.Text = dsQtyRate.Tables("BatchDetails").Rows(0).Item("Remarks")
+                            TxtRemarks.Text = dsQtyRate.Tables("BatchDetails").Rows(0).Item("Remarks") & ""
                         End If
                     End If
                 Next
@@ -320,7 +320,7 @@ Public Class FrmBatchHold
                         CmdOk.Enabled = blnGetbatch And mblnCanSave
                         ' The remark is loaded only when there are held batches to show.
                         If dsGlobal.Tables("BatchDetails").Rows.Count > 0 Then
-                            TxtRemarks.Text = dsGlobal.Tables("BatchDetails").DefaultView.Item(0).Item("Remarks")
+                            TxtRemarks.Text = dsGlobal.Tables("BatchDetails").DefaultView.Item(0).Item("Remarks") & ""
                         End If
                     End If
                 End If
@@ -355,7 +355,7 @@ Public Class FrmBatchHold
                         Next
                         CmdOk.Enabled = blnGetbatch And mblnCanSave
                         If dsLocwise.Tables("BatchDetails").Rows.Count > 0 Then
-                            TxtRemarks.Text = dsLocwise.Tables("BatchDetails").Rows(0).Item("Remarks")
+                            TxtRemarks.Text = dsLocwise.Tables("BatchDetails").Rows(0).Item("Remarks") & ""
                         End If
                     End If
                 End If
@@ -447,12 +447,9 @@ Public Class FrmBatchHold
     End Sub
 
     Private Sub TxtHold_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtHold.TextChanged
-        ' Writes the typed value into the cell as the user types, but only while it does not
-        ' exceed the available quantity. With Avl Qty 50, typing "6" then "0" stores 6, and then
-        ' leaves 6 when "60" is refused.
-        If Val(TxtHold.Text) <= Val(flxHold.TextMatrix(flxHold.Row, EnumFlxHold.AvlQty)) Then
-            flxHold.TextMatrix(flxHold.Row, EnumFlxHold.HoldQty) = Val(TxtHold.Text)
-        End If
+        ' Writes the typed value into the cell as the user types. With Avl Qty 50, typing "6"
+        ' then "0" stores 6, and then stores 60, which Validate_Qty rejects on Ok.
+        flxHold.TextMatrix(flxHold.Row, EnumFlxHold.HoldQty) = Val(TxtHold.Text)
     End Sub
 
     Private Sub flxHold_DblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles flxHold.DblClick
@@ -796,15 +793,13 @@ Public Class FrmBatchHold
             Exit Sub
         End If
         ' Columns 2 and 3 are Rel_AvlQty and RelQty. As with TxtHold, a value above the held
-        ' quantity leaves the previously stored value.
-        If Val(TxtRelease.Text) <= Val(flxRelease.TextMatrix(flxRelease.Row, 2)) Then
-            flxRelease.TextMatrix(flxRelease.Row, 3) = Val(TxtRelease.Text)
-        End If
+        ' quantity is stored too, and Validate_Qty rejects it on Ok.
+        flxRelease.TextMatrix(flxRelease.Row, 3) = Val(TxtRelease.Text)
     End Sub
 
     Private Sub TxtHold_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtHold.Validated
-        ' On leaving the editor, the last value is written again under the same ceiling as
-        ' TextChanged. This covers a value that was never stored while the cell changed.
+        ' On leaving the editor, the last value is written again when it does not exceed the
+        ' available quantity. This covers a value that was never stored while the cell changed.
         If Val(TxtHold.Text) <= Val(flxHold.TextMatrix(flxHold.Row, EnumFlxHold.AvlQty)) Then
             flxHold.TextMatrix(flxHold.Row, EnumFlxHold.HoldQty) = Val(TxtHold.Text)
         End If
@@ -831,6 +826,15 @@ Public Class FrmBatchHold
     Private Sub cmbprod_code_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbprod_code.SelectedIndexChanged
         ' Changing the product cuts both grids back to the header row, so the previous product's
         ' batches cannot be saved against the new one before View is pressed.
+        flxHold.Rows = 2
+        flxHold.Rows = 1
+        flxRelease.Rows = 2
+        flxRelease.Rows = 1
+    End Sub
+
+    Private Sub cmbLocation_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLocation.SelectedIndexChanged
+        ' Changing the location cuts both grids back to the header row, so batches listed for
+        ' one location cannot be saved against another before View is pressed.
         flxHold.Rows = 2
         flxHold.Rows = 1
         flxRelease.Rows = 2
