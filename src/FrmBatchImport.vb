@@ -92,6 +92,7 @@ Public Class FrmBatchImport
     End Sub
 
     Private Sub cmdView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdView.Click
+        Dim oConnection As OleDb.OleDbConnection = Nothing
         Try
             ' The path is read from the text box, so a hand-typed path is used just like one
             ' picked in the dialog.
@@ -102,7 +103,6 @@ Public Class FrmBatchImport
             Dim strQuery As String = "" 'T-SQL Query String
             Dim strTable As String = ""
             Dim strTableName As String = ""
-            Dim oConnection As OleDb.OleDbConnection = Nothing
             Dim myCommand As OleDb.OleDbCommand
             Dim myData As OleDb.OleDbDataReader
 
@@ -145,9 +145,9 @@ Public Class FrmBatchImport
             ' "$".
             dtSheet = oConnection.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, Nothing)
 
-            ' Takes the entry at index 1, the second schema row; a workbook with a single entry
-            ' throws here and lands in the catch.
-            strTable = dtSheet.Rows(1)("TABLE_NAME").ToString
+            ' Takes the entry at index 0, the first schema row; a workbook with no entry throws
+            ' here and lands in the catch.
+            strTable = dtSheet.Rows(0)("TABLE_NAME").ToString
 
             oConnection.Close()
 
@@ -180,7 +180,9 @@ Public Class FrmBatchImport
             ' next.
             cmdView.Enabled = False
             cmdValidate.Enabled = True
+            cmdImport.Enabled = False
         Catch ex As Exception
+            If Not oConnection Is Nothing Then oConnection.Close()
             MsgBox("ERROR Occured : " & ex.Message & ".", MsgBoxStyle.Critical, "Error Message")
         End Try
     End Sub
@@ -195,7 +197,7 @@ Public Class FrmBatchImport
 
             cmdView.Enabled = True
             cmdValidate.Enabled = True
-            cmdImport.Enabled = True
+            cmdImport.Enabled = False
 
             ' Receives the menu item, the form and the permission flags; cmdImport's later
             ' enabling reads mblnCanSave after this call.
@@ -237,6 +239,7 @@ Public Class FrmBatchImport
         Dim D1 As DataTable = New DataTable
         Dim D2 As DataTable = New DataTable
         Dim ErrorMessage As System.Exception
+        ErrorMessage = Nothing
 
         Try
             ' After cmdValidate this is the Batch table returned by the service, already named
@@ -255,7 +258,6 @@ Public Class FrmBatchImport
             ErrorMessage = ex
         End Try
 
-        ErrorMessage = Nothing
         ds = Nothing
 
         If Not ErrorMessage Is Nothing Then
@@ -314,8 +316,8 @@ Public Class FrmBatchImport
                 strErrMsg = "Please Check MRP."
             End If
 
-            ' UED is checked only for a negative value, with no empty-cell test.
-            If dRow.Cells.Item("UED").Value < 0 Then
+            ' UED is checked only for a negative value; an empty cell passes.
+            If Not IsDBNull(dRow.Cells.Item("UED").Value) AndAlso dRow.Cells.Item("UED").Value < 0 Then
                 dRow.Cells.Item("UED").Style.BackColor = Color.Wheat
                 dRow.DefaultCellStyle.BackColor = Color.LightSkyBlue
                 strErrMsg = "Please Check UED."
