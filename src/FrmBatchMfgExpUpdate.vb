@@ -20,6 +20,10 @@ Public Class FrmBatchMfgExpUpdate
     Dim mblnCanDelete As Boolean
     Dim mblnCanRefresh As Boolean
     Dim mblnCanPrint As Boolean
+    ''' <summary>
+    ''' Location the grid's batches were loaded from by View Batches; Update sends it as LOC_ID.
+    ''' </summary>
+    Dim mobjViewLocId As Object
 
     ''' <summary>
     ''' Runs however the form is closed, handing this form to EnableMenus.
@@ -127,6 +131,7 @@ Public Class FrmBatchMfgExpUpdate
             Dim objBatchmaster As New BusServices.bsBatchMaster
             dsBatch = New DataSet
             dsBatch = objBatchmaster.OpenBatches(cmbLOC.SelectedItem.col2, cmbprod_name.SelectedItem.col2, "", gStrCompCode, "%")
+            mobjViewLocId = cmbLOC.SelectedItem.col2
 
             ' Only the batch id and the current and old date columns are shown, 100 pixels wide
             ' with underscores turned into spaces (OLD_MFG_DATE becomes "OLD MFG DATE"). Other
@@ -154,6 +159,8 @@ Public Class FrmBatchMfgExpUpdate
             mskMfgDate.Text = "__/__/____"
             mskMfgDate.Visible = False
         Catch ex As Exception
+            dgView.DataSource = Nothing
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
@@ -219,11 +226,13 @@ Public Class FrmBatchMfgExpUpdate
 
     ''' <summary>
     ''' Copies the box text into MFG_DATE of the grid's current row whenever the box's Modified flag
-    ''' changes, even if the text is not yet a full date.
+    ''' changes, but only when IsDate accepts the text as a full date.
     ''' </summary>
     Private Sub mskMfgDate_ModifiedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mskMfgDate.ModifiedChanged
         Try
-            dgView.Rows(dgView.CurrentRow.Index).Cells("MFG_DATE").Value = mskMfgDate.Text
+            If IsDate(mskMfgDate.Text) Then
+                dgView.Rows(dgView.CurrentRow.Index).Cells("MFG_DATE").Value = mskMfgDate.Text
+            End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
@@ -231,7 +240,9 @@ Public Class FrmBatchMfgExpUpdate
 
     Private Sub mskExpDate_ModifiedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mskExpDate.ModifiedChanged
         Try
-            dgView.Rows(dgView.CurrentRow.Index).Cells("EXP_DATE").Value = mskExpDate.Text
+            If IsDate(mskExpDate.Text) Then
+                dgView.Rows(dgView.CurrentRow.Index).Cells("EXP_DATE").Value = mskExpDate.Text
+            End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
@@ -282,9 +293,9 @@ Public Class FrmBatchMfgExpUpdate
                     If dgView.Rows(i).Cells("EXP_DATE").Value <> dgView.Rows(i).Cells("OLD_EXP_DATE").Value Or dgView.Rows(i).Cells("MFG_DATE").Value <> dgView.Rows(i).Cells("OLD_MFG_DATE").Value Then
                         drow = dsUpdown.Tables(0).NewRow
                         drow.Item("COM_ID") = gStrCompCode
-                        ' The location comes from the combo, not the grid, so it is the location
-                        ' selected at save time.
-                        drow.Item("LOC_ID") = cmbLOC.SelectedItem.col2
+                        ' The location is the one the batches were loaded from by View Batches,
+                        ' not whatever the combo shows at save time.
+                        drow.Item("LOC_ID") = mobjViewLocId
                         drow.Item("PROD_ID") = .Rows(i).Cells("PROD_ID").Value
                         drow.Item("BATCH_ID") = .Rows(i).Cells("BATCH_ID").Value
                         ' Dates are formatted month first, so 25 March 2024 becomes 03/25/2024.
