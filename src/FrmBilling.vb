@@ -583,6 +583,7 @@ Public Class FrmBilling
     ''' XmlTextWriter creates each file anew, so earlier files are replaced.
     ''' </summary>
     Private Sub CreateXml_RGACreditNote(ByVal StrFilePath As String, ByVal DSGrid As DataSet, ByVal DSGridTax As DataSet, ByVal DsTaxProdWise As DataSet)
+        Dim XMLObjWrite, XMLObjWriteTax, XMLObjWriteTaxProdWise As XmlTextWriter
         Try
             Dim DecBaseVal, DecElVal, DecPC As Double
             Dim StrDocNo, StrElId, StrElType, Formula, Prodid, batchid, MainDocId As String
@@ -594,7 +595,7 @@ Public Class FrmBilling
             StrFilePath1 = StrFilePath
             StrFilePath2 = StrFilePath
             StrFilePath += "RGACreditNote.xml"
-            Dim XMLObjWrite As New XmlTextWriter(StrFilePath, System.Text.Encoding.UTF8)
+            XMLObjWrite = New XmlTextWriter(StrFilePath, System.Text.Encoding.UTF8)
 
             ' Passing True marks the document as standalone in its XML declaration.
             XMLObjWrite.WriteStartDocument(True)
@@ -608,19 +609,19 @@ Public Class FrmBilling
                 Dim DecElPc, DecNetVal, DecRounding As Double
                 Dim StrProductWise As String
 
-                ' Null columns are written as the text "NULL", which is how the reader later
-                ' recognises null tax rows.
+                ' Null text columns are written as the text "NULL", which is how the reader later
+                ' recognises null tax rows. Null numeric columns are written as 0.
                 StrBasis4Cal = IIf(IsDBNull(dRowCustDtl.Item("Basis4Cal")), "NULL", dRowCustDtl.Item("Basis4Cal"))
                 StrDocNo = IIf(IsDBNull(dRowCustDtl.Item("DocNo")), "NULL", dRowCustDtl.Item("DocNo"))
                 StrEffect = IIf(IsDBNull(dRowCustDtl.Item("Effect")), "NULL", dRowCustDtl.Item("Effect"))
                 StrElDesc = IIf(IsDBNull(dRowCustDtl.Item("ElDesc")), "NULL", dRowCustDtl.Item("ElDesc"))
                 StrElId = IIf(IsDBNull(dRowCustDtl.Item("ElId")), "NULL", dRowCustDtl.Item("ElId"))
-                DecElPc = IIf(IsDBNull(dRowCustDtl.Item("ElPc")), "NULL", dRowCustDtl.Item("ElPc"))
+                DecElPc = IIf(IsDBNull(dRowCustDtl.Item("ElPc")), 0, dRowCustDtl.Item("ElPc"))
                 StrElpos = IIf(IsDBNull(dRowCustDtl.Item("ElPos")), "NULL", dRowCustDtl.Item("ElPos"))
-                DecElVal = IIf(IsDBNull(dRowCustDtl.Item("ElVal")), "NULL", dRowCustDtl.Item("ElVal"))
-                DecNetVal = IIf(IsDBNull(dRowCustDtl.Item("NetVal")), "NULL", dRowCustDtl.Item("NetVal"))
+                DecElVal = IIf(IsDBNull(dRowCustDtl.Item("ElVal")), 0, dRowCustDtl.Item("ElVal"))
+                DecNetVal = IIf(IsDBNull(dRowCustDtl.Item("NetVal")), 0, dRowCustDtl.Item("NetVal"))
                 StrProductWise = IIf(IsDBNull(dRowCustDtl.Item("ProductWise")), "NULL", dRowCustDtl.Item("ProductWise"))
-                DecRounding = IIf(IsDBNull(dRowCustDtl.Item("Rounding")), "NULL", dRowCustDtl.Item("Rounding"))
+                DecRounding = IIf(IsDBNull(dRowCustDtl.Item("Rounding")), 0, dRowCustDtl.Item("Rounding"))
 
                 ' Each row's element is named after its DocNo, so an empty DocNo is replaced with
                 ' "Null" to keep the element name non-empty.
@@ -651,17 +652,17 @@ Public Class FrmBilling
             XMLObjWrite.Close()
 
             StrFilePath1 += "RGACreditNoteTax.xml"
-            Dim XMLObjWriteTax As New XmlTextWriter(StrFilePath1, System.Text.Encoding.UTF8)
+            XMLObjWriteTax = New XmlTextWriter(StrFilePath1, System.Text.Encoding.UTF8)
 
             XMLObjWriteTax.WriteStartDocument(True)
             XMLObjWriteTax.WriteStartElement("RGACreditNoteTax")
             ' Same pattern for the tax table. Slab is kept so the reader can restore it.
             For Each dRowTax In DSGridTax.Tables(0).Rows
-                DecBaseVal = IIf(IsDBNull(dRowTax.Item("BaseVal")), "NULL", dRowTax.Item("BaseVal"))
+                DecBaseVal = IIf(IsDBNull(dRowTax.Item("BaseVal")), 0, dRowTax.Item("BaseVal"))
                 StrDocNo = IIf(IsDBNull(dRowTax.Item("DocNo")), "NULL", dRowTax.Item("DocNo"))
                 StrElId = IIf(IsDBNull(dRowTax.Item("ElId")), "NULL", dRowTax.Item("ElId"))
                 StrElType = IIf(IsDBNull(dRowTax.Item("ElType")), "NULL", dRowTax.Item("ElType"))
-                DecElVal = IIf(IsDBNull(dRowTax.Item("ElVal")), "NULL", dRowTax.Item("ElVal"))
+                DecElVal = IIf(IsDBNull(dRowTax.Item("ElVal")), 0, dRowTax.Item("ElVal"))
                 StrPC = IIf(IsDBNull(dRowTax.Item("PC")), "NULL", dRowTax.Item("PC"))
                 strSlab = IIf(IsDBNull(dRowTax.Item("Slab")), "NULL", dRowTax.Item("Slab"))
                 If StrDocNo = "" Then
@@ -686,18 +687,18 @@ Public Class FrmBilling
             XMLObjWriteTax.Close()
 
             StrFilePath2 += "RGACreditNoteTaxProdWise.xml"
-            Dim XMLObjWriteTaxProdWise As New XmlTextWriter(StrFilePath2, System.Text.Encoding.UTF8)
+            XMLObjWriteTaxProdWise = New XmlTextWriter(StrFilePath2, System.Text.Encoding.UTF8)
 
             XMLObjWriteTaxProdWise.WriteStartDocument(True)
             XMLObjWriteTaxProdWise.WriteStartElement("RGACreditNoteTaxProdWise")
             ' Product-wise rows also carry product, batch and main-document ids, which tie each
             ' tax to its line.
             For Each dRowProdTax In DsTaxProdWise.Tables(0).Rows
-                DecBaseVal = IIf(IsDBNull(dRowProdTax.Item("BaseVal")), "NULL", dRowProdTax.Item("BaseVal"))
+                DecBaseVal = IIf(IsDBNull(dRowProdTax.Item("BaseVal")), 0, dRowProdTax.Item("BaseVal"))
                 StrDocNo = IIf(IsDBNull(dRowProdTax.Item("DocNo")), "NULL", dRowProdTax.Item("DocNo"))
                 StrElId = IIf(IsDBNull(dRowProdTax.Item("ElId")), "NULL", dRowProdTax.Item("ElId"))
                 StrElType = IIf(IsDBNull(dRowProdTax.Item("ElType")), "NULL", dRowProdTax.Item("ElType"))
-                DecElVal = IIf(IsDBNull(dRowProdTax.Item("ElVal")), "NULL", dRowProdTax.Item("ElVal"))
+                DecElVal = IIf(IsDBNull(dRowProdTax.Item("ElVal")), 0, dRowProdTax.Item("ElVal"))
                 StrPC = IIf(IsDBNull(dRowProdTax.Item("PC")), "NULL", dRowProdTax.Item("PC"))
                 Formula = IIf(IsDBNull(dRowProdTax.Item("Formula")), "NULL", dRowProdTax.Item("Formula"))
                 Prodid = IIf(IsDBNull(dRowProdTax.Item("PRODID")), "NULL", dRowProdTax.Item("PRODID"))
@@ -729,6 +730,9 @@ Public Class FrmBilling
 
 
         Catch ex As Exception
+            If XMLObjWrite IsNot Nothing Then XMLObjWrite.Close()
+            If XMLObjWriteTax IsNot Nothing Then XMLObjWriteTax.Close()
+            If XMLObjWriteTaxProdWise IsNot Nothing Then XMLObjWriteTaxProdWise.Close()
             Throw New ApplicationException(ex.Message + ControlChars.NewLine + Me.GetType.Name + ":" + ex.TargetSite.Name)
         End Try
     End Sub
