@@ -33,7 +33,7 @@ Partial Public Class FrmBlankCheques
             SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, _
                mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
 
-            gstrChequeNoLength = CInt(objBlank.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChequeNoLength", strFilename, ""))
+            gstrChequeNoLength = CInt(Val(objBlank.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChequeNoLength", strFilename, "")))
             gstrIntransitCheques = objBlank.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIntransitCheques", strFilename, "")
             ' A stored length of 0 falls back to a 10-character limit on the cheque number box; a
             ' value such as 8 limits entry to 8 characters.
@@ -354,7 +354,7 @@ Partial Public Class FrmBlankCheques
 
             HorizontallyAlignControlOnGrid(txtChequeAmount, flxChequeDetails)
             VerticallyAlignControlOnGrid(flxChequeDetails, 7, txtChequeAmount)
-            txtChequeAmount.Visible = True
+            txtChequeAmount.Visible = flxChequeDetails.ColWidth(7) > 0
 
             HorizontallyAlignControlOnGrid(txtBranchName, flxChequeDetails)
             VerticallyAlignControlOnGrid(flxChequeDetails, 6, txtBranchName)
@@ -384,7 +384,7 @@ Partial Public Class FrmBlankCheques
                 HorizontallyAlignControlOnGrid(cmbLob, flxChequeDetails)
                 cmbLob.Visible = True
             End If
-            DtpChequeDate.Visible = True
+            DtpChequeDate.Visible = flxChequeDetails.ColWidth(3) > 0
             ' Hides the PayInslip column while adding.
             flxChequeDetails.ColWidth(12) = 0
             ' ClearControls runs after the editors are placed and resets the grid to one entry
