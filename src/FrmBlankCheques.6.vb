@@ -155,9 +155,9 @@ Partial Public Class FrmBlankCheques
                         MsgBox(ret, MsgBoxStyle.Information, "Message")
                     End If
 
-                    ' The form is reset whatever the result, so the grid is cleared even when the
-                    ' service returned an error.
-                    CmdCancel_Click(eventSender, eventArgs)
+                    ' The form is reset only when the service did not return an error, so the
+                    ' grid keeps its rows after a failed save.
+                    If Mid(ret, 1, 3) <> "ERR" Then CmdCancel_Click(eventSender, eventArgs)
 
                     WsBlankCheques = Nothing
                     bs = Nothing
