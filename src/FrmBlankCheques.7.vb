@@ -374,15 +374,11 @@ Partial Public Class FrmBlankCheques
     End Sub
 
     ''' <summary>
-    ''' Each time the cheque number box is validated, Active on the current row flips the same way
-    ''' as on double-click. Unlike double-click, there is no isused check here.
+    ''' Each time the cheque number box is validated, a row with no Active value is set to Y.
+    ''' A row already marked Y or N keeps its value.
     ''' </summary>
     Private Sub txtChqNo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtChqNo.Validated
-        If flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) = "Y" Then
-            flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) = "N"
-        ElseIf flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) = "N" Then
-            flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) = "Y"
-        Else
+        If flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) <> "Y" And flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) <> "N" Then
             flxChequeDetails.TextMatrix(flxChequeDetails.Row, EnumGridColumns.Active) = "Y"
         End If
     End Sub
@@ -477,7 +473,7 @@ Partial Public Class FrmBlankCheques
             End If
             cntl.Tag = EnumValue
             cntl.Width = ((flx.ColWidth(EnumValue)) - 15) / sngPixPerTwip
-            cntl.Left = (4 + flx.Left + (flx.ColPos(EnumValue) - 15)) / sngPixPerTwip
+            cntl.Left = flx.Left + (4 + (flx.ColPos(EnumValue) - 15)) / sngPixPerTwip
 
         Catch ex As Exception
             Throw New ApplicationException(ex.Message & vbCrLf & TypeName(Me) & ":" & ex.TargetSite.Name)
