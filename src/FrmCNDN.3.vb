@@ -61,10 +61,10 @@ Partial Public Class FrmCNDN
             End If
 
             If dtpRefDate.Checked = True Then
-                ' DateDiff counts days from the document date to the reference date, so it is
-                ' positive only when the reference date is later; for example, document 1 March
-                ' and reference 5 April gives 35, which exceeds 31 and is rejected.
-                If DateDiff(DateInterval.Day, dtpDocDate.Value, dtpRefDate.Value) > 31 Then
+                ' DateDiff counts days from the reference date to the document date, so it is
+                ' positive only when the reference date is earlier; for example, reference 1 March
+                ' and document 5 April gives 35, which exceeds 31 and is rejected.
+                If DateDiff(DateInterval.Day, dtpRefDate.Value, dtpDocDate.Value) > 31 Then
                     MsgBox("Invalid Reference Date.", MsgBoxStyle.Information, "Message")
                     dtpRefDate.Focus()
                     Exit Function
