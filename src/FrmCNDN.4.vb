@@ -83,7 +83,7 @@ Partial Public Class FrmCNDN
                     txtSGST.Text = Format(objDv.Item(0).Item("SGST_AMT"), ".00")
                     txtIGST.Text = Format(objDv.Item(0).Item("IGST_AMT"), ".00")
                     txtAmount.Text = Format(objDv.Item(0).Item("DOC_VALUE"), ".00")
-                    txtRemark.Text = objDv.Item(0).Item("Remarks")
+                    txtRemark.Text = IIf(IsDBNull(objDv.Item(0).Item("Remarks")), "", objDv.Item(0).Item("Remarks"))
 
                     txtHSNCode.Text = objDv.Item(0).Item("HSN_CODE")
 
