@@ -19,6 +19,10 @@ Public Class bsCNDNMiscDebitAdd
     Inherits DebitNoteLayout
 End Class
 
+Public Class bsCNDNMiscDebitArex
+    Inherits DebitNoteLayout
+End Class
+
 Public Class bsCNDNMiscDebitElan
     Inherits DebitNoteLayout
 End Class
@@ -64,6 +68,10 @@ Public Class bsCNDNMiscDebitZen
 End Class
 
 Public Class bsCNDNMisDebitMas
+    Inherits DebitNoteLayout
+End Class
+
+Public Class bsDebitMis
     Inherits DebitNoteLayout
 End Class
 

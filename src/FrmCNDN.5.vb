@@ -119,7 +119,7 @@ Partial Public Class FrmCNDN
                 ElseIf gstrPrintingCompCode = "MASH" Then
                     PrintDocument = New DosPrinting.bsCNDNMisDebitMas
                 ElseIf gstrPrintingCompCode = "AREX" Then
-                    PrintDocument = New DosPrinting.bsCNDNMiscCreditArex
+                    PrintDocument = New DosPrinting.bsCNDNMiscDebitArex
                 ElseIf gstrPrintingCompCode = "ADGL" Then
                     PrintDocument = New DosPrinting.bsCNDNMiscDebitAdd
                 ElseIf gstrPrintingCompCode = "BESN" Then
@@ -131,7 +131,7 @@ Partial Public Class FrmCNDN
                 ElseIf gstrPrintingCompCode = "FDLT" Then
                     PrintDocument = New DosPrinting.bsDebitMisFidelity
                 ElseIf gstrPrintingCompCode = "BSVL" Then
-                    PrintDocument = New DosPrinting.bsCreditMis
+                    PrintDocument = New DosPrinting.bsDebitMis
                 ElseIf gstrPrintingCompCode = "VSCN" Then
                     PrintDocument = New DosPrinting.bsCNDNMiscDebitWison
                 ElseIf gstrPrintingCompCode = "EMNX" Then

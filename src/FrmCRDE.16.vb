@@ -83,19 +83,19 @@ Partial Public Class FrmCRDE
                 Exit Sub
             End If
 
-            ' The company's layout, the credit one or the debit one (AREX prints debit notes on its credit layout).
+            ' The company's layout, the credit one or the debit one.
             Select Case gstrPrintingCompCode
                 Case "ZENP" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditZen), New DosPrinting.bsCNDNMiscDebitZen)
                 Case "HEXN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditHexagon), New DosPrinting.bsCNDNMiscDebitHexagon)
                 Case "TBLT", "TBHP" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditTablet), New DosPrinting.bsCNDNMiscDebitTablet)
                 Case "MOLE" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditMolekule), New DosPrinting.bsCNDNMiscDebitMolekule)
                 Case "ELAN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditElan), New DosPrinting.bsCNDNMiscDebitElan)
-                Case "AREX" : objPrint = New DosPrinting.bsCNDNMiscCreditArex
+                Case "AREX" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditArex), New DosPrinting.bsCNDNMiscDebitArex)
                 Case "CHFL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditMicroCherrishFlorrish), New DosPrinting.bsCNDNMiscDebitMicroCherrishFlorrish)
                 Case "MASH" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditMas), New DosPrinting.bsCNDNMisDebitMas)
                 Case "ADGL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCreditAdd), New DosPrinting.bsCNDNMiscDebitAdd)
                 Case "PCIL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMiscCREDITPCIL), New DosPrinting.bsCNDNMiscDebit)
-                Case "BSVL" : objPrint = New DosPrinting.bsCreditMis
+                Case "BSVL" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCreditMis), New DosPrinting.bsDebitMis)
                 Case "BESN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCreditMisBesins), New DosPrinting.bsDebitMisBesins)
                 Case "SDMN" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMisCreditSted), New DosPrinting.bsCNDNMiscDebit)
                 Case "MDMR" : objPrint = If(gblnCN, CObj(New DosPrinting.bsCNDNMisCreditMed), New DosPrinting.bsDebitMisMed)
