@@ -28,9 +28,10 @@ Partial Public Class FrmCNDN
 
 		' DataSource is the DataSet bound in cmdViewData_Click, which sets it to Nothing when a
 		' search finds no rows.
-		dsTemp = CType(dgView.DataSource, DataSet)
-		dsTemp.Tables(0).DefaultView.RowFilter = "DOC_ID = '" & dgView.Item(dgView.CurrentRowIndex, 0) & "'"
 		Try
+			dsTemp = CType(dgView.DataSource, DataSet)
+			If dsTemp Is Nothing Then Exit Sub
+			dsTemp.Tables(0).DefaultView.RowFilter = "DOC_ID = '" & dgView.Item(dgView.CurrentRowIndex, 0) & "'"
 			dvTemp = dsTemp.Tables(0).DefaultView
 			If dvTemp.Count > 0 Then
                 txtDocNo.Text = dvTemp(0).Item("USER_DOC_NO")
@@ -70,7 +71,7 @@ Partial Public Class FrmCNDN
 
                 ' The ".00" format always gives two decimals, so 1250.5 shows as "1250.50".
                 txtAmount.Text = Format(dvTemp(0).Item("DOC_VALUE"), ".00")
-				txtRemark.Text = dvTemp(0).Item("Remarks")
+				txtRemark.Text = IIf(IsDBNull(dvTemp(0).Item("Remarks")), "", dvTemp(0).Item("Remarks"))
 				tbCNDN.SelectedTab = tbDetails
 			End If
 			dsInvoice = Nothing
@@ -430,10 +431,11 @@ Partial Public Class FrmCNDN
 			' Rate.
 			If oSelRow.Cells("CHK").Value = "TRUE" Then
 				oSelRow.Cells("value").Value = oSelRow.Cells("OUT_QTY").Value * oSelRow.Cells("Rate").Value
-				' The row value is added to the base, not put in its place. Ending two edits on a
-				' checked row with quantity 10 and rate 5 adds 50 twice, giving 100. The base
+				' The row's earlier share of the base (kept in the row Tag) is taken out and its
+				' new value put in, so repeated edits on one row count it once. The base
 				' change reruns CalculateGST.
-				txtBaseAmount.Text = Val(txtBaseAmount.Text) + Val(oSelRow.Cells("value").Value)
+				txtBaseAmount.Text = Val(txtBaseAmount.Text) - Val(CStr(oSelRow.Tag)) + Val(oSelRow.Cells("value").Value)
+				oSelRow.Tag = CStr(Val(oSelRow.Cells("value").Value))
 				' Moves the user on to enter the GST rate and unlocks that box for entry.
 				txtGSTPer.Focus()
 				txtGSTPer.ReadOnly = False
