@@ -131,6 +131,7 @@ Partial Public Class FrmCRDE
                                 sender.TextMatrix(sender.Row, EnumCNDNCols.pintYesNo) = "Y"
                                 sender.TextMatrix(sender.Row, EnumCNDNCols.pintDocVal) = objBillng.DblNetVal
                             End If
+                            objBillng.Dispose()
                         Case "C000017"
                             objBillng = New FrmBilling
                             ' The grid's price difference (column 26), free quantity (14) and
@@ -147,6 +148,7 @@ Partial Public Class FrmCRDE
                                 sender.TextMatrix(sender.Row, EnumCNDNCols.pintYesNo) = "Y"
                                 sender.TextMatrix(sender.Row, EnumCNDNCols.pintDocVal) = objBillng.DblNetVal
                             End If
+                            objBillng.Dispose()
                         Case "C000003", "D000003"
                             objBillng = New FrmBilling
                             objBillng.drCNDN = drCNDN
@@ -187,6 +189,7 @@ Partial Public Class FrmCRDE
                                 ' applied with "Y", reusing the same billing form.
                                 CalculateSchemeDiscount(arrSchemeDiscountsFree, objBillng, "Y")
                             End If
+                            objBillng.Dispose()
 
                         Case "D000002"
                             objBillng = New FrmBilling
@@ -198,6 +201,7 @@ Partial Public Class FrmCRDE
                                 sender.TextMatrix(sender.Row, EnumCNDNCols.pintYesNo) = "Y"
                                 sender.TextMatrix(sender.Row, EnumCNDNCols.pintDocVal) = objBillng.DblNetVal
                             End If
+                            objBillng.Dispose()
 
                         Case "D000004"
 
