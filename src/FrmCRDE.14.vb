@@ -111,6 +111,9 @@ Partial Public Class FrmCRDE
                     End If
                 Next
             End If
+            If lintIndex > 0 Then
+                ReDim Preserve objWSCDMisc(lintIndex - 1)
+            End If
 
             ' Tax pass: for each record, every ticked grid row of the same customer has its
             ' TaxData file merged into one DataSet.
@@ -120,7 +123,7 @@ Partial Public Class FrmCRDE
                 lindex = 0
                 mdsTaxDtls2 = New DataSet
                 Dim lstrBDfile As String = ""
-                lstrBDfile = objWSCDMisc(lindex).InvoiceId & objWSCDMisc(lindex).Prod_ID & objWSCDMisc(lindex).Batch_ID
+                lstrBDfile = objWSCDMisc(rowNumber).InvoiceId & objWSCDMisc(rowNumber).Prod_ID & objWSCDMisc(rowNumber).Batch_ID
                 ' Spaces and slashes become hyphens so the key can sit in a file name, e.g.
                 ' invoice "INV 12/3", product "P1", batch "B7" give "INV-12-3P1B7" and the file
                 ' "TaxDataINV-12-3P1B7.xml".
@@ -157,7 +160,7 @@ Partial Public Class FrmCRDE
                     End If
                     If Trim(flxCNDN.get_TextMatrix(lintRow, 49)) = "Y" Then
                         'Finding 
-                        If objWSCDMisc(rowNumber).CustNo = Trim(flxCNDN.get_TextMatrix(lintRow, 5)) Then
+                        If objWSCDMisc(rowNumber).CustNo = Trim(flxCNDN.get_TextMatrix(lintRow, 5)) And (gstrCDReasonType <> "D000004" OrElse objWSCDMisc(rowNumber).InvoiceId = Trim(flxCNDN.get_TextMatrix(lintRow, 3))) Then
                             'Save the Detailed Tax Values
 
                             For mintRowIndex = 0 To mdsTaxDtls.Tables(0).Rows.Count - 1
@@ -172,16 +175,16 @@ Partial Public Class FrmCRDE
                                         ' DBNull on either side counts as an empty string, so two
                                         ' null ElPC values match.
                                         If (IIf(IsDBNull(dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId")), "", dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId")) = IIf(IsDBNull(mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElId")), "", mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElId"))) And (IIf(IsDBNull(dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC")), "", dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC")) = IIf(IsDBNull(mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPC")), "", mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPC"))) Then
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElId")
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElPC")
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPos") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElPos")
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("Effect") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("Effect")
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("Basis4Cal") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("Basis4Cal")
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElId")
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPC")
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPos") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPos")
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("Effect") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("Effect")
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("Basis4Cal") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("Basis4Cal")
                                             ' Val turns the stored text into numbers so values
                                             ' from several grid rows add up instead of joining as
                                             ' strings.
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") = Val(dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal")) + Val(mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElVal"))
-                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") = Val(dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal")) + Val(mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("NetVal"))
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") = Val(dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal")) + Val(mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElVal"))
+                                            dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") = Val(dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal")) + Val(mdsTaxDtls.Tables(0).Rows(mintRowIndex)("NetVal"))
                                             mblnFound = True
                                             Exit For
                                         Else
@@ -193,26 +196,27 @@ Partial Public Class FrmCRDE
                                     If mblnFound = False Then
                                         mrow = dsBDTax.Tables(0).NewRow
                                         dsBDTax.Tables(0).Rows.Add(mrow)
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElId")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElId")
 
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElPC")
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPos") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElPos")
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("Effect") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("Effect")
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("Basis4Cal") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("Basis4Cal")
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElVal")
-                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("NetVal")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPC")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPos") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPos")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("Effect") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("Effect")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("Basis4Cal") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("Basis4Cal")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElVal")
+                                        dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex)("NetVal")
                                     End If
 
                                 Else
                                     mrow = dsBDTax.Tables(0).NewRow
                                     dsBDTax.Tables(0).Rows.Add(mrow)
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElId")
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElPC")
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPos") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElPos")
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("Effect") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("Effect")
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("Basis4Cal") = mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("Basis4Cal")
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("ElVal")
-                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex1)("NetVal")
+                                    mintRowIndex1 = dsBDTax.Tables(0).Rows.Count - 1
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElId") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElId")
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPC") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPC")
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElPos") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElPos")
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("Effect") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("Effect")
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("Basis4Cal") = mdsTaxDtls.Tables(0).Rows(mintRowIndex)("Basis4Cal")
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("ElVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex)("ElVal")
+                                    dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") = dsBDTax.Tables(0).Rows(mintRowIndex1)("NetVal") + mdsTaxDtls.Tables(0).Rows(mintRowIndex)("NetVal")
                                 End If
 
                             Next
@@ -237,7 +241,7 @@ Partial Public Class FrmCRDE
                 lindex = 0
                 mdsSalesTax = New DataSet
                 Dim lstrBDStaxfile As String = ""
-                lstrBDStaxfile = objWSCDMisc(lindex).InvoiceId & objWSCDMisc(lindex).Prod_ID & objWSCDMisc(lindex).Batch_ID
+                lstrBDStaxfile = objWSCDMisc(rowNumber).InvoiceId & objWSCDMisc(rowNumber).Prod_ID & objWSCDMisc(rowNumber).Batch_ID
                 lstrBDStaxfile = Replace(lstrBDStaxfile, " ", "-")
                 lstrBDStaxfile = Replace(lstrBDStaxfile, "/", "-")
                 Dim mrowst As DataRow
@@ -262,7 +266,7 @@ Partial Public Class FrmCRDE
                 For lintRow = 1 To flxCNDN.Rows - 1
                     If Trim(flxCNDN.get_TextMatrix(lintRow, 49)) = "Y" Then
                         'Finding 
-                        If objWSCDMisc(rowNumber).CustNo = Trim(flxCNDN.get_TextMatrix(lintRow, 5)) Then
+                        If objWSCDMisc(rowNumber).CustNo = Trim(flxCNDN.get_TextMatrix(lintRow, 5)) And (gstrCDReasonType <> "D000004" OrElse objWSCDMisc(rowNumber).InvoiceId = Trim(flxCNDN.get_TextMatrix(lintRow, 3))) Then
 
                             ' Read only for ticked rows of this customer, unlike the tax pass,
                             ' which reads before the tick test.
@@ -348,7 +352,7 @@ Partial Public Class FrmCRDE
                 For lintRow = 1 To flxCNDN.Rows - 1
                     If Trim(flxCNDN.get_TextMatrix(lintRow, 49)) = "Y" Then
                         'Finding 
-                        If Trim(flxCNDN.get_TextMatrix(lintRow, 5)) = objWSCDMisc(rowNumber).CustNo Then
+                        If Trim(flxCNDN.get_TextMatrix(lintRow, 5)) = objWSCDMisc(rowNumber).CustNo And (gstrCDReasonType <> "D000004" OrElse Trim(flxCNDN.get_TextMatrix(lintRow, 3)) = objWSCDMisc(rowNumber).InvoiceId) Then
                             ' Adds column 50 of every ticked row of this customer; with Option
                             ' Strict Off the cell text is converted to a number, and non-numeric
                             ' text throws, which lands in the Catch.
