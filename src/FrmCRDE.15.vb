@@ -201,10 +201,12 @@ Partial Public Class FrmCRDE
 
             ' Day counts are written to every row from minrow to maxrow, even when pblnNo is True,
             ' including any non-matching rows lying between them. If nothing matched, both stay 0
-            ' and only row 0 is written, with 0 days.
-            For dte5 = minrow To maxrow
-                Me.flxCNDN.set_TextMatrix(dte5, 47, CStr(DateDiff(DateInterval.Day, varMinDate, varMaxDate)))
-            Next dte5
+            ' and no row is written.
+            If minrow > 0 Then
+                For dte5 = minrow To maxrow
+                    Me.flxCNDN.set_TextMatrix(dte5, 47, CStr(DateDiff(DateInterval.Day, varMinDate, varMaxDate)))
+                Next dte5
+            End If
 
         Catch excp As Exception
             ' Rethrows with the form's type name and the failing method's name added. The cursor
