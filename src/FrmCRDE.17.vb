@@ -151,7 +151,7 @@ Partial Public Class FrmCRDE
 
                     ' Subtracts ElVal and NetVal from the row with the same ElId and ElPC. File
                     ' rows with no match in the totals are skipped, and no row is ever added here.
-                    If objWSCDMisc(z).CustNo = flxCNDN.TextMatrix(j, 5).Trim Then
+                    If objWSCDMisc(z).CustNo = flxCNDN.TextMatrix(j, 5).Trim AndAlso Dtst.Tables.Count > 0 Then
                         For rCrNo As Integer = 0 To Dtst.Tables(0).Rows.Count - 1
                             For r As Integer = 0 To dstEleCombined.Tables(0).Rows.Count - 1
                                 If (IIf(IsDBNull(dstEleCombined.Tables(0).Rows(r)("ElId")), "", dstEleCombined.Tables(0).Rows(r)("ElId")) = IIf(IsDBNull(Dtst.Tables(0).Rows(rCrNo)("ElId")), "", Dtst.Tables(0).Rows(rCrNo)("ElId"))) And (IIf(IsDBNull(dstEleCombined.Tables(0).Rows(r)("ElPC")), "", dstEleCombined.Tables(0).Rows(r)("ElPC")) = IIf(IsDBNull(Dtst.Tables(0).Rows(rCrNo)("ElPC")), "", Dtst.Tables(0).Rows(rCrNo)("ElPC"))) Then
@@ -226,7 +226,7 @@ Partial Public Class FrmCRDE
                         Dtst.ReadXml(chkCrdeNde & "/SalesTax" & strRefDocNo & ".xml")
                     Else
                     End If
-                    If objWSCDMisc(lngZ).CustNo = flxCNDN.TextMatrix(j, 5).Trim Then
+                    If objWSCDMisc(lngZ).CustNo = flxCNDN.TextMatrix(j, 5).Trim AndAlso Dtst.Tables.Count > 0 Then
                         For rCrNo As Integer = 0 To Dtst.Tables(0).Rows.Count - 1
                             For r As Integer = 0 To dstEleCombinedTaxes.Tables(0).Rows.Count - 1
                                 If (IIf(IsDBNull(dstEleCombinedTaxes.Tables(0).Rows(r)("ElId")), "", dstEleCombinedTaxes.Tables(0).Rows(r)("ElId")) = IIf(IsDBNull(Dtst.Tables(0).Rows(rCrNo)("ElId")), "", Dtst.Tables(0).Rows(rCrNo)("ElId"))) And (IIf(IsDBNull(dstEleCombinedTaxes.Tables(0).Rows(r)("Pc")), "", dstEleCombinedTaxes.Tables(0).Rows(r)("Pc")) = IIf(IsDBNull(Dtst.Tables(0).Rows(rCrNo)("Pc")), "", Dtst.Tables(0).Rows(rCrNo)("Pc"))) Then
