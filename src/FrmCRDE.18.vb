@@ -158,7 +158,7 @@ Partial Public Class FrmCRDE
                 Dim dblDocValue As Double = 0
                 For intCount = 1 To flxCNDN.Rows - 1
                     If flxCNDN.get_TextMatrix(intCount, EnumCNDNCols.pintYesNo) = "Y" Then
-                        If Trim(flxCNDN.get_TextMatrix(intCount, EnumCNDNCols.pintCustNo)) = objWSCDMisc(0).CustNo Then
+                        If Trim(flxCNDN.get_TextMatrix(intCount, EnumCNDNCols.pintCustNo)) = objWSCDMisc(intMainCount).CustNo Then
                             dblDocValue = dblDocValue + CDbl(flxCNDN.get_TextMatrix(intCount, EnumCNDNCols.pintDocVal))
                         End If
                     End If
@@ -504,9 +504,9 @@ Partial Public Class FrmCRDE
 
     Private Sub txtNewPTD_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNewPTD.TextChanged
         Try
-            ' Checks the new PTD value already stored in the grid against the old PTD before the
-            ' typed value is written.
-            If Val(flxCNDN.get_TextMatrix(flxCNDN.Row, EnumCNDNCols.pintPTDNew)) > Val(flxCNDN.get_TextMatrix(flxCNDN.Row, EnumCNDNCols.pintPTD)) Then
+            ' Checks the typed new PTD value against the old PTD before the typed value is
+            ' written.
+            If Val(txtNewPTD.Text) > Val(flxCNDN.get_TextMatrix(flxCNDN.Row, EnumCNDNCols.pintPTD)) Then
                 MsgBox("New PTD Should Not be Greater than Old PTD .", MsgBoxStyle.Information, "Message")
                 txtNewPTD.Text = ""
                 txtNewPTD.Focus()
