@@ -85,7 +85,7 @@ Partial Public Class FrmCRDE
                     .ColWidth(12) = 1000   '  Free 
                     .ColWidth(16) = 1000   '  Price 
                     .ColWidth(27) = 1600   '  Sales Tax
-                    .ColWidth(49) = 1000  '  Value
+                    .ColWidth(50) = 1000  '  Value
                     'Short Supply Note
                 Case "C000002"  ' Price Diff Note
                     ' Shows invoice, invoice date, customer and price-diff columns and hides both
