@@ -71,6 +71,7 @@ Partial Public Class FrmCRDE
                         .TextMatrix(0, 11) = "Disc Rate"
                         .TextMatrix(0, 14) = "Discount Reason"
                     Case "D000004"  'Debit Note (Transportation Charges)
+                        .ColWidth(10) = 1500
                         .TextMatrix(0, 10) = "DB.Note Value"
                     Case "C000004"  'Credit Note (Transportation Charges)
                         .ColWidth(7) = 1500
