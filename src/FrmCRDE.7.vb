@@ -306,7 +306,7 @@ Partial Public Class FrmCRDE
             ElseIf isZeroOK = True Then
                 If Trim(adjControl.Text) <> "" Then
                     'Amount cannot be 0 unless the credit reason is C000003
-                    If Trim(adjControl.Text) = 0 And gstrCDReasonType <> "C000003" Then
+                    If Not IsNumeric(Trim(adjControl.Text)) OrElse (CDbl(Trim(adjControl.Text)) = 0 And gstrCDReasonType <> "C000003") Then
                         MsgBox(" Invalid " & strMess & ". ", MsgBoxStyle.Information, "Message")
                         adjControl.Focus()
                         Exit Function
