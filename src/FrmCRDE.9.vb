@@ -52,7 +52,7 @@ Partial Public Class FrmCRDE
                 dstInvDetails.Tables(0).DefaultView.Sort = "DocID,DocDate"
             End If
             '--check the condition
-            For Each drI In dstInvDetails.Tables(0).Rows
+            For Each drI In dstInvDetails.Tables(0).Select("", dstInvDetails.Tables(0).DefaultView.Sort)
                 ' The special price is reset for every line. When the lookup is skipped, it stays
                 ' 0 and grid column 21 is left blank.
                 dblSpPrice = 0
@@ -85,13 +85,13 @@ Partial Public Class FrmCRDE
                             ' is dropped.
                             If (Val(drI("STax")) <= 0) And (Val(drI("CGST")) <= 0) And (Val(drI("SGST")) <= 0) And (Val(drI("IGST")) <= 0) Then
                                 blnAllow = False
-                            ElseIf ((Val(drI("STax")) > 0) AndAlso (Math.Round((Val(drI("STax")) - Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
+                            ElseIf ((Val(drI("STax")) > 0) AndAlso (Math.Round((Val(drI("STax")) - Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
                                 blnAllow = False
-                            ElseIf ((Val(drI("CGST")) > 0) AndAlso (Math.Round((Val(drI("CGST")) - Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
+                            ElseIf ((Val(drI("CGST")) > 0) AndAlso (Math.Round((Val(drI("CGST")) - Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
                                 blnAllow = False
-                            ElseIf ((Val(drI("SGST")) > 0) AndAlso (Math.Round((Val(drI("SGST")) - Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
+                            ElseIf ((Val(drI("SGST")) > 0) AndAlso (Math.Round((Val(drI("SGST")) - Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
                                 blnAllow = False
-                            ElseIf ((Val(drI("IGST")) > 0) AndAlso (Math.Round((Val(drI("IGST")) - Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
+                            ElseIf ((Val(drI("IGST")) > 0) AndAlso (Math.Round((Val(drI("IGST")) - Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2) <= 0)) Then
                                 blnAllow = False
                             End If
                         Case "C000005"
@@ -159,10 +159,10 @@ Partial Public Class FrmCRDE
                                         ' example, price 100 with amount 92.5 gives 7.5 as a
                                         ' credit, and amount 110 gives 10 as a debit.
                                         If gblnCN Then
-                                            .TextMatrix(.Row, 26) = Math.Round((drI("Price") - Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2)
+                                            .TextMatrix(.Row, 26) = Math.Round((drI("Price") - Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2)
                                         Else
                                             .TextMatrix(.Row, 26) = _
-                                                Math.Round((Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0)) - drI("Price")), 2)
+                                                Math.Round((Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0)) - drI("Price")), 2)
                                         End If
 
                                         ' The difference is read back from the grid cell, so the
@@ -183,7 +183,7 @@ Partial Public Class FrmCRDE
                                     ' stay visible.
                                     Case "C000003", "D000003"
                                         If gblnCN Then
-                                            .TextMatrix(.Row, 31) = (Math.Round((Val(IIf(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2))
+                                            .TextMatrix(.Row, 31) = (Math.Round((Val(If(Not Trim(txtAmount.Text) = "", CDbl(txtAmount.Text), 0))), 2))
                                         Else
                                             .TextMatrix(.Row, 31) = Math.Round(Val(Trim(txtAmount.Text)), 2)
                                         End If
@@ -256,7 +256,7 @@ Partial Public Class FrmCRDE
                     ' Overdue lines are accepted only when they have a non-empty DocID and a
                     ' positive interest rate. Nothing else from the reason filter above applies
                     ' here.
-                    If Not (IsDBNull(drI("DocID")) Or drI("DocID") = "") And drI("InterestRate") > 0 Then
+                    If Not (IsDBNull(drI("DocID")) OrElse drI("DocID") = "") And drI("InterestRate") > 0 Then
                         With flxCNDN
 
                             .TextMatrix(.Row, 1) = objCD.ConcatinateToDocNo(gStrLocCode, gStrLOBCode, gStrCompCode) & drI("DocNo")
