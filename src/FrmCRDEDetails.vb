@@ -156,17 +156,23 @@ Exit_Line:
     ''' <summary>
     ''' Searches invoices and batch data for the selected product (col3) and the typed batch. It
     ''' fills the invoice list with number, DOCID and date as col1 to col3, sorted by DOCID, and
-    ''' shows the first batch row's dates. A product must be selected, because SelectedItem.col3 is
-    ''' read without a check.
+    ''' shows the first batch row's dates. The product id comes from the selection, or from the Tag
+    ''' in edit mode, and the search is refused when neither is set.
     ''' </summary>
     Private Sub btnBatch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBatch.Click
         Dim CmnFunction = New Utilities.Utilities
         Dim objCN = New BusServices.bsCDMiscelleanousNew
 
         Dim strColInvoice As String()
+        Dim objProdId As Object = cmbProduct.Tag
+        If Not cmbProduct.SelectedItem Is Nothing Then objProdId = cmbProduct.SelectedItem.col3
+        If objProdId Is Nothing Then
+            MsgBox("Select Product", MsgBoxStyle.Information, "Message")
+            Exit Sub
+        End If
 
         Cursor = Cursors.AppStarting
-        dstInvHdr = objCN.DisplayDetails(gStrLocCode, gStrCompCode, gStrLOBCode, "ININ", "IN", Doc_date, gstrCDReasonType, From_date, To_date, cmbProduct.SelectedItem.col3, txtBatch.Text, dstInvHdr, strCust_id, "%")
+        dstInvHdr = objCN.DisplayDetails(gStrLocCode, gStrCompCode, gStrLOBCode, "ININ", "IN", Doc_date, gstrCDReasonType, From_date, To_date, objProdId, txtBatch.Text, dstInvHdr, strCust_id, "%")
         ' Nothing on the form changes if the service returns no DataSet.
         If Not dstInvHdr Is Nothing Then
             If dstInvHdr.Tables("Invoice").Rows.Count > 0 Then
@@ -212,7 +218,7 @@ Exit_Line:
                 End If
             Next
 
-            For Each DtRow In dtInvDetails.Rows
+            For Each DtRow In dtInvDetails.Select(dtInvDetails.DefaultView.RowFilter, dtInvDetails.DefaultView.Sort)
                 DtRow.Item("PROD_ID") = cmbProduct.Tag
                 DtRow.Item("PROD_NAME") = cmbProduct.Text
                 DtRow.Item("INV_ID") = CmbInvoice.Tag
@@ -227,6 +233,7 @@ Exit_Line:
                 ' failure the values already stamped stay as pending changes until they are
                 ' rejected.
                 If ValidateDatatable() = False Then
+                    Cursor = Cursors.Default
                     Exit Sub
                 End If
                 ' Scales the old free quantity by the share of the balance being returned. For
@@ -242,14 +249,18 @@ Exit_Line:
             Select Case MsgBox("Add To List ", MsgBoxStyle.Question + MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore, "Message")
                 Case MsgBoxResult.No
                     ClearForm()
+                    Cursor = Cursors.Default
                     Exit Sub
                 Case MsgBoxResult.Cancel
+                    Cursor = Cursors.Default
                     Exit Sub
                 Case MsgBoxResult.Yes
                     If ValidateHeader() = False Then
+                        Cursor = Cursors.Default
                         Exit Sub
                     End If
                     If ValidateDatatable() = False Then
+                        Cursor = Cursors.Default
                         Exit Sub
                     End If
 
@@ -258,6 +269,7 @@ Exit_Line:
             ' An empty table is reported instead of closing with nothing entered.
             If dtInvDetails.Rows.Count = 0 Then
                 MsgBox("Please Enter Details", MsgBoxStyle.Information, "Message")
+                Cursor = Cursors.Default
                 Exit Sub
             End If
 
@@ -301,9 +313,6 @@ Exit_Line:
                     MsgBox("Qty cannot be Blank", MsgBoxStyle.Information, "Message")
                     Exit Function
                 End If
-                ' Reads the grid cell at the same index as the table row, so grid row order must
-                ' match table row order.
-                intTotQty += Val(dgDetails.Rows(RwCount).Cells("QTY").Value)
                 ' Each row on its own may not exceed the invoice balance.
                 If Val(dtInvDetails.Rows(RwCount).Item("QTY")) > Val(txtBalanceQty.Text) Then
                     MsgBox("Qty cannot be greater than Balance Qty In Row No " & RwCount + 1 & "."".", MsgBoxStyle.Information, "Message")
@@ -347,9 +356,13 @@ Exit_Line:
                 ' Refuses the entry while an earlier request for the same invoice, product and
                 ' batch awaits approval.
                 If bsdetailsvali.CheckRequestExists(dtInvDetails.Rows(RwCount).Item("INV_ID"), dtInvDetails.Rows(RwCount).Item("PROD_ID"), dtInvDetails.Rows(RwCount).Item("BATCH_ID"), strGETITEMID, gstrCDReasonType) = True Then
-                    MsgBox("Already Request For Invoice No : " & CmbInvoice.SelectedItem.col1 & " and Product : " & cmbProduct.SelectedItem.col1 & " and Batch : " & dtInvDetails.Rows(RwCount).Item("BATCH_ID") & " is pending for Approval. " & vbCrLf & "Please get that Request cleared from HO!!!")
+                    MsgBox("Already Request For Invoice No : " & If(CmbInvoice.SelectedItem Is Nothing, CmbInvoice.Text, CmbInvoice.SelectedItem.col1) & " and Product : " & If(cmbProduct.SelectedItem Is Nothing, cmbProduct.Text, cmbProduct.SelectedItem.col1) & " and Batch : " & dtInvDetails.Rows(RwCount).Item("BATCH_ID") & " is pending for Approval. " & vbCrLf & "Please get that Request cleared from HO!!!")
                     Exit Function
                 End If
+            Next
+            ' The total covers the rows the grid shows through the view.
+            For Each DrView As DataRowView In dtInvDetails.DefaultView
+                intTotQty += Val(DrView.Item("QTY"))
             Next
             ' Rows that pass one by one can still fail here. With a balance of 50, rows of 30 and
             ' 25 each pass, but their total of 55 is refused.
@@ -361,7 +374,7 @@ Exit_Line:
             ' party fields count as duplicates.
             For intLoop1 = 0 To dtInvDetails.Rows.Count - 1
                 For intLoop2 = intLoop1 + 1 To dtInvDetails.Rows.Count - 1
-                    If Val(dtInvDetails.Rows(intLoop1).Item("QTY")) = Val(dtInvDetails.Rows(intLoop2).Item("QTY")) And Val(dtInvDetails.Rows(intLoop1).Item("SP_RATE")) = Val(dtInvDetails.Rows(intLoop2).Item("SP_RATE")) And Val(dtInvDetails.Rows(intLoop1).Item("PARTY_NO")) = Val(dtInvDetails.Rows(intLoop2).Item("PARTY_NO")) And Val(dtInvDetails.Rows(intLoop1).Item("PARTY_NAME")) = Val(dtInvDetails.Rows(intLoop2).Item("PARTY_NAME")) And Val(dtInvDetails.Rows(intLoop1).Item("PARTY_DATE")) = Val(dtInvDetails.Rows(intLoop2).Item("PARTY_DATE")) Then
+                    If Val(dtInvDetails.Rows(intLoop1).Item("QTY")) = Val(dtInvDetails.Rows(intLoop2).Item("QTY")) And Val(dtInvDetails.Rows(intLoop1).Item("SP_RATE")) = Val(dtInvDetails.Rows(intLoop2).Item("SP_RATE")) And Val(dtInvDetails.Rows(intLoop1).Item("PARTY_NO")) = Val(dtInvDetails.Rows(intLoop2).Item("PARTY_NO")) And dtInvDetails.Rows(intLoop1).Item("PARTY_NAME").ToString() = dtInvDetails.Rows(intLoop2).Item("PARTY_NAME").ToString() And dtInvDetails.Rows(intLoop1).Item("PARTY_DATE").ToString() = dtInvDetails.Rows(intLoop2).Item("PARTY_DATE").ToString() Then
                         MsgBox("Duplicate Records :", MsgBoxStyle.Information, "Message")
                         Exit Function
                     End If
@@ -593,6 +606,7 @@ Exit_Line:
     Private Sub CmbInvoice_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbInvoice.SelectionChangeCommitted
         Cursor = Cursors.AppStarting
         If ValidateDetails() = False Then
+            Cursor = Cursors.Default
         Else
             If Not CmbInvoice.SelectedItem Is Nothing Then
                 ' After this line the combo text is the DOCID, and that text is what goes to
@@ -722,9 +736,9 @@ Exit_Line:
             End If
             Return decGSTRate
         Catch ex As Exception
-            ' After the message the function ends without a Return, so the caller gets 0, the
-            ' Decimal default.
+            ' After the message the invoice's own tax rate is returned, so the caller keeps it.
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            Return dblTAX
         End Try
     End Function
 
