@@ -286,6 +286,8 @@ Partial Public Class FrmCRDE
         Catch ex As Exception
             txtInformation.Text = ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+        Finally
+            clsFrmTax.Dispose()
         End Try
     End Sub
 End Class
