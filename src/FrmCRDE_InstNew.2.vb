@@ -38,12 +38,11 @@ Partial Public Class FrmCRDE_InstNew
 
             Dim strFilePathName As String = (gstrFilePath_IbisParameter + "IbisParameters.xml")
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
-            ' CBool on the parameter text: an empty or non-boolean value throws and jumps to the
-            ' catch, leaving SetRights, the lists and the clear undone.
-            gblnSchemeDiscCustomerwise = CBool(BsCribPrice.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSchemeDiscCustomerwise", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+            ' The flag is True only when its text is TRUE in any case, so a missing one gives False.
+            gblnSchemeDiscCustomerwise = UCase(BsCribPrice.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSchemeDiscCustomerwise", gstrFilePath_IbisParameter + "IbisParameters.xml", "")) = "TRUE"
             gstrIntDBNTOnChqDt = BsCribPrice.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIntDBNTOnChqDt", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
             gstrPriceDiff = bsPriceDiff.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPriceDiff", strFilePathName, "")
-            PricediffrenceInvDateLogindateDiff = CInt(bsPriceDiff.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "PricediffrenceInvDateLogindateDiff", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+            PricediffrenceInvDateLogindateDiff = Val(bsPriceDiff.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "PricediffrenceInvDateLogindateDiff", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
 
             Call SetRights()
             Call FillCombo()
@@ -330,13 +329,14 @@ Partial Public Class FrmCRDE_InstNew
         Try
             If (CmbDoctors.SelectedItem IsNot Nothing) Then
                 dtsData = WSCDMiscelleanous.GetSPPriceRefNo(CStr(cmbCustCode.SelectedItem.COL3), CStr(CmbDoctors.SelectedValue), CStr(CmbProdName.SelectedValue))
-                ' When no reference numbers come back, the list keeps its earlier contents, for
-                ' example those loaded for a previously chosen doctor.
+                ' When no reference numbers come back, the list is emptied.
                 If dtsData.Tables(0).Rows.Count > 0 Then
                     cmbRefNo.DataSource = dtsData.Tables("RefNo")
                     cmbRefNo.ValueMember = "REF_NO"
                     cmbRefNo.DisplayMember = "REF_NO"
                     cmbRefNo.SelectedIndex = -1
+                Else
+                    cmbRefNo.DataSource = Nothing
                 End If
             End If
             Me.Cursor = Cursors.Default
@@ -352,10 +352,10 @@ Partial Public Class FrmCRDE_InstNew
         Dim strProdName As String
         ' Reads the name from the bound table row at the code list's index. This holds because
         ' both product lists use the same unsorted table, so an index is the same row in each.
-        ' FindString then selects the first name that starts with that text.
+        ' The name list is then set to that same index.
         strProdName = CStr(CType(CmbProdCode.DataSource, DataTable).Rows(CmbProdCode.SelectedIndex)("Prod_Name"))
         'sets item name
-        CmbProdName.SelectedIndex = CmbProdName.FindString(strProdName)
+        CmbProdName.SelectedIndex = CmbProdCode.SelectedIndex
     End Sub
 
     Private Sub cmbProdName_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbProdName.SelectedIndexChanged
@@ -365,11 +365,10 @@ Partial Public Class FrmCRDE_InstNew
     End Sub
     Private Sub cmbProdName_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles CmbProdName.SelectionChangeCommitted
         Dim strProdCode As String
-        ' Mirror of the code handler: the code at the name list's row index is found in the code
-        ' list by prefix match.
+        ' Mirror of the code handler: the code list is set to the name list's row index.
         strProdCode = CStr(CType(CmbProdName.DataSource, DataTable).Rows(CmbProdName.SelectedIndex)("Prod_Code"))
         'sets itemCode
-        CmbProdCode.SelectedIndex = CmbProdCode.FindString(strProdCode)
+        CmbProdCode.SelectedIndex = CmbProdName.SelectedIndex
     End Sub
     ''' <summary>
     ''' Copies the code item's COL2 into the name list's text. Clearing the code also clears the
