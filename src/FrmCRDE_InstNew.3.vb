@@ -111,9 +111,9 @@ Partial Public Class FrmCRDE_InstNew
                     ' grid, which flxSettingLoad leaves writable.
                     .Cells("CR_QTY").Value = Val(txtBalanceQty.Text)
 
-                    ' Free quantity credited is QTY × dblFQty ÷ balance, rounded to 2 places. For
-                    ' example, QTY 100, dblFQty 10 and balance 50 give 20.
-                    .Cells("CR_FQTY").Value = System.Math.Round((dstInvHdr.Tables("Invoice").DefaultView(0).Item("QTY") * dblFQty) / Val(txtBalanceQty.Text), 2)
+                    ' Free quantity credited is balance × dblFQty ÷ QTY, rounded to 2 places. For
+                    ' example, QTY 100, dblFQty 10 and balance 50 give 5.
+                    .Cells("CR_FQTY").Value = System.Math.Round((Val(txtBalanceQty.Text) * dblFQty) / dstInvHdr.Tables("Invoice").DefaultView(0).Item("QTY"), 2)
                     .Cells("Rate").Value = dstInvHdr.Tables("Invoice").DefaultView(0).Item("PRICE")
                     .Cells("MRP").Value = dstInvHdr.Tables("Invoice").DefaultView(0).Item("MRP")
                     .Cells("UED").Value = dstInvHdr.Tables("Invoice").DefaultView(0).Item("UED")
