@@ -7,24 +7,24 @@ Partial Public Class FrmCRDE_InstNew
         If Not mblnCanSave Or Not CmdSave.Enabled Then Exit Sub
         Dim strMsg As String
         Dim bs1 As BusServices.bsCDMiscelleanousNew
-        ' The button is disabled before any prompt; among the exits below, only a failed remark
-        ' check turns it back on.
+        ' The button is disabled before any prompt; each exit below that saves nothing turns it
+        ' back on.
         CmdSave.Enabled = False
-        If Not Main.isSystemDateFormatDDMMYYYY(False) Then Exit Sub
+        If Not Main.isSystemDateFormatDDMMYYYY(False) Then CmdSave.Enabled = True : Exit Sub
         Try
             bs1 = New BusServices.bsCDMiscelleanousNew
             ' Answering No saves nothing. Yes runs the remark check and then the per-row rate
             ' check, and either failure ends the save.
             Select Case MsgBox("Save ?", MsgBoxStyle.YesNo)
                 Case MsgBoxResult.No
-                    Exit Sub
+                    CmdSave.Enabled = True : Exit Sub
                 Case MsgBoxResult.Yes
                     If Not ValidateData() Then
                         Me.Cursor = Cursors.Arrow
                         CmdSave.Enabled = True : Exit Sub
                     End If
                     If Not ValidateDatatable() Then
-                        Exit Sub
+                        CmdSave.Enabled = True : Exit Sub
                     End If
             End Select
             ' The tax table goes in first and the element table second. ToTable builds a
@@ -58,6 +58,7 @@ Partial Public Class FrmCRDE_InstNew
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            CmdSave.Enabled = True
         End Try
     End Sub
 
@@ -71,7 +72,7 @@ Partial Public Class FrmCRDE_InstNew
             ' one in the message. A special price equal to or above the rate fails: 50 against 50
             ' or 40 fails, and 30 against 50 passes. Val reads blank or non-numeric text as 0, so
             ' an empty special price passes against any positive rate.
-            For intRow As Integer = 1 To dgrdView.Rows.Count - 1
+            For intRow As Integer = 0 To dgrdView.Rows.Count - 1
                 If Val(Me.txtSPPrice.Text) = Val(dgrdView.Rows(intRow).Cells("RATE").Value) Then
                     MsgBox("Special Rate Should be less than Rate In Row No " & intRow + 1 & ".", MsgBoxStyle.Information, "Message")
                     Exit Function
@@ -223,7 +224,7 @@ Partial Public Class FrmCRDE_InstNew
                 dstInvHdr = (wssobjcdm.DisplayDetails(gStrLocCode, gStrCompCode, gStrLOBCode, "ININ", "IN", gStrLoginDate, gstrCDReasonType, gConstMinDate, gConstMinDate, CmbProdName.SelectedValue, CmbBatch.SelectedValue, dstInvHdr, cmbCustCode.SelectedItem.COL3, "%"))
 
                 If dstInvHdr.Tables(0).Rows.Count > 0 Then
-                    CmbInvoice.DataSource = dstInvHdr.Tables("Invoice")
+                    CmbInvoice.DataSource = New DataView(dstInvHdr.Tables("Invoice"))
                     CmbInvoice.ValueMember = "DOCID"
                     CmbInvoice.DisplayMember = "DOCNO"
                     CmbInvoice.SelectedIndex = -1
@@ -268,7 +269,7 @@ Partial Public Class FrmCRDE_InstNew
     Private Sub CmbInvoice_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbInvoice.SelectionChangeCommitted
         Me.Cursor = Cursors.AppStarting
         If CmbInvoice.SelectedItem IsNot Nothing Then
-            CmbInvoice.Text = CmbInvoice.DisplayMember
+            CmbInvoice.Text = CmbInvoice.GetItemText(CmbInvoice.SelectedItem)
             ' Filters the Invoice table to the chosen DOCID. The first matching row's QTY fills
             ' both the invoiced and balance boxes, so the balance starts at the full invoiced
             ' quantity, and FreeQty fills dblFQty and txtInvFQty.
