@@ -30,6 +30,9 @@ Partial Public Class FrmCRDE_InstNew
             dsProductWise = New DataSet
             CreateDataSet()
             dsProductWise = AddGridToDataset()
+            If dsProductWise Is Nothing Then
+                Exit Sub
+            End If
 
             dselements = objLSTservices.BillingElements(dsProductWise, "", gStrLocCode, "", gStrLOBCode, _
                                                               gStrCompCode, gStrLOBYear, cmbCustCode.SelectedItem.col3, gstrCDReasonType)
@@ -121,6 +124,8 @@ Partial Public Class FrmCRDE_InstNew
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 #End Region
@@ -168,7 +173,7 @@ Partial Public Class FrmCRDE_InstNew
                 drData("PROD_ID") = dgrdView.Rows(intrVal).Cells("PROD_ID").Value
                 drData("BATCH_ID") = dgrdView.Rows(intrVal).Cells("BATCH_ID").Value
                 drData("QTY") = dgrdView.Rows(intrVal).Cells("CR_QTY").Value
-                drData("RATE") = dgrdView.Rows(intrVal).Cells("RATE").Value
+                drData("PREV_RATE") = dgrdView.Rows(intrVal).Cells("RATE").Value
                 drData("SP_RATE") = dgrdView.Rows(intrVal).Cells("SP_PRICE").Value
                 drData("RATE") = dgrdView.Rows(intrVal).Cells("PRICE_DIFF").Value
                 drData("DISC_RATE") = dgrdView.Rows(intrVal).Cells("DISCRATE").Value
@@ -239,6 +244,8 @@ Partial Public Class FrmCRDE_InstNew
                 dgFind.Visible = True
                 dgFind.Enabled = True
                 tbCNDN.SelectedTab = tbView
+            Else
+                dgFind.DataSource = Nothing
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
