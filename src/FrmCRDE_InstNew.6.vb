@@ -41,11 +41,11 @@ Partial Public Class FrmCRDE_InstNew
             ds = objBsDoc.OpenCNDN("C", gStrLOBCode, gStrCompCode, gStrLocCode, gstrCDReasonType, False, _
                                IIf(txtDocNo.Text = "", "%", Trim(txtDocNo.Text)), _
                                "%", strDocDate)
-            ' Rows are bound to dgFind. An empty result only clears dgrdView, so dgFind keeps
-            ' whatever it showed before.
+            ' Rows are bound to dgFind. An empty result clears both dgFind and dgrdView.
             If ds.Tables("OpenCD").Rows.Count > 0 Then
                 dgFind.DataSource = ds
             Else
+                dgFind.DataSource = Nothing
                 dgrdView.DataSource = Nothing
             End If
         Catch ex As Exception
@@ -298,15 +298,15 @@ Partial Public Class FrmCRDE_InstNew
                 ds.Tables("Invoices").DefaultView.RowFilter = "DOC_ID = '" & dgFind.CurrentRow.Cells("DOC_ID").Value.ToString & "'"
                 dftView = ds.Tables("Invoices").DefaultView
                 If dftView.Count > 0 Then
-                    ' The header and lines are filled only when DocSource returns rows. FillGrid
-                    ' runs either way, using whatever txtDocNo.Tag holds at that moment.
+                    ' The header, lines and tax breakdown are filled only when DocSource returns
+                    ' rows, so FillGrid uses the txtDocNo.Tag that FillHeader just set.
                     dsRgaData = objBsDoc.DocSource(dgFind.CurrentRow.Cells("DOC_ID").Value.ToString, gstrCDReasonType, gblnCNDNRequest)
                     If dsRgaData.Tables(0).Rows.Count > 0 Then
                         FillHeader(dftView)
                         AssignGridValues(dsRgaData)
                         tbCNDN.SelectedTab = tbDetails
+                        FillGrid()
                     End If
-                    FillGrid()
                     If gblnCNDNRequest = True Then
                         txtInformation.ForeColor = Color.Red
                         ' "Y" shows approval received and "R" shows rejected. Any other value,
