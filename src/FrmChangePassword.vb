@@ -35,7 +35,7 @@ Public Class FrmChangePassword
             cmbUser.Items.Clear()
             If Not dtslCmb Is Nothing Then
                 If dtslCmb.Tables(0).Rows.Count > 0 Then
-                    Dim ColsName() As String = New String() {"USER_NAME", "USER_ID", "USER_PWD"}
+                    Dim ColsName() As String = New String() {"USER_NAME", "USER_ID"}
                     With ObjGenFun
                         .Fill_IBISCombo(cmbUser, dtslCmb, ColsName)
                     End With
