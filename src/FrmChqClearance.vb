@@ -252,6 +252,9 @@ Public Class FrmChqClearance
                 ' Only grid rows with a clearing date are copied. That is why CDate below never
                 ' sees a DBNull clearing date.
                 dsChqClear = AddGridToDataset()
+                If dsChqClear Is Nothing Then
+                    Exit Sub
+                End If
 
                 ' Each copied row must have a clearing date no earlier than the cheque date and no
                 ' later than the login date. Row numbers count only the copied rows. If grid rows
