@@ -46,7 +46,7 @@ Public Class FrmChqNoUpdate
             ' The service lists every location at head office ("HDOF") and the login's own location
             ' elsewhere; asked only at head office, a depot had no table 0 to read.
             objDsGetDetails = objTransferDetails.GetLocationInfo(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId)
-            If objDsGetDetails.Tables(0).Rows.Count > 0 Then
+            If objDsGetDetails.Tables.Count > 0 AndAlso objDsGetDetails.Tables(0).Rows.Count > 0 Then
                 Me.cmbLocation.DataSource = objDsGetDetails.Tables(0)
                 Me.cmbLocation.ValueMember = "LOC_ID"
                 Me.cmbLocation.DisplayMember = "LOC_NAME"
