@@ -398,8 +398,8 @@ Public Class FrmClaimSettlement
         Try
             ds2 = objCN.Docsource(dgview.CurrentRow.Cells("DOC_ID").Value.ToString)
             If dt.Rows.Count > 0 Then
-                dt.DefaultView.RowFilter = "DOC_ID = '" & dgview.CurrentRow.Cells("DOC_ID").Value.ToString & "'"
-                dftView = dt.DefaultView
+                dftView = New DataView(dt)
+                dftView.RowFilter = "DOC_ID = '" & dgview.CurrentRow.Cells("DOC_ID").Value.ToString & "'"
                 If ds2.Tables(0).Rows.Count > 0 Then
                     FillHeader(dftView)
                     tpCNDN.SelectedTab = tpDetails
@@ -476,6 +476,7 @@ Public Class FrmClaimSettlement
         End If
         CmdSave.Enabled = False
         If isSystemDateFormatDDMMYYYY(False) = False Then
+            CmdSave.Enabled = True
             Return
         End If
         Dim oMiscellaneous As New bsCDMiscelleanous
@@ -512,6 +513,12 @@ Public Class FrmClaimSettlement
                         Dim userdocno As String = "%"
                         If oDs.Tables(0).Rows.Count > 0 Then
                             strMessage = oCN.InsertCNDN(gStrCompCode, gStrLOBCode, gStrLocCode, mstrDocType, gstrSubTranType, gStrLOBYear, gStrLoginDate, txtRemark.Text.Trim, gstrUserId, cmbReason.SelectedValue, IIf(txtRefNo.Text = "", "", txtRefNo.Text.Trim), IIf(dtpRefDate.Checked, dtpRefDate.Value.ToShortDateString, Nothing), gstrCurrency, gstrExchangeRate, oDs)
+                        Else
+                            MsgBox("Please select invoice", MsgBoxStyle.Information, "Message")
+                            dtHead.DefaultView.RowFilter = ""
+                            Me.Cursor = Cursors.Arrow
+                            CmdSave.Enabled = True
+                            Exit Sub
                         End If
 
                         If strMessage.Contains("Successfully") Then
@@ -525,6 +532,7 @@ Public Class FrmClaimSettlement
                     End With
                     oDs = Nothing
                 Case MsgBoxResult.No
+                    CmdSave.Enabled = True
                     Exit Sub
             End Select
 
@@ -532,6 +540,7 @@ Public Class FrmClaimSettlement
 
         Catch ex As Exception
             Me.Cursor = Cursors.Arrow
+            CmdSave.Enabled = mblnAddFlag
             txtInformation.Text = ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
@@ -640,7 +649,7 @@ Public Class FrmClaimSettlement
 
                         'Add header row
                         str = "A1"
-                        str1 = "AD"
+                        str1 = GetExcelColumnName(dsToExcel.Tables(0).Columns.Count)
                         str2 = str1 & (dsToExcel.Tables(0).Rows.Count + 1).ToString
                         objRange = objSheet.Range(str, str2)
                         'populate array into the Range
@@ -675,7 +684,10 @@ Public Class FrmClaimSettlement
                         str1 = "Calim Settlement _" & cmbReason.Text & "_" & Today.Day & Today.Month & Today.Year & ".xls"
 
                         SaveDailog.FileName = str1
-                        SaveDailog.ShowDialog()
+                        If SaveDailog.ShowDialog() <> DialogResult.OK Then
+                            Me.Cursor = Cursors.Default
+                            Exit Sub
+                        End If
                         'User give path for file to save.
                         str1 = SaveDailog.FileName
 
@@ -761,6 +773,16 @@ Public Class FrmClaimSettlement
             GC.Collect()
         End Try
     End Sub
+    Private Function GetExcelColumnName(ByVal intColumn As Integer) As String
+        Dim strName As String = String.Empty
+        While intColumn > 0
+            Dim intMod As Integer = (intColumn - 1) Mod 26
+            strName = Chr(65 + intMod) & strName
+            intColumn = (intColumn - intMod) \ 26
+        End While
+        Return strName
+    End Function
+
     Private Function GetData(ByVal a_dtData As DataTable) As Object(,)
 
         Dim objData(a_dtData.Rows.Count, a_dtData.Columns.Count - 1) As Object
