@@ -156,10 +156,10 @@ Public Class FrmCommisionMaster
         If _FormLoad Then
             ' The hidden TextBox1 and TextBox2 hold the ids from the two combos.
             TextBox1.Text = cmbProduct.SelectedValue
-            ' Index 0 selects index 0 in the other combo; any other index sets the other combo's
+            ' Index 0 sets the other combo's Text from row 0; any other index sets the other combo's
             ' Text, which in turn raises that combo's SelectedIndexChanged.
             If cmbProduct.SelectedIndex = 0 Then
-                cmbProductCode.SelectedIndex = 0
+                cmbProductCode.Text = DirectCast(cmbProduct.DataSource, DataTable).Rows(0)("PROD_CODE")
             Else
                 cmbProductCode.Text = DirectCast(cmbProduct.DataSource, DataTable).Rows(cmbProduct.SelectedIndex)("PROD_CODE")
             End If
@@ -170,7 +170,7 @@ Public Class FrmCommisionMaster
         If _FormLoad Then
             TextBox2.Text = cmbProductCode.SelectedValue
             If cmbProductCode.SelectedIndex = 0 Then
-                cmbProduct.SelectedIndex = 0
+                cmbProduct.Text = DirectCast(cmbProductCode.DataSource, DataTable).Rows(0)("PROD_NAME")
             Else
                 cmbProduct.Text = DirectCast(cmbProductCode.DataSource, DataTable).Rows(cmbProductCode.SelectedIndex)("PROD_NAME")
             End If
@@ -272,8 +272,8 @@ Public Class FrmCommisionMaster
                     End If
                     Me.Cursor = Cursors.Default
                     ' Re-applies the Edit rights after a save; when the save succeeded, the Cancel
-                    ' click above has already disabled Edit.
-                    CmdEdit.Enabled = mblnCanEdit
+                    ' click above has already disabled Edit and it stays disabled.
+                    CmdEdit.Enabled = mblnCanEdit And Not StrMsg.Contains("Saved Successfully.")
             End Select
 
         Catch ex As Exception
@@ -485,7 +485,7 @@ Public Class FrmCommisionMaster
     Private Sub txtInvoiceBDS_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtInvoiceBDS.KeyPress
         Numeric_n_Decimals(e, Asc(e.KeyChar), "", txtInvoiceBDS.Text, 9999.0, 2, False)
     End Sub
-    Private Sub txtInterest_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtInterest_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TXTINTEREST.KeyPress
         Numeric_n_Decimals(e, Asc(e.KeyChar), "", TXTINTEREST.Text, 9999.0, 2, False)
     End Sub
     Private Sub txtPaymentComision_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPaymentComision.KeyPress
@@ -688,6 +688,7 @@ Public Class FrmCommisionMaster
         Try
             Dim Drow As DataGridViewRow = dgrdComision.CurrentRow
             Drow.Cells("PROD_ID").Value = cmbProduct.SelectedValue
+            Drow.Cells("PROD_CODE").Value = cmbProductCode.Text
             Drow.Cells("PROD_NAME").Value = cmbProduct.Text
             Drow.Cells("ORDERBDS").Value = Val(txtOrderBDS.Text)
             Drow.Cells("INVBDS").Value = Val(txtInvoiceBDS.Text)
