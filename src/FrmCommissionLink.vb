@@ -50,8 +50,8 @@ Public Class FrmCommissionLink
             ' Each View replaces the whole dataset. If no agent is chosen, SelectedValue is
             ' Nothing and that is what the service receives.
             dstdata = wstcommisionlink.GetOrderList(cmbPartyName.SelectedValue, strDOCID)
-            ' A grid is rebound only when its table has rows, so an empty result leaves the
-            ' previous binding on screen.
+            ' The order grid is unbound when its table is empty; the invoice grid is rebound
+            ' only when its table has rows, so an empty result leaves its previous binding.
             If dstdata.Tables("Order").Rows.Count > 0 Then
                 dgrdOrderList.DataSource = dstdata.Tables("Order")
                 With dgrdOrderList
@@ -81,6 +81,8 @@ Public Class FrmCommissionLink
                     .Columns("ALLOCATE_QTY").Width = 100
                     .Columns("CHK").HeaderText = "Select Product"
                 End With
+            Else
+                dgrdOrderList.DataSource = Nothing
             End If
             If dstdata.Tables("Invoice").Rows.Count > 0 Then
                 dgrdInvoice.DataSource = dstdata.Tables("Invoice")
