@@ -400,6 +400,7 @@ Public Class FrmCommissionPayment
                     ' Payment_DATE.
                     If _StrMode = "ADD" Then
                         Dim objrw As DataRow
+                        dstdetails.Tables("Header").Rows.Clear()
                         objrw = dstdetails.Tables("Header").NewRow
                         objrw("ACC_ID") = cmbPartyName.SelectedValue
                         objrw("CommissionType_ID") = cmbCommissionType.SelectedValue
@@ -515,7 +516,7 @@ Public Class FrmCommissionPayment
             CmdView.Enabled = True
             CmdSave.Enabled = False
             CmdFind.Enabled = False
-            CmdEdit.Enabled = True
+            CmdEdit.Enabled = mblnCanEdit
 
             Me.TabOrderBDS.SelectedTab = TabOrder
             txtInformation.Text = "View Payment Details"
@@ -540,12 +541,13 @@ Public Class FrmCommissionPayment
                 cmbCommissionType.Text = .Item("CommissionType_Name")
                 txtBDSAmt.Text = .Item("TotalBDS_Amt")
                 txtTDSAmt.Text = .Item("TotalTDS_Amt")
+                txtSTAmt.Text = .Item("TotalST_Amt")
                 txtBDSTDSAmt.Text = .Item("TotalBDSTDS_Amt")
                 txtNetAmt.Text = .Item("TotalNet_Amt")
             End With
             dgrdCommission.DataSource = dstdetails.Tables("Details")
             dgrdCommission.AllowUserToAddRows = False
-            dgrdCommission.AllowUserToDeleteRows = True
+            dgrdCommission.AllowUserToDeleteRows = False
             dgrdCommission.AllowUserToResizeRows = False
             ' Read-only means ticks can't change, so CellEndEdit never recomputes the stored
             ' totals shown above.
