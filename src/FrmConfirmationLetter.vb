@@ -76,7 +76,6 @@ Public Class FrmConfirmationLetter
             cmdFind.Enabled = False
             ''CHECK FOR USER'S RECORD SAVE RIGHT AND ENABLE SAVE BUTTON ''
             CmdSave.Enabled = mblnModify And mblnCanSave
-            CmdSave.Enabled = True
             cmdAdd.Enabled = False
             CmdDetails.Enabled = True
             disableMenus(True)
@@ -104,14 +103,15 @@ Public Class FrmConfirmationLetter
     Private Sub FillCustomer()
         Dim objWsConfirmationLetter As New WsConfirmationLetter.WsConfirmationLetter 'Creating Object for webservice'
         Dim dsCustomer As New DataSet ' Declaring Object With New Keyword
+        Dim strLocCode As String
         Try
             If CmbLoc.SelectedIndex = -1 Then
-                gStrLocCode = ""
+                strLocCode = ""
             Else
-                gStrLocCode = CmbLoc.SelectedValue
+                strLocCode = CmbLoc.SelectedValue
             End If
 
-            dsCustomer = objWsConfirmationLetter.FillCustomer(gStrLocCode)
+            dsCustomer = objWsConfirmationLetter.FillCustomer(strLocCode)
             CmbCustomerNo.DataSource = dsCustomer.Tables("Customer").DefaultView.ToTable
             CmbCustomerNo.DisplayMember = "ACC_CODE"
             CmbCustomerNo.ValueMember = "ACC_ID"
@@ -317,12 +317,14 @@ Public Class FrmConfirmationLetter
             txtPayable.Text = drvView("BRANCH")
             txtRemarks.Text = drvView("REMARKS")
             If IsDBNull(drvView("REMINDER1_NO")) Then
+                txtReminderNo1.Clear()
                 txtReminderNo1.Enabled = False
             Else
                 txtReminderNo1.Text = drvView("REMINDER1_NO")
             End If
 
             If IsDBNull(drvView("REMINDER2_NO")) Then
+                txtReminderNo2.Clear()
                 txtReminderNo2.Enabled = False
             Else
                 txtReminderNo2.Text = drvView("REMINDER2_NO")
@@ -527,6 +529,7 @@ Public Class FrmConfirmationLetter
             CmbCustomerName.SelectedIndex = -1
             txtChequeAmt.Clear()
             txtDocNo.Clear()
+            txtDocNo.Tag = Nothing
             DtpDocDate.Checked = False
             txtDrawnOn.Clear()
             txtPayable.Clear()
