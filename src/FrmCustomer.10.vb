@@ -98,6 +98,7 @@ Partial Public Class FrmCustomer
             ' stops before changing tabs or buttons.
             If strReturn <> "" Then
                 MsgBox(strReturn, MsgBoxStyle.Critical, "Message")
+                Me.Cursor = Cursors.Default
                 Exit Sub
             End If
             ' The Team box always shows the current line-of-business name from gstrLOBName,
