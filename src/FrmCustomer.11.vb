@@ -226,11 +226,11 @@ Partial Public Class FrmCustomer
                 End If
                 ' When all three flags are "N", RdbOther is selected with both option boxes
                 ' already cleared. Here the flags are read with different casing ("TaxonMaster",
-                ' "TaxonFree"), which column lookup matches case-insensitively. These reads have
-                ' no DBNull guard.
+                ' "TaxonFree"), which column lookup matches case-insensitively. A DBNull flag
+                ' skips this check.
                 With recFindCust.Tables("CustMaster").DefaultView(0)
-                    If .Item("TaxonMaster") = "N" Then
-                        If .Item("TaxOnMRP") = "N" And .Item("TaxonFree") = "N" Then
+                    If Not IsDBNull(.Item("TaxonMaster")) AndAlso .Item("TaxonMaster") = "N" Then
+                        If Not IsDBNull(.Item("TaxOnMRP")) AndAlso Not IsDBNull(.Item("TaxonFree")) AndAlso .Item("TaxOnMRP") = "N" AndAlso .Item("TaxonFree") = "N" Then
                             RdbOther.Checked = True
                         End If
                     End If
