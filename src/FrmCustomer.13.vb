@@ -251,7 +251,7 @@ Partial Public Class FrmCustomer
     Private Sub dgrdMTMargin_DataError(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewDataErrorEventArgs) Handles dgrdMTMargin.DataError
         Try
             If dgrdMTMargin.CurrentCell.ColumnIndex = dgrdMTMargin.Columns("MT_MARGIN").Index Then
-                If Not IsNumeric(dgrdMTMargin.CurrentCell.Value) Then
+                If Not IsNumeric(dgrdMTMargin.CurrentCell.EditedFormattedValue) Then
                     MsgBox("Enter Proper MT Margin")
                     dgrdMTMargin.CurrentCell = dgrdMTMargin("QTY", e.RowIndex)
                 End If
