@@ -47,15 +47,14 @@ Partial Public Class FrmCustomer
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
 
             '.Read the SystemFSORation value from IbisParameter.xml
-            SystemFSORatio = CBool(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gblnFSORatio", IBSParametersPath))
+            SystemFSORatio = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gblnFSORatio", IBSParametersPath)) = "TRUE"
             ' These two attributes are read before FillCombo because GetAllComboDetails receives
             ' them as arguments.
             gstrLastRegionAttribute = (bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrLastRegionAttribute", IBSParametersPath))
             gstrLastMarketingAttribute = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrLastMarketingAttribute", IBSParametersPath)
 
-            ' CBool of the parameter text accepts values such as "True" or "False". Text that is
-            ' not a valid Boolean throws, and the Catch then aborts the whole load.
-            FieldOfficer = CBool(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "FieldOfficer", IBSParametersPath))
+            ' The flag is True only when its text is TRUE in any case, so a missing one gives False.
+            FieldOfficer = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "FieldOfficer", IBSParametersPath)) = "TRUE"
             ' FSO_Caption supplies the column headers of the field-officer grid in fgrSettingLoad,
             ' so it must be read before that call.
             FSO_Caption = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gStrFSO_Caption", IBSParametersPath)
@@ -67,8 +66,8 @@ Partial Public Class FrmCustomer
             gstrSpecialDiscount = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrSpecialDiscount", IBSParametersPath)
             gstrShowTaxTypeOnCustMaster = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrShowTaxTypeOnCustMaster", IBSParametersPath)
             ' This flag chooses between the city combos and free-text city boxes further down.
-            ' CBool throws if the value is not a valid Boolean.
-            gblnFillCityFromCMSMaster = CBool(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gblnFillCityFromCMSMaster", IBSParametersPath))
+            ' It is True only when its text is TRUE in any case.
+            gblnFillCityFromCMSMaster = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gblnFillCityFromCMSMaster", IBSParametersPath)) = "TRUE"
             gstrProdAttribute = (bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrProdAttribute", IBSParametersPath))
 
             '#Mantis Id 25810
@@ -76,7 +75,7 @@ Partial Public Class FrmCustomer
             gstrViewHierarchyTabinCustomerMaster = (bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrViewHierarchyTabinCustomerMaster", IBSParametersPath))
 
             'Mantis Id 12769 
-            gdblInterestRate = CDbl(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gdblInterestRate", IBSParametersPath))
+            gdblInterestRate = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gdblInterestRate", IBSParametersPath))
 
             'Stock and Margin MT#14722
             gstrMTPrice = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, ModGlobal.gStrLocCode, "gstrMTPrice", IBSParametersPath)
@@ -87,13 +86,13 @@ Partial Public Class FrmCustomer
             '.Release the Object From Memory
             bsMisc = Nothing
 
-            ' The two tax validity dates default to a fixed literal parsed by CDate under the
+            ' The two tax validity dates default to a fixed date built from its parts, whatever the
             ' current culture. The start date and the three DLN dates default to the login date.
-            DtpCstValidDate.Value = CDate("31/03/2040")
+            DtpCstValidDate.Value = New Date(2040, 3, 31)
             DtpDln1validDate.Value = gStrLoginDate
             DtpDln2validDate.Value = gStrLoginDate
             DtpDln3validDate.Value = gStrLoginDate
-            DtpLstValidDate.Value = CDate("31/03/2040")
+            DtpLstValidDate.Value = New Date(2040, 3, 31)
             ' The combos are filled before the location and permission logic below, because that
             ' logic sets icmbloc_id.Text, which needs the location list already loaded.
             DtpStartDate.Value = gStrLoginDate
@@ -148,14 +147,14 @@ Partial Public Class FrmCustomer
             End If
 
             ' Special discount on means the per-cent box and its label replace the tax-discount
-            ' checkbox. Off restores the checkbox and hides the box.
+            ' checkbox. Off shows the checkbox as the tax-discount parameter set it and hides the box.
             If UCase(gstrSpecialDiscount) = "TRUE" Then
                 'Special Discount to Customer
                 chkTaxDiscount.Visible = False
                 txtSplDiscPer.Visible = True
                 lblSplDisc.Visible = True
             Else
-                chkTaxDiscount.Visible = True
+                chkTaxDiscount.Visible = (UCase(gstrTaxDiscAutoGenerated) = "TRUE")
                 txtSplDiscPer.Visible = False
                 lblSplDisc.Visible = False
             End If
