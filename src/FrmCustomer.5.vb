@@ -131,11 +131,11 @@ Partial Public Class FrmCustomer
                 GrpDetails.Enabled = True
                 ' The CST and LST validity dates get a fixed default. The DLN validity dates
                 ' and the start date take the login date.
-                DtpCstValidDate.Value = CDate("31/03/2040")
+                DtpCstValidDate.Value = DateSerial(2040, 3, 31)
                 DtpDln1validDate.Value = ModGlobal.gStrLoginDate
                 DtpDln2validDate.Value = ModGlobal.gStrLoginDate
                 DtpDln3validDate.Value = ModGlobal.gStrLoginDate
-                DtpLstValidDate.Value = CDate("31/03/2040")
+                DtpLstValidDate.Value = DateSerial(2040, 3, 31)
                 DtpStartDate.Value = ModGlobal.gStrLoginDate
                 CmdSave.Enabled = blncustomer And mblnCanSave
 
@@ -184,6 +184,7 @@ Partial Public Class FrmCustomer
             Catch ex As Exception
                 ' Unlike SetControl, this handler does not rethrow. The error goes to the
                 ' status box and a message box, and the form stays as far as it got.
+                Me.Cursor = Cursors.Default
                 txtInformation.Text = "ERROR Occured : " & ex.Message
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
             End Try
@@ -292,11 +293,11 @@ Partial Public Class FrmCustomer
             cmbbCity.SelectedIndex = -1
             cmbdCity.Text = ""
             cmbdCity.SelectedIndex = -1
-            DtpCstValidDate.Value = CDate("31/03/2040")
+            DtpCstValidDate.Value = DateSerial(2040, 3, 31)
             DtpDln1validDate.Value = ModGlobal.gStrLoginDate
             DtpDln2validDate.Value = ModGlobal.gStrLoginDate
             DtpDln3validDate.Value = ModGlobal.gStrLoginDate
-            DtpLstValidDate.Value = CDate("31/03/2040")
+            DtpLstValidDate.Value = DateSerial(2040, 3, 31)
             DtpStartDate.Value = ModGlobal.gStrLoginDate
 
             ' Setting Rows to 1 drops every row below the header, and setting it to 2 adds
@@ -339,11 +340,11 @@ Partial Public Class FrmCustomer
             CmdPrint.Enabled = False
             blnIsInEnterCell = False
             blnIsInEnterCell1 = False
-            DtpCstValidDate.Value = CDate("31/03/2040")
+            DtpCstValidDate.Value = DateSerial(2040, 3, 31)
             DtpDln1validDate.Value = ModGlobal.gStrLoginDate
             DtpDln2validDate.Value = ModGlobal.gStrLoginDate
             DtpDln3validDate.Value = ModGlobal.gStrLoginDate
-            DtpLstValidDate.Value = CDate("31/03/2040")
+            DtpLstValidDate.Value = DateSerial(2040, 3, 31)
             DtpStartDate.Value = ModGlobal.gStrLoginDate
             ChkIsActive.Checked = False
             chkTaxDiscount.Checked = False
