@@ -379,10 +379,12 @@ Partial Public Class FrmCustomer
                         StrMess = objBsCustomer.UpdateData(objCustDetails, dsbank, dsFO, gstrSystemIPAddress, gblnFillCityFromCMSMaster, dstdetails, dsCustHierarchy, dstMTdetails)
                     End If
                     ' A reply starting with "ERR" is shown as critical, and any other reply as
-                    ' information. In both cases CmdCancel_Click then resets the form, which
-                    ' clears the entered data even after an error.
+                    ' information. After an error the entered data is kept; otherwise
+                    ' CmdCancel_Click then resets the form.
                     If Mid(StrMess, 1, 3) = "ERR" Then
                         MsgBox(StrMess, MsgBoxStyle.Critical, "Message")
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
                     Else
                         MsgBox(StrMess, MsgBoxStyle.Information, "Message")
                     End If
