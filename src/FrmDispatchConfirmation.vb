@@ -303,7 +303,7 @@ Public Class FrmDispatchConfirmation
 
             ' Only the Details column opens the invoice view; the tabs are swapped before the
             ' service call, so a failed fetch still leaves the invoice tab showing.
-            If e.ColumnIndex = dgrdDispatch.Columns("Details").Index Then
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex = dgrdDispatch.Columns("Details").Index Then
                 Dim objInward As New BusServices.WsDispatchConfirmation.WsDispatchConfirmation
                 Dim dstData As New DataSet
                 tbMain.TabPages.Add(tbInvoiceDetails)
