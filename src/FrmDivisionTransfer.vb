@@ -309,6 +309,7 @@ Public Class FrmDivisionTransfer
             If Not icmbProduct.SelectedItem Is Nothing Then
                 ' Hidden PROD_ID and BATCH_ITEM are filled here from col2 and col4; FillBatches
                 ' reads PROD_ID back from the grid, so these lines must come first.
+                If FlxDetails.TextMatrix(FlxDetails.Row, FgrDetails.PROD_ID) <> CStr(icmbProduct.SelectedItem.col2) Then FlxDetails.TextMatrix(FlxDetails.Row, FgrDetails.BATCH_ID) = ""
                 FlxDetails.TextMatrix(FlxDetails.Row, FgrDetails.PROD_ID) = icmbProduct.SelectedItem.col2
                 FlxDetails.TextMatrix(FlxDetails.Row, FgrDetails.PROD_CODE) = icmbProduct.SelectedItem.col3
                 FlxDetails.TextMatrix(FlxDetails.Row, FgrDetails.PROD_NAME) = icmbProduct.SelectedItem.col1
@@ -524,6 +525,7 @@ Public Class FrmDivisionTransfer
             ' the message lists only that table's products and batches.
             If DSPROD.Tables("ProductInBatch").Rows.Count > 0 Then
                 wstrmsg = "Can not do Division Transfer,Product available in Batch"
+                Me.Cursor = Cursors.Default
                 For mintCnt As Integer = 0 To DSPROD.Tables("ProductInBatch").Rows.Count - 1
                     Dim dataRow As DataRow
                     dataRow = DSPROD.Tables("ProductInBatch").Rows(mintCnt)
@@ -534,6 +536,7 @@ Public Class FrmDivisionTransfer
                 Exit Sub
             ElseIf DSPROD.Tables("ProductInRGA").Rows.Count > 0 Then
                 wstrmsg = "Can not do Division Transfer,Product available in RGA Request"
+                Me.Cursor = Cursors.Default
                 For mintCnt As Integer = 0 To DSPROD.Tables("ProductInRGA").Rows.Count - 1
                     Dim dataRow As DataRow
                     dataRow = DSPROD.Tables("ProductInRGA").Rows(mintCnt)
@@ -544,6 +547,7 @@ Public Class FrmDivisionTransfer
                 Exit Sub
             ElseIf DSPROD.Tables("ProductInSAM").Rows.Count > 0 Then
                 wstrmsg = "Can not do Division Transfer,Product available in Stock Adjustment Request"
+                Me.Cursor = Cursors.Default
                 For mintCnt As Integer = 0 To DSPROD.Tables("ProductInSAM").Rows.Count - 1
                     Dim dataRow As DataRow
                     dataRow = DSPROD.Tables("ProductInSAM").Rows(mintCnt)
@@ -554,6 +558,7 @@ Public Class FrmDivisionTransfer
                 Exit Sub
             ElseIf DSPROD.Tables("ProductInGRN").Rows.Count > 0 Then
                 wstrmsg = "Can not do Division Transfer,Product available in IN Transit"
+                Me.Cursor = Cursors.Default
                 For mintCnt As Integer = 0 To DSPROD.Tables("ProductInGRN").Rows.Count - 1
                     Dim dataRow As DataRow
                     dataRow = DSPROD.Tables("ProductInGRN").Rows(mintCnt)
@@ -575,6 +580,7 @@ Public Class FrmDivisionTransfer
             ' be submitted twice by mistake.
             ClearControls()
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
     End Sub
