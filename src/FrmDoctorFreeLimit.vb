@@ -97,12 +97,12 @@ Public Class FrmDoctorFreeLimit
         Try
             objBsMkth = New bsMkthHeirarchy
             dsheirarchy = New DataSet
-            ' Without a team there is nothing to look up, so cmbDM keeps whatever list it already
-            ' had.
+            ' The DM list is emptied first. Without a team there is nothing to look up, so cmbDM
+            ' stays empty.
+            cmbDM.DataSource = Nothing
             If cmbTeam.SelectedItem IsNot Nothing Then
                 dsheirarchy = objBsMkth.OpenMkthAnalGrid("08", CStr(cmbTeam.SelectedValue), False, "D", "")
-                ' When no rows come back, cmbDM is not rebound and still holds the previous team's
-                ' DMs.
+                ' When no rows come back, cmbDM is not rebound and stays empty.
                 If dsheirarchy.Tables(0).Rows.Count > 0 Then
                     cmbDM.DataSource = dsheirarchy.Tables(0)
                     cmbDM.DisplayMember = "MKTH_ANAL_NAME"
