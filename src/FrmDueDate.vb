@@ -36,6 +36,11 @@ Public Class FrmDueDate
     ''' that table's rows.
     ''' </summary>
     Dim dsInvoices As New DataSet
+    ''' <summary>
+    ''' Location and division codes that the invoices in dsInvoices were loaded for.
+    ''' </summary>
+    Private mstrInvLocCode As String
+    Private mstrInvLOBCode As String
 
 #End Region
 
@@ -56,6 +61,10 @@ Public Class FrmDueDate
             Dim dSBatches As New DataSet
 
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
+
+            ' Rights are applied before the lists are filled.
+            btnUpdate.Enabled = mblnCanSave
+            btnView.Enabled = mblnCanFind
 
             ' Both lookups are made for the company in gStrCompCode; the combos are filled only
             ' when the first table has rows.
@@ -84,11 +93,6 @@ Public Class FrmDueDate
                 cmbLOC.Enabled = False
             End If
 
-            ' Rights are applied after the lists are filled, so a failure while filling leaves
-            ' both buttons at their designer default, enabled.
-            btnUpdate.Enabled = mblnCanSave
-            btnView.Enabled = mblnCanFind
-
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
@@ -102,6 +106,8 @@ Public Class FrmDueDate
             ' The pickers display dd/MM/yyyy, but the service is sent the dates in MM/dd/yyyy
             ' order.
             dsInvoices = wssnd.GetInvoices(cmbLOC.SelectedItem.col2, gStrCompCode, cmbLOB.SelectedItem.col2, Format(CType(Me.dtpFromDate.Value, Date), "MM/dd/yyyy"), Format(CType(Me.dtpToDate.Value, Date), "MM/dd/yyyy"))
+            mstrInvLocCode = cmbLOC.SelectedItem.col2
+            mstrInvLOBCode = cmbLOB.SelectedItem.col2
 
             ' The column names here and in the handlers below must match the table the service
             ' returns. OLD_DUE_DATE is hidden but still read by the Status toggle and by Update.
@@ -133,7 +139,11 @@ Public Class FrmDueDate
             dgInvDetails.DataSource = Nothing
 
         Catch ex As Exception
-
+            ' Scrolled back first, as in Update: Mono keeps the scroll when unbound and throws while painting.
+            If dgView.Rows.Count > 0 Then Me.dgView.Columns(0).Visible = True : Me.dgView.CurrentCell = Me.dgView(0, 0)
+            dgView.DataSource = Nothing
+            mskDueDate.Visible = False
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
 
     End Sub
@@ -288,9 +298,9 @@ Public Class FrmDueDate
                 Exit Sub
             Else
                 If dsDueDate.Tables(0).Rows.Count > 0 Then
-                    ' Uses the global location and division codes, not the combo selections that
-                    ' GetInvoices and the details lookup use.
-                    strResult = wssnd.UpdateDueDate(gStrLocCode, gStrCompCode, gStrLOBCode, dsDueDate)
+                    ' Uses the location and division codes that the displayed invoices were
+                    ' loaded for.
+                    strResult = wssnd.UpdateDueDate(mstrInvLocCode, gStrCompCode, mstrInvLOBCode, dsDueDate)
                     ' A non-empty reply is shown and the grid is cleared, so the user must press
                     ' Get Invoices again. An empty reply shows an empty critical message.
                     If strResult <> "" Then
@@ -316,8 +326,10 @@ Public Class FrmDueDate
     Private Sub mskDueDate_ModifiedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mskDueDate.ModifiedChanged
         Try
             ' Copies the masked text into the current row's Due Date each time the box's Modified
-            ' flag changes, without the IsDate check that LostFocus applies.
-            dgView.Rows(dgView.CurrentRow.Index).Cells("Due Date").Value = mskDueDate.Text
+            ' flag changes, with the same IsDate check that LostFocus applies.
+            If IsDate(mskDueDate.Text) Then
+                dgView.Rows(dgView.CurrentRow.Index).Cells("Due Date").Value = mskDueDate.Text
+            End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
