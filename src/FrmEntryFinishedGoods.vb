@@ -59,8 +59,8 @@ Public Class FrmEntryFinishedGoods
             grdFGoods.AllowUserToAddRows = True
             grdFGoods.AllowUserToDeleteRows = True
             grdFGoods.AllowUserToOrderColumns = False
-            grdFill.AllowUserToResizeColumns = False
-            grdFill.AllowUserToResizeRows = False
+            grdFGoods.AllowUserToResizeColumns = False
+            grdFGoods.AllowUserToResizeRows = False
             grdFGoods.DataSource = dstData.Tables("FGoods")
             grdFGoods.RowHeadersWidth = 30
             With grdFGoods
@@ -419,7 +419,7 @@ Public Class FrmEntryFinishedGoods
             With Me
 
                 _DrDetails("REF_No") = Me.txtRefNo.Text
-                _DrDetails("REF_DATE") = DtpRefDate.Value.ToString("MM/dd/yyyy")
+                If DtpRefDate.Checked Then _DrDetails("REF_DATE") = DtpRefDate.Value.ToString("MM/dd/yyyy")
                 _DrDetails("SUPPLIER_NAME") = Me.txtSupplierName.Text
 
                 DsDetails.Tables("Goods").Rows.Add(_DrDetails)
@@ -430,7 +430,7 @@ Public Class FrmEntryFinishedGoods
                     Dim _gridRow As DataGridViewRow = grdFGoods.Rows(i)
                     _DrDetails = DsDetails.Tables("GoodsDtls").NewRow
                     With _gridRow
-                        If Not IsDBNull(.Cells("Prod_ID").Value) Then
+                        If Not .IsNewRow AndAlso Not IsDBNull(.Cells("Prod_ID").Value) Then
                             _DrDetails("PROD_ID") = .Cells("PROD_ID").Value
                             _DrDetails("BATCH_ID") = .Cells("Batch").Value
                             _DrDetails("QTY") = .Cells("QTY").Value
@@ -520,6 +520,7 @@ Public Class FrmEntryFinishedGoods
                     Dim _InsValue As String = ""
                     Call GetGridDataSet(dsData)
                     dsData = getdata(dsData)
+                    If IsNothing(dsData) Then Exit Sub
 
                     Dim dsProperty As New DataSet
 
@@ -797,6 +798,7 @@ Public Class FrmEntryFinishedGoods
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
             MsgBox("ERROR Occured : " & ex.Message & ".", MsgBoxStyle.Critical, "Error Message")
+            Me.Cursor = System.Windows.Forms.Cursors.Default
         End Try
 
     End Sub
