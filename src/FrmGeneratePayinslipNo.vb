@@ -62,7 +62,7 @@ Public Class FrmGeneratePayinslipNo
     ''' </summary>
     Private Sub FrmGeneratePayinslipNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If Asc(e.KeyChar) = 1 Then  '^A'
-            cmdOk_Click(sender, e)
+            If cmdOk.Enabled Then cmdOk_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 18 Then  '^R'
             cmdCancel_Click(sender, e)
         End If
@@ -84,7 +84,7 @@ Public Class FrmGeneratePayinslipNo
             ' mblnCanAdd.
             SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
 
-            gblnCustomerCitywise = CBool(objmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strFilePath, ""))
+            gblnCustomerCitywise = UCase(objmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strFilePath, "")) = "TRUE"
             ' Only accounts of type 'D' are offered as customers.
             dsAcc = objBR.GetAccounts(gStrCompCode, gStrLocCode, gStrLOBCode, "and acc_type='D'", "3", "")
             cmbReceivedFrom.DropDownWidth = 400
@@ -266,9 +266,9 @@ Public Class FrmGeneratePayinslipNo
                 MsgBox("Payinslip Date Can't be less than Login Date", MsgBoxStyle.Information, "Message")
                 Exit Sub
             End If
-            ' Only the month number is compared, not the year; with a login date of 15/03, a slip
+            ' Both the month and the year are compared; with a login date of 15/03, a slip
             ' date of 02/04 stops here because 4 is not 3.
-            If Month(dtpPayinslipDate.Value) <> Month(ModGlobal.gStrLoginDate) Then
+            If Month(dtpPayinslipDate.Value) <> Month(ModGlobal.gStrLoginDate) Or Year(dtpPayinslipDate.Value) <> Year(ModGlobal.gStrLoginDate) Then
                 MsgBox("Payinslip Date should be Current Month Date", MsgBoxStyle.Information, "Message")
                 Exit Sub
             End If
