@@ -72,6 +72,10 @@ Public Class FrmHierarchy
     ''' Drop-down node whose ComboBox HideComboBox removes; it is set back to Nothing once hidden.
     ''' </summary>
     Dim tn1 As DropDownTreeNode
+    ''' <summary>
+    ''' Node whose employee id CheckEmployeeExists is currently looking for elsewhere in the tree.
+    ''' </summary>
+    Dim tvwCheckedNode As TreeNode
 
 
     ''' <summary>
@@ -142,7 +146,7 @@ Public Class FrmHierarchy
             dtTemp = Nothing
             If frmobj.dsEmpDetails.Rows.Count > 0 Then
                 ' Only the shortfall is created. With No_Of_Person 5 and 2 existing children,
-                ' intChild becomes 3 and three vacant nodes numbered 1 to 3 are added. An empty
+                ' intChild becomes 3 and three vacant nodes numbered 3 to 5 are added. An empty
                 ' MKTH_ANAL_ID, or a count not above the existing children, adds none.
                 Dim intChild As Integer = Val(frmobj.dsEmpDetails.Rows(0).Item("No_Of_Person"))
                 Dim intVacantPost As Integer = tvwHierarchy.SelectedNode.Nodes.Count
@@ -151,15 +155,15 @@ Public Class FrmHierarchy
 
                     For intIndex As Integer = 1 To intChild
                         selectedNode = New TreeNode
-                        ' Vacant numbering starts at 1 on every call. The tag puts that number
+                        ' Vacant numbering continues after the existing children. The tag puts that number
                         ' before the parent's id, e.g. "D5/V2E23-T9", whose cut-out employee id
                         ' "V2E23" equals the MKTH_ANAL_ID that AddChildRow gives the matching row.
-                        selectedNode.Text = "VACANT " & frmobj.dsEmpDetails.Rows(0).Item("ReportingDesignationName") & intIndex & " / " & frmobj.dsEmpDetails.Rows(0).Item("ReportingDesignationName") & " - " & frmobj.dsEmpDetails.Rows(0).Item("TERRITORY_NAME")
-                        selectedNode.Tag = frmobj.dsEmpDetails.Rows(0).Item("ReportingDesignationID") & "/" & "V" & CStr(intIndex) & frmobj.dsEmpDetails.Rows(0).Item("MKTH_ANAL_ID") & "-" & frmobj.dsEmpDetails.Rows(0).Item("TERRITORY_ID")
+                        selectedNode.Text = "VACANT " & frmobj.dsEmpDetails.Rows(0).Item("ReportingDesignationName") & (intVacantPost + intIndex) & " / " & frmobj.dsEmpDetails.Rows(0).Item("ReportingDesignationName") & " - " & frmobj.dsEmpDetails.Rows(0).Item("TERRITORY_NAME")
+                        selectedNode.Tag = frmobj.dsEmpDetails.Rows(0).Item("ReportingDesignationID") & "/" & "V" & CStr(intVacantPost + intIndex) & frmobj.dsEmpDetails.Rows(0).Item("MKTH_ANAL_ID") & "-" & frmobj.dsEmpDetails.Rows(0).Item("TERRITORY_ID")
 
                         tvwHierarchy.SelectedNode.Nodes.Add(selectedNode)
                         tvwHierarchy.SelectedNode.Expand()
-                        AddChildRow(frmobj.dsEmpDetails, intIndex)
+                        AddChildRow(frmobj.dsEmpDetails, intVacantPost + intIndex)
                     Next
                 End If
 
@@ -367,10 +371,10 @@ Public Class FrmHierarchy
             Else
 
 
-                FillAttributes()
+                Dim blnLoaded As Boolean = FillAttributes()
 
                 ' Save is enabled only after a successful view, and only with add rights.
-                cmdSave.Enabled = mblnCanAdd
+                cmdSave.Enabled = mblnCanAdd And blnLoaded
             End If
 
         Catch ex As Exception
@@ -484,8 +488,10 @@ Public Class FrmHierarchy
 
             End If
             dsHierarchy = Nothing
+            Return True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+            Return False
         End Try
     End Function
     ''' <summary>
@@ -535,7 +541,7 @@ Public Class FrmHierarchy
                     strEmployeeID = Mid(tvwNode.Tag, tvwNode.Tag.IndexOf("/") + 2, Val(tvwNode.Tag.IndexOf("-")) - Val(tvwNode.Tag.IndexOf("/") + 1))
                 End If
                 ' The root's own id is checked against the whole tree; CheckChildNodes then checks
-                ' the root's direct children the same way.
+                ' the root's descendants the same way.
                 If CheckEmployeeExists(tvwNode, strEmployeeID, tvwNode.Index) = True Then 'Check whether employee already exist on other node
                     Exit Sub
                 End If
@@ -564,9 +570,9 @@ Public Class FrmHierarchy
                     Else
                         dsHierarchy.Tables(0).DefaultView.RowFilter = ""
                         ' The second check, that a parent level has no other child level, fires
-                        ' only when no parent is selected.
+                        ' only when a parent is selected.
                         dsHierarchy.Tables(0).DefaultView.RowFilter = "MKTH_ATTB_PARENT=" & "'" & cmbParent.SelectedValue & "'"
-                        If dsHierarchy.Tables(0).DefaultView.Count > 0 And cmbParent.SelectedValue = "" Then
+                        If dsHierarchy.Tables(0).DefaultView.Count > 0 And cmbParent.SelectedValue <> "" Then
                             MsgBox("Selected Parent Level is already assigned to another level of Attribute", MsgBoxStyle.Information, "Message")
                             cmbParent.Focus()
                             Exit Sub
@@ -623,7 +629,7 @@ Public Class FrmHierarchy
 
     End Function
     ''' <summary>
-    ''' Runs CheckEmployeeExists for each direct child of Node only, not deeper levels. It returns
+    ''' Runs CheckEmployeeExists for each descendant of Node, depth-first. It returns
     ''' True on the first duplicate; otherwise it ends without Return, which gives False.
     ''' </summary>
     Private Function CheckChildNodes(ByVal Node As TreeNode) As Boolean
@@ -640,18 +646,22 @@ Public Class FrmHierarchy
             If CheckEmployeeExists(chldNode, strEmployeeID, chldNode.Index) = True Then 'Check whether employee already exist on other node
                 Return True
             End If
+            If CheckChildNodes(chldNode) = True Then
+                Return True
+            End If
 
         Next
     End Function
     ''' <summary>
     ''' Looks for strEmployeeID in every node of tvwHierarchy: the roots first, then each root's
-    ''' subtree via CheckEmployeeExistsInchildNode. A node counts as the one being checked when its
-    ''' sibling Index equals intNodeIndex, so only nodes at other sibling positions are reported. It
+    ''' subtree via CheckEmployeeExistsInchildNode. Every node other than Node itself is compared,
+    ''' whatever its sibling position. It
     ''' shows the first clash and returns True, and returns False if none is found or an error is
     ''' caught.
     ''' </summary>
     Private Function CheckEmployeeExists(ByVal Node As TreeNode, ByVal strEmployeeID As String, ByVal intNodeIndex As Integer) As Boolean
         Try
+            tvwCheckedNode = Node
 
             For Each tvwNode As TreeNode In tvwHierarchy.Nodes
                 Dim strEmployee As String
@@ -662,9 +672,9 @@ Public Class FrmHierarchy
                 End If
 
                 ' Example: checking a root at index 0 with id "E23" against another root at index
-                ' 1 tagged "A1/E23-T9" finds equal ids and different indexes, so the message names
+                ' 1 tagged "A1/E23-T9" finds equal ids on a different node, so the message names
                 ' the second node.
-                If strEmployeeID = strEmployee And intNodeIndex <> tvwNode.Index Then
+                If strEmployeeID = strEmployee And Not tvwNode Is Node Then
                     MsgBox("Selected Employee " & tvwNode.Text & " already exist in Hierarchy ", MsgBoxStyle.Critical, "Message")
                     Return True
                 Else
@@ -695,7 +705,7 @@ Public Class FrmHierarchy
                 Else
                     strEmployee = Mid(tvwNode.Tag, tvwNode.Tag.IndexOf("/") + 2, Val(tvwNode.Tag.IndexOf("-")) - Val(tvwNode.Tag.IndexOf("/") + 1))
                 End If
-                If strEmployeeID = strEmployee And intNodeIndex <> tvwNode.Index Then
+                If strEmployeeID = strEmployee And Not tvwNode Is tvwCheckedNode Then
                     MsgBox("Selected Employee " & tvwNode.Text & " already exist in Hierarchy ", MsgBoxStyle.Critical, "Message")
                     Return True
                 Else
