@@ -86,8 +86,9 @@ Public Class FrmIncentive
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
             Call Fillcombo(dstdata)
             ' GetHeader and GetDetails must run before the grid is bound, since SetGrid addresses
-            ' columns by name and throws if "Details" lacks one; they run once here, and adding
-            ' the same table name to dstdetails a second time would throw.
+            ' columns by name and throws if "Details" lacks one; they run here and again in
+            ' CmdAdd_Click on a new DataSet, since adding the same table name to dstdetails a
+            ' second time would throw.
             Call GetHeader()
             Call GetDetails()
             dgrdIncentive.DataSource = dstdetails.Tables("Details")
@@ -414,6 +415,7 @@ Public Class FrmIncentive
             ' is unbound.
             If dgrdIncentive.Rows.Count > 0 Then dgrdIncentive.DataSource.AcceptChanges()
             dgrdIncentive.DataSource = Nothing
+            dgrdIncentive.ReadOnly = False
             dgrdIncentiveDetails.DataSource = Nothing
             ChkProductName.DataSource = Nothing
             cmdAddtolist.Enabled = True
@@ -442,6 +444,9 @@ Public Class FrmIncentive
             ' Mode is set before the reset so that SetGrid, called later from Add to List, styles
             ' the TGT columns.
             _StrMode = "ADD"
+            dstdetails = New DataSet
+            Call GetHeader()
+            Call GetDetails()
             Call CmdCancel_Click(sender, e)
             ' After the reset Save is enabled while Add and Find stay locked until Cancel or a
             ' successful save.
@@ -554,6 +559,7 @@ Public Class FrmIncentive
                     ' The bound table is copied and filtered to ticked rows; ToTable keeps the
                     ' name "Details", so the old table is removed first, or adding the new one
                     ' would throw on the duplicate name.
+                    Me.BindingContext(dgrdIncentive.DataSource).EndCurrentEdit()
                     dtTransDetails = CType(dgrdIncentive.DataSource, DataTable).Copy
                     dtTransDetails.DefaultView.RowFilter = "CHK = TRUE"
                     dtTransInvoice = dtTransDetails.DefaultView.ToTable.Copy
@@ -563,6 +569,7 @@ Public Class FrmIncentive
                     ' ADD builds a new header row with the agent id and login date; any other mode
                     ' updates row 0 of the header loaded by GetIncentiveDetails.
                     If _StrMode = "ADD" Then
+                        dstdetails.Tables("Header").Rows.Clear()
                         rsltHdrrow = dstdetails.Tables("Header").NewRow
                         rsltHdrrow("ACC_ID") = cmbPartyName.SelectedValue
                         rsltHdrrow("Doc_Date") = gStrLoginDate
