@@ -155,6 +155,7 @@ Public Class FrmIntransitImport
             If dsHeaderSheet IsNot Nothing Then dt = dsHeaderSheet Else adp = New System.Data.OleDb.OleDbDataAdapter("Select * From [Header$]", Cnn) : adp.Fill(dt, "Header")
 
 
+            cmdImport.Enabled = False
             Me.dgrdHeader.DataSource = dt
             Me.dgrdHeader.DataMember = "Header"
 
@@ -186,6 +187,8 @@ Public Class FrmIntransitImport
 
         Catch exp As Exception
             MsgBox("ERROR Occured : " & exp.Message() & ".", MsgBoxStyle.Critical, "Error Message")
+        Finally
+            If Cnn IsNot Nothing Then Cnn.Close()
         End Try
     End Sub
 
@@ -429,7 +432,7 @@ Public Class FrmIntransitImport
             End If
 
             ' Adds up the details that share this row's REF_NO and compares the total with
-            ' DOC_VALUE. Tax amounts are included only when the first details row in the grid has
+            ' DOC_VALUE. Tax amounts are included only when the first details row with this REF_NO has
             ' a CGST or IGST rate. Example: values 100 and 200, CGST_AMT 9 and 18, SGST_AMT 9 and
             ' 18, with CGST and SGST rates set on that first row. The total is 300 + 27 + 27 =
             ' 354, which must equal DOC_VALUE rounded to two places.
@@ -441,7 +444,7 @@ Public Class FrmIntransitImport
                     dtDetails.DefaultView.RowFilter = "[REF_NO]='" & dRow.Cells("REF_NO").Value & "'"
 
                     If dtDetails.DefaultView.Count > 0 Then
-                        If (dgrdDtls.Rows(0).Cells("CGST").Value > 0 OrElse dgrdDtls.Rows(0).Cells("IGST").Value > 0) Then
+                        If (dtDetails.DefaultView(0)("CGST") > 0 OrElse dtDetails.DefaultView(0)("IGST") > 0) Then
                             ' If every value in a summed column is empty, Compute returns DBNull.
                             ' Assigning that to a Double throws, so the row is reported through
                             ' the catch.
@@ -449,9 +452,9 @@ Public Class FrmIntransitImport
                             dblCGST = dtDetails.Compute("Sum(CGST_AMT)", "[REF_NO]='" & dRow.Cells("REF_NO").Value & "'")
                             dblSGST = dtDetails.Compute("Sum(SGST_AMT)", "[REF_NO]='" & dRow.Cells("REF_NO").Value & "'")
                             dblIGST = dtDetails.Compute("Sum(IGST_AMT)", "[REF_NO]='" & dRow.Cells("REF_NO").Value & "'")
-                            If (dgrdDtls.Rows(0).Cells("CGST").Value > 0 And dgrdDtls.Rows(0).Cells("SGST").Value > 0) Then
+                            If (dtDetails.DefaultView(0)("CGST") > 0 And dtDetails.DefaultView(0)("SGST") > 0) Then
                                 dblTotDetVal = dblTotDetVal + dblCGST + dblSGST
-                            ElseIf (dgrdDtls.Rows(0).Cells("IGST").Value > 0) Then
+                            ElseIf (dtDetails.DefaultView(0)("IGST") > 0) Then
                                 dblTotDetVal = dblTotDetVal + dblIGST
                             End If
                         Else
@@ -607,14 +610,14 @@ Public Class FrmIntransitImport
     End Sub
 
     ''' <summary>
-    ''' All three buttons start enabled. The rights flags are passed to SetRightsAndlabels1 for this
+    ''' View and Validate start enabled; Import starts disabled. The rights flags are passed to SetRightsAndlabels1 for this
     ''' menu item, and mblnCanSave later decides whether a successful validation enables Import.
     ''' </summary>
     Private Sub FrmIntransitImport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             cmdView.Enabled = True
             cmdValidate.Enabled = True
-            cmdImport.Enabled = True
+            cmdImport.Enabled = False
 
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
         Catch exp As Exception
@@ -676,12 +679,12 @@ Public Class FrmIntransitImport
         Catch ex As Exception
             objException = ex
         End Try
-        objException = Nothing
         myDS = Nothing
 
         If Not objException Is Nothing Then
             Throw New System.ApplicationException(objException.Message & vbNewLine & TypeName(Me) & ":" & objException.TargetSite.Name)
         End If
+        objException = Nothing
     End Function
 
     ''' <summary>
