@@ -168,10 +168,10 @@ Public Class FrmJournalEntry
             SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanDelete, mblnCanPrint)
 
             ' Parameters are looked up by company, team and location in IbisParameters.xml under
-            ' gstrFilePath_IbisParameter. gBlnSystemDocDate goes through CBool, so returned text
-            ' that is not a Boolean string throws and lands in the catch below.
+            ' gstrFilePath_IbisParameter. gBlnSystemDocDate is True only when its text is TRUE in
+            ' any case.
             gstrActiveCustomerInJV = objBOMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrActiveCustomerInJV", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gBlnSystemDocDate = CBool(objBOMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+            gBlnSystemDocDate = UCase(objBOMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrAdjustmentMandatoryInJV = objBOMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAdjustmentMandatoryInJV", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
 
             Call MainFgColName()
@@ -984,11 +984,12 @@ Public Class FrmJournalEntry
             ElseIf Val(Trim(FlxJournal.TextMatrix(FlxJournal.Row, EnumGridColumns.Deductions))) <> 0 Then
                 FrmArap.AccAmount = Val(FlxJournal.TextMatrix(FlxJournal.Row, EnumGridColumns.Deductions))
                 FrmArap.CallArapFromAmtOrDeduc = "Deductions"
-
+            Else
+                FrmArap.AccAmount = 0
             End If
 
-            ' The dialog is skipped when the amount is 0. AccAmount is assigned above only for
-            ' non-zero amounts, so it may still hold an earlier row's value.
+            ' The dialog is skipped when the amount is 0; AccAmount is set to 0 above when
+            ' both amounts are 0.
             If FrmArap.AccAmount <> 0 Then
                 FrmArap.ShowDialog()
             End If
@@ -1054,7 +1055,7 @@ Public Class FrmJournalEntry
     ''' Save flow: rights and date-format checks, then a Yes/No/Cancel prompt. No discards the entry
     ''' through CmdCancel_Click, and Cancel returns to editing. Yes runs ValidateForm, builds the
     ''' line DataSet in ADD mode, and sends the header, the login data, the lines and DSArapData to
-    ''' InsertData. The form is reset afterwards.
+    ''' InsertData. The form is reset after a successful save.
     ''' </summary>
     Private Sub CmdSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         Dim objBOJournalEntry As BusServices.bsJournalEntry
@@ -1076,7 +1077,10 @@ Public Class FrmJournalEntry
                     Call CmdCancel_Click(sender, e)
                 Case MsgBoxResult.Cancel
                 Case MsgBoxResult.Yes
-                    If ValidateForm() = False Then Exit Sub
+                    If ValidateForm() = False Then
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
+                    End If
                     strReturnValue = ""
                     dsJV = New DataSet
                     If _strMode = "ADD" Then
@@ -1109,6 +1113,8 @@ Public Class FrmJournalEntry
                     ' number assigned by the save.
                     If Mid(strReturnValue, 1, 3) = "ERR" Then
                         MsgBox(strReturnValue, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Message")
+                        Me.Cursor = Cursors.Default
+                        Exit Sub
                     Else
                         If _strMode = "ADD" Then
                             txtDocumentNumber.Text = strReturnValue
@@ -1412,9 +1418,9 @@ Public Class FrmJournalEntry
                 .DocumentNumber = txtDocumentNumber.Text
                 .Remarks = Trim(txtRemarks.Text)
                 .CONST_DOCTYPE_JV = "JRVH"
-                .gBlnSystemDocDate = CBool(objMisc.returnParamValue _
+                .gBlnSystemDocDate = UCase(objMisc.returnParamValue _
                 (gStrCompCode, gStrLOBCode, gStrLocCode, "gBlnSystemDocDate", _
-                gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             End With
             objJournal = objJV
             objJV = Nothing
@@ -1536,6 +1542,7 @@ Public Class FrmJournalEntry
             If flxJournalList.MouseRow <> 0 And flxJournalList.MouseCol <> 0 Then
                 lngRowPosition = flxJournalList.Row
                 txtDocumentNumber.Tag = flxJournalList.TextMatrix(CInt(lngRowPosition), EnumList.DocumentID)
+                _strMode = "FIND"
                 FillJournalData(txtDocumentNumber.Tag)
                 ssTabMain.SelectedTab = ssTabDetails
             End If
@@ -1615,6 +1622,8 @@ Public Class FrmJournalEntry
                 cmdArap.Visible = True
             End If
         Catch ex As Exception
+            txtInformation.Text = "ERROR : " & ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
         End Try
     End Sub
 
@@ -1727,7 +1736,9 @@ Public Class FrmJournalEntry
             dsJournalDocumentData = Nothing
             objBOJournalEntry = Nothing
         Catch ex As Exception
-            Throw New ApplicationException(ex.Message & vbCrLf & Me.GetType.Name & ":" & ex.TargetSite.Name)
+            txtInformation.Text = "ERROR : " & ex.Message
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
         End Try
 
     End Sub
