@@ -226,6 +226,7 @@ Partial Public Class FrmLocation
 
             mblnAddFlag = True
         Catch ex As Exception
+            CmdSave.Enabled = False
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
     End Sub
