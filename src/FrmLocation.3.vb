@@ -29,7 +29,7 @@ Partial Public Class FrmLocation
             With Me
                 Dim lstrLocCaption As String = "Location ID"
                 Dim lstrLocNameCaption As String = "Location Name"
-                Dim lstrLOC_TYPECaption As String
+                Dim lstrLOC_TYPECaption As String = "Location"
 
                 ' Code for Location ID
                 If Trim(.txtLoc_ID.Text) = "" Then
@@ -103,7 +103,7 @@ Partial Public Class FrmLocation
                 ' selected, then the index and text are checked as well.
                 If Me.cmbState.SelectedItem Is Nothing = True Then
                     MsgBox("Enter State", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 0
+                    Me.tabLocDetails.SelectedIndex = 0
                     cmbState.Focus()
                     Exit Function
                 End If
@@ -112,7 +112,7 @@ Partial Public Class FrmLocation
 
                     If (cmbState.SelectedIndex = -1) Or (cmbState.Text = "") Then
                         MsgBox("Select a valid State.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 0
+                        Me.tabLocDetails.SelectedIndex = 0
                         cmbState.Focus()
                         Exit Function
                     End If
@@ -121,21 +121,21 @@ Partial Public Class FrmLocation
                 ' non-blank; their format is not checked here.
                 If Trim(Me.txtLOC_LST.Text) = "" Then
                     MsgBox("Enter Local Sales Tax No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     txtLOC_LST.Focus()
                     Exit Function
                 End If
 
                 If Trim(Me.txtLOC_CST.Text) = "" Then
                     MsgBox("Enter Central Sales Tax No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     txtLOC_CST.Focus()
                     Exit Function
                 End If
 
                 If Trim(Me.txtLOC_DLN1.Text) = "" Then
                     MsgBox("Enter Drug License No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     txtLOC_DLN1.Focus()
                     Exit Function
                 End If
@@ -146,7 +146,7 @@ Partial Public Class FrmLocation
                 If Not Trim(Me.txtFromDepositNo.Text) = "" Then
                     If Val(Trim(Me.txtFromDepositNo.Text)) = 0 Then
                         MsgBox("Enter Valid From PayInSlip No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 1
+                        Me.tabLocDetails.SelectedIndex = 1
                         txtFromDepositNo.Focus()
                         Exit Function
                     End If
@@ -156,7 +156,7 @@ Partial Public Class FrmLocation
                 If Not Trim(Me.txtToDepositNo.Text) = "" Then
                     If Val(Trim(Me.txtToDepositNo.Text)) = 0 Then
                         MsgBox("Enter Valid To PayInSlip No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 1
+                        Me.tabLocDetails.SelectedIndex = 1
                         txtToDepositNo.Focus()
                         Exit Function
                     End If
@@ -167,7 +167,7 @@ Partial Public Class FrmLocation
                     ' rejected. Val reads past a decimal point, so "999999999.5" is also rejected.
                     If Val(Trim(Me.txtFromDepositNo.Text)) > 999999999 Then
                         MsgBox("Valid From PayInSlip No. is exceeding the limit. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 1
+                        Me.tabLocDetails.SelectedIndex = 1
                         txtFromDepositNo.Focus()
                         Exit Function
                     End If
@@ -177,7 +177,7 @@ Partial Public Class FrmLocation
                 If Not Trim(Me.txtToDepositNo.Text) = "" Then
                     If Val(Trim(Me.txtToDepositNo.Text)) > 999999999 Then
                         MsgBox("Valid To PayInSlip No. is exceeding the limit. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 1
+                        Me.tabLocDetails.SelectedIndex = 1
                         txtToDepositNo.Focus()
                         Exit Function
                     End If
@@ -189,7 +189,7 @@ Partial Public Class FrmLocation
                 If (Not Trim(Me.txtFromDepositNo.Text) = "") And (Not Trim(Me.txtToDepositNo.Text) = "") Then
                     If Val(Trim(Me.txtToDepositNo.Text)) < Val(Trim(Me.txtFromDepositNo.Text)) Then
                         MsgBox("From PayInSlip No. Should Not Be More than  To PayInSlip No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 1
+                        Me.tabLocDetails.SelectedIndex = 1
                         txtFromDepositNo.Focus()
                         Exit Function
                     End If
@@ -199,13 +199,13 @@ Partial Public Class FrmLocation
                 ' upper bound of 1000000000000000 is applied.
                 If Val(Trim(Me.txtLoadingRate.Text)) > 1000000000000000 Then
                     MsgBox("Valid Loading Rate is exceeding the limit. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     Me.txtLoadingRate.Focus()
                     Exit Function
                 End If
                 If Val(Trim(Me.txtUnloadingRate.Text)) > 1000000000000000 Then
                     MsgBox("Unloading Rate is exceeding the limit. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     Me.txtUnloadingRate.Focus()
                     Exit Function
                 End If
@@ -215,9 +215,9 @@ Partial Public Class FrmLocation
                     'Blank row removal
                     Dim lint65Row As Integer
                     Dim lint65Row1 As Integer
-                    ' The loop stops at Count - 2, leaving out the last grid row, which in an
+                    ' The loop runs from Count - 2 down to 0, leaving out the last grid row, which in an
                     ' editable DataGridView is the placeholder for new entries.
-                    For lint65Row = 0 To (dgSlab.Rows.Count - 2)
+                    For lint65Row = (dgSlab.Rows.Count - 2) To 0 Step -1
 
                         If lint65Row >= 0 Then
                             ' A row whose From, To and Commission cells are all blank is removed
@@ -225,6 +225,7 @@ Partial Public Class FrmLocation
                             ' string, so never-edited cells count as blank.
                             If Trim(dgSlab.Rows(lint65Row).Cells("From_Slab").Value) = "" And Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value) = "" And Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value) = "" Then
                                 dgSlab.Rows.RemoveAt(lint65Row)
+                                Continue For
                             End If
                         End If
                         ' To must not be below From when both are filled: From 100 and To 50 is
@@ -233,7 +234,7 @@ Partial Public Class FrmLocation
                             If Not Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value) = "" Then
                                 If Val(Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value)) < Val(Trim(dgSlab.Rows(lint65Row).Cells("From_Slab").Value)) Then
                                     MsgBox("ToSlab Value should be Greater then FromSlab Value.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                                    Me.tabLocDetails.TabIndex = 1
+                                    Me.tabLocDetails.SelectedIndex = 1
                                     ' CurrentCell is set only if the cell is visible, because a
                                     ' DataGridView throws when the current cell is set to a hidden
                                     ' cell.
@@ -248,7 +249,7 @@ Partial Public Class FrmLocation
                         ' such as "" and "0" or "0" and "abc".
                         If Val(Trim(dgSlab.Rows(lint65Row).Cells("From_Slab").Value)) = 0 And Val(Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value)) = 0 Then
                             MsgBox("Enter Valid Slab Values.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                            Me.tabLocDetails.TabIndex = 1
+                            Me.tabLocDetails.SelectedIndex = 1
                             If dgSlab.Rows(lint65Row).Cells("From_Slab").Visible Then
                                 dgSlab.CurrentCell = dgSlab.Rows(lint65Row).Cells("From_Slab")
                             End If
@@ -257,7 +258,7 @@ Partial Public Class FrmLocation
                         If Val(Trim(dgSlab.Rows(lint65Row).Cells("From_Slab").Value)) = 0 And Val(Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value)) = 0 Then
                             If Val(Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value)) > 0 Then
                                 MsgBox("Commission Should not be greater then Slab Values.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                                Me.tabLocDetails.TabIndex = 1
+                                Me.tabLocDetails.SelectedIndex = 1
                                 If dgSlab.Rows(lint65Row).Cells("Commission_Pc").Visible Then
                                     dgSlab.CurrentCell = dgSlab.Rows(lint65Row).Cells("Commission_Pc")
                                 End If
@@ -270,7 +271,7 @@ Partial Public Class FrmLocation
                             If Val(Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value)) > 0 Then
                                 If Val(Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value)) > 99.99 Then
                                     MsgBox("Commission Rate is Exceeding the Limit.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                                    Me.tabLocDetails.TabIndex = 1
+                                    Me.tabLocDetails.SelectedIndex = 1
                                     If dgSlab.Rows(lint65Row).Cells("Commission_Pc").Visible Then
                                         dgSlab.CurrentCell = dgSlab.Rows(lint65Row).Cells("Commission_Pc")
                                     End If
@@ -284,7 +285,7 @@ Partial Public Class FrmLocation
 
                             If Val(Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value)) = 0 Then
                                 MsgBox("Enter Valid Commission Rate.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                                Me.tabLocDetails.TabIndex = 1
+                                Me.tabLocDetails.SelectedIndex = 1
                                 If dgSlab.Rows(lint65Row).Cells("Commission_Pc").Visible Then
                                     dgSlab.CurrentCell = dgSlab.Rows(lint65Row).Cells("Commission_Pc")
                                 End If
@@ -305,7 +306,7 @@ Partial Public Class FrmLocation
                                         If Not lint65Row = lint65Row1 Then
                                             If Val(Trim(dgSlab.Rows(lint65Row1).Cells("From_Slab").Value)) = Val(Trim(dgSlab.Rows(lint65Row).Cells("From_Slab").Value)) Or Val(Trim(dgSlab.Rows(lint65Row1).Cells("To_Slab").Value) = Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value)) Or Val(Trim(dgSlab.Rows(lint65Row1).Cells("Commission_Pc").Value) = Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value)) Then
                                                 MsgBox(" Duplicate Slab Entries.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                                                Me.tabLocDetails.TabIndex = 1
+                                                Me.tabLocDetails.SelectedIndex = 1
                                                 If dgSlab.Rows(lint65Row).Cells("From_Slab").Visible Then
                                                     dgSlab.CurrentCell = dgSlab.Rows(lint65Row).Cells("From_Slab")
                                                 End If
@@ -333,7 +334,7 @@ Partial Public Class FrmLocation
                                         If lint65Row < lint65Row1 Then
                                             If Val(Trim(dgSlab.Rows(lint65Row1).Cells("From_Slab").Value)) <= Val(Trim(dgSlab.Rows(lint65Row).Cells("To_Slab").Value)) Or Val(Trim(dgSlab.Rows(lint65Row1).Cells("Commission_Pc").Value) = Trim(dgSlab.Rows(lint65Row).Cells("Commission_Pc").Value)) Then
                                                 MsgBox(" Invalid Slab Entries.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                                                Me.tabLocDetails.TabIndex = 1
+                                                Me.tabLocDetails.SelectedIndex = 1
                                                 If dgSlab.Rows(lint65Row).Cells("From_Slab").Visible Then
                                                     dgSlab.CurrentCell = dgSlab.Rows(lint65Row).Cells("From_Slab")
                                                     Exit Function
@@ -352,13 +353,13 @@ Partial Public Class FrmLocation
                 ' then bounded below.
                 If Trim(Me.txtInsuranceNo.Text) = "" Then
                     MsgBox("Enter Insurance No. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     txtInsuranceNo.Focus()
                     Exit Function
                 End If
                 If Trim(Me.txtInsValue.Text) = "" Then
                     MsgBox("Enter Insurance Value. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     txtInsValue.Focus()
                     Exit Function
                 End If
@@ -367,7 +368,7 @@ Partial Public Class FrmLocation
                     ' rejected.
                     If Val(Trim(Me.txtInsValue.Text)) > 999999999 Then
                         MsgBox("Valid Insurance Value is exceeding the limit. ", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                        Me.tabLocDetails.TabIndex = 1
+                        Me.tabLocDetails.SelectedIndex = 1
                         Me.txtInsValue.Focus()
                         Exit Function
                     End If
@@ -377,13 +378,13 @@ Partial Public Class FrmLocation
                 ' so the Checked flag is the only sign that a date was chosen.
                 If Me.DtpInsDate.Checked = False Then
                     MsgBox("Enter Insurance Start Date", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     Me.DtpInsDate.Focus()
                     Exit Function
                 End If
                 If DtpValidUptoDate.Checked = False Then
                     MsgBox("Enter Insurance End Date", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     Me.DtpValidUptoDate.Focus()
                     Exit Function
                 End If
@@ -392,7 +393,7 @@ Partial Public Class FrmLocation
                 ' the Critical icon, unlike the others.
                 If DtpInsDate.Value > DtpValidUptoDate.Value Then
                     MsgBox("Insurance Start Date cannot be greater than Insurance End date", MsgBoxStyle.Critical, "Message")
-                    Me.tabLocDetails.TabIndex = 1
+                    Me.tabLocDetails.SelectedIndex = 1
                     Me.DtpInsDate.Focus()
                     FormValidation = False
                     Exit Function
