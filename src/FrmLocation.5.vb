@@ -91,86 +91,86 @@ Partial Public Class FrmLocation
                 DtpValidUptoDate.Value = dr("VALID_UPTO")
             End If
 
-            ' From here on, each nullable column is copied only when it is not DBNull; a null
-            ' leaves the control's current text unchanged rather than blanking it.
+            ' From here on, each nullable column is copied when it is not DBNull; a null
+            ' blanks the control's text.
             chk = Not (IsDBNull(dr("Loc_ADD1")))
-            If chk = True Then txtLOC_ADD1.Text = dr("Loc_ADD1")
+            If chk = True Then txtLOC_ADD1.Text = dr("Loc_ADD1") Else txtLOC_ADD1.Text = ""
 
 
             chk = Not (IsDBNull(dr("LOC_ADD2")))
-            If chk = True Then txtLOC_ADD2.Text = dr("LOC_ADD2")
+            If chk = True Then txtLOC_ADD2.Text = dr("LOC_ADD2") Else txtLOC_ADD2.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_CITY")))
-            If chk = True Then txtLOC_CITY.Text = dr("LOC_CITY")
+            If chk = True Then txtLOC_CITY.Text = dr("LOC_CITY") Else txtLOC_CITY.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_PIN")))
-            If chk = True Then txtLOC_PIN.Text = dr("LOC_PIN")
+            If chk = True Then txtLOC_PIN.Text = dr("LOC_PIN") Else txtLOC_PIN.Text = ""
 
             chk = Not (IsDBNull(dr("STATE_NAME")))
-            If chk = True Then cmbState.Text = dr("STATE_NAME")
+            If chk = True Then cmbState.Text = dr("STATE_NAME") Else cmbState.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_PHONE")))
-            If chk = True Then txtLOC_PHONE.Text = dr("LOC_PHONE")
+            If chk = True Then txtLOC_PHONE.Text = dr("LOC_PHONE") Else txtLOC_PHONE.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_FAX")))
-            If chk = True Then txtLOC_FAX.Text = dr("LOC_FAX")
+            If chk = True Then txtLOC_FAX.Text = dr("LOC_FAX") Else txtLOC_FAX.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_EMAIL")))
-            If chk = True Then txtLOC_EMAIL.Text = dr("LOC_EMAIL")
+            If chk = True Then txtLOC_EMAIL.Text = dr("LOC_EMAIL") Else txtLOC_EMAIL.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_LST")))
-            If chk = True Then txtLOC_LST.Text = dr("LOC_LST")
+            If chk = True Then txtLOC_LST.Text = dr("LOC_LST") Else txtLOC_LST.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_CST")))
-            If chk = True Then txtLOC_CST.Text = dr("LOC_CST")
+            If chk = True Then txtLOC_CST.Text = dr("LOC_CST") Else txtLOC_CST.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_ECC")))
-            If chk = True Then txtLOC_ECC.Text = dr("LOC_ECC")
+            If chk = True Then txtLOC_ECC.Text = dr("LOC_ECC") Else txtLOC_ECC.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_EX_DIVISION")))
-            If chk = True Then txtLOC_EX_DIVISION.Text = dr("LOC_EX_DIVISION")
+            If chk = True Then txtLOC_EX_DIVISION.Text = dr("LOC_EX_DIVISION") Else txtLOC_EX_DIVISION.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_DLN1")))
-            If chk = True Then txtLOC_DLN1.Text = dr("LOC_DLN1")
+            If chk = True Then txtLOC_DLN1.Text = dr("LOC_DLN1") Else txtLOC_DLN1.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_DLN2")))
-            If chk = True Then txtLOC_DLN2.Text = dr("LOC_DLN2")
+            If chk = True Then txtLOC_DLN2.Text = dr("LOC_DLN2") Else txtLOC_DLN2.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_DLN3")))
-            If chk = True Then txtLOC_DLN3.Text = dr("LOC_DLN3")
+            If chk = True Then txtLOC_DLN3.Text = dr("LOC_DLN3") Else txtLOC_DLN3.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_EX_RANGE")))
-            If chk = True Then txtLOC_EX_RANGE.Text = dr("LOC_EX_RANGE")
+            If chk = True Then txtLOC_EX_RANGE.Text = dr("LOC_EX_RANGE") Else txtLOC_EX_RANGE.Text = ""
 
             chk = Not (IsDBNull(dr("DEPOSIT_SLIP_NO_FROM")))
-            If chk = True Then txtFromDepositNo.Text = dr("DEPOSIT_SLIP_NO_FROM")
+            If chk = True Then txtFromDepositNo.Text = dr("DEPOSIT_SLIP_NO_FROM") Else txtFromDepositNo.Text = ""
 
             chk = Not (IsDBNull(dr("DEPOSIT_SLIP_NO_TO")))
-            If chk = True Then txtToDepositNo.Text = dr("DEPOSIT_SLIP_NO_TO")
+            If chk = True Then txtToDepositNo.Text = dr("DEPOSIT_SLIP_NO_TO") Else txtToDepositNo.Text = ""
 
             chk = Not (IsDBNull(dr("LOADING_RATE")))
-            If chk = True Then txtLoadingRate.Text = dr("LOADING_RATE")
+            If chk = True Then txtLoadingRate.Text = dr("LOADING_RATE") Else txtLoadingRate.Text = ""
 
             chk = Not (IsDBNull(dr("UNLOADING_RATE")))
-            If chk = True Then txtUnloadingRate.Text = dr("UNLOADING_RATE")
+            If chk = True Then txtUnloadingRate.Text = dr("UNLOADING_RATE") Else txtUnloadingRate.Text = ""
 
             chk = Not (IsDBNull(dr("PAN_NO")))
-            If chk = True Then txtPanNo.Text = dr("PAN_NO")
+            If chk = True Then txtPanNo.Text = dr("PAN_NO") Else txtPanNo.Text = ""
 
             chk = Not (IsDBNull(dr("INSURANCE_NO")))
-            If chk = True Then txtInsuranceNo.Text = dr("INSURANCE_NO")
+            If chk = True Then txtInsuranceNo.Text = dr("INSURANCE_NO") Else txtInsuranceNo.Text = ""
 
             chk = Not (IsDBNull(dr("INSURANCE_VALUE")))
-            If chk = True Then txtInsValue.Text = dr("INSURANCE_VALUE")
+            If chk = True Then txtInsValue.Text = dr("INSURANCE_VALUE") Else txtInsValue.Text = ""
 
             chk = Not (IsDBNull(dr("REMARKS")))
-            If chk = True Then txtRemarks.Text = dr("REMARKS")
+            If chk = True Then txtRemarks.Text = dr("REMARKS") Else txtRemarks.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_STATE_PREFIX")))
-            If chk = True Then txtPrefix.Text = dr("LOC_STATE_PREFIX")
+            If chk = True Then txtPrefix.Text = dr("LOC_STATE_PREFIX") Else txtPrefix.Text = ""
 
             chk = Not (IsDBNull(dr("LOC_GST_NO")))
-            If chk = True Then TxtGSTNo.Text = dr("LOC_GST_NO")
+            If chk = True Then TxtGSTNo.Text = dr("LOC_GST_NO") Else TxtGSTNo.Text = ""
 
             ' Releases the header row; later sections read the Location table again directly when
             ' they need LOC_ACC_ID.
@@ -255,51 +255,54 @@ Partial Public Class FrmLocation
                     ' account are ignored.
                     drAddressD = dstLocationDetails.Tables("LocationAddress").DefaultView(0)
 
-                    ' Each godown field is copied only when not DBNull, the same rule as the
-                    ' header fields.
+                    ' Each godown field is copied when not DBNull and blanked otherwise, the same
+                    ' rule as the header fields.
                     chk = Not (IsDBNull(drAddressD("PERSON")))
-                    If chk = True Then txtGodownContactPerson.Text = drAddressD("PERSON")
+                    If chk = True Then txtGodownContactPerson.Text = drAddressD("PERSON") Else txtGodownContactPerson.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("ADD1")))
-                    If chk = True Then txtLOC_ADD1_D.Text = drAddressD("ADD1")
+                    If chk = True Then txtLOC_ADD1_D.Text = drAddressD("ADD1") Else txtLOC_ADD1_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("ADD2")))
-                    If chk = True Then txtLOC_ADD2_D.Text = drAddressD("ADD2")
+                    If chk = True Then txtLOC_ADD2_D.Text = drAddressD("ADD2") Else txtLOC_ADD2_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("CITY")))
-                    If chk = True Then txtLOC_CITY_D.Text = drAddressD("CITY")
+                    If chk = True Then txtLOC_CITY_D.Text = drAddressD("CITY") Else txtLOC_CITY_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("PIN")))
-                    If chk = True Then txtLOC_PIN_D.Text = drAddressD("PIN")
+                    If chk = True Then txtLOC_PIN_D.Text = drAddressD("PIN") Else txtLOC_PIN_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("STATE_NAME")))
-                    If chk = True Then cmbState_D.Text = drAddressD("STATE_NAME")
+                    If chk = True Then cmbState_D.Text = drAddressD("STATE_NAME") Else cmbState_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("TEL_NO")))
-                    If chk = True Then txtLOC_PHONE_D.Text = drAddressD("TEL_NO")
+                    If chk = True Then txtLOC_PHONE_D.Text = drAddressD("TEL_NO") Else txtLOC_PHONE_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("FAX_NO")))
-                    If chk = True Then txtLOC_FAX_D.Text = drAddressD("FAX_NO")
+                    If chk = True Then txtLOC_FAX_D.Text = drAddressD("FAX_NO") Else txtLOC_FAX_D.Text = ""
 
                     chk = Not (IsDBNull(drAddressD("EMAIL_ID")))
-                    If chk = True Then txtLOC_EMAIL_D.Text = drAddressD("EMAIL_ID")
+                    If chk = True Then txtLOC_EMAIL_D.Text = drAddressD("EMAIL_ID") Else txtLOC_EMAIL_D.Text = ""
 
                     drAddressD = Nothing
                 End If
 
 
-                ' This second business address filter drops the LOC_ID='HDOF' condition, so it
-                ' matches a type B address under any location for the account. It also runs after
-                ' the first pass, so its result replaces the contact person set there.
-                dstLocationDetails.Tables("LocationAddress").DefaultView.RowFilter = "ACC_ID='" & dstLocationDetails.Tables("Location").Rows(rowcount)("LOC_ACC_ID") & "' AND ACC_ADDR_ID='B'"
+                ' This second business address filter keeps the LOC_ID='HDOF' condition, so it
+                ' matches only the account's HDOF type B address. It runs after the first pass,
+                ' so its result replaces the contact person set there.
+                dstLocationDetails.Tables("LocationAddress").DefaultView.RowFilter = "ACC_ID='" & dstLocationDetails.Tables("Location").Rows(rowcount)("LOC_ACC_ID") & "' AND LOC_ID='HDOF' AND ACC_ADDR_ID='B'"
                 ' Here a null contact person gives an empty string, not the single space set by
                 ' the first pass.
+                If dstLocationDetails.Tables("LocationAddress").DefaultView.Count > 0 Then
                 chk = IsDBNull(dstLocationDetails.Tables("LocationAddress").DefaultView(0)("PERSON"))
                 If chk = True Then
                     txtBusinessContactPerson.Text = ""
                 Else
                     txtBusinessContactPerson.Text = dstLocationDetails.Tables("LocationAddress").DefaultView(0)("PERSON")
                 End If
+                End If
+                dstLocationDetails.Tables("LocationAddress").DefaultView.RowFilter = ""
 
             End If
 
