@@ -26,7 +26,7 @@ Public Class FrmLogin
             strCurrentFullFilePath = Application.ExecutablePath
             iIndex = InStr(strCurrentFullFilePath, "bin", CompareMethod.Text)
             strIpAddress = Mid$(strCurrentFullFilePath, 1, iIndex + 3) & "IpAddress.xml"
-            strshortfolderPath = Mid$(strCurrentFullFilePath, 1, iIndex - 1)
+            If iIndex > 0 Then strshortfolderPath = Mid$(strCurrentFullFilePath, 1, iIndex - 1)
             gstrFilePath_IbisParameter = System.Windows.Forms.Application.StartupPath & "\"
             gstrDataPath = gstrFilePath_IbisParameter & "Data\"
             Dim BusServices As bsLoginData
@@ -99,16 +99,18 @@ Public Class FrmLogin
         Dim iIndex As Integer
         strCurrentFullFilePath = Application.ExecutablePath
         Dim strImageName As String
+        If IsNothing(CmbCompany.SelectedItem) = True Then Exit Sub
         strImageName = CmbCompany.SelectedItem.col3
         Dim objbsLoginData As New BusServices.bsLoginData
         Dim objUtilities As New Utilities.Utilities
 
-        iIndex = InStr(strCurrentFullFilePath, "bin", CompareMethod.Text)
-        strshortfolderPath = Mid$(strCurrentFullFilePath, 1, iIndex + 2)
+        iIndex = InStr(strCurrentFullFilePath, IO.Path.DirectorySeparatorChar & "bin" & IO.Path.DirectorySeparatorChar, CompareMethod.Text)
+        strshortfolderPath = Mid$(strCurrentFullFilePath, 1, iIndex + 3)
 
         If System.IO.File.Exists(strshortfolderPath & "\" & strImageName) Then
             Dim IbisImage As New System.Drawing.Bitmap(strshortfolderPath & "\" & strImageName)
             'display the image
+            If Not IsNothing(Me.PctCompLogo.Image) Then Me.PctCompLogo.Image.Dispose()
             Me.PctCompLogo.Image = IbisImage
             Me.PctCompLogo.SizeMode = PictureBoxSizeMode.StretchImage
         End If
@@ -204,6 +206,7 @@ Public Class FrmLogin
         If strMesg <> "" Then
             MsgBox(strMesg, MsgBoxStyle.Information, "Message")
             objbsLoginData = Nothing
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
         If strLockMesg <> "" Then
@@ -272,6 +275,7 @@ Public Class FrmLogin
                 gstrUpToDate = dsFromTODate.Tables(0).Rows(0).Item("UPTO_DATE")
             End If
         Else
+            Me.Cursor = Cursors.Default
             Exit Sub
         End If
         gstrReportsFolderPath = objMiscelleanousBs.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrReportsFolderPath", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
@@ -416,7 +420,7 @@ Public Class FrmLogin
 
         If Not IsNothing(CmbLocation.SelectedItem) Then
             dsUserInfo = objbsLoginData.GetUserInfo(CmbLocation.SelectedItem.col2)
-            Dim ColName() As String = {"user_name", "user_ID", "user_pwd", ""}
+            Dim ColName() As String = {"user_name", "user_ID", "", ""}
             objUtilities.Fill_IBISCombo(CmbUserName, dsUserInfo, ColName)
             DtpLogDate.Value = CDate(dsUserInfo.Tables("ServerLoginDate").Rows(0).Item("LOGINDATE"))
         End If
@@ -460,6 +464,7 @@ Public Class FrmLogin
                                         End If
                                         DtpLogDate.Enabled = False
                                     Else
+                                        gstrServerLoginDate = "FALSE"
                                         DtpLogDate.Value = dsAccPeriod.Tables(0).Rows(0).Item(0)
                                     End If
                                     CmbAcPeriod.SelectedIndex = 0
@@ -480,7 +485,7 @@ Public Class FrmLogin
 
         If Not IsNothing(CmbLocation.SelectedItem) Then
             dsUserInfo = objbsLoginData.GetUserInfo(CmbLocation.SelectedItem.col2)
-            Dim ColName() As String = {"user_name", "user_ID", "user_pwd", ""}
+            Dim ColName() As String = {"user_name", "user_ID", "", ""}
             objUtilities.Fill_IBISCombo(CmbUserName, dsUserInfo, ColName)
             DtpLogDate.Value = CDate(dsUserInfo.Tables("ServerLoginDate").Rows(0).Item("LOGINDATE"))
         End If
