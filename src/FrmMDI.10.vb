@@ -42,6 +42,7 @@ Partial Public Class FrmMDI
 
         FrmCRDENEW.gblnCN = True
         FrmCRDENEW.Show()
+        Call disableMenus(sender, Me)
     End Sub
 
 
