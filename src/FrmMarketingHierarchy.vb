@@ -35,8 +35,9 @@ Public Class FrmMarketingHierarchy
                 Me.cmbDesignation.ValueMember = "CodeID"
                 Me.cmbDesignation.DisplayMember = "Code"
 
-                ' Both designation combos are bound to the same DataTable, so they share one
-                ' binding position on the form and a selection in one moves the other.
+                ' Both designation combos are bound to the same DataTable; the reporting combo has
+                ' its own binding context, so a selection in one does not move the other.
+                Me.cmbReportingDesign.BindingContext = New BindingContext()
                 Me.cmbReportingDesign.DataSource = dsEmployee.Tables("Designation")
                 Me.cmbReportingDesign.ValueMember = "CodeID"
                 Me.cmbReportingDesign.DisplayMember = "Code"
@@ -113,15 +114,15 @@ Public Class FrmMarketingHierarchy
                 If dsEmpDetails.Rows.Count > 0 Then
                     With dsEmpDetails.Rows(0)
 
+                        ' With no employee selected the filter becomes EMPLOYEEID='' and finds no
+                        ' row, so DefaultView(0) raises before the row is written; the Catch below
+                        ' shows the message, the form stays open and the row keeps its values.
+                        dsEmployee.Tables("Employee").DefaultView.RowFilter = "EMPLOYEEID='" & cmbEmployee.SelectedValue & "'"
+                        Dim drvEmployee As DataRowView = dsEmployee.Tables("Employee").DefaultView(0)
                         .Item("MKTH_ATTB_NAME") = txtDesignation.Text
                         If Not cmbEmployee.SelectedValue Is Nothing Then
                             .Item("MKTH_ANAL_ID") = cmbEmployee.SelectedValue
                         End If
-
-                        ' With no employee selected the filter becomes EMPLOYEEID='' and finds no
-                        ' row, so DefaultView(0) raises; the Catch below shows the message, the
-                        ' form stays open and any fields already set keep their new values.
-                        dsEmployee.Tables("Employee").DefaultView.RowFilter = "EMPLOYEEID='" & cmbEmployee.SelectedValue & "'"
                         .Item("MKTH_ANAL_CODE") = dsEmployee.Tables("Employee").DefaultView(0)("EMPLOYEECODE")
                         .Item("MKTH_ANAL_NAME") = dsEmployee.Tables("Employee").DefaultView(0)("EMPLOYEENAME")
                         .Item("No_Of_Person") = Val(txtNoofPersons.Text)
