@@ -106,6 +106,9 @@ Public Class FrmMonthCloseController
         ' The whole bound table is copied, so unticked rows are sent too and CHK tells them apart;
         ' for example, with three locations and one ticked, flag becomes True and all three rows
         ' go to the service.
+        If dgrdLocation.DataSource Is Nothing Then
+            Exit Sub
+        End If
         Dim dt As DataTable = CType(dgrdLocation.DataSource, DataTable).Copy
         dsInput.Tables.Add(dt)
 
