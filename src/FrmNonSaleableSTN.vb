@@ -379,6 +379,7 @@ Public Class FrmNonSaleableSTN
 
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             txtInformation.Text = ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
 
@@ -458,6 +459,7 @@ Public Class FrmNonSaleableSTN
             If dgDetails.CurrentCell.ColumnIndex = intQtyCol Then
                 tb = CType(e.Control, TextBox)
                 'Add a keypress handler to it.
+                RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
                 AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
             End If
         Catch ex As Exception
