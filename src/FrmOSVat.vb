@@ -34,8 +34,8 @@ Public Class FrmOSVat
     ''' </summary>
     Public strMnuItem As String
     ''' <summary>
-    ''' Set to "ADD" only by CmdAdd_Click and never cleared in this class; CmdSave_Click adds a new
-    ''' Header row only while it holds "ADD".
+    ''' Set to "ADD" only by CmdAdd_Click and cleared when a saved entry is opened by double-click;
+    ''' CmdSave_Click adds a new Header row only while it holds "ADD".
     ''' </summary>
     Dim _StrMode As String
     ''' <summary>
@@ -432,9 +432,9 @@ Public Class FrmOSVat
             Dim i As Integer
             ValidateEntry = False
 
-            ' Only the combo text is checked, so typed text that matches no agent passes here
-            ' while SelectedValue stays Nothing.
-            If Trim(cmbPartyName.Text) = "" Then
+            ' Typed text that matches no agent leaves SelectedValue as Nothing, so it fails here
+            ' as well.
+            If Trim(cmbPartyName.Text) = "" OrElse cmbPartyName.SelectedValue Is Nothing Then
                 MsgBox("Select Party Name ", MsgBoxStyle.Information, "Message")
                 cmbPartyName.Focus()
                 Exit Function
@@ -565,9 +565,9 @@ Public Class FrmOSVat
                     dstdetails.Tables.Add(dtb)
                     Call GetOSVAtDetails()
                     ' In edit mode the Header rows are the ones that came from the service on
-                    ' double-click. Each Yes in ADD mode adds one more row, and only
-                    ' CmdCancel_Click removes them.
+                    ' double-click. Each Yes in ADD mode replaces the Header row with a fresh one.
                     If _StrMode = "ADD" Then
+                        dstdetails.Tables("Header").Rows.Clear()
                         Dim drcomm As DataRow
                         drcomm = dstdetails.Tables("Header").NewRow()
                         drcomm("ACC_ID") = cmbPartyName.SelectedValue
@@ -708,6 +708,7 @@ Public Class FrmOSVat
                 dstdetails = objListEcomm.GetOSVATDetails(.Cells("ACC_ID").Value.ToString(), .Cells("COMMISSIONOSVAT_ID").Value)
             End With
             ListData(dstdetails)
+            _StrMode = ""
             CmdEdit.Enabled = mblnCanEdit
             CmdDelete.Enabled = mblnCanDelete
             CmdAdd.Enabled = mblnCanAdd
