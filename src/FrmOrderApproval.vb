@@ -494,8 +494,8 @@ Public Class FrmOrderApproval
                         ' For the example above, TotalOut is 800 + 1500 = 2300, stored unformatted
                         ' as "2300" rather than "2300.00".
                         .set_TextMatrix(.Row, FlxOrderCols.TotalOut, Val(.get_TextMatrix(.Row, FlxOrderCols.OSAmt)) + Val(.get_TextMatrix(.Row, FlxOrderCols.InvVal)))
-                        .set_TextMatrix(.Row, FlxOrderCols.TotalCredit, Val(.get_TextMatrix(.Row, FlxOrderCols.CreditLimit)) + Val(.get_TextMatrix(.Row, FlxOrderCols.CreditLimitInr)))
                         .set_TextMatrix(.Row, FlxOrderCols.CreditLimitInr, OSAmt)
+                        .set_TextMatrix(.Row, FlxOrderCols.TotalCredit, Val(.get_TextMatrix(.Row, FlxOrderCols.CreditLimit)) + Val(.get_TextMatrix(.Row, FlxOrderCols.CreditLimitInr)))
                     End If
 
                     .set_TextMatrix(.Row, FlxOrderCols.Details, IIf(IsDBNull(aRow.Item("DETAILS")) = True, "", aRow.Item("DETAILS")))
@@ -660,9 +660,8 @@ Public Class FrmOrderApproval
                 End If
             End If
 
-            ' Assigning the returned parameter to a Boolean converts it. The parameter therefore
-            ' has to be text VB can convert, such as "True" or "False", or FillCombo throws.
-            gblnRgaApproval = ObjbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnRgaApproval", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            ' The flag is True only when its text is TRUE in any case, so a missing one gives False.
+            gblnRgaApproval = UCase(ObjbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnRgaApproval", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrApprovalForAllRGA = ObjbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrApprovalForAllRGA ", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrApprovalForNonSaleableRGA = ObjbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrApprovalForNonSaleableRGA ", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrApprovalForSaleableRGA = ObjbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrApprovalForSaleableRGA ", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
@@ -1406,6 +1405,7 @@ Public Class FrmOrderApproval
             ' double-click or entering a grid cell hides it again.
             Panel1.Visible = True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
