@@ -137,7 +137,7 @@ Partial Public Class FrmOrderEntry
 
             If flxFind.TextMatrix(flxFind.Row, 20) = "Y" Then chkSpecialPrice.Checked = True
             CmbStatus.Text = flxFind.TextMatrix(flxFind.Row, 13)
-            If CmbStatus.Text <> "Pending" Or CmbStatus.Text <> "Partly Executed" Then CmbStatus.Enabled = False
+            If CmbStatus.Text <> "Pending" And CmbStatus.Text <> "Partly Executed" Then CmbStatus.Enabled = False
             txtOrderValue.Text = flxFind.TextMatrix(flxFind.Row, 12)
             txtRemarks.Text = flxFind.TextMatrix(flxFind.Row, 14)
             TxtChqNo.Text = flxFind.TextMatrix(flxFind.Row, 16)
@@ -215,6 +215,7 @@ Partial Public Class FrmOrderEntry
         Catch exp As Exception
             ' Errors from the fill, which is rewrapped with the form and method name, are shown
             ' here instead of being passed on.
+            Me.Cursor = Cursors.Default
             MsgBox(exp.Message, MsgBoxStyle.Critical, "Error")
         End Try
         mobjUT = Nothing
@@ -379,6 +380,7 @@ Partial Public Class FrmOrderEntry
             Me.Cursor = Cursors.Default
 
         Catch exp As Exception
+            Me.Cursor = Cursors.Default
             txtInformation.Text = "ERROR : " & exp.Message
             ' The error is shown in the status box, then rethrown with the form and method name
             ' added.
