@@ -52,7 +52,8 @@ Partial Public Class FrmOrderEntry
                 Next
             End If
             ' For keys 101 and 105 this yields "('101','105')". With no loaded order and no ticked
-            ' rows it yields "()", and the confirmation still appears.
+            ' rows there is nothing to cancel, so the handler leaves before the confirmation.
+            If strOrderNumber = "" Then Exit Sub
             strOrderNumber = "(" & strOrderNumber & ")"
             strDisplayOrderNumber = "(" & strDisplayOrderNumber & ")"
             ' Cancel and No both leave without any change. Only Yes goes on to the status call.
