@@ -80,9 +80,9 @@ Partial Public Class FrmOrderEntry
         End Try
     End Sub
     ''' <summary>
-    ''' blnFreeQty is ByRef and comes back False only when the user declines a multiples prompt.
-    ''' Everything after that row is then left unprocessed. Errors jump to label 10 and only show a
-    ''' message.
+    ''' blnFreeQty is ByRef and comes back False when the user declines a multiples prompt or an
+    ''' error occurs. Everything after that row is then left unprocessed. Errors jump to label 10,
+    ''' show a message and return False.
     ''' </summary>
     Private Sub FlxScheme(ByRef blnFreeQty As Boolean)
         On Error GoTo 10
@@ -250,6 +250,7 @@ Partial Public Class FrmOrderEntry
         Exit Sub
 10:
         MsgBox(Err.Number & " . " & Err.Description, MsgBoxStyle.Information, "bPAckList - FlxScheme")
+        blnFreeQty = False
     End Sub
     ''' <summary>
     ''' Checks one grid row by delegating the scheme lookup to Get_Scheme. Its result is False only
@@ -342,6 +343,7 @@ Partial Public Class FrmOrderEntry
             frmPA.Show()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             txtInformation.Text = "ERROR : " & ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
