@@ -105,6 +105,7 @@ Partial Public Class FrmOrderEntry
             End If
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             txtInformation.Text = "ERROR : " & ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
@@ -362,7 +363,7 @@ Partial Public Class FrmOrderEntry
         Try
             If Not cmbDoctorList.SelectedItem Is Nothing And cmbDoctorList.Text <> "" Then
                 grdOrder.TextMatrix(grdOrder.Row, EnumOrderDetails.DoctorListID) = cmbDoctorList.SelectedItem.COL3
-                grdOrder.TextMatrix(grdOrder.Row, EnumOrderDetails.DoctorList) = cmbDoctorList.SelectedItem.COL2
+                grdOrder.TextMatrix(grdOrder.Row, EnumOrderDetails.DoctorList) = cmbDoctorList.SelectedItem.COL1
             End If
         Catch ex As Exception
             txtInformation.Text = "ERROR : " & ex.Message
