@@ -62,7 +62,7 @@ Partial Public Class FrmOrderEntry
         Grd.ColAlignment(EnumOrderHeader.SO_VALUE) = 7
         Grd.ColAlignment(EnumOrderHeader.SO_STATUS) = 7
         Grd.ColAlignment(EnumOrderHeader.REMARKS) = 7
-        Grd.ColWidth(EnumOrderHeader.ChequeNo) = 1
+        Grd.ColAlignment(EnumOrderHeader.ChequeNo) = 1
         Grd.ColAlignment(EnumOrderHeader.Select_Order) = 8
 
 
