@@ -225,14 +225,14 @@ Partial Public Class FrmOrderEntry
             dtValidate.Columns.Item("PROD_NAME").DefaultValue = ""
 
             ' Collects distinct column 18 values as a quoted, comma-separated list for the
-            ' territory check. Values are skipped when InStr already finds them in the text built
-            ' so far.
+            ' territory check. Values are skipped when InStr already finds them, quoted, in the
+            ' text built so far.
             Dim strProductIds As String = "'"
             Dim strProNames As String
             For i = 1 To grdOrder.Rows - 1
                 If Trim(grdOrder.TextMatrix(i, 2)) <> "" Then
                     strProNames = Trim(grdOrder.TextMatrix(i, 18))
-                    If InStr(1, strProductIds, strProNames) = 0 Then
+                    If strProNames <> "" AndAlso InStr(1, strProductIds, "'" & strProNames & "'") = 0 Then
                         strProductIds = strProductIds & strProNames & "','"
                     End If
                     dRow = dsTax.Tables(0).NewRow()
