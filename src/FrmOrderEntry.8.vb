@@ -221,8 +221,8 @@ Partial Public Class FrmOrderEntry
                                                       gStrLOBYear, gStrLoginDate, ds, wsOrderEntry.AccId, _
                                                       wsOrderEntry.ProdCat, lnOrderNo, fna, wsOrderEntry, TranType, _
                                                       gstrCurrency, gstrExchangeRate, strSTNType)
-                        ' An empty ErrorMessage counts as success; either way the flow goes on to
-                        ' the common ClearForm below.
+                        ' An empty ErrorMessage counts as success and goes on to the common
+                        ' ClearForm below; otherwise the error is shown and the entry is kept.
                         If wsOrderEntry.ErrorMessage = "" Then
                             txtOrderNo.Text = lnOrderNo
                             MsgBox(wsOrderEntry.DisplayMessage, MsgBoxStyle.Information, "Message")
@@ -236,6 +236,11 @@ Partial Public Class FrmOrderEntry
                                 CmdFind.Enabled = True And mblnCanFind
                                 CmdDelete.Enabled = True And mblnCanDelete
                             End If
+                        Else
+                            MsgBox(wsOrderEntry.ErrorMessage, MsgBoxStyle.Information, "Message")
+                            txtInformation.Text = "Add Order Entry"
+                            Me.Cursor = Cursors.Default
+                            Exit Try
                         End If
                     ElseIf _StrMode = "EDIT" Then
                         ' Success and failure both show DisplayMessage and cancel the edit; only
