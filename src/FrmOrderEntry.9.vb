@@ -250,7 +250,7 @@ Partial Public Class FrmOrderEntry
                     flxFind.set_TextMatrix(lintCntr, 21, IIf(IsDBNull(.Item("CUST_NAME")), "", .Item("CUST_NAME")))
                     flxFind.set_TextMatrix(lintCntr, 22, IIf(IsDBNull(.Item("IF_CASHDISC")), "", .Item("IF_CASHDISC")))
                     flxFind.set_TextMatrix(lintCntr, 23, IIf(IsDBNull(.Item("CASH_DISCPER")), "", .Item("CASH_DISCPER")))
-                    flxFind.set_TextMatrix(lintCntr, 26, .Item("CHQ_AMT"))
+                    flxFind.set_TextMatrix(lintCntr, 26, .Item("CHQ_AMT").ToString)
                     flxFind.set_TextMatrix(lintCntr, 27, .Item("Is_Service_STN").ToString)
                     flxFind.set_TextMatrix(lintCntr, 28, .Item("Is_BillToAgency").ToString)
                     flxFind.set_TextMatrix(lintCntr, 29, .Item("Cancel").ToString)
@@ -404,6 +404,7 @@ Partial Public Class FrmOrderEntry
 
                 If dsDoctor.Tables("DoctorInfo").Rows.Count > 0 Then
                     strDocNo = New String() {"ACC_NAME", "ACC_CODE", "ACC_ID"}
+                    objUtil = New Utilities.Utilities
                     objUtil.Fill_IBISCombo(cmbDoctor, dsDoctor.Tables("DoctorInfo").DefaultView.ToTable, strDocNo)
                     lblDoctor.Enabled = True
                     cmbDoctor.Enabled = True
