@@ -142,6 +142,12 @@ Partial Public Class FrmOrderProcess
                         Else
                             VarPrint = New DosPrinting.bsInvoiceGlenmarksDist
                         End If
+                    Else
+                        ' No class name is registered for this location, so there is no printer
+                        ' to call; report it and stop here.
+                        Cursor = System.Windows.Forms.Cursors.Default
+                        MsgBox("No Invoice Print Format Defined For Location " & gStrLocCode, MsgBoxStyle.Information, "Message")
+                        Exit Sub
                     End If
                 ElseIf (gstrPrintingCompCode = "ADGL") Then
                     VarPrint = New DosPrinting.bsInvoiceAdd
