@@ -184,6 +184,21 @@ Public Class Masters2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub BankBookEditWithoutANameIsNotSaved()
+        Dim frm As FrmBankBook = OpenBankBook()
+        AddBankBook(frm, "HDFC01", "HDFC BANK", "Current", "5010001")
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.CmdFind.PerformClick()
+        DblClick(frm.flxBankBookList, 1, 1)
+        frm.CmdEdit.PerformClick()
+        frm.txtName.Text = ""
+        frm.CmdSave.PerformClick()
+        Assert.Contains("Name is missing", Ui.Messages)
+        Assert.Equal("HDFC BANK", Q("SELECT BANKNAME FROM SndCashBank WHERE BANK_ACC = 'HDFC01'").Rows(0)(0))
+        frm.Close()
+    End Sub
+
 #End Region
 
 #Region "Location"
