@@ -147,6 +147,22 @@ Public Class ReceiptTests
     End Sub
 
     <Fact>
+    Public Sub LineWithAmountAndDeductionIsPostedOnce()
+        LoginAtBranch()
+        Dim frm As FrmBankReceipts = OpenReceipts("C", "mnuProperCheques", "Bank Reciepts(Proper Cheque)")
+        FillReceipt(frm, "100601", "1200")
+        frm.txtAmount.Text = "200"
+        frm.txtTotalAmount.Text = "1000"
+        Save(frm)
+        Dim r As DataRowCollection = Rows("SELECT DR_AMT, CR_AMT FROM SndTransact WHERE ACC_ID = 'RC001'")
+        Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal(200.0, CDbl(r(0)("DR_AMT")))
+        Assert.Equal(1200.0, CDbl(r(0)("CR_AMT")))
+        Assert.Equal(1000.0, CDbl(Rows("SELECT DR_AMT FROM SndTransact WHERE ACC_ID = 'RG100'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub DemandDraftAndRtgsReceipts()
         LoginAtBranch()
         Dim frm As FrmBankReceipts = OpenReceipts("D", "mnuDemandDraft", "Bank Reciepts(Demand Draft)")
