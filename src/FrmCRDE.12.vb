@@ -87,11 +87,11 @@ Partial Public Class FrmCRDE
                 If ValidateRefDate() = False Then
                     Exit Function
                 Else
-                    ' DateDiff counts days from the document date to the reference date. For
-                    ' example, document date 1 Mar and reference date 5 Apr gives 35, which
-                    ' exceeds 31 and is rejected before the ordering check below.
-                    If (DateDiff(DateInterval.Day, CDate(dtpDocDate.Value), CDate(dtpRefDate.Value)) > 31) Then
-                        MessageBox.Show("")
+                    ' DateDiff counts days from the reference date to the document date. For
+                    ' example, reference date 1 Mar and document date 5 Apr gives 35, which
+                    ' exceeds 31 and is rejected.
+                    If (DateDiff(DateInterval.Day, CDate(dtpRefDate.Value), CDate(dtpDocDate.Value)) > 31) Then
+                        MessageBox.Show("Invalid Reference Date.", "Message", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Exit Function
                     End If
 
