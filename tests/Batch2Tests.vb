@@ -78,6 +78,23 @@ Public Class Batch2Tests
     End Sub
 
     <Fact>
+    Public Sub BatchHoldQtyWiseRefusesAQuantityTypedAboveTheAvailableQty()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchHold = OpenBatchHold("Q")
+        frm.CmdView.PerformClick()
+        frm.flxHold.Row = GridRow(frm.flxHold, "X2")
+        ' Typing 6 and then 0 on batch X2, which has 50 free: 60 is refused, and 6 is not held.
+        frm.TxtHold.Text = "6"
+        frm.TxtHold.Text = "60"
+        frm.CmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Hold Qty cannot be greater than Available Qty", Ui.Messages)
+        Assert.Equal(0.0, CDbl(Rows("SELECT HOLD_QTY FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X2'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub BatchHoldGlobalHoldsABatchEverywhereAndReleasesIt()
         Ui.Login()
         SeedBatches()
@@ -276,6 +293,20 @@ Public Class Batch2Tests
         Ui.Pump()
         Assert.Contains("Manufacturing Date can't be more than Expiry Date For Batch X2", Ui.Messages)
         Assert.Equal(New Date(2028, 12, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X2'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MfgExpUpdateSavesAtTheLocationTheBatchesWereViewedAt()
+        Ui.Login()
+        SeedBatches()
+        Dim frm As FrmBatchMfgExpUpdate = OpenMfgExpUpdate()
+        Ui.Pick(frm.cmbLOC, "ZB2 BRANCH")
+        frm.dgView.Rows(0).Cells("EXP_DATE").Value = New Date(2029, 6, 30)
+        frm.btnUpdate.PerformClick()
+        Ui.Pump()
+        Assert.Equal(New Date(2029, 6, 30), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0)))
+        Assert.Equal(New Date(2028, 12, 31), CDate(Rows("SELECT EXP_DATE FROM SndBatch WHERE LOC_ID = 'BR02' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0)))
         frm.Close()
     End Sub
 
