@@ -212,6 +212,30 @@ Public Class CndnTests
     End Sub
 
     <Fact>
+    Public Sub JobWorkInvoiceCountsAChallanLineEditedTwiceOnce()
+        LoginAtBranch()
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID) VALUES ('CND1/DC/1', 'C01', 'CND1', 'L01', 'DC', 1, 'DC/1', '2026-04-01 00:00:00', 'CN001')")
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'CND1', 'CND1/DC/1', '2026-04-01 00:00:00', 'P001', 'B1', -10)")
+        Dim frm As FrmCNDN = OpenCNDN("mnuJobWorkServiceInvoice", "Debit Note(Job Work Service Invoice)", "D000099", False, "JI", False, True)
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbCustomer, "APOLLO MEDICALS")
+        Raise(frm.cmbCustomer, "OnValidated")
+        Ui.Pick(frm.cmbInvoice, "DC/1")
+        Raise(frm.cmbInvoice, "OnValidated")
+        Dim grd As DataGridView = frm.dgrdDCProductList
+        grd.Rows(0).Cells("CHK").Value = "TRUE"
+        grd.CurrentCell = grd.Rows(0).Cells("RATE")
+        ' A rate of 5 on the 10 sent, ended twice: the base is 50, not 100.
+        For i As Integer = 1 To 2
+            grd.CurrentCell.Value = 5
+            Raise(grd, "OnCellEndEdit", New DataGridViewCellEventArgs(grd.Columns("RATE").Index, 0))
+        Next
+        Assert.Equal(50.0, Val(frm.txtBaseAmount.Text))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ApprovalMatrixTurnsDirectNotesIntoRequests()
         LoginAtBranch()
         Exec("INSERT INTO SndApprovalMatrix VALUES ('C01', 'L01', 'CND1', 'C', 'C000001', 1, 'ADM')")
