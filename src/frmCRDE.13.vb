@@ -193,10 +193,9 @@ NextStep:
                                             ' ElVal is summed with Val, so DBNull or non-numeric
                                             ' text counts as 0.
                                             dstTax_PerCusInv.Tables(0).Rows(c2).Item("ElVal") = Val(dstTax_PerCusInv.Tables(0).Rows(c2).Item("ElVal")) + Val(dstTemp.Tables(0).Rows(c1).Item("ElVal"))
-                                            ' NetVal becomes the new running ElVal plus the
-                                            ' incoming NetVal. Example: stored ElVal 10, incoming
-                                            ' ElVal 5 and NetVal 105 give ElVal 15 and NetVal 120.
-                                            dstTax_PerCusInv.Tables(0).Rows(c2).Item("NetVal") = Val(dstTax_PerCusInv.Tables(0).Rows(c2).Item("ElVal")) + Val(dstTemp.Tables(0).Rows(c1).Item("NetVal"))
+                                            ' NetVal is summed the same way. Example: stored
+                                            ' NetVal 100 and incoming NetVal 105 give 205.
+                                            dstTax_PerCusInv.Tables(0).Rows(c2).Item("NetVal") = Val(dstTax_PerCusInv.Tables(0).Rows(c2).Item("NetVal")) + Val(dstTemp.Tables(0).Rows(c1).Item("NetVal"))
                                             bool = True
                                             Exit For
 
