@@ -127,12 +127,12 @@ NextStep:
             ' customer's ticked rows and stores it in dstTax.
             For c = 0 To objWSCDMisc.Length - 1
                 bool = False
-                ' Offset is set to 0 on each pass, so the table layout is always taken from the
-                ' first entry's invoice, product and batch.
+                ' Offset is left at 0 for the second pass; the table layout is taken from this
+                ' entry's own invoice, product and batch.
                 Offset = 0
                 dstTemp = New DataSet
                 currentInvoice = ""
-                currentInvoice = objWSCDMisc(Offset).InvoiceId & objWSCDMisc(Offset).Prod_ID & objWSCDMisc(Offset).Batch_ID
+                currentInvoice = objWSCDMisc(c).InvoiceId & objWSCDMisc(c).Prod_ID & objWSCDMisc(c).Batch_ID
                 ' Spaces and slashes become hyphens so the key can sit in a file name. Example:
                 ' invoice INV/7, product P 2 and batch B1 give INV-7P-2B1 and the file
                 ' TaxDataINV-7P-2B1.xml.
