@@ -60,6 +60,26 @@ Public Class Crde2Tests
     End Sub
 
     <Fact>
+    Public Sub PriceOverchargeOfTwoLinesAddsTheirNetValues()
+        LoginAtDepot()
+        Ui.SeedInvoice("CRC01", "CRDE TEST CHEMISTS", 81)
+        Ui.SeedInvoice("CRC01", "CRDE TEST CHEMISTS", 82)
+        Dim frm As FrmCRDE = CrdeTests.PriceNote("C000002", True, "mnuCNPO", "Credit Note(Price Overcharge)", "35")
+        Dim tmr As Timer = CrdeTests.OkBillingWhenShown()
+        CrdeTests.PickLine(frm, 2)
+        tmr.Stop()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' Each line is 10 x 5 = 50 + GST 12% = 56: the note's elements hold the two lines' sums.
+        Dim dr As DataRowCollection = Rows("SELECT E.EL_ID, E.NET_VAL FROM SndDocElement E JOIN SndDocument D ON D.DOC_ID = E.DOC_ID WHERE D.ACC_ID = 'CRC01' AND E.EL_ID IN ('01', '20') ORDER BY E.EL_ID")
+        Assert.True(dr.Count = 2, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(100.0, CDbl(dr(0)("NET_VAL")))
+        Assert.Equal(112.0, CDbl(dr(1)("NET_VAL")))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ClaimSettlementSavesTheLineTheUserTicked()
         LoginAtDepot()
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('CNM01', 'C01', 'MFG01', 'SUNRISE LABS', 'M')")
