@@ -360,6 +360,33 @@ Public Class CrdeTests
     End Sub
 
     <Fact>
+    Public Sub SchemeDiscountCreditNotesOfTwoCustomersKeepTheirOwnValues()
+        LoginAtDepot()
+        SeedInvoice()
+        Ui.SeedInvoice("CRC02", "SECOND CHEMISTS", 82, 44)
+        Dim frm As FrmCRDE = OpenCrde("C000005", True, "mnuCNDiscount", "Credit Note(Scheme Discount)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        frm.txtAmount.Text = "10"
+        frm.cmbDiscReason.SelectedValue = "W000001"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Dim tmr As Timer = OkBillingWhenShown()
+        PickLine(frm, 1)
+        PickLine(frm, 2)
+        tmr.Stop()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT D.ACC_ID, D.DOC_AMT FROM SndDocument D JOIN SndCNDN H ON H.DOC_ID = D.DOC_ID ORDER BY D.ACC_ID")
+        Assert.True(dr.Count = 2, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        ' 10% of 400 and of 440, with GST 12%: 44.8 and 49.28, rounded.
+        Assert.Equal(45.0, CDbl(dr(0)("DOC_AMT")))
+        Assert.Equal(49.0, CDbl(dr(1)("DOC_AMT")))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub SalesReturnCreditNotesAreListedWithTheirReturn()
         LoginAtDepot()
         SeedInvoice()
