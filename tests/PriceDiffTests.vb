@@ -110,6 +110,32 @@ Public Class PriceDiffTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub InstitutionNoteCreditsTheFreeQuantityOfThePartCredited()
+        LoginAtDepot()
+        SeedInvoice()
+        Exec("UPDATE SndDocDetail SET FREE_QTY = 2 WHERE DOC_ID = 'PNDP/IN/000091'")
+        Dim frm As FrmCRDE_InstNew = InstitutionNote("mnuCNPriceDiffInsti", "Credit Note(Price Difference Institution(NEW))", False)
+        frm.rdbEntry.Checked = True
+        frm.txtPartyNo.Text = "SP-9"
+        frm.txtPartName.Text = "CITY HOSPITAL"
+        frm.txtBalanceQty.Text = "5"
+        frm.txtSPPrice.Text = "30"
+        frm.cmdAddProduct.PerformClick()
+        Ui.Pump()
+        frm.cmdCalculate.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 5 of the 10 invoiced (2 free) are credited: 1 free.
+        Dim dr As DataRowCollection = Rows("SELECT X.QTY, X.FREE_QTY FROM SndCNDNDetail X JOIN SndCNDN H ON H.DOC_ID = X.DOC_ID WHERE H.ACC_ID = 'PDC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(5.0, CDbl(dr(0)("QTY")))
+        Assert.Equal(1.0, CDbl(dr(0)("FREE_QTY")))
+        frm.Close()
+    End Sub
+
     ''' <summary>Opens FrmCRDENew as FrmMDI's handler does, Add, customer PDC01 and the invoice dates.</summary>
     Private Shared Function NewNote(ByVal strMnu As String, ByVal strText As String, ByVal blnRequest As Boolean) As FrmCRDENew
         Dim frm As New FrmCRDENew
