@@ -117,6 +117,39 @@ Public Class Crde2Tests
     End Sub
 
     <Fact>
+    Public Sub ClaimSettlementSavedWithoutATickCanBeTickedAndSaved()
+        LoginAtDepot()
+        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('CNM01', 'C01', 'MFG01', 'SUNRISE LABS', 'M')")
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, MFG_ID) VALUES ('C01', 'L01', 'CNP01', 'CNP01', 'CNDN TABLETS', 'CNM01')")
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES ('PNDP/IN/000050', 'C01', 'PNDP', 'L01', 'IN', 50, '50', ?, 'CRC01', 1000)", gStrLoginDate.Date)
+        Exec("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER) VALUES ('PNDP/IN/000050', 1, 'CNP01', 'B1', 100, 10, 20, 12)")
+        Dim frm As New FrmClaimSettlement
+        frm.mstrDocType = "DBNT"
+        frm.gstrSubTranType = "CS"
+        frm.strMnuItem = "mnuDNClaimSettlement"
+        frm.Text = "Debit Note(Claim Settlement)"
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        frm.cmbReason.SelectedValue = "L00001"
+        frm.dtpFromDate.Value = gStrLoginDate : frm.dtpFromDate.Checked = True
+        frm.dtpToDate.Value = gStrLoginDate : frm.dtpToDate.Checked = True
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        ' Save before ticking a line, then tick it and save again.
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.dgInvoicedtls.Rows(0).Cells("CHK").Value = True
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim r As DataRowCollection = Rows("SELECT c.DOC_VALUE FROM SndDocument d JOIN SndCNDN c ON c.DOC_ID = d.DOC_ID WHERE d.DOC_TYPE = 'DBNT' AND c.ACC_ID = 'CNM01'")
+        Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages) & " / " & frm.txtInformation.Text)
+        Assert.Equal(224.0, CDbl(r(0)("DOC_VALUE")))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ReturnsCreditNotePostsOnceInTheCustomersLedger()
         LoginAtDepot()
         RgaTests.SeedInvoice()
