@@ -553,6 +553,7 @@ Public Class frmOrderCommission
                     ' Only ADD creates the header row; an opened order already has the one loaded
                     ' from the service.
                     If _StrMode = "ADD" Then
+                        dstdetails.Tables("Header").Rows.Clear()
                         DrNew = dstdetails.Tables("Header").NewRow
                         DrNew("ACC_ID") = cmbPartyName.SelectedValue
                         DrNew("ACC_NAME") = cmbPartyName.Text
