@@ -930,8 +930,8 @@ Public Class FrmPayment
             CmdSave.Enabled = False
             CmdFind.Enabled = False
 
-            ' This later assignment wins, so Edit ends up enabled whatever mblnCanEdit holds.
-            CmdEdit.Enabled = True
+            ' Edit follows the rights, as set above.
+            CmdEdit.Enabled = mblnCanEdit
             TabPayment.SelectedTab = tpPayment
             txtInformation.Text = "View Payment Details"
 
