@@ -191,14 +191,15 @@ Public Class FrmReceipts
     Private Sub FillCustomer()
         Dim objDocument As New BusServices.WsReceipts.WsReceipts
         Dim dataSet_Customer As New DataSet
+        Dim strLocCode As String
         Try
             If CmbLoc.SelectedIndex = -1 Then
-                gStrLocCode = ""
+                strLocCode = ""
             Else
-                gStrLocCode = CmbLoc.SelectedValue
+                strLocCode = CmbLoc.SelectedValue
 
             End If
-            dataSet_Customer = objDocument.FillCustomer(gStrLocCode)
+            dataSet_Customer = objDocument.FillCustomer(strLocCode)
 
             CmbCustomerNo.DataSource = dataSet_Customer.Tables("Customer").DefaultView.ToTable
             CmbCustomerNo.DisplayMember = "ACC_CODE"
