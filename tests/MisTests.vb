@@ -367,6 +367,31 @@ Public Class MisTests
     End Sub
 
     <Fact>
+    Public Sub RaisingThePersonCountAgainAddsNewVacantPosts()
+        Ui.Login()
+        Employees()
+        Dim frm As FrmHierarchy = OpenHierarchy("mnuMISEmpHierarchy", "EMP")
+        frm.cmbYear.SelectedIndex = 0
+        Ui.Pump()
+        frm.cmbMonth.SelectedIndex = 0
+        Ui.Answer("Yes")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        For Each strCount As String In {"2", "3"}
+            AddOnNode(frm, frm.tvwHierarchy.Nodes(0), Sub(dlg)
+                                                          dlg.txtNoofPersons.Text = strCount
+                                                          dlg.cmbReportingDesign.SelectedValue = "E2"
+                                                          dlg.cmbReportingUserRole.SelectedValue = "MGR"
+                                                      End Sub)
+        Next
+        Assert.StartsWith("VACANT AREA MANAGER3", frm.tvwHierarchy.Nodes(0).Nodes(2).Text)
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(3L, CLng(Q("SELECT COUNT(DISTINCT MKTH_ANAL_ID) FROM SndMISEmpHierarchy WHERE MKTH_ANAL_ID LIKE 'V%'").Rows(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub MisCustomersGetATerritoryForTheMonth()
         Ui.Login()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('A1', 'C01', 'PNB1', 'C001', 'SHAH MEDICALS', 'D'), ('A2', 'C01', 'PNB1', 'C002', 'LIFE PHARMA', 'D')")
