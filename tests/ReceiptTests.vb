@@ -298,6 +298,27 @@ Public Class ReceiptTests
         frmSlip.Close()
     End Sub
 
+    <Fact>
+    Public Sub PayInSlipRefusesTheSameMonthOfTheNextYear()
+        LoginAtBranch()
+        Dim frm As FrmBankReceipts = OpenReceipts("C", "mnuProperCheques", "Bank Reciepts(Proper Cheque)")
+        FillReceipt(frm, "100503", "400")
+        Save(frm)
+        frm.Close()
+        Dim frmSlip As New FrmGeneratePayinslipNo
+        frmSlip.strMnuItem = "mnuPayinSlip"
+        frmSlip.Show()
+        Ui.Pump()
+        frmSlip.CmdView.PerformClick()
+        Ui.Pump()
+        frmSlip.dtpPayinslipDate.Value = CDate(gStrLoginDate).AddYears(1)
+        frmSlip.cmdOk.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Payinslip Date should be Current Month Date", Ui.Messages)
+        Assert.Equal("", ReceiptRows()(0)("PAY_IN_SLIP_NO") & "")
+        frmSlip.Close()
+    End Sub
+
     ''' <summary>A receipt of 1000 set against the invoice, whose cheque then bounces (the service the form's bounce calls).</summary>
     Private Function BouncedReceipt() As String
         Dim frm As FrmBankReceipts = OpenReceipts("C", "mnuProperCheques", "Bank Reciepts(Proper Cheque)")
