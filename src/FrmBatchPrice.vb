@@ -755,6 +755,7 @@ Public Class FrmBatchPrice
             ' a TextBox; a failed cast is reported both in txtInformation and in a message box.
             If dgRate.CurrentCell.ColumnIndex <> dgRate.Columns("STATE_NAME").Index Then
                 Dim tb As TextBox = CType(e.Control, TextBox)
+                RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
                 AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
             End If
         Catch ex As Exception
