@@ -437,6 +437,7 @@ Public Class FrmPerformance
     ''' </summary>
     Private Sub dgDetails_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgDetails.EditingControlShowing
         Dim tb As TextBox = CType(e.Control, TextBox)
+        RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
         AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
     End Sub
     ''' <summary>
