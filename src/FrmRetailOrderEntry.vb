@@ -869,6 +869,7 @@ Public Class FrmRetailOrderEntry
         Try
             If grdProduct.CurrentCell.ColumnIndex = grdProduct.Columns("QTY").Index Then
                 Dim tb As System.Windows.Forms.TextBox = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
                 AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
             End If
         Catch Ex As Exception
