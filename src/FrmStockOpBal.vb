@@ -1156,6 +1156,7 @@ Public Class FrmStockOpBal
 
             ' Only Op_Bal gets the digit filter; Batch_Id stays free text.
             If Me.dgdetails.CurrentCell.ColumnIndex = dgdetails.Columns("Op_Bal").Index Then
+                RemoveHandler txtEdit.KeyPress, AddressOf TextBox_KeyPress
                 AddHandler txtEdit.KeyPress, AddressOf TextBox_KeyPress
 
             End If
