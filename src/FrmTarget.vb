@@ -198,6 +198,7 @@ Public Class FrmTarget
     ''' </summary>
     Private Sub dgList_EditingControlShowing(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewEditingControlShowingEventArgs) Handles dgList.EditingControlShowing
         Dim vTextBox As TextBox = e.Control
+        RemoveHandler vTextBox.KeyPress, AddressOf TextBox_KeyPress
         AddHandler vTextBox.KeyPress, AddressOf TextBox_KeyPress
     End Sub
 
