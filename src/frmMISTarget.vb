@@ -185,6 +185,7 @@ Public Class FrmMISTarget
         ' would raise an InvalidCastException here.
         Dim tb As TextBox = CType(e.Control, TextBox)
         'Add an event handler to the control.
+        RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
         AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
 
     End Sub
