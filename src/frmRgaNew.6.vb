@@ -289,15 +289,18 @@ Partial Public Class frmRgaNew
                     dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("RATE").Index Then
                 Dim tb As System.Windows.Forms.TextBox
                 tb = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
                 AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
             ElseIf dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("INV_QTY").Index Then
                 Dim textInv As System.Windows.Forms.TextBox
                 'to differentiate invoice qty & others.
                 textInv = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler textInv.KeyPress, AddressOf InvQty_KeyPress
                 AddHandler textInv.KeyPress, AddressOf InvQty_KeyPress
             ElseIf dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("INV_FQTY").Index Then
                 Dim textInv As System.Windows.Forms.TextBox
                 textInv = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler textInv.KeyPress, AddressOf InvQty_KeyPress
                 AddHandler textInv.KeyPress, AddressOf InvQty_KeyPress
             End If
 
