@@ -214,6 +214,35 @@ Public Class Leftover2Tests
         frm.Close()
     End Sub
 
+    ''' <summary>An entry added, saved, then opened from the list and edited: the save changes that entry and adds none.</summary>
+    <Fact>
+    Public Sub OSVat_EntryEditedAfterAnAdd_IsUpdatedNotAddedAgain()
+        Ui.Login()
+        Dim dtInv As Date = SeedAgentInvoice("AG003", "CHETAN AGENCIES", "7003")
+        Dim frm As FrmOSVat = OpenOSVat()
+        AddOSVatInvoice(frm, "AG003", "7003", dtInv)
+        frm.dgrdOSVAT.Rows(0).Cells("IS_VAT").Value = "True"
+        frm.dgrdOSVAT.Rows(0).Cells("OSVAT_AMOUNT").Value = 120.0
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        frm.dgrdOsVATDetails.CurrentCell = frm.dgrdOsVATDetails.Rows(0).Cells("ACC_NAME")
+        Raise(frm.dgrdOsVATDetails, "OnDoubleClick", EventArgs.Empty)
+        Ui.Pump()
+        frm.CmdEdit.PerformClick()
+        frm.dgrdOSVAT.Rows(0).Cells("OSVAT_AMOUNT").Value = 100.0
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+        Assert.Equal(1, Rows("SELECT * FROM SndCommissionOSVAT WHERE ACC_ID = 'AG003'").Count)
+        Assert.Equal(100.0, CDbl(Rows("SELECT OSVAT_AMOUNT FROM SndCommissionOSVATDtls")(0)("OSVAT_AMOUNT")))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub Barcode_BadOrRepeatedCodes_ShowTheFormsMessages()
         Ui.Login()
