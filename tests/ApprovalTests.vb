@@ -74,6 +74,18 @@ Public Class ApprovalTests
         frm.Close()
     End Sub
 
+    ''' <summary>The total credit limit shown is the limit with its increase: 1000 + 500.</summary>
+    <Fact>
+    Public Sub SalesOrderApprovalShowsTheLimitWithItsIncrease()
+        Ui.Login()
+        SeedOrders()
+        Dim frm As FrmOrderApproval = OpenOrderApproval("SOIN", "MnuOrderApp", "Approval (Sales Order)")
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(1500.0, Val(frm.FlxOrderApp.get_TextMatrix(RowOf(frm.FlxOrderApp, 5, "SOIN/HDOF/000901"), 19)))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub SalesOrderApprovalNeedsRemarksAndCanReject()
         Ui.Login()
