@@ -88,17 +88,17 @@ Partial Public Class FrmMDI
         Dim gstrstartuplogo As String
         Dim gstrstartuplogoback As String
         Dim appPath As String
-        ' The folder is cut at the first "bin" in the executable path: for C:\App\bin\Debug\x.exe,
-        ' InStr gives 8 and Mid keeps 10 characters, C:\App\bin.
+        ' The folder is cut at the first "bin" folder in the executable path: for C:\App\bin\Debug\x.exe,
+        ' InStr gives 7 and Mid keeps 10 characters, C:\App\bin.
         appPath = Application.ExecutablePath
         gstrstartuplogo = "MainCompanyLogo.bmp"
         gstrstartuplogoback = "Resources\companylogo.jpg"
         Dim n As Integer
         Dim bitmap1 As Bitmap
         ' InStr is 1-based, ignores case under vbTextCompare and returns 0 when "bin" is absent,
-        ' in which case Mid keeps only the first two characters, such as C:.
-        n = InStr(appPath, "bin", vbTextCompare)
-        appPath = Mid(appPath, 1, n + 2)
+        ' in which case Mid keeps only the first three characters, such as C:\.
+        n = InStr(appPath, IO.Path.DirectorySeparatorChar & "bin" & IO.Path.DirectorySeparatorChar, vbTextCompare)
+        appPath = Mid(appPath, 1, n + 3)
         If System.IO.File.Exists(appPath & "\" & gstrstartuplogoback) = True Then bitmap1 = New Bitmap(appPath & "\" & gstrstartuplogoback)
         lblUserName.Text = "Welcome  " & gstrUserName
         ' The window background is replaced only when MainCompanyLogo.bmp exists in that folder;
