@@ -322,6 +322,35 @@ Public Class CommissionTests
         frm.Close()
     End Sub
 
+    ''' <summary>A payment viewed from the list, then a new one added and saved: it saves (the viewed header's columns are not reused).</summary>
+    <Fact>
+    Public Sub AdvancePaymentAddedAfterViewingOneSaves()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        AddInvoice("INVA1", "AG1")
+        AddInvoice("INVA2", "AG1")
+        Dim frm As FrmAdvancePayment = OpenAdvance()
+        For Each strInv As String In New String() {"INVA1", "INVA2"}
+            frm.CmdAdd.PerformClick()
+            frm.cmbPartyName.SelectedValue = "AG1"
+            frm.dtFromDate.Value = #5/1/2026#
+            frm.dtToDate.Value = #5/31/2026#
+            Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
+            frm.CMBINVOICE.SelectedValue = strInv
+            Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+            frm.ChkProductName.SetItemChecked(0, True)
+            frm.cmdAddtolist.PerformClick()
+            Save(frm.CmdSave)
+            frm.cmbPartyName.SelectedValue = "AG1"
+            frm.CmdFind.PerformClick()
+            frm.dgrdAdvPaymentDetails.CurrentCell = frm.dgrdAdvPaymentDetails.Rows(0).Cells("ACC_NAME")
+            DoubleClick(frm.dgrdAdvPaymentDetails)
+        Next
+        Assert.Equal(2, CInt(BusServices.Db.Scalar("SELECT COUNT(*) FROM SndAdvancePay WHERE ACC_ID = 'AG1'")))
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenIncentive() As FrmIncentive
         Dim frmIncent As New FrmIncentive
         frmIncent.strMnuItem = "mnuIncentive"
