@@ -351,6 +351,34 @@ Public Class CommissionTests
         frm.Close()
     End Sub
 
+    ''' <summary>An excess of 10 typed on a line, then its cheque number: the advance is 10 more, once (982.2 + 10).</summary>
+    <Fact>
+    Public Sub AdvancePaymentExcessIsAddedOnce()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        AddInvoice("INVA1", "AG1")
+        Dim frm As FrmAdvancePayment = OpenAdvance()
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.dtFromDate.Value = #5/1/2026#
+        frm.dtToDate.Value = #5/31/2026#
+        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        frm.CMBINVOICE.SelectedValue = "INVA1"
+        Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+        For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
+            If frm.ChkProductName.GetItemText(frm.ChkProductName.Items(i)) = "PARACETAMOL 500MG TAB" Then frm.ChkProductName.SetItemChecked(i, True)
+        Next
+        frm.cmdAddtolist.PerformClick()
+        Ui.TypeInCell(frm.dgrdAdvPayment, 0, "EXCESS_SHORT_AMT", "10")
+        frm.dgrdAdvPayment.EndEdit()
+        Ui.TypeInCell(frm.dgrdAdvPayment, 0, "CHQ_NO", "100200")
+        frm.dgrdAdvPayment.EndEdit()
+        Save(frm.CmdSave)
+        Assert.Equal(992.2, CDbl(Rows("SELECT TOTALADV_AMT FROM SndAdvancePay WHERE ACC_ID = 'AG1'")(0)(0)), 3)
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenIncentive() As FrmIncentive
         Dim frmIncent As New FrmIncentive
         frmIncent.strMnuItem = "mnuIncentive"
