@@ -27,6 +27,7 @@ Partial Public Class FrmAttach
                 ' Keeps only the header row. Every row added below is then addressed as Rows - 1.
                 flxArap.Rows = 1
                 For i = 0 To dsArap.Tables(0).Rows.Count - 1
+                    Dim intFirstNewRow As Integer = flxArap.Rows
                     ' A debit row is listed only when DAmount is nonzero and differs from
                     ' ArapCreditAmt, the amount already settled against it. For example, 500
                     ' against 500 is skipped, while 500 against 200 is listed with a balance of
@@ -145,19 +146,20 @@ Partial Public Class FrmAttach
 
                     'For Pdc
                     For Each dr As DataRow In dsArap.Tables("InvInPDC").Rows
-                        ' Only the last grid row is compared. That is normally the row just added,
-                        ' but if this source row added none, the comparison falls on the previous
-                        ' row.
-                        If flxArap.TextMatrix(flxArap.Rows - 1, 4) = dr("Inv_Id") Then
+                        ' Each grid row added for this source row is compared, the debit row and
+                        ' the credit row alike.
+                        For intGridRow As Integer = intFirstNewRow To flxArap.Rows - 1
+                        If flxArap.TextMatrix(intGridRow, 4) = dr("Inv_Id") Then
                             For ColAs As Integer = 1 To flxArap.Cols - 1
                                 ' CellBackColor applies to the cell selected by Row and Col.
                                 ' Columns 1 to Cols - 1 are coloured, and column 0 is left
                                 ' unchanged.
-                                flxArap.Row = flxArap.Rows - 1
+                                flxArap.Row = intGridRow
                                 flxArap.Col = ColAs
                                 flxArap.CellBackColor = Color.GreenYellow
                             Next
                         End If
+                        Next
                     Next
                 Next
                 ' Both text boxes take LblAmt's current text, and only when the query returned
