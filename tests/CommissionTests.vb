@@ -431,6 +431,31 @@ Public Class CommissionTests
     End Sub
 
     <Fact>
+    Public Sub IncentiveIsAddedAfterViewingASavedOne()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        AddTerms("AG1")
+        AddInvoice("INVI1", "AG1")
+        Dim frm As FrmIncentive = OpenIncentive()
+        IncentiveLines(frm)
+        frm.cmdSelect.PerformClick()
+        Save(frm.CmdSave)
+        AddInvoice("INVI2", "AG1")
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.CmdFind.PerformClick()
+        frm.dgrdIncentiveDetails.CurrentCell = frm.dgrdIncentiveDetails.Rows(0).Cells("ACC_NAME")
+        DoubleClick(frm.dgrdIncentiveDetails)
+        Ui.Messages.Clear()
+        IncentiveLines(frm)
+        frm.cmdSelect.PerformClick()
+        Save(frm.CmdSave)
+        Assert.True(Ui.Messages.Exists(Function(m) m.Contains("Saved Successfully.")), String.Join("|", Ui.Messages))
+        Assert.Equal(2, Rows("SELECT * FROM SndCommissionIncentive WHERE ACC_ID = 'AG1'").Count)
+        Assert.Equal(4, Rows("SELECT * FROM SndCommissionIncentiveDtls").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub IncentiveNeedsATickedInvoice()
         Ui.Login()
         AddAgent("AG1", "AGENT ONE")
