@@ -292,6 +292,18 @@ Public Class Leftover3Tests
     End Sub
 
     <Fact>
+    Public Sub IntransitImport_TaxOfEachNoteCountsForItsOwnValue()
+        Ui.Login()
+        ' The first note's line carries no tax, the second note's line does.
+        Dim frm As FrmIntransitImport = OpenImport(WriteSheets("two", "STN-601|10/05/2026|C01|HEAD OFFICE|PUNE DEPOT|GP-1|10/05/2026|LR-1|11/05/2026|SWIFT CARRIERS|1|1000" & vbLf & TRANSFER.Replace("STN-501", "STN-602"), _
+            "STN-601|PARA500|PB001|PHARMA|20|50|1000|0|0|0|0|0|0", TRANSFER_LINE.Replace("STN-501", "STN-602")))
+        frm.cmdValidate.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.cmdImport.Enabled, frm.lblMsg.Text & " " & String.Join(" | ", Ui.Messages))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub IntransitImport_MissingSheetOrUnknownDivisionImportsNothing()
         Ui.Login()
         ' No Details sheet beside the Header one: the form's own message.
