@@ -240,6 +240,31 @@ Public Class PaymentTests
     End Sub
 
     <Fact>
+    Public Sub AVoucherViewedWhileAddingIsNotSavedAgain()
+        LoginAtBranch()
+        Dim frm As FrmJournalEntry = OpenJournal()
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        JournalLine(frm, 1, "SUNRISE MEDICALS", "450", "")
+        JournalLine(frm, 2, "OFFICE EXPENSES", "", "450")
+        frm.txtRemarks.Text = "Freight recovered from customer"
+        SaveJournal(frm)
+        ' Adding the next voucher, the user lists the day's vouchers and opens the saved one.
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        frm.ssTabMain.SelectedTab = frm.ssTabList
+        frm.dtpFromDT.Checked = True
+        frm.dtpToDT.Checked = True
+        frm.cmdView.PerformClick()
+        ClickCell(frm.flxJournalList, 1, 1)
+        Raise(frm.flxJournalList, "OnDoubleClick", EventArgs.Empty)
+        Ui.Pump()
+        SaveJournal(frm)
+        Assert.Equal(1, Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'JV' AND LOC_ID = 'PAY1'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnbalancedJournalShowsTheMessageAndSavesNothing()
         LoginAtBranch()
         Dim frm As FrmJournalEntry = OpenJournal()
