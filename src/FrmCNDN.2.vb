@@ -32,8 +32,8 @@ Partial Public Class FrmCNDN
             ' clear Add and Save.
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
             gstrPrintingCompCode = bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPrintingCompCode", strSysPath, "")
-            gblnApprovalForMiscCRNote = bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscCRNote", strSysPath, "")
-            gblnApprovalForMiscDBNote = bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscDBNote", strSysPath, "")
+            gblnApprovalForMiscCRNote = UCase(bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscCRNote", strSysPath, "")) = "TRUE"
+            gblnApprovalForMiscDBNote = UCase(bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscDBNote", strSysPath, "")) = "TRUE"
             gstrEnableDocDateForUsers = bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrEnableDocDateForUsers", strSysPath, "")
             gstrAllowDecimalInQty = bsMiscel.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", strSysPath, "")
             ' Title is chosen by reason type, then sub type, then request flag. For example,
