@@ -21,23 +21,23 @@ Partial Public Class FrmCRDE
             ' Rights are loaded before SetRights runs, because SetRights only ever turns the add
             ' and save flags off and never back on.
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
-            ' CBool throws on an empty or non-boolean parameter value. That jumps to the catch
-            ' below and skips the rest of the setup: rights, grid, combos and the field reset.
-            gblnSchemeDiscCustomerwise = CBool(objbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSchemeDiscCustomerwise", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+            ' A flag is True only when its text is TRUE in any case, so a missing one gives False and
+            ' the rest of the setup still runs: rights, grid, combos and the field reset.
+            gblnSchemeDiscCustomerwise = UCase(objbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSchemeDiscCustomerwise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrIntDBNTOnChqDt = objbsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIntDBNTOnChqDt", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
 
             gstrPrintingCompCode = objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPrintingCompCode", strParaPath, "")
             gstrPriceDiff = objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPriceDiff", strParaPath, "")
             gstrSchemeCNForInvoice = objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSchemeCNForInvoice", strParaPath, "")
-            gstrPTDVisible = CBool(objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPTDVisible", strParaPath, ""))
+            gstrPTDVisible = UCase(objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPTDVisible", strParaPath, "")) = "TRUE"
 
-            gblnIsRefNoMandatoryForSPPriceandPDCN = CBool(objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsRefNoMandatoryForSPPriceandPDCN", strParaPath, ""))
-            gblnDebitNoteInterestOnReceiptAmt = CBool(objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDebitNoteInterestOnReceiptAmt", strParaPath, ""))
+            gblnIsRefNoMandatoryForSPPriceandPDCN = UCase(objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsRefNoMandatoryForSPPriceandPDCN", strParaPath, "")) = "TRUE"
+            gblnDebitNoteInterestOnReceiptAmt = UCase(objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDebitNoteInterestOnReceiptAmt", strParaPath, "")) = "TRUE"
             GSTforDebitNoteInterest = objbsMiscPrinting.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "GSTforDeBitNoteInterest", strParaPath, "")
-            ' A parameter value that is not a whole number, for example "18.5" or an empty string,
-            ' makes Convert.ToInt32 throw. The catch then shows the message and leaves the screen
-            ' half set up.
-            dblGSTper = Convert.ToInt32(GSTforDebitNoteInterest)
+            ' Val reads the leading number of the parameter text, so a missing parameter gives 0 and
+            ' "18.5" gives 18.5, which Convert.ToInt32 rounds to 18. A value that is not a whole
+            ' number no longer stops the rest of the setup.
+            dblGSTper = Convert.ToInt32(Val(GSTforDebitNoteInterest))
             ' Order matters here. SetRights must finish before setFormControls and the cancel
             ' handler, because they enable cmdAdd from mblnCanAdd. SetFlxGrid must shape the grid
             ' before anything fills it.
