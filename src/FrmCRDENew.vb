@@ -120,7 +120,7 @@ Public Class FrmCRDENew
             Call SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
             ' The parameter is looked up per company, line of business and location in
             ' IbisParameters.xml, with an empty default.
-            PricediffrenceInvDateLogindateDiff = bsMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "PricediffrenceInvDateLogindateDiff", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+            PricediffrenceInvDateLogindateDiff = Val(bsMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "PricediffrenceInvDateLogindateDiff", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
             Call SetRights()
             setFormControls()
             Call CmdCancel_Click(sender, e)
