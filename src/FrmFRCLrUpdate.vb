@@ -92,11 +92,11 @@ Public Class FrmFRCLrUpdate
             SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
             'Get value of parameters in variables
             strParFilePath = gstrFilePath_IbisParameter & "IbisParameters.xml"
-            ' With Option Strict Off the returned parameter value is converted at run time to
-            ' Boolean or Integer. A value that does not convert raises an error that is caught
-            ' below, and the remaining load steps are then skipped.
-            gblnCustomerCitywise = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strParFilePath, "")
-            gintMaxNoInvoice = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintMaxNoInvoice", strParFilePath, "")
+            ' The flag is True only when its text is TRUE in any case, and the number is the Val of
+            ' its text, so a missing parameter gives False or 0 and the remaining load steps still
+            ' run.
+            gblnCustomerCitywise = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strParFilePath, "")) = "TRUE"
+            gintMaxNoInvoice = Val(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintMaxNoInvoice", strParFilePath, ""))
 
             Call ColumnName()   ' Used to define names of columns in flxgrd.
             'Align Anyother control over Grid cell on which we want to enter values like Textbox , combox                
