@@ -51,8 +51,8 @@ Partial Public Class FrmMDI
         ' file, which FrmMDI_Closed deletes when this window closes.
         mstrQueryBuilderExePath = objbsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrQueryBuilderExePath", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
         mstrReportExePath = objbsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrReportPath", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-        gblnApprovalForMiscCRNote = objbsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscCRNote", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-        gblnApprovalForMiscDBNote = objbsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscDBNote", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+        gblnApprovalForMiscCRNote = UCase(objbsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscCRNote", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+        gblnApprovalForMiscDBNote = UCase(objbsmisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnApprovalForMiscDBNote", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
         objbsmisc = Nothing
         ' The cursor is reset here, before menus and the dashboard; FillDetails sets and resets it
         ' again on its own.
@@ -263,9 +263,9 @@ Partial Public Class FrmMDI
         Dim objMiscItems As New BusServices.bsMiscelleanous
         Dim strfileName As String
         strfileName = gstrFilePath_IbisParameter & "IbisParameters.xml"
-        ' Assigning to the function name sets the return value; Option Strict Off converts the
-        ' returned parameter value to Boolean implicitly.
-        CheckApprovalRequiredForSam = objMiscItems.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "ApprovalRequiredForSam" & strSamType, strfileName, "")
+        ' Assigning to the function name sets the return value: True only when the parameter
+        ' text is TRUE in any case, so a missing parameter gives False.
+        CheckApprovalRequiredForSam = UCase(objMiscItems.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "ApprovalRequiredForSam" & strSamType, strfileName, "")) = "TRUE"
         objMiscItems = Nothing
     End Function
     ''' <summary>
@@ -1540,14 +1540,13 @@ Partial Public Class FrmMDI
                 Exit Sub
             End If
 
-            ' CBool accepts parameter text such as "True" or "False". An empty or non-boolean
-            ' value raises InvalidCastException, which the Catch below reports, so the close never
-            ' starts.
-            mblnAutoMonthClose = CBool(ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAutoMonthClose", strxmlFile, ""))
+            ' Each flag is True only when its parameter text is TRUE in any case, so a missing or
+            ' other value gives False and the close still starts.
+            mblnAutoMonthClose = UCase(ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAutoMonthClose", strxmlFile, "")) = "TRUE"
             strTags = ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gStrTags_Company", strxmlFile, "")
             strIsLRReqdMnthCls = ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIsLRReqdMnthCls", strxmlFile, "")
             gstrMnthClsOrderCancellation = ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMonClOrderCancellation", strxmlFile, "")
-            mblnAutoCustMonthClose = CBool(ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAutoCustMonthClose", strxmlFile, ""))
+            mblnAutoCustMonthClose = UCase(ownsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAutoCustMonthClose", strxmlFile, "")) = "TRUE"
 
 
             ' The dates are compared as strings, so both must have identical text. For example, a
