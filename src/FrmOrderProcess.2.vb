@@ -306,9 +306,9 @@ Partial Public Class FrmOrderProcess
             Dim XmlPath As String
             XmlPath = gstrFilePath_IbisParameter & "IbisParameters.xml"
             ' The setting is read from IbisParameters.xml for the current company, line of
-            ' business and location. The result is assigned to a Boolean, so the returned value
-            ' must convert to True or False.
-            gblnAttachorAdjust = objBsmiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAttachorAdjust", XmlPath, "")
+            ' business and location. It is True only when its text is TRUE in any case, so a missing
+            ' setting gives False.
+            gblnAttachorAdjust = UCase(objBsmiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAttachorAdjust", XmlPath, "")) = "TRUE"
 
             Me.CmbCustName.Items.Clear()
             Me.TxtNoOfInv.Text = ""
