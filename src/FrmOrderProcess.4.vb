@@ -18,9 +18,9 @@ Partial Public Class FrmOrderProcess
         Dim strCity_Code As String
         Dim dblAdjAmt As Double
         ' The parameter file path is built from a global folder path. The value read from it is
-        ' assigned to a Boolean, so it must convert to True or False.
+        ' True only when its text is TRUE in any case, so a missing setting gives False.
         strFilePath = gstrFilePath_IbisParameter & "IbisParameters.xml"
-        gblnCashDiscCrNote = ObjMisc.returnParamValue(gStrCompCode, strLobId, gStrLocCode, "gblnCashDiscCrNote", strFilePath, "")
+        gblnCashDiscCrNote = UCase(ObjMisc.returnParamValue(gStrCompCode, strLobId, gStrLocCode, "gblnCashDiscCrNote", strFilePath, "")) = "TRUE"
         ObjMisc = Nothing
         Try
             ' Setting Rows to 1 drops every data row and keeps only the header. This happens
