@@ -416,7 +416,7 @@ ExitFunction:
                     End If
                     ' Reads the gblnLRUpdationMandatory parameter from IbisParameters.xml under
                     ' the configured path and passes it to IsMandtoryCD.
-                    blnEvidentMandatory = objMisc.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gblnLRUpdationMandatory", ModGlobal.gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+                    blnEvidentMandatory = UCase(objMisc.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gblnLRUpdationMandatory", ModGlobal.gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
                     If ObjBsOrdProc.IsMandtoryCD(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, strCustId, Mid(.TextMatrix(.Row, 0), 9, 4), TxMsgOrd, blnEvidentMandatory) Then
                         ' douAdjustableAmt and strCQDD are read after this call to choose the
                         ' adjustment path.
@@ -434,7 +434,7 @@ ExitFunction:
                                 If Response = MsgBoxResult.Yes Then
                                     ' The gblnDirectClearance parameter is loaded into the message
                                     ' object just before AdjustInvoice runs.
-                                    TxMsgOrd.gblnDirectClearance = objMisc.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gblnDirectClearance", ModGlobal.gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+                                    TxMsgOrd.gblnDirectClearance = UCase(objMisc.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gblnDirectClearance", ModGlobal.gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
                                     ' The draft path passes 0.0 and the invoice value. The
                                     ' blank-cheque path passes the invoice value in both places.
                                     ObjBsOrdProc.AdjustInvoice(ModGlobal.gStrLocCode, ModGlobal.gStrCompCode, ModGlobal.gStrLOBYear, ModGlobal.gStrLoginDate, Strings.Trim(.TextMatrix(.Row, 0)), 0.0, Val(.TextMatrix(.Row, 6)), TxMsgOrd)
