@@ -146,13 +146,13 @@ Partial Public Class FrmOrderProcess
             strFile = gstrFilePath_IbisParameter & "IbisParameters.xml"
 
             ' Each setting is looked up by company, line of business and location code in the
-            ' parameters file. Values stored into Boolean fields are converted implicitly, so the
-            ' stored text must convert to a Boolean.
-            gstrInvOrderToPackListLobWise = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInvOrderToPackListLobWise", strFile, "")
+            ' parameters file. Boolean fields are True only when the stored text is TRUE in any case,
+            ' so a missing setting gives False.
+            gstrInvOrderToPackListLobWise = UCase(blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInvOrderToPackListLobWise", strFile, "")) = "TRUE"
             gstrStnOrderToPackListLobWise = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSTNOrderToPackListLobWise", strFile, "")
-            gstrInvoiceReversalAfterMonthClose = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInvoiceReversalAfterMonthClose", strFile, "")
-            gblnCustomerCitywise = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strFile, "")
-            gstrIsProformaInvoice = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIsProformaInvoice", strFile, "")
+            gstrInvoiceReversalAfterMonthClose = UCase(blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInvoiceReversalAfterMonthClose", strFile, "")) = "TRUE"
+            gblnCustomerCitywise = UCase(blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strFile, "")) = "TRUE"
+            gstrIsProformaInvoice = UCase(blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIsProformaInvoice", strFile, "")) = "TRUE"
             gstrCashDiscountOn = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashDiscountOn", strFile, "")
             gstrPrintingCompCode = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPrintingCompCode", strFile, "")
             gstrRoadPermitFromMaster = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrRoadPermitFromMaster", strFile, "")
@@ -165,7 +165,7 @@ Partial Public Class FrmOrderProcess
             gstrExciseInvoice = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrExciseInvoice", strFile, "")
             gblnCommissionMenu = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCommissionMenu", strFile, "")
             gstrCashDisFixPerInOrderProcess = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashDisFixPerInOrderProcess", strFile, "")
-            gblnAllowFixCashDiscPerInOrderProcess = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAllowFixCashDiscPerInOrderProcess", strFile, "")
+            gblnAllowFixCashDiscPerInOrderProcess = UCase(blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAllowFixCashDiscPerInOrderProcess", strFile, "")) = "TRUE"
             gstrAllowFreightEntry = blnParamValue.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowFreightEntry", strFile, "")
             ' The grid is set up before any data is loaded into it.
             InitializeGrid()
@@ -404,9 +404,9 @@ Partial Public Class FrmOrderProcess
                 Me.BtnUpdateIssue.Visible = False
                 Me.BtnBankDtl.Visible = True
             End If
-            ' CBool converts the stored text setting. It decides the commission button in every
+            ' The stored text setting, TRUE in any case, decides the commission button in every
             ' mode and overrides the earlier invoice-mode value.
-            If CBool(gblnCommissionMenu) = True Then
+            If UCase(gblnCommissionMenu) = "TRUE" Then
                 CmdCommission.Enabled = True
             Else
                 CmdCommission.Enabled = False
