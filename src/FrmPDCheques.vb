@@ -161,10 +161,10 @@ Public Class FrmPDCheques
             SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
 
             ' Each parameter is looked up by company, LOB and location in IbisParameters.xml under
-            ' gstrFilePath_IbisParameter. CBool throws on a blank or non-boolean value, which
-            ' lands in the Catch below and skips the combo, grid and button setup.
+            ' gstrFilePath_IbisParameter. The citywise flag is True only when its text is TRUE in any
+            ' case, so a missing one gives False and the combo, grid and button setup still run.
             gstrChequeNoLength = objMiscParam.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChequeNoLength", strparamPath, "")
-            gblnCustomerCitywise = CBool(objMiscParam.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strparamPath, ""))
+            gblnCustomerCitywise = UCase(objMiscParam.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", strparamPath, "")) = "TRUE"
             gstrInvLobwiseInPDC = objMiscParam.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInvLobwiseInPDC", strparamPath, "")
             gstrPayinSlipNoMandatory = objMiscParam.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPayinSlipNoMandatory", strparamPath, "")
             gstrBankBookMandatoryInChqDeposit = objMiscParam.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrBankBookMandatoryInChqDeposit", strparamPath, "")
