@@ -99,12 +99,12 @@ Partial Public Class FrmPackList
             gstrPrintingCompCode = objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPrintingCompCode", strParamterfilePath, "")
             gstrMasterAsPerADGEL = objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMasterAsPerADGEL", strParamterfilePath, "")
             gstrAllowDecimalInQty = objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", strParamterfilePath, "")
-            gblnPopupforDD = CBool(objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPopupforDD", strParamterfilePath, ""))
+            gblnPopupforDD = UCase(objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPopupforDD", strParamterfilePath, "")) = "TRUE"
             gstrExciseInvoice = objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrExciseInvoice", strParamterfilePath, "")
 
             gstrShowPacklistValueBtn = objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrShowPacklistValueBtn", strParamterfilePath, "")
 
-            gblnCheckDLNoExpired = CBool(objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblncheckDLNoExpired", strParamterfilePath, ""))
+            gblnCheckDLNoExpired = UCase(objCom.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblncheckDLNoExpired", strParamterfilePath, "")) = "TRUE"
 
             Call Fill_LocationName()
 
