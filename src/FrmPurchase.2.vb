@@ -32,7 +32,7 @@ Partial Public Class FrmPurchase
             gstrMasterAsPerSYTENIA = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMasterAsPerADGEL", gstrxmlfilepath, "")
             gstrAllowDecimalInQty = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", gstrxmlfilepath, "")
             gstrAllowhundredPercentInFreeQty = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowhundredPercentInFreeQty", gstrxmlfilepath, "")
-            gblnRecQtyEditableInGRN = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnRecQtyEditableInGRN", gstrxmlfilepath, "")
+            gblnRecQtyEditableInGRN = UCase(gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnRecQtyEditableInGRN", gstrxmlfilepath, "")) = "TRUE"
             gstrStnOrderToPackListLobWise = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSTNOrderToPackListLobWise", gstrxmlfilepath, "")
             gblnPurchasegrnforSapImport = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPurchasegrnviewenableforSapImport", gstrxmlfilepath, "")
             gstrShowInvoiceRefCheckbox = gobjMis.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrShowInvoiceRefCheckbox", gstrxmlfilepath, "")
