@@ -269,7 +269,7 @@ EventExitSub:
                 .CONST_DOCTYPE_JV = "JRVH"
                 ' Reads the gBlnSystemDocDate setting from the parameter XML for the login
                 ' company, team and location.
-                .gBlnSystemDocDate = bsMiscelleanous.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+                .gBlnSystemDocDate = UCase(bsMiscelleanous.returnParamValue(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, ModGlobal.gStrLocCode, "gBlnSystemDocDate", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             End With
             Return ObjJV
         Catch ex As Exception
