@@ -77,28 +77,28 @@ Partial Public Class FrmRGA
                 gstrReasonsForRGAApproval = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                        gStrLocCode, "gstrReasonsForRGAApproval", _
                                        paramFile, "")
-                gblnExpiredRGAPrivodor = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                gblnExpiredRGAPrivodor = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                        gStrLocCode, "gblnExpiredRGAPrivodor", _
-                                       paramFile, "")
+                                       paramFile, "")) = "TRUE"
                 ' The expired-return flag is also pushed onto the RGA object, like the approval
                 ' settings.
                 .gblnExpiredRGAPrivodor = gblnExpiredRGAPrivodor
                 ' The key name differs from the variable name, so search the parameter file for
                 ' gintInTransitLRRGAValidation, not for the variable.
-                gintInTransitRGALRDateDiff = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                gintInTransitRGALRDateDiff = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                        gStrLocCode, "gintInTransitLRRGAValidation", _
-                                       paramFile, "")
-                gstrRGAMultipleDamage = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                                       paramFile, ""))
+                gstrRGAMultipleDamage = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                        gStrLocCode, "gstrRGAMultipleDamage", _
-                                       paramFile, "")
+                                       paramFile, "")) = "TRUE"
                 ' The key gintRGAExpDateDifference fills gintRGAExpDateDiff. The file path is
                 ' written out in full here, but it equals paramFile.
-                gintRGAExpDateDiff = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                gintRGAExpDateDiff = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                        gStrLocCode, "gintRGAExpDateDifference", _
-                                       gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-                gstrFreeQtyForExpiredDamageReturn = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                                       gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                gstrFreeQtyForExpiredDamageReturn = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                        gStrLocCode, "gstrFreeQtyForExpiredDamageReturn", _
-                                       gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+                                       gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
                 gblnRGACreditNoteDirect = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                   gStrLocCode, "gblnRGACreditNoteDirect", paramFile, "")
                 gstrPrintingCompCode = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
@@ -109,10 +109,10 @@ Partial Public Class FrmRGA
                                    gStrLocCode, "gblnLocationWisePricing", paramFile, "")
                 gstrDeleteConvertedRGA = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                  gStrLocCode, "gstrDeleteConvertedRGA", paramFile, "")
-                gblnCustomerCitywise = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                                   gStrLocCode, "gblnCustomerCitywise", paramFile, "")
-                gblnIsMultiReasonRGA = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                                   gStrLocCode, "gblnIsMultiReasonRGA", paramFile, "")
+                gblnCustomerCitywise = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                                   gStrLocCode, "gblnCustomerCitywise", paramFile, "")) = "TRUE"
+                gblnIsMultiReasonRGA = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                                   gStrLocCode, "gblnIsMultiReasonRGA", paramFile, "")) = "TRUE"
                 gblnIsBatchComboVisible = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                             gStrLocCode, "gblnIsBatchComboVisible", paramFile, "")
                 'View RGA authorization of Institution Party
@@ -140,8 +140,8 @@ Partial Public Class FrmRGA
                                         gStrLocCode, "gstrFreeQtyLowRound", paramFile, "")
                 ' Another LR date-difference limit. It is kept apart from the in-transit value
                 ' read earlier under a different key.
-                gintRGALRDateDifference = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                                      gStrLocCode, "gintRGALRDateDifference", paramFile, "")
+                gintRGALRDateDifference = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                                      gStrLocCode, "gintRGALRDateDifference", paramFile, ""))
                 gstrAllowLegacyReturn = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                           gStrLocCode, "gstrAllowLegacyReturn", paramFile, "")
                 'Attach scan document
@@ -154,8 +154,8 @@ Partial Public Class FrmRGA
                   gStrLocCode, "gstrMultipleRGARequests", paramFile, "")
                 gdblMonthExpiry = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                              gStrLocCode, "gdblMonthExpiry", paramFile, "")
-                gblnMRPgreaterthenPTS = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                           gStrLocCode, "gblnMRPgreaterthenPTS", paramFile, "")
+                gblnMRPgreaterthenPTS = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                           gStrLocCode, "gblnMRPgreaterthenPTS", paramFile, "")) = "TRUE"
                 gstrHideVatForCompany = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                               gStrLOBCode, "gstrHideVatForCompany", paramFile, "")
                 ' This setting later decides whether FillProducts receives "Y" or "%" for its
@@ -166,46 +166,46 @@ Partial Public Class FrmRGA
                                                 gStrLocCode, "gstrAVGRateforLegacyRGA", paramFile, "")
 
                 'Date wise LR validations on RGA
-                gintExpiryExpDateRgaLrDateDiffLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintExpiryExpDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+                gintExpiryExpDateRgaLrDateDiffLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintExpiryExpDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
                 ' Date-limit settings come in pairs: a plain limit and a tax limit for each return
                 ' kind (expiry, saleable, near-expiry, near-near-expiry, damage). The + between
                 ' two strings joins them the same way as &, so the path equals paramFile.
-                gintExpiryExpDateRgaLrDateDiffTaxLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintExpiryExpDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
-                gintExpiryInvDateRgaLrDateDiffLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintExpiryInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
-                gintExpiryInvDateRgaLrDateDiffTaxLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintExpiryInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+                gintExpiryExpDateRgaLrDateDiffTaxLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintExpiryExpDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+                gintExpiryInvDateRgaLrDateDiffLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintExpiryInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+                gintExpiryInvDateRgaLrDateDiffTaxLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintExpiryInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
                 gstrCheckExpiryDateRgaLrDateDiffForLegacy = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                         gStrLocCode, "gstrCheckExpiryDateRgaLrDateDiffForLegacy", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
 
                 ' Saleable-return limits, measured from the invoice date.
-                gintSalableInvDateRgaLrDateDiffLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintSalableInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
-                gintSalableInvDateRgaLrDateDiffTaxLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintSalableInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+                gintSalableInvDateRgaLrDateDiffLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintSalableInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+                gintSalableInvDateRgaLrDateDiffTaxLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintSalableInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
 
 
                 ' Near-expiry limits use the same invoice-date-based pairing as the saleable ones.
-                gintNearExpiryInvDateRgaLrDateDiffLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintNearExpiryInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
-                gintNearExpiryInvDateRgaLrDateDiffTaxLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintNearExpiryInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+                gintNearExpiryInvDateRgaLrDateDiffLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintNearExpiryInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+                gintNearExpiryInvDateRgaLrDateDiffTaxLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintNearExpiryInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
 
-                gintNearNearExpiryInvDateRgaLrDateDiffLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintNearNearExpiryInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
-                gintNearNearExpiryInvDateRgaLrDateDiffTaxLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintNearNearExpiryInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+                gintNearNearExpiryInvDateRgaLrDateDiffLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintNearNearExpiryInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+                gintNearNearExpiryInvDateRgaLrDateDiffTaxLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintNearNearExpiryInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
 
                 ' Damage-return limits complete the set of invoice-date-based pairs.
-                gintDamageInvDateRgaLrDateDiffLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintDamageInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
-                gintDamageInvDateRgaLrDateDiffTaxLimit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gintDamageInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", "")
+                gintDamageInvDateRgaLrDateDiffLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintDamageInvDateRgaLrDateDiffLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
+                gintDamageInvDateRgaLrDateDiffTaxLimit = Val(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gintDamageInvDateRgaLrDateDiffTaxLimit", gstrFilePath_IbisParameter + "IbisParameters.xml", ""))
 
-                gblnAllowExpiryReturnCurrenrtMonth = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                        gStrLocCode, "gblnAllowExpiryReturnCurrenrtMonth", paramFile, "")
+                gblnAllowExpiryReturnCurrenrtMonth = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                        gStrLocCode, "gblnAllowExpiryReturnCurrenrtMonth", paramFile, "")) = "TRUE"
                 gstrAllowSchemeOnRGALegacyInv = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                       gStrLocCode, "gstrAllowSchemeOnRGALegacyInv", paramFile, "")
                 ' This value decides, further down, whether the reason-type label and combo are
@@ -276,8 +276,8 @@ Partial Public Class FrmRGA
             ' location codes.
             gblnIsRGAOnMRP = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                             gStrLocCode, "gblnIsRGAOnMRP", paramFile, "")
-            gblnRgaReturnFreeQty = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                            gStrLocCode, "gblnRgaReturnFreeQty", paramFile, "")
+            gblnRgaReturnFreeQty = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
+                            gStrLocCode, "gblnRgaReturnFreeQty", paramFile, "")) = "TRUE"
 
             gstrIsProductRatioAndOfferReqd = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                                           gStrLocCode, "gstrIsProductRatioAndOfferReqd", paramFile, "")
@@ -407,10 +407,10 @@ Partial Public Class FrmRGA
             End With
             Dim ds6 As New DataSet
             ' "%" is passed for the first argument. The two IIf calls pass "Y" when their setting
-            ' converts to True and "%" otherwise.
+            ' is TRUE in any case and "%" otherwise.
             ds6 = bsMisc1.FillProducts("%", gStrLocCode, "F", _
-                                   IIf(gstrActiveProductsOfMasterinRGA = True, "Y", "%"), _
-                                    IIf(gstrActiveProductsinRGA = True, "Y", "%"), _
+                                   IIf(UCase(gstrActiveProductsOfMasterinRGA) = "TRUE", "Y", "%"), _
+                                    IIf(UCase(gstrActiveProductsinRGA) = "TRUE", "Y", "%"), _
                                     gStrLOBCode, gStrCompCode, "", "")
 
             ' Both product combos are filled from the same result and show name and code. PROD_ID
