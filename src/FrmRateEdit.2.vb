@@ -37,7 +37,7 @@ Partial Public Class FrmRateEdit
 
             ' Both parameters are read before fgrSettingLoad, which uses them to set column
             ' widths. Reading them later would lay out the grid with default values.
-            gblnManufacturerNameRequired = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnManufacturerNameRequired", ParameterIBISFile, "")
+            gblnManufacturerNameRequired = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnManufacturerNameRequired", ParameterIBISFile, "")) = "TRUE"
             gstrHidePurPriceForLocations = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrHidePurPriceForLocations", ParameterIBISFile, "")
             Call Mandatory()
 
