@@ -71,7 +71,7 @@ Partial Public Class FrmArap
                 ' Reads the "gblnDirectClearance" entry for the current company, LOB and location
                 ' from IbisParameters.xml in gstrFilePath_IbisParameter. The result is handed to
                 ' AdjustInvoice.
-                IsDirectClearance = objMiscellenous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDirectClearance", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+                IsDirectClearance = UCase(objMiscellenous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDirectClearance", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
                 If CallArapTrasaction = "IN" Then
                     ' Sums adjusting debits (column 20) and adjusting credits (column 21) over all
                     ' documents. For example, debits of 300 and 200 with a credit of 100 give 500
