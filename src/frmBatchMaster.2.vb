@@ -48,9 +48,9 @@ Partial Public Class frmBatchMaster
             ' Mandatory indexes TextBoxArray, so SetControlsToArray must already have filled it.
             Call Mandatory()
 
-            ' CBool throws on text that is not a Boolean string, including an empty result. That
-            ' lands in the Catch below and stops the load.
-            gblnManufacturerNameRequired = CBool(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnManufacturerNameRequired", strParamFileFullPath, ""))
+            ' The flag is True only when its text is TRUE in any case, so a missing one gives False
+            ' and the load goes on.
+            gblnManufacturerNameRequired = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnManufacturerNameRequired", strParamFileFullPath, "")) = "TRUE"
             gstrHidePurPriceForLocations = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrHidePurPriceForLocations", strParamFileFullPath, "")
 
             With Me
