@@ -458,24 +458,24 @@ Partial Public Class frmOrderEntryNew
         Dim objException As Exception ' Make local copy of exception object and rethrow it at end of sub. This stops control break on sub
         Dim objBsMisc As New bsMiscelleanous
         Try
-            ' CBool accepts "True" or "False" in any case, and numbers too: 0 gives False and any
-            ' other number gives True.
-            gblnValidateCustActiveForProdDivision = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "ValidateCustActiveForProdDivision", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+            ' Each flag is True only when its text is TRUE in any case, so a missing one gives
+            ' False.
+            gblnValidateCustActiveForProdDivision = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "ValidateCustActiveForProdDivision", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
-            gstrIsProformaInvoice = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+            gstrIsProformaInvoice = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                               "gstrIsProformaInvoice", _
-                                                              gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                              gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
-            gblnInvProdCategoryRequired = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+            gblnInvProdCategoryRequired = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                              "gblnInvProdCategoryRequired", _
-                                                             gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                             gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
-            gblnTerritoryMandatoryForLoginDivision = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+            gblnTerritoryMandatoryForLoginDivision = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                              "TerritoryMandatoryForLoginDivision", _
-                                                             gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
-            gblnTerritoryMandatoryForProdDivision = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+                                                             gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnTerritoryMandatoryForProdDivision = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                            "TerritoryMandatoryForProdDivision", _
-                                                           gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                           gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             'to check whether cheque amt in order entry
             gstrChqAmtInOrderEntry = objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                          "gstrChqAmtInOrderEntry", _
@@ -499,17 +499,17 @@ Partial Public Class frmOrderEntryNew
             ' Read only for "SOIN"; otherwise the citywise flag and the pending LR block stay
             ' False, and the cash discount setting stays Nothing.
             If mstrDocType = "SOIN" Then
-                gblnCustomerCitywise = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+                gblnCustomerCitywise = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                                   "gblnCustomerCitywise", _
-                                                                  gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                                  gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
                 gstrCashDiscAtOrderEntry = objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                                   "gstrCashDiscAtOrderEntry", _
                                                                   gstrFilePath_IbisParameter & "IbisParameters.xml", "")
                 gblnBlockOrderIfLRPending = _
-                CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+                UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                                   "gblnBlockOrderIfLRPending", _
-                                                                  gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                                  gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
 
             End If
@@ -538,14 +538,14 @@ Partial Public Class frmOrderEntryNew
                                                              gstrFilePath_IbisParameter & "IbisParameters.xml", "")
 
             ' Decides whether RATE may be null in the grid when special price is ticked.
-            gstrISSpPriceMandatory = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+            gstrISSpPriceMandatory = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                              "gstrISSpPriceMandatory", _
-                                                             gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                             gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
 
-            gstrFreeQtyforInv = CBool(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
+            gstrFreeQtyforInv = UCase(objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
                                                               "gstrFreeQtyforInv", _
-                                                              gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+                                                              gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
             ' Must be exactly "TRUE" for FillDoctors to run after a customer loads.
             gstrCustomerBasedDoctor = objBsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, _
