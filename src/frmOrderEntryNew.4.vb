@@ -78,13 +78,13 @@ Partial Public Class frmOrderEntryNew
                 ' For SOIN, the cheque fields only take the order-number box's background colour
                 ' when their flag is set, so they look like required entries. Otherwise their own
                 ' colour is kept.
-                txtchqAmt.BackColor = IIf(gstrChqAmtInOrderEntry, Me.txtOrderNo.BackColor, txtchqAmt.BackColor)
-                TxtChqNo.BackColor = IIf(gblnIsChequeNoVisible, Me.txtOrderNo.BackColor, TxtChqNo.BackColor)
+                txtchqAmt.BackColor = IIf(UCase(gstrChqAmtInOrderEntry) = "TRUE", Me.txtOrderNo.BackColor, txtchqAmt.BackColor)
+                TxtChqNo.BackColor = IIf(UCase(gblnIsChequeNoVisible) = "TRUE", Me.txtOrderNo.BackColor, TxtChqNo.BackColor)
             ElseIf mstrDocType = "INST" Then
                 txtchqAmt.Enabled = False
                 TxtChqNo.Enabled = False
             End If
-            If gstrCreditDays Then
+            If UCase(gstrCreditDays) = "TRUE" Then
                 TxtCreditDays.Enabled = True
             Else
                 TxtCreditDays.Enabled = False
