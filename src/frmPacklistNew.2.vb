@@ -25,19 +25,19 @@ Partial Public Class frmPacklistNew
             ' Every setting is read again for the current company, line of business and location
             ' from the same parameter file, so a change to the file takes effect the next time the
             ' form opens.
-            mblnLeastPriceForInvoice = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrLeastPriceForInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnSpecialPriceAndScheme = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSpPriceAndScheme", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnSpPriceAndSchemeRateElderOnly = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSpPriceAndSchemeRateElderOnly", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnChqAmtInOrderEntry = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChqAmtInOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnFreeQtyFromOrderEntry = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyforInv", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnAllowDecimalInQty = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnCashTradeDiscCustwise = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashTradeDiscCustwise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            mblnAllowAllocationEdit = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAllowAllocationEdit", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            mblnLeastPriceForInvoice = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrLeastPriceForInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnSpecialPriceAndScheme = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSpPriceAndScheme", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnSpPriceAndSchemeRateElderOnly = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrSpPriceAndSchemeRateElderOnly", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnChqAmtInOrderEntry = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChqAmtInOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnFreeQtyFromOrderEntry = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyforInv", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnAllowDecimalInQty = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnCashTradeDiscCustwise = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashTradeDiscCustwise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            mblnAllowAllocationEdit = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAllowAllocationEdit", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             ' From here the values go into g-prefixed variables, while the settings above go into
             ' the form's m-prefixed fields.
-            gblnCheckDLNoExpired = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblncheckDLNoExpired", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnDBDetailsSelectioInPklist = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDBDetailsSelectioInPklist", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnAttachedDBInPklist = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAttachedDBInPklist", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnCheckDLNoExpired = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblncheckDLNoExpired", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnDBDetailsSelectioInPklist = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDBDetailsSelectioInPklist", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnAttachedDBInPklist = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnAttachedDBInPklist", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
 
             gstrMTPrice = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMTPrice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrFreeQtyforStn = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyforStn", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
