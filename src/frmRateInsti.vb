@@ -215,7 +215,7 @@ Public Class frmRateInsti
             ' Each parameter is looked up for the current company, division and location in
             ' IbisParameters.xml under gstrFilePath_IbisParameter.
             gblnLobwiseSpecialPrice = objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnLobwiseSpecialPrice", StrFileName, "")
-            gblnIsRefNoMandatoryForSPPriceandPDCN = objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsRefNoMandatoryForSPPriceandPDCN", StrFileName, "")
+            gblnIsRefNoMandatoryForSPPriceandPDCN = UCase(objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsRefNoMandatoryForSPPriceandPDCN", StrFileName, "")) = "TRUE"
             gblnCustomerwiseSpecialPrice = objMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerwiseSpecialPrice", StrFileName, "")
             ' The floating editors are hidden before the grids are laid out, so nothing floats
             ' over an empty grid.
@@ -248,7 +248,7 @@ Public Class frmRateInsti
                     Call .Fill_IBISCombo(Me.cmbPlantName, rsLoc, FldsDisp)
                     ' The division picker is shown only when division-wise pricing is on;
                     ' otherwise it stays hidden as the designer leaves it.
-                    If gblnLobwiseSpecialPrice Then
+                    If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                         Me.lblDivision.Visible = True
                         Me.cmbDivision.Visible = True
                         ReDim FldsDisp(1)
@@ -277,7 +277,7 @@ Public Class frmRateInsti
                                     FldsDisp(2) = "LOC_ID"
                                     FldsDisp(3) = "STATE_NAME"
                                     Call .Fill_IBISCombo(Me.cmbPlantName, rsLocSelected, FldsDisp)
-                                    If gblnLobwiseSpecialPrice Then
+                                    If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                                         Me.lblDivision.Visible = True
                                         Me.cmbDivision.Visible = True
                                         ReDim FldsDisp(1)
