@@ -22,16 +22,16 @@ Partial Public Class frmRgaNew
             ' The setting name read here differs from the global it fills.
             ' gintRGAExpDateDifference goes into gintRGAExpDateDiff, and two lines below
             ' gintInTransitLRRGAValidation goes into gintInTransitRGALRDateDiff.
-            gintRGAExpDateDiff = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintRGAExpDateDifference", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gintRGAInvoiceDateDifference = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintRGAInvoiceDateDifference", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gintInTransitRGALRDateDiff = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintInTransitLRRGAValidation", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gstrRGAMultipleDamage = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrRGAMultipleDamage", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gintRGAExpDateDiff = Val(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintRGAExpDateDifference", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+            gintRGAInvoiceDateDifference = Val(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintRGAInvoiceDateDifference", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+            gintInTransitRGALRDateDiff = Val(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintInTransitLRRGAValidation", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
+            gstrRGAMultipleDamage = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrRGAMultipleDamage", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrCartonDetailsinRGA = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCartonDetailsinRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrCartonDetailsMandatory = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCartonDetailsMandatory", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrTaxForAllRGA = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrTaxForAllRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gblnLocationWisePricing = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnLocationWisePricing", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnCustomerCitywise = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnIsMultiReasonRGA = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsMultiReasonRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnCustomerCitywise = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnIsMultiReasonRGA = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsMultiReasonRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             ' Load later compares this with the string TRUE, exactly as written, to choose between
             ' the batch combo and the batch text box.
             gblnIsBatchComboVisible = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsBatchComboVisible", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
@@ -43,11 +43,11 @@ Partial Public Class frmRgaNew
             gstrAllowDecimalInQty = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrFreeQtyLowRound = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyLowRound", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrBatchSelection = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrBatchSelection", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gintRGALRDateDifference = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintRGALRDateDifference", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gintRGALRDateDifference = Val(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gintRGALRDateDifference", gstrFilePath_IbisParameter & "IbisParameters.xml", ""))
             gstrFreeQtyForExpiredDamageReturn = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyForExpiredDamageReturn", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             AttachScanDocForRGA = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "AttachScanDocForRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrAllowLegacyReturn = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowLegacyReturn", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnSingleRGARequest = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSingleRGARequest", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnSingleRGARequest = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSingleRGARequest", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrInactiveCustomersInRGA = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInactiveCustomersInRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrCSTReimbursementInRGA = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCSTReimbursementInRGA", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrMultipleRGARequests = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrMultipleRGARequests", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
