@@ -9,8 +9,9 @@ Public Class CndnTests
     End Sub
 
     ''' <summary>A branch with the head office's period, rights and parameters (notes are not entered at head office), logged in there, with two customers.</summary>
-    Private Sub LoginAtBranch()
+    Private Sub LoginAtBranch(Optional ByVal strMissingParam As String = "")
         Ui.NewBranch("CND1", "CNDN BRANCH", "CNU", "NOTES CLERK")
+        Exec("DELETE FROM SndIbisParameter WHERE LOC_ID = 'CND1' AND PARAM_ID = ?", strMissingParam)
         Ui.Login("admin123", "CNDN BRANCH", "NOTES CLERK")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('CN001', 'C01', 'CND1', 'L01', 'CNC01', 'APOLLO MEDICALS', 'D', 'PUNE', 'L')")
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE) VALUES ('CN002', 'C01', 'CND1', 'L01', 'CNC02', 'GOA PHARMA HOUSE', 'D', 'PANAJI', 'O')")
@@ -43,6 +44,15 @@ Public Class CndnTests
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
+    End Sub
+
+    ''' <summary>A branch whose parameters lack the approval flag (as one made through the Location master may): the note form still loads and the note is saved.</summary>
+    <Fact>
+    Public Sub MiscellaneousCreditNoteIsSavedAtABranchWithoutTheApprovalParameter()
+        LoginAtBranch("gblnApprovalForMiscCRNote")
+        Dim frm As FrmCNDN = OpenCNDN("mnuCNMiscellaneous", "Credit Note(Miscelleanous With No Tax)", "C000001", True, "CN")
+        FillAndSave(frm, "APOLLO MEDICALS", "MISC PRICE ADJUSTMENT", "500", "Rate difference April")
+        Assert.True(1 = Rows("SELECT DOC_ID FROM SndDocument WHERE DOC_TYPE = 'CRNT' AND LOC_ID = 'CND1'").Count, String.Join(" | ", Ui.Messages))
     End Sub
 
     <Fact>
