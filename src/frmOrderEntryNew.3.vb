@@ -78,7 +78,7 @@ Partial Public Class frmOrderEntryNew
                 ' and otherwise against PROD_ANAL_ID; with no category the filter is cleared and
                 ' every product shows.
                 If Not cmbProdCatg.SelectedItem Is Nothing Then
-                    If CBool(gstrTaxOnProductCategory) = True Then
+                    If UCase(gstrTaxOnProductCategory) = "TRUE" Then
                         mdtProduct.DefaultView.RowFilter = "TAXONMRP = '" & cmbProdCatg.SelectedValue & "'"
                     Else
                         mdtProduct.DefaultView.RowFilter = "PROD_ANAL_ID = '" & cmbProdCatg.SelectedValue & "'"
