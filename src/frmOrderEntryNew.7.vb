@@ -96,7 +96,7 @@ Partial Public Class frmOrderEntryNew
                             Debug.Print("21")
                             If IsDBNull(.Cells("RATE").Value) Then
                                 Debug.Print("22")
-                                If CBool(gstrISSpPriceEditable) Then
+                                If UCase(gstrISSpPriceEditable) = "TRUE" Then
                                     MsgBox("Please Specify special price")
                                     dgrdOrder.CurrentCell = .Cells("RATE")
                                 Else
@@ -109,7 +109,7 @@ Partial Public Class frmOrderEntryNew
                             End If
                             If .Cells("RATE").Value = 0 Then
                                 Debug.Print("24")
-                                If CBool(gstrISSpPriceEditable) Then
+                                If UCase(gstrISSpPriceEditable) = "TRUE" Then
                                     MsgBox("Please Specify special price")
                                     dgrdOrder.CurrentCell = .Cells("RATE")
                                 Else
@@ -125,7 +125,7 @@ Partial Public Class frmOrderEntryNew
                     ElseIf mstrDocType = "SOST" Then
                         ' For SOST documents only gstrSpecialPriceforStn and the checkbox matter,
                         ' and the user is always sent to RATE.
-                        If CBool(gstrSpecialPriceforStn) And chkSpecialPrice.Checked Then
+                        If UCase(gstrSpecialPriceforStn) = "TRUE" And chkSpecialPrice.Checked Then
                             If IsDBNull(.Cells("RATE").Value) Then
                                 MsgBox("Please Specify special price")
                                 dgrdOrder.CurrentCell = .Cells("RATE")
@@ -145,7 +145,7 @@ Partial Public Class frmOrderEntryNew
                     ' FREE_QTY 10 fails the first check unless 100 percent is allowed, and
                     ' FREE_QTY 11 always fails the second.
                     If Not IsDBNull(.Cells("FREE_QTY").Value) And Not IsDBNull(.Cells("QTY").Value) Then
-                        If Not CBool(gstrAllowhundredPercentInFreeQty) Then
+                        If Not UCase(gstrAllowhundredPercentInFreeQty) = "TRUE" Then
                             If .Cells("FREE_QTY").Value >= .Cells("QTY").Value Then
                                 Debug.Print("28")
                                 MsgBox("Free QTY should be les than QTY")
