@@ -35,7 +35,7 @@ Partial Public Class frmPacklistNew
                             Call ApplyFreeQtyFromOrder(i - 1, strPROD_ID, dblTotalAllocQty)
                         End If
                         If mstrDocType = "ININ" And gstrSubTranType.Contains("G") Then
-                            If gstrFreeQtyforStn Then
+                            If UCase(gstrFreeQtyforStn) = "TRUE" Then
                                 Call ApplyFreeQtyFromOrder(i - 1, strPROD_ID, dblTotalAllocQty)
 
                             End If
@@ -99,7 +99,7 @@ Partial Public Class frmPacklistNew
                         Call ApplyFreeQtyFromOrder(dgrdOrd.RowCount - 1, strPROD_ID, dblTotalAllocQty)
                     End If
                     If mstrDocType = "ININ" And gstrSubTranType.Contains("G") Then
-                        If gstrFreeQtyforStn Then
+                        If UCase(gstrFreeQtyforStn) = "TRUE" Then
                             Call ApplyFreeQtyFromOrder(dgrdOrd.RowCount - 1, strPROD_ID, dblTotalAllocQty)
                         End If
                     End If
@@ -251,7 +251,7 @@ Partial Public Class frmPacklistNew
                     Call ApplyFreeQtyFromOrder(i, strPROD_ID, dblTotalAllocQty)
                 End If
                 If mstrDocType = "ININ" And gstrSubTranType.Contains("G") Then
-                    If gstrFreeQtyforStn Then
+                    If UCase(gstrFreeQtyforStn) = "TRUE" Then
                         Call ApplyFreeQtyFromOrder(i, strPROD_ID, dblTotalAllocQty)
                     End If
                 End If
