@@ -192,7 +192,7 @@ Partial Public Class FrmRGA
                 ' to Boolean here, so text that is not a Boolean value throws and is rethrown.
                 If flx.TextMatrix(flx.Row, Control.tag()) = "" Then
                     Control.SelectedIndex = -1
-                    If blnMasterAsPerSYTENIA Then
+                    If UCase(blnMasterAsPerSYTENIA) = "TRUE" Then
                         If Control.Name = CmbReason.Name Then
                             Control.Text = "Saleable"
                         End If
