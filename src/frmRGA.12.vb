@@ -308,7 +308,7 @@ Partial Public Class FrmRGA
                             ' The loop body runs at most once, so the flag is True exactly when
                             ' the grid has at least one data row (Rows greater than 1). With no
                             ' data rows the flag stays False and no credit note is raised.
-                            If gblnRGACreditNoteDirect Then
+                            If UCase(gblnRGACreditNoteDirect) = "TRUE" Then
                                 For IntRows = 1 To fgDet.Rows - 1
                                     blnCreditNoteDirect = True
                                     Exit For
