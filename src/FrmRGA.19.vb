@@ -384,7 +384,7 @@ Partial Public Class FrmRGA
 					CmbInvoice.Visible = True
 					CmbReason.Visible = True
 					CmbProduct.Visible = True
-					If gblnIsBatchComboVisible Then
+					If UCase(gblnIsBatchComboVisible) = "TRUE" Then
 						cmbBatchNo.Visible = True
 					Else
 						txtBatchNumber.Visible = True
