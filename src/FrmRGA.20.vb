@@ -270,7 +270,7 @@ Partial Public Class FrmRGA
         oBizBatch = New BusServices.bsBatch
         Try
             If InStr(gstrInstitutionLobs, gStrLOBCode) > 0 Then
-                dsMiscInst = bizMisc.FillProducts(strPROD_ID, gStrLocCode, "%", CStr(IIf(gstrActiveProductsinRGA, "Y", "%")), "Y", "%", gStrCompCode, "", "")
+                dsMiscInst = bizMisc.FillProducts(strPROD_ID, gStrLocCode, "%", CStr(IIf(UCase(gstrActiveProductsinRGA) = "TRUE", "Y", "%")), "Y", "%", gStrCompCode, "", "")
                 If dsMiscInst.Tables(0).Rows.Count > 0 Then
                     ' The filter keeps product rows from a LOB other than the current one that
                     ' have INV set to 'Y'.
