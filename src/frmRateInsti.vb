@@ -455,7 +455,7 @@ Public Class frmRateInsti
                     MsgBox("Select Location.", MsgBoxStyle.Information, "Message")
                     If Me.cmbPlantName.Enabled And cmbPlantName.Visible Then cmbPlantName.Focus()
                     GoTo Errorhandler
-                ElseIf gblnLobwiseSpecialPrice Then
+                ElseIf UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                     If cmbDivision.SelectedItem Is Nothing Then
                         MsgBox("Select Division.", MsgBoxStyle.Information, "Message")
                         If Me.cmbDivision.Enabled And cmbDivision.Visible Then cmbDivision.Focus()
@@ -732,7 +732,7 @@ Errorhandler:
             If Not ValidateEntry() Then
                 Exit Sub
             End If
-            If gblnLobwiseSpecialPrice Then
+            If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                 ' strProdID is always empty at this point.
                 rsProductOpen = bsInstPrice.OpenProduct(Me.cmbDivision.SelectedItem.col2, strProdID, Me.cmbPlantName.SelectedItem.col2)
             Else
@@ -970,7 +970,7 @@ Errorhandler:
                     dsProductInst = CreateDataSet()
                     ' Division-wise pricing sends the chosen division's col2; otherwise
                     ' gStrLOBCode goes in that place.
-                    If gblnLobwiseSpecialPrice Then
+                    If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                         strSatusText = bsRateInsti.InsertData(gStrCompCode, Me.cmbPlantName.SelectedItem.col2, strCusID, Me.mskFrom.Value, Me.mskUpTo.Value, dsProductInst, gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress, Me.cmbDivision.SelectedItem.col2, gblnLobwiseSpecialPrice, strDoctorID, TxtRefNo.Text, dtRefDate.Value)
                     Else
                         strSatusText = bsRateInsti.InsertData(gStrCompCode, Me.cmbPlantName.SelectedItem.col2, strCusID, Me.mskFrom.Value, Me.mskUpTo.Value, dsProductInst, gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress, gStrLOBCode, gblnLobwiseSpecialPrice, strDoctorID, TxtRefNo.Text, dtRefDate.Value)
@@ -1184,7 +1184,7 @@ Errorhandler:
                 dtTo = mskUpTo.Value
             End If
 
-            If gblnLobwiseSpecialPrice Then
+            If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                 madoProductInstCustomerRs = bsCustomerMaster.OpenProductInstPrices(Me.cmbDivision.SelectedItem.col2, Me.cmbPlantName.SelectedItem.col2, strCusId, dtFrom, dtTo, gblnLobwiseSpecialPrice, strDoctorId)
             Else
                 madoProductInstCustomerRs = bsCustomerMaster.OpenProductInstPrices(gStrLOBCode, Me.cmbPlantName.SelectedItem.col2, strCusId, dtFrom, dtTo, gblnLobwiseSpecialPrice, strDoctorId)
@@ -1299,13 +1299,13 @@ Errorhandler:
                     Dim objWsSales As New BusServices.WsOrderEntry.SndOrderEntry
                     Dim bsCustomer As New BusServices.bsOrderEntry
                     If UCase(gStrLocCode) = UCase("HDOF") Then
-                        If gblnLobwiseSpecialPrice Then
+                        If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                             rsInst = bsCustomer.GetAccMasters(Me.cmbDivision.SelectedItem.col2, Me.cmbPlantName.SelectedItem.col2, gStrCompCode, objWsSales)
                         Else
                             rsInst = bsCustomer.GetAccMasters(gStrLOBCode, Me.cmbPlantName.SelectedItem.col2, gStrCompCode, objWsSales)
                         End If
                     Else
-                        If gblnLobwiseSpecialPrice Then
+                        If UCase(gblnLobwiseSpecialPrice) = "TRUE" Then
                             rsInst = bsCustomer.GetAccMasters(Me.cmbDivision.SelectedItem.col2, gStrLocCode, gStrCompCode, objWsSales)
                         Else
                             rsInst = bsCustomer.GetAccMasters(gStrLOBCode, gStrLocCode, gStrCompCode, objWsSales)
