@@ -22,9 +22,9 @@ Partial Public Class FrmArap
                 lblReceiptPayment.Text = "Credit Amount:"
             End If
             ' These settings are read from IbisParameters.xml, keyed by company, line of business
-            ' and location, and are converted implicitly to the field types.
-            gblnCashDiscPerForARAP = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscPerForARAP", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnDBInterestOnOverDueAdjust = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDBInterestOnOverDueAdjust", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            ' and location; a flag is True only when its text is TRUE in any case.
+            gblnCashDiscPerForARAP = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscPerForARAP", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnDBInterestOnOverDueAdjust = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnDBInterestOnOverDueAdjust", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrIntDBNTOnChqDt = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIntDBNTOnChqDt", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             ' This is called on every path before any grid filling happens.
             MainFgColName()
@@ -136,7 +136,7 @@ Partial Public Class FrmArap
             txtCashDiscPer.Visible = False
             txtCashDiscPer.Text = ""
             If CallArapTrasaction <> "IN" Then
-                gblnSingleInvoice = objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSingleInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+                gblnSingleInvoice = UCase(objMisc.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnSingleInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             End If
             BlnCancelValue = False
             objMisc = Nothing
