@@ -20,10 +20,10 @@ Partial Public Class FrmOrderEntry
             ' Every setting is looked up by company, line of business and location in the same
             ' IbisParameters.xml file, with an empty final argument, and stored in globals that
             ' other code also reads. Some globals are later compared as text with UCase(...) =
-            ' "TRUE", others directly with True; those are converted implicitly, and a value that
-            ' can't convert raises an exception that the Catch below reports.
-            gstrIsProformaInvoice = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIsProformaInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnInvProdCategoryRequired = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnInvProdCategoryRequired", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            ' "TRUE", others directly with True; those are True only when their text is TRUE in any
+            ' case.
+            gstrIsProformaInvoice = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrIsProformaInvoice", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnInvProdCategoryRequired = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnInvProdCategoryRequired", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrCashTradeDiscCustwise = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashTradeDiscCustwise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrTerritoryMandatory = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrTerritoryMandatory", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrFSOInOrderEntry = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFSOInOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
@@ -34,29 +34,29 @@ Partial Public Class FrmOrderEntry
             gstrCategoryType = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCategoryType", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrInvProdCategory = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInvProdCategory", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrTaxOnProductCategory = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrTaxOnProductCategory", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnCustomerCitywise = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnCustomerCitywise = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCustomerCitywise", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrCashDiscAtOrderEntry = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCashDiscAtOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrValidateDispatchLimit = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrValidateDispatchLimit", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gblnIsShowSTNTypeInOrderEntry = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsShowSTNTypeInOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrAllowDecimalInQty = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowDecimalInQty", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrAllowhundredpercentInFreeQty = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAllowhundredpercentInFreeQty", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrDisplayOrderValue = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrDisplayOrderValue", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnBlockOrderIfLRPending = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnBlockOrderIfLRPending", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnBlockOrderIfLRPending = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnBlockOrderIfLRPending", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrInstitutionLobs = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrInstitutionLobs", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnPopupforDD = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPopupforDD", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gblnPopupforDD = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnPopupforDD", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrApprovalMandatoryFreeLimit = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrApprovalMandatoryFreeLimit", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrBillToAgency = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrBillToAgency", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gblnIsChequeMandatoryForOrder = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnIsChequeMandatoryForOrder", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrChequeNoLength = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrChequeNoLength", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrCustomerBasedDoctor = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCustomerBasedDoctor", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gstrAdditionalDisc = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAdditionalDisc", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gstrCreditDays = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCreditDays", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblncheckDLNoExpired = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblncheckDLNoExpired", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gblnCashDiscEditableAtOrderEntry = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscEditableAtOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gstrAdditionalDisc = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrAdditionalDisc", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gstrCreditDays = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrCreditDays", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblncheckDLNoExpired = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblncheckDLNoExpired", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gblnCashDiscEditableAtOrderEntry = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gblnCashDiscEditableAtOrderEntry", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             gstrDoctorListOnOrderDetails = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrDoctorListOnOrderDetails", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
             gstrLastDayOfMonthCheckServerDateORLoginDate = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrLastDayOfMonthCheckServerDateORLoginDate", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gstrFillAlllocationInSTN = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFillAlllocationInSTN", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
-            gstrFreeQtyforStn = objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyforStn", gstrFilePath_IbisParameter & "IbisParameters.xml", "")
+            gstrFillAlllocationInSTN = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFillAlllocationInSTN", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
+            gstrFreeQtyforStn = UCase(objbsMiscelleanous.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrFreeQtyforStn", gstrFilePath_IbisParameter & "IbisParameters.xml", "")) = "TRUE"
             ' Sets the column counts, widths, headings and alignment of both grids before LoadForm
             ' runs and before the editor controls are placed.
             flxSettingLoad()
