@@ -269,6 +269,17 @@ Public Class CommissionTests
         Return frmAdvPay
     End Function
 
+    ''' <summary>Add, party AG1 over May 2026, and the invoice picked: its products are offered.</summary>
+    Private Shared Sub AddAdvanceInvoice(ByVal frm As FrmAdvancePayment, ByVal strInv As String)
+        frm.CmdAdd.PerformClick()
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.dtFromDate.Value = #5/1/2026#
+        frm.dtToDate.Value = #5/31/2026#
+        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
+        frm.CMBINVOICE.SelectedValue = strInv
+        Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+    End Sub
+
     <Fact>
     Public Sub AdvancePaymentOnAnInvoiceProduct()
         Ui.Login()
@@ -276,13 +287,7 @@ Public Class CommissionTests
         AddTerms("AG1")
         AddInvoice("INVA1", "AG1")
         Dim frm As FrmAdvancePayment = OpenAdvance()
-        frm.CmdAdd.PerformClick()
-        frm.cmbPartyName.SelectedValue = "AG1"
-        frm.dtFromDate.Value = #5/1/2026#
-        frm.dtToDate.Value = #5/31/2026#
-        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
-        frm.CMBINVOICE.SelectedValue = "INVA1"
-        Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+        AddAdvanceInvoice(frm, "INVA1")
         Assert.Equal(2, frm.ChkProductName.Items.Count)
         For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
             If frm.ChkProductName.GetItemText(frm.ChkProductName.Items(i)) = "PARACETAMOL 500MG TAB" Then frm.ChkProductName.SetItemChecked(i, True)
@@ -332,13 +337,7 @@ Public Class CommissionTests
         AddInvoice("INVA2", "AG1")
         Dim frm As FrmAdvancePayment = OpenAdvance()
         For Each strInv As String In New String() {"INVA1", "INVA2"}
-            frm.CmdAdd.PerformClick()
-            frm.cmbPartyName.SelectedValue = "AG1"
-            frm.dtFromDate.Value = #5/1/2026#
-            frm.dtToDate.Value = #5/31/2026#
-            Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
-            frm.CMBINVOICE.SelectedValue = strInv
-            Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+            AddAdvanceInvoice(frm, strInv)
             frm.ChkProductName.SetItemChecked(0, True)
             frm.cmdAddtolist.PerformClick()
             Save(frm.CmdSave)
@@ -359,13 +358,7 @@ Public Class CommissionTests
         AddTerms("AG1")
         AddInvoice("INVA1", "AG1")
         Dim frm As FrmAdvancePayment = OpenAdvance()
-        frm.CmdAdd.PerformClick()
-        frm.cmbPartyName.SelectedValue = "AG1"
-        frm.dtFromDate.Value = #5/1/2026#
-        frm.dtToDate.Value = #5/31/2026#
-        Raise(frm.dtToDate, "OnValidated", EventArgs.Empty)
-        frm.CMBINVOICE.SelectedValue = "INVA1"
-        Raise(frm.CMBINVOICE, "OnValidated", EventArgs.Empty)
+        AddAdvanceInvoice(frm, "INVA1")
         For i As Integer = 0 To frm.ChkProductName.Items.Count - 1
             If frm.ChkProductName.GetItemText(frm.ChkProductName.Items(i)) = "PARACETAMOL 500MG TAB" Then frm.ChkProductName.SetItemChecked(i, True)
         Next

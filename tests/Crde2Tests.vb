@@ -79,8 +79,8 @@ Public Class Crde2Tests
         frm.Close()
     End Sub
 
-    <Fact>
-    Public Sub ClaimSettlementSavesTheLineTheUserTicked()
+    ''' <summary>Claim Settlement at the depot, viewed over a manufacturer's invoice line of 100 at 20.</summary>
+    Private Function ViewClaimSettlement() As FrmClaimSettlement
         LoginAtDepot()
         Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('CNM01', 'C01', 'MFG01', 'SUNRISE LABS', 'M')")
         Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, MFG_ID) VALUES ('C01', 'L01', 'CNP01', 'CNP01', 'CNDN TABLETS', 'CNM01')")
@@ -99,6 +99,12 @@ Public Class Crde2Tests
         frm.dtpToDate.Value = gStrLoginDate : frm.dtpToDate.Checked = True
         frm.cmdView.PerformClick()
         Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub ClaimSettlementSavesTheLineTheUserTicked()
+        Dim frm As FrmClaimSettlement = ViewClaimSettlement()
         ' The user clicks the line's check box: the grid's cell edit, still in progress at Save.
         Dim grd As DataGridView = frm.dgInvoicedtls
         Dim rc As Drawing.Rectangle = grd.GetCellDisplayRectangle(grd.Columns("CHK").Index, 0, False)
@@ -118,24 +124,7 @@ Public Class Crde2Tests
 
     <Fact>
     Public Sub ClaimSettlementSavedWithoutATickCanBeTickedAndSaved()
-        LoginAtDepot()
-        Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('CNM01', 'C01', 'MFG01', 'SUNRISE LABS', 'M')")
-        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, MFG_ID) VALUES ('C01', 'L01', 'CNP01', 'CNP01', 'CNDN TABLETS', 'CNM01')")
-        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES ('PNDP/IN/000050', 'C01', 'PNDP', 'L01', 'IN', 50, '50', ?, 'CRC01', 1000)", gStrLoginDate.Date)
-        Exec("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER) VALUES ('PNDP/IN/000050', 1, 'CNP01', 'B1', 100, 10, 20, 12)")
-        Dim frm As New FrmClaimSettlement
-        frm.mstrDocType = "DBNT"
-        frm.gstrSubTranType = "CS"
-        frm.strMnuItem = "mnuDNClaimSettlement"
-        frm.Text = "Debit Note(Claim Settlement)"
-        frm.Show()
-        Ui.Pump()
-        frm.cmdAdd.PerformClick()
-        frm.cmbReason.SelectedValue = "L00001"
-        frm.dtpFromDate.Value = gStrLoginDate : frm.dtpFromDate.Checked = True
-        frm.dtpToDate.Value = gStrLoginDate : frm.dtpToDate.Checked = True
-        frm.cmdView.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmClaimSettlement = ViewClaimSettlement()
         ' Save before ticking a line, then tick it and save again.
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
