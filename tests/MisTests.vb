@@ -321,8 +321,8 @@ Public Class MisTests
         Ui.Pump()
     End Sub
 
-    <Fact>
-    Public Sub EmployeeHierarchyStartsFromTheEmployeesAndGrowsWithVacantPosts()
+    ''' <summary>The employee hierarchy of the first year's first month viewed, with the two employees, and the offer to start it answered Yes.</summary>
+    Private Shared Function ViewFirstMonthsHierarchy() As FrmHierarchy
         Ui.Login()
         Employees()
         Dim frm As FrmHierarchy = OpenHierarchy("mnuMISEmpHierarchy", "EMP")
@@ -332,6 +332,12 @@ Public Class MisTests
         Ui.Answer("Yes")
         frm.cmdView.PerformClick()
         Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub EmployeeHierarchyStartsFromTheEmployeesAndGrowsWithVacantPosts()
+        Dim frm As FrmHierarchy = ViewFirstMonthsHierarchy()
         Assert.Contains("Hiearchy not defined for selected Period", String.Join("|", Ui.Messages))
         Assert.Equal(1, frm.tvwHierarchy.Nodes.Count)
         Assert.StartsWith("ASHOK RAO / E01 / 15/01/2020 / (ZONAL MANAGER) / PUNE CITY", frm.tvwHierarchy.Nodes(0).Text)
@@ -368,15 +374,7 @@ Public Class MisTests
 
     <Fact>
     Public Sub RaisingThePersonCountAgainAddsNewVacantPosts()
-        Ui.Login()
-        Employees()
-        Dim frm As FrmHierarchy = OpenHierarchy("mnuMISEmpHierarchy", "EMP")
-        frm.cmbYear.SelectedIndex = 0
-        Ui.Pump()
-        frm.cmbMonth.SelectedIndex = 0
-        Ui.Answer("Yes")
-        frm.cmdView.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmHierarchy = ViewFirstMonthsHierarchy()
         For Each strCount As String In {"2", "3"}
             AddOnNode(frm, frm.tvwHierarchy.Nodes(0), Sub(dlg)
                                                           dlg.txtNoofPersons.Text = strCount

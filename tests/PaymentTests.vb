@@ -209,16 +209,21 @@ Public Class PaymentTests
         Ui.Answer("OK")
     End Sub
 
-    <Fact>
-    Public Sub JournalVoucherIsSavedAndFound()
-        LoginAtBranch()
-        Dim frm As FrmJournalEntry = OpenJournal()
+    ''' <summary>Add, a voucher of 450 from SUNRISE MEDICALS to OFFICE EXPENSES, and Save.</summary>
+    Private Sub AddFreightVoucher(ByVal frm As FrmJournalEntry)
         frm.CmdAdd.PerformClick()
         Ui.Pump()
         JournalLine(frm, 1, "SUNRISE MEDICALS", "450", "")
         JournalLine(frm, 2, "OFFICE EXPENSES", "", "450")
         frm.txtRemarks.Text = "Freight recovered from customer"
         SaveJournal(frm)
+    End Sub
+
+    <Fact>
+    Public Sub JournalVoucherIsSavedAndFound()
+        LoginAtBranch()
+        Dim frm As FrmJournalEntry = OpenJournal()
+        AddFreightVoucher(frm)
         Assert.Contains(Ui.Messages, Function(m) m.Contains("Document No 1 Saved"))
         Dim r As DataRowCollection = Rows("SELECT t.ACC_ID, t.DR_AMT, t.CR_AMT, d.DOC_AMT, d.REMARKS FROM SndDocument d JOIN SndTransact t ON t.TRANSACT_ID = d.DOC_ID WHERE d.DOC_TYPE = 'JV' AND d.LOC_ID = 'PAY1' ORDER BY t.SEQ_ID")
         Assert.True(2 = r.Count, String.Join(" | ", Ui.Messages))
@@ -243,12 +248,7 @@ Public Class PaymentTests
     Public Sub AVoucherViewedWhileAddingIsNotSavedAgain()
         LoginAtBranch()
         Dim frm As FrmJournalEntry = OpenJournal()
-        frm.CmdAdd.PerformClick()
-        Ui.Pump()
-        JournalLine(frm, 1, "SUNRISE MEDICALS", "450", "")
-        JournalLine(frm, 2, "OFFICE EXPENSES", "", "450")
-        frm.txtRemarks.Text = "Freight recovered from customer"
-        SaveJournal(frm)
+        AddFreightVoucher(frm)
         ' Adding the next voucher, the user lists the day's vouchers and opens the saved one.
         frm.CmdAdd.PerformClick()
         Ui.Pump()

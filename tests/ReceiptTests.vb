@@ -273,6 +273,17 @@ Public Class ReceiptTests
         Assert.Equal("0.10 0.10 0.10", strShown)
     End Sub
 
+    ''' <summary>Generate Pay In Slip No opened from its menu, with the receipts that have no slip viewed.</summary>
+    Private Function ViewPayInSlips() As FrmGeneratePayinslipNo
+        Dim frmSlip As New FrmGeneratePayinslipNo
+        frmSlip.strMnuItem = "mnuPayinSlip"
+        frmSlip.Show()
+        Ui.Pump()
+        frmSlip.CmdView.PerformClick()
+        Ui.Pump()
+        Return frmSlip
+    End Function
+
     <Fact>
     Public Sub PayInSlipNumberIsGivenToTheReceipts()
         LoginAtBranch()
@@ -282,12 +293,7 @@ Public Class ReceiptTests
         FillReceipt(frm, "100502", "600")
         Save(frm)
         frm.Close()
-        Dim frmSlip As New FrmGeneratePayinslipNo
-        frmSlip.strMnuItem = "mnuPayinSlip"
-        frmSlip.Show()
-        Ui.Pump()
-        frmSlip.CmdView.PerformClick()
-        Ui.Pump()
+        Dim frmSlip As FrmGeneratePayinslipNo = ViewPayInSlips()
         Assert.True(frmSlip.Lstdetails.Items.Count = 2, String.Join(" | ", Ui.Messages))
         frmSlip.cmdOk.PerformClick()
         Ui.Pump()
@@ -305,12 +311,7 @@ Public Class ReceiptTests
         FillReceipt(frm, "100503", "400")
         Save(frm)
         frm.Close()
-        Dim frmSlip As New FrmGeneratePayinslipNo
-        frmSlip.strMnuItem = "mnuPayinSlip"
-        frmSlip.Show()
-        Ui.Pump()
-        frmSlip.CmdView.PerformClick()
-        Ui.Pump()
+        Dim frmSlip As FrmGeneratePayinslipNo = ViewPayInSlips()
         frmSlip.dtpPayinslipDate.Value = CDate(gStrLoginDate).AddYears(1)
         frmSlip.cmdOk.PerformClick()
         Ui.Pump()
