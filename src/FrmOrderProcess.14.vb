@@ -103,6 +103,7 @@ Partial Public Class FrmOrderProcess
                         ' id.
                         StrAttachDocLobId = Mid(FgrInvoice.TextMatrix(FgrInvoice.Row, 0), 9, 4)
                         If ValidateLastTransactDate(StrAttachDocLobId) = False Then
+                            Me.Cursor = Cursors.Default
                             Exit Sub
                         End If
                     End If
@@ -315,6 +316,8 @@ Partial Public Class FrmOrderProcess
             ' Re-enables the rest of the form whether or not the dialog had been visible.
             enableDisableControlsForIssueDate(False)
         Catch exp As Exception
+            MsgBox(exp.Message, MsgBoxStyle.Critical, "Error")
+            enableDisableControlsForIssueDate(False)
         End Try
     End Sub
 
