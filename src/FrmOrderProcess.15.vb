@@ -436,11 +436,11 @@ Partial Public Class FrmOrderProcess
                     For Each dgrow As DataGridViewRow In dgrdInvoice.Rows
                         If dgrdOrderList.CurrentRow.Cells("PROD_ID").Value = dgrow.Cells("PROD_ID").Value Then
                             dblInvProdQty = dstdata.Tables("Invoice").Compute("Sum(QTY)", "[PROD_ID]='" & dgrdOrderList.CurrentRow.Cells("PROD_ID").Value & "'")
-                            ' Allocated and ordered quantities are summed over all order rows for
-                            ' the product, so other rows' allocations count against the invoiced
-                            ' total.
+                            ' Allocated quantities are summed over all order rows for the product,
+                            ' so other rows' allocations count against the invoiced total. The
+                            ' ordered quantity is the current row's own.
                             dblAllocatedQuy = dtChkProdGrid.Compute("Sum(Allocated_qty)", "[PROD_ID]='" & dgrdOrderList.CurrentRow.Cells("PROD_ID").Value & "'")
-                            dblChkAllocatedQty = dtChkProdGrid.Compute("Sum(Qty)", "[PROD_ID]='" & dgrdOrderList.CurrentRow.Cells("PROD_ID").Value & "'")
+                            dblChkAllocatedQty = CDbl(dgrdOrderList.CurrentRow.Cells("QTY").Value)
                             ' Worked case: invoice lines of 4 and 6 give 10. A single order row
                             ' with qty 8 is first allocated 10, which is not over 10, and its
                             ' ordered 8 is below 10, so it becomes 8. If a second order row for
