@@ -504,7 +504,6 @@ Partial Public Class FrmOrderProcess
                         ds.Tables(0).DefaultView.Sort = "ACC_CODE"
                         objutil.Fill_IBISCombo(Me.cmbcustCode, ds.Tables(0).DefaultView.ToTable(), aryStates1)
 
-                        objutil.Fill_IBISCombo(Me.cmbcustCode, ds, aryStates1)
                     Else
                         Dim aryStates(3) As String
                         Dim aryStates1(3) As String
@@ -533,8 +532,6 @@ Partial Public Class FrmOrderProcess
                     objutil.Fill_IBISCombo(Me.CmbCustName, ds, aryStates)
                     ds.Tables(0).DefaultView.Sort = "ACC_CODE"
                     objutil.Fill_IBISCombo(Me.cmbcustCode, ds.Tables(0).DefaultView.ToTable(), aryStates1)
-
-                    objutil.Fill_IBISCombo(Me.cmbcustCode, ds, aryStates1)
 
                 End If
 
