@@ -78,6 +78,7 @@ Partial Public Class FrmOrderProcess
         Dim StrSearch_Branch As String()
         Try
             icmbBank_Name.Items.Clear()
+            icmbBank_Branch.Items.Clear()
             BankDs = ObjBsOrdProc.BankDtls(StrLocId, StrComId, strAccId, bsParam)
             If BankDs.Tables(0).Rows.Count > 0 Then
                 ' Both column sets use ACC_ID as the second entry; the name list passes an empty
@@ -88,7 +89,7 @@ Partial Public Class FrmOrderProcess
                 utils.Fill_IBISCombo(icmbBank_Branch, BankDs, StrSearch_Branch)
                 FillBankDtls = True
             Else
-                ' With zero rows the name combo stays empty after the Clear above. Tables(0) must
+                ' With zero rows both combos stay empty after the Clear above. Tables(0) must
                 ' exist or an exception is raised.
                 FillBankDtls = False
             End If
