@@ -27,6 +27,10 @@ Partial Public Class FrmOrderProcess
             ' before the early exits, so an empty or failed search never leaves earlier results
             ' showing.
             FgrInvoice.Rows = 1
+            BtnSave.Enabled = False
+            CmdInvAdjs.Enabled = False
+            CmdInvDtls.Enabled = False
+            CmdAttach.Enabled = False
             ' The method returns without querying only when both the account ID is blank and the
             ' count argument is zero. Either one on its own is enough to run the search.
             If (Trim(mstrAcc_ID) = "" And mintNoPkl = 0) Then
@@ -121,7 +125,7 @@ Partial Public Class FrmOrderProcess
                                 FgrInvoice.TextMatrix(FgrInvoice.Rows - 1, 19) = Format(IIf(IsDBNull(objRow("cash_disc")), "0", objRow("cash_disc")), "0")
                                 ' Column 40 holds the invoice amount less the cash discount. For
                                 ' example, inv_amt 1000 and cash_disc 20 give "980".
-                                FgrInvoice.TextMatrix(FgrInvoice.Rows - 1, 40) = Format(Val(objRow("inv_amt") - objRow("cash_disc")), "")
+                                FgrInvoice.TextMatrix(FgrInvoice.Rows - 1, 40) = Format(Val(objRow("inv_amt") - IIf(IsDBNull(objRow("cash_disc")), 0, objRow("cash_disc"))), "")
                                 If IsDBNull(objRow("cash_discPer")) Then
                                     FgrInvoice.TextMatrix(FgrInvoice.Rows - 1, 18) = "0" '--cash disc
                                 Else
