@@ -325,6 +325,7 @@ Partial Public Class FrmOrderProcess
                 ' Without both it stops with a message.
                 If TranType = "STN" And Trim(TxtNoOfInv.Text) = "" And Trim(CmbCustName.Text) = "" Then
                     MsgBox("Select Customer name.", MsgBoxStyle.Information, "MESSAGE")
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
                 If Trim(CmbCustName.Text) <> "" And CmbCustName.SelectedItem IsNot Nothing Then
@@ -344,6 +345,7 @@ Partial Public Class FrmOrderProcess
                 If Val(InvNoCharLimit) >= 152 Then
 
                     MsgBox("Number Should be Less Than 151.", MsgBoxStyle.Information, "Message")
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
                 ' In STN mode the type filter is an empty string, while in INV mode a blank type
