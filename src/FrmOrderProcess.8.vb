@@ -111,6 +111,7 @@ Partial Public Class FrmOrderProcess
 
         Catch ex As Exception
             ' Any failure, including one rethrown by setBsProperties, ends here as a message box.
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
@@ -218,7 +219,7 @@ Partial Public Class FrmOrderProcess
                     If gstrSubTranType <> "CM" Then
                         StrPrd = CmbLob.SelectedItem.col2
                         ' A failed date check stops the attach here.
-                        If Not ValidateLastTransactDate(StrPrd) Then Exit Sub
+                        If Not ValidateLastTransactDate(StrPrd) Then Me.Cursor = Cursors.Default : Exit Sub
                     End If
                     AttachDoc(False, False)
                 Else
