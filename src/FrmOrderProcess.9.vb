@@ -67,8 +67,8 @@ Partial Public Class FrmOrderProcess
                         GrdTaxDetails.set_TextMatrix(GrdTaxDetails.Row, 2, IIf(IsDBNull(dstaxdata.Tables(0).Rows(Indx).Item("ele_rate")) = True, 0, dstaxdata.Tables(0).Rows(Indx).Item("ele_rate")))
                         ' The "#.00" pattern keeps two decimals, so 1234.5 shows as 1234.50.
                         GrdTaxDetails.set_TextMatrix(GrdTaxDetails.Row, 3, Format(dstaxdata.Tables(0).Rows(Indx).Item("ele_value"), "#.00"))
-                        ' Only an Effect of exactly "A" shows "+"; every other code shows "-".
-                        GrdTaxDetails.set_TextMatrix(GrdTaxDetails.Row, 4, IIf(dstaxdata.Tables(0).Rows(Indx).Item("Effect") = "A", "+", "-"))
+                        ' Only an Effect of "A" (ignoring surrounding spaces) shows "+"; every other code shows "-".
+                        GrdTaxDetails.set_TextMatrix(GrdTaxDetails.Row, 4, IIf(Trim(dstaxdata.Tables(0).Rows(Indx).Item("Effect")) = "A", "+", "-"))
                         ' Rows whose ele_ID is "10" are displayed but left out of the running
                         ' total.
                         If dstaxdata.Tables(0).Rows(Indx).Item("ele_ID") <> "10" Then
