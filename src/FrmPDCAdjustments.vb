@@ -97,9 +97,8 @@ Public Class FrmPDCAdjustments
             Dim strbinder(), strtag() As String
 
             SetRightsAndlabels1(strMnuItem, Me, mblnCanAdd, mblnCanEdit, mblnCanSave, mblnCanFind, mblnCanDelete, mblnCanRefresh, mblnCanPrint)
-            ' The document-date flag is compared exactly with "TRUE" below, while the other two
-            ' flags are upper-cased first, so a value of "true" turns on the pay-in slip and bank
-            ' book rules but not date editing.
+            ' All three flags are upper-cased before being compared with "TRUE", so a value of
+            ' "true" turns on date editing as well as the pay-in slip and bank book rules.
             gstrEditReceiptsDocDate = objComputation.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrEditReceiptsDocDate", strXMLPath, "")
             gstrPayinSlipNoMandatory = objComputation.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrPayinSlipNoMandatory", strXMLPath, "")
             gstrBankBookMandatoryInChqDeposit = objComputation.returnParamValue(gStrCompCode, gStrLOBCode, gStrLocCode, "gstrBankBookMandatoryInChqDeposit", strXMLPath, "")
@@ -112,7 +111,7 @@ Public Class FrmPDCAdjustments
 
             'incase of financial manager gstrEditReceiptsDocDate will be true
             'if gstrEditReceiptsDocDate = true and user have edit rights, he can modify or view Document date
-            If gstrEditReceiptsDocDate = "TRUE" And mblnCanEdit = True Then
+            If UCase(gstrEditReceiptsDocDate) = "TRUE" And mblnCanEdit = True Then
                 DtpDocumentDate.Enabled = True
                 DtpDocumentDate.Focus()
             Else
