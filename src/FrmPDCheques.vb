@@ -140,11 +140,11 @@ Public Class FrmPDCheques
         ' control codes are Ctrl+A (1) for Add, Ctrl+S (19) for Save, Ctrl+F (6) for Find and
         ' Ctrl+R (18) for Cancel.
         If Asc(e.KeyChar) = 1 Then
-            CmdAdd_Click(sender, e)
+            If CmdAdd.Enabled Then CmdAdd_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 19 Then
             CmdSave_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 6 Then
-            CmdFind_Click(sender, e)
+            If CmdFind.Enabled Then CmdFind_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 18 Then
             CmdCancel_Click(sender, e)
 
@@ -425,11 +425,11 @@ Public Class FrmPDCheques
             ClearControls()
             mblnAddFlag = False
             mblnEditFlag = False
-            CmdAdd.Enabled = True
+            CmdAdd.Enabled = mblnCanAdd
             CmdEdit.Enabled = False
             CmdSave.Enabled = False
             CmdDelete.Enabled = False
-            CmdFind.Enabled = True
+            CmdFind.Enabled = mblnCanFind
             ' Re-enables the entry controls that Find or a loaded record may have left disabled,
             ' including FlxList, which CmdFind_Click turns off.
             setControls(True)
@@ -508,8 +508,8 @@ Public Class FrmPDCheques
 
     ''' <summary>
     ''' Switches drawee bank and branch entry between the free-text boxes and the customer's bank
-    ''' combos, which sit at the same position. Validate accepts either source and SetBsProperties
-    ''' chooses by icmbBank.Visible, so the visible control is the one that gets saved.
+    ''' combos, which sit at the same position. Validate and SetBsProperties both choose by
+    ''' icmbBank.Visible, so the visible control is the one that gets checked and saved.
     ''' </summary>
     Private Sub chkNewBank_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkNewBank.Click
         Try
@@ -659,6 +659,7 @@ Public Class FrmPDCheques
                     If datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("DAmount") <> 0 Then
                         If Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("DAmount")) <> Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")) Then
                             FlxList.Rows = FlxList.Rows + 1
+                            Dim intRow As Integer = FlxList.Rows - 2
                             ' The table 1 and InvDetails views are narrowed to this invoice,
                             ' clearing the old filter first. Only the first matching row of each
                             ' is used below.
@@ -669,19 +670,19 @@ Public Class FrmPDCheques
                             datasetDetails.Tables("InvDetails").DefaultView.RowFilter = "DOC_ID='" & datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("DOC_ID") & "'"
                             datasetDetails.Tables("InvDetails").DefaultView.Sort = "ORDER_NO,ORDER_DATE"
 
-                            FlxList.TextMatrix(intCounter + 1, EnumGridColumns.DocID) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Doc_ID")
-                            FlxList.TextMatrix(intCounter + 1, EnumGridColumns.DocDate) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Doc_Date")
-                            FlxList.TextMatrix(intCounter + 1, EnumGridColumns.DocNo) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("user_Doc_No")
-                            FlxList.TextMatrix(intCounter + 1, EnumGridColumns.InvAmt) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")
+                            FlxList.TextMatrix(intRow, EnumGridColumns.DocID) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Doc_ID")
+                            FlxList.TextMatrix(intRow, EnumGridColumns.DocDate) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Doc_Date")
+                            FlxList.TextMatrix(intRow, EnumGridColumns.DocNo) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("user_Doc_No")
+                            FlxList.TextMatrix(intRow, EnumGridColumns.InvAmt) = datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")
                             ' Order number, date, reference and due date come from the first
                             ' InvDetails row sorted by order number and date. A null reference
                             ' shows "-" and a null due date leaves the cell empty.
                             If datasetDetails.Tables("InvDetails").DefaultView.Count > 0 Then
-                                FlxList.TextMatrix(intCounter + 1, EnumGridColumns.OrderNo) = datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_NO")
-                                FlxList.TextMatrix(intCounter + 1, EnumGridColumns.Orderdate) = datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_DATE")
-                                FlxList.TextMatrix(intCounter + 1, EnumGridColumns.OrderRefNo) = IIf((IsDBNull(datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_NO"))), "-", datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_NO"))
-                                FlxList.TextMatrix(intCounter + 1, EnumGridColumns.OrderRefDate) = IIf((IsDBNull(datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_DATE"))), "-", datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_DATE"))
-                                FlxList.TextMatrix(intCounter + 1, EnumGridColumns.DueDate) = IIf((IsDBNull(datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("DUE_DATE"))), "", datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("DUE_DATE"))
+                                FlxList.TextMatrix(intRow, EnumGridColumns.OrderNo) = datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_NO")
+                                FlxList.TextMatrix(intRow, EnumGridColumns.Orderdate) = datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_DATE")
+                                FlxList.TextMatrix(intRow, EnumGridColumns.OrderRefNo) = IIf((IsDBNull(datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_NO"))), "-", datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_NO"))
+                                FlxList.TextMatrix(intRow, EnumGridColumns.OrderRefDate) = IIf((IsDBNull(datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_DATE"))), "-", datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("ORDER_REF_DATE"))
+                                FlxList.TextMatrix(intRow, EnumGridColumns.DueDate) = IIf((IsDBNull(datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("DUE_DATE"))), "", datasetDetails.Tables("InvDetails").DefaultView.Item(0).Item("DUE_DATE"))
                             End If
 
                             ' The four branches all give UnAdjtAmt = Damount - ArapCreditAmt -
@@ -696,35 +697,35 @@ Public Class FrmPDCheques
 
                                     ' UnAdjtAmt is formatted to two decimals; TotUnadjAmt holds
                                     ' the same rounded number without formatting.
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.UnAdjtAmt) = Format(Math.Round((Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT")))), 2), "0.00")
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotUnadjAmt) = Math.Round((Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT")))), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.UnAdjtAmt) = Format(Math.Round((Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT")))), 2), "0.00")
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotUnadjAmt) = Math.Round((Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT")))), 2)
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotAdjAmt) = Math.Round(IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 2)
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.AdjtAmt) = "0.00"
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotAdjAmt) = Math.Round(IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.AdjtAmt) = "0.00"
 
                                 Else
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.UnAdjtAmt) = Format(Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2), "0.00")
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotUnadjAmt) = Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.UnAdjtAmt) = Format(Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2), "0.00")
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotUnadjAmt) = Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2)
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotAdjAmt) = Math.Round(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt"), 2)
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.AdjtAmt) = "0.00"
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotAdjAmt) = Math.Round(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt"), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.AdjtAmt) = "0.00"
                                 End If
                             Else
                                 If datasetDetails.Tables(1).DefaultView.Count > 0 Then
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.UnAdjtAmt) = Format(Math.Round((Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - (Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")) + IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))))), 2), "0.00")
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.UnAdjtAmt) = Format(Math.Round((Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - (Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")) + IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))))), 2), "0.00")
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotUnadjAmt) = Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - (Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")) + IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT")))), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotUnadjAmt) = Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - (Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")) + IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT")))), 2)
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.AdjtAmt) = "0.00"
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotAdjAmt) = Math.Round(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt") + IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.AdjtAmt) = "0.00"
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotAdjAmt) = Math.Round(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt") + IIf((IsDBNull(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 0, Val(datasetDetails.Tables(1).DefaultView.Item(0).Item("ADJAMT"))), 2)
                                 Else
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.UnAdjtAmt) = Format(Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2), "0.00")
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotUnadjAmt) = Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.UnAdjtAmt) = Format(Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2), "0.00")
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotUnadjAmt) = Math.Round(Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("Damount")) - Val(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt")), 2)
 
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.AdjtAmt) = "0.00"
-                                    FlxList.TextMatrix(intCounter + 1, EnumGridColumns.TotAdjAmt) = Math.Round(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt"), 2)
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.AdjtAmt) = "0.00"
+                                    FlxList.TextMatrix(intRow, EnumGridColumns.TotAdjAmt) = Math.Round(datasetDetails.Tables(0).DefaultView.Item(intCounter).Item("ArapCreditAmt"), 2)
                                 End If
                             End If
                         End If
@@ -877,10 +878,9 @@ Public Class FrmPDCheques
                 Strfilter = Strfilter & " AND SndBlankcheque.CHQ_NO='" & Replace(LTrim(RTrim(txtchqNo.Text)), "'", "''") & "'"
             End If
             If dtpChqDate.Checked = True Then
-                ' The date literal is built as month/day/year. Month and Year come from the date
-                ' value, while the day is the first two characters of the date's string form, so
-                ' this relies on that string beginning with a two-digit day.
-                Strfilter = Strfilter & " AND SndBlankcheque.CHQ_DT='" & Month(dtpChqDate.Value) & "/" & Mid(dtpChqDate.Value, 1, 2) & "/" & Year(dtpChqDate.Value) & "'"
+                ' The date literal is built as month/day/year, each part taken from the date
+                ' value.
+                Strfilter = Strfilter & " AND SndBlankcheque.CHQ_DT='" & Month(dtpChqDate.Value) & "/" & dtpChqDate.Value.Day & "/" & Year(dtpChqDate.Value) & "'"
             End If
         Catch ex As Exception
             Dim err As New ApplicationException(ex.Message & vbCrLf & Me.GetType.Name & ":" & ex.TargetSite.Name)
@@ -904,7 +904,7 @@ Public Class FrmPDCheques
             ChqAmt = Val(txtAmount.Text)
             AdjAmt = 0
             If mblnEditFlag = True Then Exit Sub
-            If FlxList.Col = EnumGridColumns.Status And FlxList.Row <> 0 Then
+            If FlxList.Col = EnumGridColumns.Status And FlxList.Row <> 0 And FlxList.TextMatrix(FlxList.Row, EnumGridColumns.DocID) <> "" Then
 
                 If FlxList.TextMatrix(FlxList.Row, EnumGridColumns.Status) = "N" Or FlxList.TextMatrix(FlxList.Row, EnumGridColumns.Status) = "" Then
                     ' Once the ticked shares reach the cheque amount, no further invoice can be
@@ -1088,15 +1088,15 @@ Public Class FrmPDCheques
                 Exit Function
 
             End If
-            ' Bank and branch are satisfied by either a combo selection or free text, so the New
-            ' Bank boxes work without the combos.
-            If (icmbBank.Text = "" Or icmbBank.SelectedItem Is Nothing = True) And txtBank.Text = "" Then
+            ' Bank and branch are checked in whichever source is visible, combo selection or free
+            ' text, matching what SetBsProperties saves.
+            If (icmbBank.Visible = True And (icmbBank.Text = "" Or icmbBank.SelectedItem Is Nothing = True)) Or (icmbBank.Visible = False And txtBank.Text = "") Then
                 MsgBox("Enter Bank", MsgBoxStyle.Information, "Message")
                 If icmbBank.Visible = True Then icmbBank.Focus()
                 If txtBank.Visible = True Then txtBank.Focus()
                 Exit Function
             End If
-            If (icmbBranch.Text = "" Or icmbBranch.SelectedItem Is Nothing = True) And txtBranch.Text = "" Then
+            If (icmbBranch.Visible = True And (icmbBranch.Text = "" Or icmbBranch.SelectedItem Is Nothing = True)) Or (icmbBranch.Visible = False And txtBranch.Text = "") Then
                 MsgBox("Enter Branch", MsgBoxStyle.Information, "Message")
                 If icmbBranch.Visible = True Then icmbBranch.Focus()
                 If txtBranch.Visible = True Then txtBranch.Focus()
