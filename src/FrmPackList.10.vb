@@ -27,8 +27,8 @@ Partial Public Class FrmPackList
     ''' </summary>
     Private Sub ProductToProductScheme(ByVal fnaPackList As BusServices.WsPackList.fnaPackList, ByVal fnaLoginData As BusServices.fnaLoginData, ByVal StrFilePath As String)
         Dim i As Integer
-        ' StrPrevPackProdId starts empty, so the first scheme row is always treated as a new
-        ' free product; dtNetTotal carries the free quantity still left to place while walking
+        ' StrDoneFreeProd (below) starts empty, so the first scheme row for each free product
+        ' starts a new group; dtNetTotal carries the free quantity still left to place while walking
         ' one product's batches.
         Dim StrCompStateId As String,
             DblTotFreeProdTot As Double,
@@ -44,6 +44,7 @@ Partial Public Class FrmPackList
             ' "'A','B','" → "'A','B',''", a quoted IN-style list with an extra empty entry at
             ' the end.
             Dim StrSqlFreeProd As String = "'"
+            Dim StrDoneFreeProd As String = "'"
             Dim ObjBsBatch As New BusServices.bsBatch
             Dim dsFreeProdDetails As New DataSet
             Dim dsProductDetails As DataSet
@@ -73,7 +74,7 @@ Partial Public Class FrmPackList
                         If Val(dtSchemeDetails.Rows(i).Item("ToTAlocQty")) <> 0 Then
                             If (dtSchemeDetails.Rows(i).Item("LOBID") <> "") Then
                                 If Val(dtSchemeDetails.Rows(i).Item("FreeProdQty")) > 0 Then
-                                    If StrSqlFreeProd.Contains(dtSchemeDetails.Rows(i).Item("FREEPRODID")) = False Then
+                                    If StrSqlFreeProd.Contains("'" & dtSchemeDetails.Rows(i).Item("FREEPRODID") & "'") = False Then
                                         StrSqlFreeProd = StrSqlFreeProd & dtSchemeDetails.Rows(i).Item("FREEPRODID") & "','"
                                     End If
                                 End If
@@ -97,10 +98,11 @@ Partial Public Class FrmPackList
                     For j = 0 To dtSchemeDetails.Rows.Count - 1
                         If (Val(dtSchemeDetails.Rows(j).Item("FreeProdQty")) > 0) Then
                             DblTotFreeProdTot = 0
-                            ' Only a change of free product from the previous scheme row
-                            ' starts a new group. Adjacent rows for the same product are
-                            ' skipped because the sum below already covers them all.
-                            If (StrPrevPackProdId <> dtSchemeDetails.Rows(j).Item("FreeProdid")) Then
+                            ' Only the first scheme row for a free product starts a new
+                            ' group. Later rows for the same product are skipped because
+                            ' the sum below already covers them all.
+                            If StrDoneFreeProd.Contains("'" & dtSchemeDetails.Rows(j).Item("FreeProdid") & "'") = False Then
+                                StrDoneFreeProd = StrDoneFreeProd & dtSchemeDetails.Rows(j).Item("FreeProdid") & "','"
                                 ' For the very first scheme row, the grid's last, unused row
                                 ' is reused instead of adding one. Otherwise a row is added
                                 ' whenever the last row holds a different product. If the
@@ -245,9 +247,7 @@ Partial Public Class FrmPackList
                                 End If
                             End If
                         End If
-                        ' Updated for every scheme row, including rows that earn nothing, so
-                        ' only a change against the immediately preceding row starts a new
-                        ' group.
+                        ' Updated for every scheme row, including rows that earn nothing.
                         StrPrevPackProdId = dtSchemeDetails.Rows(j).Item("FREEPRODID")
                     Next j
                     dtSchemeDetails = Nothing
