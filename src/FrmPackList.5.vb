@@ -174,6 +174,7 @@ Partial Public Class FrmPackList
                 End If
                 flxOrd.Row = flxOrd.Row + 1
                 SetControl(TxtValue, flxOrd.Row, 23, flxOrd)
+                blnEnter_Cell = True
             ElseIf e.KeyCode = Keys.Up Then
                 ' Row 0 is the header, so Up stops at row 1.
                 If flxOrd.Row = 1 Then
@@ -187,6 +188,7 @@ Partial Public Class FrmPackList
                 End If
                 flxOrd.Row = flxOrd.Row - 1
                 SetControl(TxtValue, flxOrd.Row, 23, flxOrd)
+                blnEnter_Cell = True
 
             End If
             CmdRefresh.Enabled = True
