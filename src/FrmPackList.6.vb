@@ -10,10 +10,6 @@ Partial Public Class FrmPackList
         ' read under a different date format.
         If (Not isSystemDateFormatDDMMYYYY(False)) Then Exit Sub
         Try
-            ' Column 3 of the first order row is checked as the last transaction date. Allocation
-            ' stops if ValidateLastTransactDate or ValidateCombo returns False.
-            Dim strLastTransDate As String = CStr(flxOrd.TextMatrix(1, 3))
-            If ValidateLastTransactDate(strLastTransDate) = False Then Exit Sub
             If ValidateCombo() = False Then Exit Sub
             ' A grid left with only its fixed header row has no order lines, so focus goes back to
             ' the customer-name combo for a new choice.
@@ -22,6 +18,10 @@ Partial Public Class FrmPackList
                 Call Me.CmbOrdCustName.Focus()
                 Exit Sub
             End If
+            ' Column 3 of the first order row is checked as the last transaction date. Allocation
+            ' stops if ValidateLastTransactDate or ValidateCombo returns False.
+            Dim strLastTransDate As String = CStr(flxOrd.TextMatrix(1, 3))
+            If ValidateLastTransactDate(strLastTransDate) = False Then Exit Sub
             Me.Cursor = Cursors.AppStarting
             Dim objPackList As New BusServices.bsPackList
             Dim objLoginData As New fnaLoginData
@@ -31,6 +31,7 @@ Partial Public Class FrmPackList
             If Me.CmbTransport.SelectedItem Is Nothing Then
                 If MsgBox("Transporter Name Not Selected ! Do You Still Wish To Continue.", MsgBoxStyle.YesNo, "Message") = MsgBoxResult.No Then
                     Me.CmbTransport.Focus()
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
             End If
@@ -51,6 +52,7 @@ Partial Public Class FrmPackList
                             MsgBox("Payment mode for party is DD,hence please collect DD for Billing", MsgBoxStyle.Information, "Message")
                             If MsgBox("Do you wish to continue without collecting DD ?", MsgBoxStyle.YesNo, "Message") = MsgBoxResult.No Then
                                 CmbOrdCustName.Focus()
+                                Me.Cursor = Cursors.Default
                                 Exit Sub
                             Else
                                 Exit For
