@@ -252,11 +252,11 @@ Partial Public Class FrmPackList
                     If IsDBNull(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON")) Then
                         flxPendingOrders.TextMatrix(IntRowNo, 10) = Math.Round(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("QTY")) / 1 * dblShippers)
                     Else
-                        flxPendingOrders.TextMatrix(IntRowNo, 10) = Math.Round(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("QTY")) / Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON")) * dblShippers)
+                        flxPendingOrders.TextMatrix(IntRowNo, 10) = Math.Round(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("QTY")) / IIf(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON")) = 0, 1, Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON"))) * dblShippers)
                     End If
                 Else
                     If IsDBNull(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON")) Then
-                        flxPendingOrders.TextMatrix(IntRowNo, 10) = Math.Round(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("QTY")) / 1 * Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("CARTON_PER_SHIPPER")))
+                        flxPendingOrders.TextMatrix(IntRowNo, 10) = Math.Round(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("QTY")) / (1 * IIf(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("CARTON_PER_SHIPPER")) = 0, 1, Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("CARTON_PER_SHIPPER")))))
                     ElseIf UCase(gstrExciseInvoice) = "FALSE" Then
                         flxPendingOrders.TextMatrix(IntRowNo, 10) = Math.Round(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("QTY")) / (IIf(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON")) = 0, 1, Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("PACKS_PER_CARTON"))) * IIf(Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("CARTON_PER_SHIPPER")) = 0, 1, Val(DSTemp.Tables(0).Rows(IntRowNo - 1).Item("CARTON_PER_SHIPPER")))))
                     Else
@@ -273,7 +273,7 @@ Partial Public Class FrmPackList
 
                 ' Rows flagged ISUCP = Y get their batch cell (column 6) shaded. The current Row
                 ' and Col must be set first because CellBackColor applies to the current cell.
-                If DSTemp.Tables(0).Rows(IntRowNo - 1).Item("ISUCP") = "Y" Then
+                If DSTemp.Tables(0).Rows(IntRowNo - 1).Item("ISUCP").ToString = "Y" Then
                     flxPendingOrders.Row = IntRowNo
                     flxPendingOrders.Col = 6
                     flxPendingOrders.CellBackColor = System.Drawing.Color.Bisque
