@@ -87,16 +87,16 @@ Partial Public Class FrmProdInfo
                         .flxTax.Rows = .flxTax.Rows + 1
                         .flxTax.Row = .flxTax.Rows - 1
 
-                        .flxTax.TextMatrix(.flxTax.Row, 2) = IIf(Not IsDBNull(rs.Tables(0).Rows(i)!LOC_ID), Trim(rs.Tables(0).Rows(i)!LOC_ID), "")
+                        .flxTax.TextMatrix(.flxTax.Row, 2) = IIf(Not IsDBNull(rs.Tables(0).DefaultView(i)!LOC_ID), Trim(rs.Tables(0).DefaultView(i)!LOC_ID), "")
                         ' When a single location is chosen, the location name column is hidden by
                         ' giving it zero width, and its cells are left unfilled.
                         If Not cmbLocation.SelectedItem Is Nothing Then
                             flxTax.ColWidth(3) = 0
                         Else
                             flxTax.ColWidth(3) = 4500
-                            .flxTax.TextMatrix(.flxTax.Row, 3) = IIf(Not IsDBNull(rs.Tables(0).Rows(i)!LOC_NAME), Trim(rs.Tables(0).Rows(i)!LOC_NAME), "")
+                            .flxTax.TextMatrix(.flxTax.Row, 3) = IIf(Not IsDBNull(rs.Tables(0).DefaultView(i)!LOC_NAME), Trim(rs.Tables(0).DefaultView(i)!LOC_NAME), "")
                         End If
-                        .flxTax.TextMatrix(.flxTax.Row, 4) = IIf(Not IsDBNull(rs.Tables(0).Rows(i)!PROD_ID), Trim(rs.Tables(0).Rows(i)!PROD_ID), "")
+                        .flxTax.TextMatrix(.flxTax.Row, 4) = IIf(Not IsDBNull(rs.Tables(0).DefaultView(i)!PROD_ID), Trim(rs.Tables(0).DefaultView(i)!PROD_ID), "")
                         ' Likewise, when a single product is chosen, the product name and code
                         ' columns are hidden and left blank.
                         If Not CmbProdName.SelectedItem Is Nothing Then
@@ -105,8 +105,8 @@ Partial Public Class FrmProdInfo
                         Else
                             flxTax.ColWidth(5) = 3200
                             flxTax.ColWidth(1) = 1100
-                            .flxTax.TextMatrix(.flxTax.Row, 5) = IIf(Not IsDBNull(rs.Tables(0).Rows(i)!PROD_NAME), Trim(rs.Tables(0).Rows(i)!PROD_NAME), "")
-                            .flxTax.TextMatrix(.flxTax.Row, 1) = IIf(Not IsDBNull(rs.Tables(0).Rows(i)!PROD_CODE), Trim(rs.Tables(0).Rows(i)!PROD_CODE), "")
+                            .flxTax.TextMatrix(.flxTax.Row, 5) = IIf(Not IsDBNull(rs.Tables(0).DefaultView(i)!PROD_NAME), Trim(rs.Tables(0).DefaultView(i)!PROD_NAME), "")
+                            .flxTax.TextMatrix(.flxTax.Row, 1) = IIf(Not IsDBNull(rs.Tables(0).DefaultView(i)!PROD_CODE), Trim(rs.Tables(0).DefaultView(i)!PROD_CODE), "")
                         End If
 
                         ' The filter uses the product and location IDs just written into columns 4
@@ -178,7 +178,7 @@ Partial Public Class FrmProdInfo
                             .flxTax.TextMatrix(.flxTax.Row, 24) = ""
                             .flxTax.TextMatrix(.flxTax.Row, 12) = 0
                             If rs2.Tables(0).Rows.Count > 0 Then
-                                For intJ = 1 To rs2.Tables(0).Rows.Count
+                                For intJ = 0 To rs2.Tables(0).Rows.Count - 1
                                     .flxTax.TextMatrix(.flxTax.Row, 25 + intJ) = ""
                                 Next intJ
                                 mintOtherTaxes = rs2.Tables(0).Rows.Count
