@@ -62,7 +62,7 @@ Partial Public Class FrmProdInfo
                                 flxTax.TextMatrix(intRowNo, 9) = IIf(txtNewTax.Text = "", 0, txtNewTax.Text)
                             Case "SC"
                                 flxTax.TextMatrix(intRowNo, 11) = IIf(txtNewTax.Text = "", 0, txtNewTax.Text)
-                            Case "EXCISE"
+                            Case "EXCISE", "EXCISE%"
                                 flxTax.TextMatrix(intRowNo, 16) = IIf(txtNewTax.Text = "", 0, txtNewTax.Text)
                             Case "EXCISE ABT %"
                                 flxTax.TextMatrix(intRowNo, 18) = IIf(txtNewTax.Text = "", 0, txtNewTax.Text)
@@ -123,7 +123,7 @@ Partial Public Class FrmProdInfo
                                 blnFlag = True
                                 flxTax.TextMatrix(intRowNo, 11) = txtNewTax.Text
                             End If
-                        Case "EXCISE%"
+                        Case "EXCISE%", "EXCISE"
                             If CDbl(IIf(flxTax.TextMatrix(intRowNo, 16) = "", 0, flxTax.TextMatrix(intRowNo, 16))) = CDbl(IIf(txtOldTax.Text = "", 0, txtOldTax.Text)) Then
                                 blnFlag = True
                                 flxTax.TextMatrix(intRowNo, 16) = txtNewTax.Text
@@ -152,13 +152,13 @@ Partial Public Class FrmProdInfo
                             End If
                         Case Else
                             For intLoopCount = 0 To mintOtherTaxes - 1
-                                ' A value match on any other-tax column sets the found flag, but
-                                ' the cell is overwritten only when that column's header also
+                                ' A value match on an other-tax column sets the found flag and
+                                ' overwrites the cell only when that column's header also
                                 ' matches the chosen tax.
                                 If CDbl(IIf(flxTax.TextMatrix(intRowNo, 25 + intLoopCount) = "", 0, flxTax.TextMatrix(intRowNo, 25 + intLoopCount))) = CDbl(IIf(txtOldTax.Text = "", 0, txtOldTax.Text)) Then
-                                    blnFlag = True
                                     If Trim(cmbTaxType.Text) = UCase(Mid(flxTax.TextMatrix(0, 25 + intLoopCount), 1, _
                                     Len(flxTax.TextMatrix(0, 25 + intLoopCount)) - 4)) Then
+                                        blnFlag = True
                                         flxTax.TextMatrix(intRowNo, 25 + intLoopCount) = txtNewTax.Text
                                     End If
                                 End If
@@ -353,8 +353,8 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax1.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 25) = ""
-            Else
-                ' Non-blank text is stored with two decimals, so "5" becomes "5.00"; blank text
+            ElseIf IsNumeric(.txtTax1.Text) Then
+                ' Numeric text is stored with two decimals, so "5" becomes "5.00"; blank text
                 ' clears the cell.
                 .flxTax.TextMatrix(.flxTax.RowSel, 25) = FormatNumber(.txtTax1.Text, 2)
             End If
@@ -369,7 +369,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax2.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 26) = ""
-            Else
+            ElseIf IsNumeric(.txtTax2.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 26) = FormatNumber(.txtTax2.Text, 2)
             End If
         End With
@@ -379,7 +379,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax3.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 27) = ""
-            Else
+            ElseIf IsNumeric(.txtTax3.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 27) = FormatNumber(.txtTax3.Text, 2)
             End If
         End With
@@ -389,7 +389,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax4.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 28) = ""
-            Else
+            ElseIf IsNumeric(.txtTax4.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 28) = FormatNumber(.txtTax4.Text, 2)
             End If
         End With
@@ -399,7 +399,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax5.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 29) = ""
-            Else
+            ElseIf IsNumeric(.txtTax5.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 29) = FormatNumber(.txtTax5.Text, 2)
             End If
         End With
@@ -409,7 +409,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax6.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 30) = ""
-            Else
+            ElseIf IsNumeric(.txtTax6.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 30) = FormatNumber(.txtTax6.Text, 2)
             End If
         End With
@@ -419,7 +419,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax7.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 31) = ""
-            Else
+            ElseIf IsNumeric(.txtTax7.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 31) = FormatNumber(.txtTax7.Text, 2)
             End If
         End With
@@ -432,7 +432,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtTax8.Text) = "" Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 32) = ""
-            Else
+            ElseIf IsNumeric(.txtTax8.Text) Then
                 .flxTax.TextMatrix(.flxTax.RowSel, 32) = FormatNumber(.txtTax8.Text, 2)
             End If
         End With
