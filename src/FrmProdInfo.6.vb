@@ -11,7 +11,7 @@ Partial Public Class FrmProdInfo
             ' FormatNumber, which needs text that converts to a number.
             If Trim(.txtTax9.Text) = "" Then
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 33, "")
-            Else
+            ElseIf IsNumeric(.txtTax9.Text) Then
                 ' FormatNumber keeps two decimals, so typing 12.5 puts 12.50 in the cell and 3
                 ' puts 3.00; the box itself keeps exactly what was typed.
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 33, FormatNumber(.txtTax9.Text, 2))
@@ -48,7 +48,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtOctroi.Text) = "" Then
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 10, "")
-            Else
+            ElseIf IsNumeric(.txtOctroi.Text) Then
                 ' Same two-decimal formatting as the other tax columns: 4 becomes 4.00 in column
                 ' 10.
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 10, FormatNumber(.txtOctroi.Text, 2))
@@ -60,7 +60,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtCentralTax.Text) = "" Then
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 8, "")
-            Else
+            ElseIf IsNumeric(.txtCentralTax.Text) Then
                 ' Central tax is formatted to two decimals before it reaches column 8.
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 8, FormatNumber(.txtCentralTax.Text, 2))
             End If
@@ -71,7 +71,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtOldSalesTax.Text) = "" Then
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 9, "")
-            Else
+            ElseIf IsNumeric(.txtOldSalesTax.Text) Then
                 ' Old sales tax is formatted to two decimals before it reaches column 9, unlike
                 ' local tax in column 7.
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 9, FormatNumber(.txtOldSalesTax.Text, 2))
@@ -84,7 +84,7 @@ Partial Public Class FrmProdInfo
         With Me
             If Trim(.txtSurcharge.Text) = "" Then
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 11, "")
-            Else
+            ElseIf IsNumeric(.txtSurcharge.Text) Then
                 ' Surcharge is formatted to two decimals before it reaches column 11.
                 .flxTax.set_TextMatrix(.flxTax.RowSel, 11, FormatNumber(.txtSurcharge.Text, 2))
             End If
@@ -285,7 +285,7 @@ Partial Public Class FrmProdInfo
 
             ' After an Enter focus change the handler stops here, since Enter is not among the
             ' keys this test lets through to the grid navigation.
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -331,7 +331,7 @@ Partial Public Class FrmProdInfo
                 Me.txtSurcharge.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -369,7 +369,7 @@ Partial Public Class FrmProdInfo
                 Me.txtTax1.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -405,7 +405,7 @@ Partial Public Class FrmProdInfo
                 Me.txtTax2.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
