@@ -49,9 +49,9 @@ Partial Public Class FrmProdInfo
 
     Private Sub txtExcAbtPer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtExcAbtPer.KeyDown
         Try
-            ' Any key other than Escape, Up, Right or Down leaves the handler here, before the
+            ' Any key other than Escape, Left, Up, Right or Down leaves the handler here, before the
             ' Select Case is reached.
-            If Not e.KeyCode = Keys.Escape And Not e.KeyCode = Keys.Up And Not e.KeyCode = Keys.Right And Not e.KeyCode = Keys.Down Then
+            If Not e.KeyCode = Keys.Escape And Not e.KeyCode = Keys.Left And Not e.KeyCode = Keys.Up And Not e.KeyCode = Keys.Right And Not e.KeyCode = Keys.Down Then
                 Exit Sub
             End If
             Select Case e.KeyCode
@@ -112,7 +112,7 @@ Partial Public Class FrmProdInfo
         If Trim(txtExcAbtPer.Text) = "" Then
             ' Blank or all-space text clears the cell rather than writing a zero.
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.ExcAbtPer) = ""
-        Else
+        ElseIf IsNumeric(txtExcAbtPer.Text) Then
             ' FormatNumber rounds to two places, so typing 7.5 stores 7.50 in column 18 of the
             ' selected row.
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.ExcAbtPer) = FormatNumber(txtExcAbtPer.Text, 2)
@@ -179,7 +179,7 @@ Partial Public Class FrmProdInfo
     Private Sub TxtCGST_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCGST.TextChanged
         If Trim(TxtCGST.Text) = "" Then
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.CGST) = ""
-        Else
+        ElseIf IsNumeric(TxtCGST.Text) Then
             ' Typing 9 stores 9.00 in column 22 of the row held by RowSel.
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.CGST) = FormatNumber(TxtCGST.Text, 2)
         End If
@@ -188,7 +188,7 @@ Partial Public Class FrmProdInfo
     Private Sub TxtIGST_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtIGST.TextChanged
         If Trim(TxtIGST.Text) = "" Then
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.IGST) = ""
-        Else
+        ElseIf IsNumeric(TxtIGST.Text) Then
             ' The IGST value goes to column 24 of the same selected row.
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.IGST) = FormatNumber(TxtIGST.Text, 2)
         End If
@@ -197,7 +197,7 @@ Partial Public Class FrmProdInfo
     Private Sub TxtSGST_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtSGST.TextChanged
         If Trim(TxtSGST.Text) = "" Then
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.SGST) = ""
-        Else
+        ElseIf IsNumeric(TxtSGST.Text) Then
             ' The SGST value goes to column 23, again with two decimals.
             flxTax.TextMatrix(flxTax.RowSel, EnFlx.SGST) = FormatNumber(TxtSGST.Text, 2)
         End If
