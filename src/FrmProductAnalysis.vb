@@ -399,6 +399,7 @@ Public Class FrmProductAnalysis
             Select Case (MsgBox("Save ?", MsgBoxStyle.YesNoCancel, "Message"))
                 Case MsgBoxResult.No
                     Call SetData()
+                    Call SetButtons()
                 Case MsgBoxResult.Cancel
                     Exit Sub
                 Case MsgBoxResult.Yes
@@ -427,26 +428,40 @@ Public Class FrmProductAnalysis
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.prod_anal_convert, .txtprod_anal_convert.Text)
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.key_column, NewDataSet.Tables(0).DefaultView.Item(0).Item("PROD_ANAL_ID"))
                         End With
-                        Call ClearForm()
+                        txtprod_anal_id.Text = ""
+                        txtprod_anal_name.Text = ""
+                        txtprod_anal_convert.Text = ""
+                        txtInformation.Text = ""
                         Call SetButtons()
                     Else
                         Dim UpdationDataSet As New DataSet
                         UpdationDataSet = UpdateDataSet()
                         strMessage = objProductAnalysis.UpdateData(UpdationDataSet, gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress)
                         MsgBox(strMessage, MsgBoxStyle.Information, "Message")
-                        Call ClearForm()
-                        Call SetButtons()
-
                         With Me
-                            If Not .fgrProdAnal.get_TextMatrix(.fgrProdAnal.Rows - 1, fgrProdAnalConst.prod_anal_id) = "" Then
-                                .fgrProdAnal.Rows = .fgrProdAnal.Rows + 1
+                            ' The edited value goes back into its own row, found by its id; only a
+                            ' row no longer listed is added at the end.
+                            Dim intRow As Integer
+                            For intRow = .fgrProdAnal.Rows - 1 To 1 Step -1
+                                If .fgrProdAnal.get_TextMatrix(intRow, fgrProdAnalConst.key_column) = Trim(.txtprod_anal_id.Text) Then Exit For
+                            Next
+                            If intRow = 0 Then
+                                If Not .fgrProdAnal.get_TextMatrix(.fgrProdAnal.Rows - 1, fgrProdAnalConst.prod_anal_id) = "" Then
+                                    .fgrProdAnal.Rows = .fgrProdAnal.Rows + 1
+                                End If
+                                intRow = .fgrProdAnal.Rows - 1
                             End If
-                            .fgrProdAnal.Row = .fgrProdAnal.Rows - 1
+                            .fgrProdAnal.Row = intRow
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.prod_anal_id, UpdationDataSet.Tables(0).DefaultView.Item(0).Item("PROD_ANAL_ID"))
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.prod_anal_name, .txtprod_anal_name.Text)
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.prod_anal_convert, .txtprod_anal_convert.Text)
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.key_column, UpdationDataSet.Tables(0).DefaultView.Item(0).Item("PROD_ANAL_ID"))
                         End With
+                        txtprod_anal_id.Text = ""
+                        txtprod_anal_name.Text = ""
+                        txtprod_anal_convert.Text = ""
+                        txtInformation.Text = ""
+                        Call SetButtons()
                     End If
             End Select
             ' Reached after No or a completed Yes: both modes end and Edit waits for a new row
@@ -563,8 +578,8 @@ Public Class FrmProductAnalysis
 
     ''' <summary>
     ''' Loads the values of the selected type from FillGrid into the grid, one row each after the
-    ''' header. The grid is rebuilt only when rows come back, so a type with no values leaves the
-    ''' grid as it was.
+    ''' header. The grid is cut back to its header first, so a type with no values leaves it
+    ''' empty.
     ''' </summary>
     Private Sub cmdTeamDataView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTeamDataView.Click
         Try
@@ -578,8 +593,8 @@ Public Class FrmProductAnalysis
                 ' A selected item whose col1 is empty is treated as no selection.
                 If Not (icmbprod_attb_id.SelectedItem.col1 = "") Then
                     objData = objProductAnalysis.FillGrid(icmbprod_attb_id.SelectedItem.col2)
+                    fgrProdAnal.Rows = 1
                     If objData.Tables(0).Rows.Count > 0 Then
-                        fgrProdAnal.Rows = 1
                         For intCntr = 0 To objData.Tables(0).DefaultView.Count - 1
                             fgrProdAnal.Rows = fgrProdAnal.Rows + 1
                             fgrProdAnal.Row = fgrProdAnal.Rows - 1
