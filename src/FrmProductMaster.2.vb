@@ -441,9 +441,9 @@ Partial Public Class FrmProductMaster
 				If cmbProdIdentity.Text = "Finished Goods" Then
 					PrepareSQL &= " Prod_Identity = 'F'  AND"
 				ElseIf cmbProdIdentity.Text = "Sample Product" Then
-					PrepareSQL &= "Prod_Identity = 'S'  AND"
+					PrepareSQL &= " Prod_Identity = 'S'  AND"
 				ElseIf cmbProdIdentity.Text = "Promotional Product" Then
-					PrepareSQL &= "Prod_Identity = 'P'  AND"
+					PrepareSQL &= " Prod_Identity = 'P'  AND"
 				Else ' cmbProdIdentity.Text = "Cache Cover"
 					PrepareSQL &= " Prod_Identity = 'C'  AND"
 				End If
