@@ -27,7 +27,7 @@ Partial Public Class FrmProductMaster
             CmdSave.Enabled = bCanSave And mblnCanSave
             cmdFind.Enabled = False
 
-            tabProduct.TabIndex = 0
+            tabProduct.SelectedIndex = 0
 
             txtProductID.ReadOnly = True
             txtProductID.BackColor = System.Drawing.Color.White
@@ -39,7 +39,7 @@ Partial Public Class FrmProductMaster
             ChkIsActive.Enabled = True
             txtShipperName.ReadOnly = False
             txtshipper_units.ReadOnly = False
-            tabProduct.TabIndex = 0
+            tabProduct.SelectedIndex = 0
 
             If bEdit = False Then
                 ClearForm()
@@ -103,6 +103,7 @@ Partial Public Class FrmProductMaster
 			End If
 			Exit Sub
 		Catch ex As Exception
+			blnIsInEnterCell = True
 			Throw New ApplicationException(ex.Message & vbCrLf & TypeName(Me) & ":" & ex.TargetSite.Name)
 		End Try
 	End Sub
@@ -254,6 +255,7 @@ Partial Public Class FrmProductMaster
                     ' message; anything else is shown as information and returns to the first tab.
                     If Mid(Funcreturn, 1, 3) = "ERR" Then
                         MsgBox(Funcreturn, MsgBoxStyle.Critical, "Message")
+                        Exit Sub
                     Else
                         MsgBox(Funcreturn, MsgBoxStyle.Information, "Message")
                         tabProduct.SelectedIndex = 0
@@ -261,7 +263,7 @@ Partial Public Class FrmProductMaster
 
 
             End Select
-            ' Reached after No or after a Yes that passed validation. Clearing both flags makes
+            ' Reached after No or after a Yes whose save succeeded. Clearing both flags makes
             ' the grid handlers inactive before BrowseState runs.
             mblnAddFlag = False
             mblnEditFlag = False
