@@ -44,9 +44,12 @@ Partial Public Class FrmPurchase
                     MsgBox(strMessage)
                     Exit Sub
                 End If
-                ' Only the first BatchRate row supplies the rates. With no rows, the line keeps
-                ' its old values and the user is told that no rate is defined.
+                ' Only the first BatchRate row of the location's state (or ALL, or of any state
+                ' when none matches) supplies the rates. With no rows, the line keeps its old
+                ' values and the user is told that no rate is defined.
                 If dsTemp.Tables("BatchRate").Rows.Count > 0 Then
+                    dsTemp.Tables("BatchRate").DefaultView.RowFilter = " STATE_ID ='" & gStrLocState & "' OR STATE_ID='ALL'"
+                    If dsTemp.Tables("BatchRate").DefaultView.Count = 0 Then dsTemp.Tables("BatchRate").DefaultView.RowFilter = ""
                     With grdGrn
                         '--- ** Add a column Sent_Flag in the grid,
                         '---   to keep track of the parameters sent to Stored Procuedure CheckBatchForPurchase
@@ -56,23 +59,23 @@ Partial Public Class FrmPurchase
                         .set_TextMatrix(.Row, 37, 1)
                         ' MRP alone goes through Val, so a non-numeric value becomes 0. The other
                         ' rates are written exactly as returned.
-                        .set_TextMatrix(.Row, 19, Val(dsTemp.Tables("BatchRate").Rows(0).Item("MRP")))
-                        .set_TextMatrix(.Row, 18, dsTemp.Tables("BatchRate").Rows(0).Item("NRP"))
-                        .set_TextMatrix(.Row, 21, dsTemp.Tables("BatchRate").Rows(0).Item("TRF"))
-                        .set_TextMatrix(.Row, 23, dsTemp.Tables("BatchRate").Rows(0).Item("RATE1"))
-                        .set_TextMatrix(.Row, 24, dsTemp.Tables("BatchRate").Rows(0).Item("RATE2"))
-                        .set_TextMatrix(.Row, 25, dsTemp.Tables("BatchRate").Rows(0).Item("RATE3"))
-                        .set_TextMatrix(.Row, 26, dsTemp.Tables("BatchRate").Rows(0).Item("RATE4"))
-                        .set_TextMatrix(.Row, 27, dsTemp.Tables("BatchRate").Rows(0).Item("RATE5"))
-                        .set_TextMatrix(.Row, 28, dsTemp.Tables("BatchRate").Rows(0).Item("RATE6"))
-                        .set_TextMatrix(.Row, 29, dsTemp.Tables("BatchRate").Rows(0).Item("RATE7"))
-                        .set_TextMatrix(.Row, 30, dsTemp.Tables("BatchRate").Rows(0).Item("RATE8"))
-                        .set_TextMatrix(.Row, 31, dsTemp.Tables("BatchRate").Rows(0).Item("RATE9"))
+                        .set_TextMatrix(.Row, 19, Val(dsTemp.Tables("BatchRate").DefaultView(0).Item("MRP")))
+                        .set_TextMatrix(.Row, 18, dsTemp.Tables("BatchRate").DefaultView(0).Item("NRP"))
+                        .set_TextMatrix(.Row, 21, dsTemp.Tables("BatchRate").DefaultView(0).Item("TRF"))
+                        .set_TextMatrix(.Row, 23, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE1"))
+                        .set_TextMatrix(.Row, 24, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE2"))
+                        .set_TextMatrix(.Row, 25, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE3"))
+                        .set_TextMatrix(.Row, 26, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE4"))
+                        .set_TextMatrix(.Row, 27, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE5"))
+                        .set_TextMatrix(.Row, 28, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE6"))
+                        .set_TextMatrix(.Row, 29, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE7"))
+                        .set_TextMatrix(.Row, 30, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE8"))
+                        .set_TextMatrix(.Row, 31, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE9"))
 
                         ' The product's SCHEDULED value comes from the combo's source row at
-                        ' SelectedIndex. Here the full BatchRate table is passed, while the
-                        ' creation path passes only the rows filtered by state.
-                        dblRate = ReturnRate(dsTemp.Tables("BatchRate"), cmbProduct.SourceDataTable.Rows(cmbProduct.SelectedIndex).Item("SCHEDULED"))
+                        ' SelectedIndex. As in the creation path, only the rows filtered by state
+                        ' are passed.
+                        dblRate = ReturnRate(dsTemp.Tables("BatchRate").DefaultView.ToTable, cmbProduct.SourceDataTable.Rows(cmbProduct.SelectedIndex).Item("SCHEDULED"))
                         ' Order of precedence: a typed rate first, then a non-zero computed rate.
                         ' If neither applies, column 22 keeps whatever it held before.
                         If txtRate.Text <> "" Then
@@ -210,23 +213,23 @@ Partial Public Class FrmPurchase
                             grdGrn.set_TextMatrix(grdGrn.Row, 12, objBatchCreation.strExpDate)
                             If dsTemp.Tables("BatchRate").Rows.Count > 0 Then
                                 ' The filter keeps rates for the location's state or for ALL. The
-                                ' cells below still read Rows(0) of the table itself; only
-                                ' ReturnRate receives the filtered rows, through ToTable.
+                                ' cells below read the first filtered row, and ReturnRate
+                                ' receives the filtered rows, through ToTable.
                                 dsTemp.Tables("BatchRate").DefaultView.RowFilter = " STATE_ID ='" & gStrLocState & "' OR STATE_ID='ALL'" ' checking batch for the state
                                 If dsTemp.Tables("BatchRate").DefaultView.Count > 0 Then
                                     With grdGrn
-                                        .set_TextMatrix(.Row, 19, Val(dsTemp.Tables("BatchRate").Rows(0).Item("MRP")))
-                                        .set_TextMatrix(.Row, 18, dsTemp.Tables("BatchRate").Rows(0).Item("NRP"))
-                                        .set_TextMatrix(.Row, 21, dsTemp.Tables("BatchRate").Rows(0).Item("TRF"))
-                                        .set_TextMatrix(.Row, 23, dsTemp.Tables("BatchRate").Rows(0).Item("RATE1"))
-                                        .set_TextMatrix(.Row, 24, dsTemp.Tables("BatchRate").Rows(0).Item("RATE2"))
-                                        .set_TextMatrix(.Row, 25, dsTemp.Tables("BatchRate").Rows(0).Item("RATE3"))
-                                        .set_TextMatrix(.Row, 26, dsTemp.Tables("BatchRate").Rows(0).Item("RATE4"))
-                                        .set_TextMatrix(.Row, 27, dsTemp.Tables("BatchRate").Rows(0).Item("RATE5"))
-                                        .set_TextMatrix(.Row, 28, dsTemp.Tables("BatchRate").Rows(0).Item("RATE6"))
-                                        .set_TextMatrix(.Row, 29, dsTemp.Tables("BatchRate").Rows(0).Item("RATE7"))
-                                        .set_TextMatrix(.Row, 30, dsTemp.Tables("BatchRate").Rows(0).Item("RATE8"))
-                                        .set_TextMatrix(.Row, 31, dsTemp.Tables("BatchRate").Rows(0).Item("RATE9"))
+                                        .set_TextMatrix(.Row, 19, Val(dsTemp.Tables("BatchRate").DefaultView(0).Item("MRP")))
+                                        .set_TextMatrix(.Row, 18, dsTemp.Tables("BatchRate").DefaultView(0).Item("NRP"))
+                                        .set_TextMatrix(.Row, 21, dsTemp.Tables("BatchRate").DefaultView(0).Item("TRF"))
+                                        .set_TextMatrix(.Row, 23, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE1"))
+                                        .set_TextMatrix(.Row, 24, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE2"))
+                                        .set_TextMatrix(.Row, 25, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE3"))
+                                        .set_TextMatrix(.Row, 26, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE4"))
+                                        .set_TextMatrix(.Row, 27, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE5"))
+                                        .set_TextMatrix(.Row, 28, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE6"))
+                                        .set_TextMatrix(.Row, 29, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE7"))
+                                        .set_TextMatrix(.Row, 30, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE8"))
+                                        .set_TextMatrix(.Row, 31, dsTemp.Tables("BatchRate").DefaultView(0).Item("RATE9"))
 
                                         dblRate = ReturnRate(dsTemp.Tables("BatchRate").DefaultView.ToTable, cmbProduct.SourceDataTable.Rows(cmbProduct.SelectedIndex).Item("SCHEDULED"))
                                         ' The typed rate is not consulted on this path. A zero
@@ -251,7 +254,7 @@ Partial Public Class FrmPurchase
                         Me.Cursor = System.Windows.Forms.Cursors.Default
                     End If
                     '--- Condition For Calculating the Rates if Batch is Other than Store
-                    If is_retail_loc = "Y" And mblnAddFlag = True Then
+                    If (is_retail_loc = "Y" And mblnAddFlag = True) AndAlso objBatchCreation IsNot Nothing AndAlso objBatchCreation.blnBatchInserted AndAlso dsTemp.Tables("BatchRate").DefaultView.Count > 0 Then
 
 
                         ' Same division by column 45, rounded to 2 decimals, as in the lookup
