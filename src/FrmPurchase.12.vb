@@ -30,7 +30,8 @@ Partial Public Class FrmPurchase
                 Case MsgBoxResult.No
                     Exit Sub
                 Case MsgBoxResult.Yes
-                    ' In this method the button is re-enabled only on the validation-failure path.
+                    ' In this method the button is re-enabled on the validation-failure, failed-save
+                    ' and error paths.
                     CmdSave.Enabled = False
                     Me.Cursor = Cursors.AppStarting
                     Dim mdstDetail As New DataSet
@@ -81,14 +82,15 @@ Partial Public Class FrmPurchase
                     mstrResult = myGrn.InsertGrn(gstrTransferMode, gblnLocalsap, gDocType, "GR", False, gStrLocCode, strTransferToLoc, gStrCompCode, gStrLOBCode, gStrLOBYear, gStrLoginDate, gstrUserId, dtpGrnDate.Value, txtRemark.Text, txtRefNo.Text, dtpRefDte.Value, txtGpNo.Text, dtpGpDte.Value, CDbl(txtGrnValue.Text), txtLrNo.Text, dtpLrDte.Value, txtStnValue.Text, txtShippers.Text, txtTransporter.Text, mdstDetail, txtTaxablecharges.Text, txtUnloadingRate.Text, txtOtherCharges.Text, mdsttax, strToLoc, strLocColName, CStr(txtRefNo.Tag), gstrCurrency, gstrExchangeRate, mstrReasonCode)
                     ' Success is recognised only by a result whose first three characters are
                     ' "GRN"; that text is shown as is. Any other result is written into
-                    ' txtInformation, and the form is cleared in both cases.
+                    ' txtInformation, and the form is cleared only on success.
                     If Mid(mstrResult, 1, 3) = "GRN" Then
                         MsgBox(mstrResult, MsgBoxStyle.Information, "Message")
                         ClearForm()
                     Else
                         MsgBox("Failed to save Records", MsgBoxStyle.Information, "Message")
                         txtInformation.Text = mstrResult
-                        ClearForm()
+                        mblnAddFlag = True
+                        CmdSave.Enabled = True
                     End If
                     myGrn = Nothing
                     mdstDetail = Nothing
@@ -96,6 +98,8 @@ Partial Public Class FrmPurchase
                     Me.Cursor = Cursors.Default
             End Select
         Catch ex As Exception
+            mblnAddFlag = True
+            CmdSave.Enabled = True
             txtInformation.Text = ex.Message
             Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -149,13 +153,15 @@ Partial Public Class FrmPurchase
     End Sub
 
     ''' <summary>
-    ''' Unlike the manufacturing picker, an unchecked expiry picker leaves column 12 and its own
-    ''' visibility unchanged.
+    ''' Like the manufacturing picker, an unchecked expiry picker empties column 12 but stays
+    ''' visible.
     ''' </summary>
     Private Sub dtpExpDate_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles dtpExpDate.Validating
         If dtpExpDate.Checked = True Then
             grdGrn.set_TextMatrix(grdGrn.Row, 12, dtpExpDate.Value.Month & "/" & dtpExpDate.Value.Year)
             dtpExpDate.Visible = False
+        Else
+            grdGrn.set_TextMatrix(grdGrn.Row, 12, "")
         End If
     End Sub
 
