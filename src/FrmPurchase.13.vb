@@ -14,8 +14,8 @@ Partial Public Class FrmPurchase
             With Me
                 If sender.TextMatrix(sender.Row, EnumProductDetails.Prod_Name) <> "" Then
                     ' The product is found by its display name, so the combo shows the first entry
-                    ' that FindString matches for that name.
-                    Me.cmbProduct.SelectedIndex = Me.cmbProduct.FindString(sender.TextMatrix(sender.Row, EnumProductDetails.Prod_Name))
+                    ' that FindStringExact matches for that name.
+                    Me.cmbProduct.SelectedIndex = Me.cmbProduct.FindStringExact(sender.TextMatrix(sender.Row, EnumProductDetails.Prod_Name))
                 Else
                     .cmbProduct.Text = ""
                     .cmbProduct.SelectedIndex = -1
