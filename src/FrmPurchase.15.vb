@@ -97,9 +97,9 @@ Partial Public Class FrmPurchase
                         Dim ws As New BusServices.WsBatch.WsBatch
                         Dim ds2 As New DataSet
                         ds2 = ws.GetBatchesQtyRate(ModGlobal.gStrLocCode, Me.cmbProduct.SelectedItem.col4, ModGlobal.gStrCompCode, Me.cmbProduct.SelectedItem.col3, "%", strProdUCP, ModGlobal.gStrLocState, False, False)
-                        ' With no rows returned, cmbBatch is left as it was and keeps whatever it
-                        ' held before.
-                        If ds2.Tables(0).Rows.Count > 0 Then
+                        ' With no rows returned, cmbBatch is refilled empty, so it keeps nothing
+                        ' from the previous product.
+                        If ds2.Tables.Count > 0 Then
                             Dim fields(2) As String
                             fields(0) = "BATCH_ID"
                             fields(1) = "BATCH_ID"
