@@ -187,7 +187,7 @@ Partial Public Class FrmPurchase
         Try
             ' The batch lookup runs only when batches come from the PO in "P" mode.
             If UCase(gstrBatchesFromPO) = "TRUE" And gstrTransferMode = "P" Then
-                If cmbBatch.SelectedItem IsNot Nothing Or (cmbBatch.SelectedIndex <> -1 And cmbProduct.SelectedItem IsNot Nothing) Then
+                If cmbBatch.SelectedItem IsNot Nothing And cmbProduct.SelectedItem IsNot Nothing Then
                     ' Batch number col1 is written to the grid and to txtBatchId, and then
                     ' txtBatchId_Validating runs with the same arguments, so its checks apply to a
                     ' batch picked from the combo too.
@@ -344,9 +344,7 @@ Partial Public Class FrmPurchase
             mShowProductTax = True
             Me.Cursor = Cursors.AppStarting
             Dim SNDActualGrn As New BusServices.WsPurchaseGrn.WsPurchaseGrn
-            ' This leaves the header and one data row, and the product and batch sent to the
-            ' service are read from the current row after that change.
-            grdGrn.Rows = 2
+            ' The product and batch sent to the service are read from the current row.
             ' The receipt is identified by txtRefNo.Tag, together with the current row's Prod_No
             ' and Batch_No.
             dstTaxDetails = SNDActualGrn.GetGRNProductwiseTax(CStr(txtRefNo.Tag), grdGrn.TextMatrix(grdGrn.Row, EnumProductDetails.Prod_No), grdGrn.TextMatrix(grdGrn.Row, EnumProductDetails.Batch_No))
@@ -360,6 +358,7 @@ Partial Public Class FrmPurchase
             ' ShowDialog blocks until the tax form closes, and only then is mShowProductTax reset.
             objTaxDetails.ShowDialog()
             mShowProductTax = False
+            objTaxDetails.Dispose()
             objTaxDetails = Nothing
         Catch ex As Exception
             Me.Cursor = Cursors.Default
