@@ -504,7 +504,7 @@ Partial Public Class FrmPurchase
             xDocument.XmlResolver = Nothing
             xDocument.Load(strxmlFilePath)
             xNavigator = xDocument.CreateNavigator()
-            xtrExp = xNavigator.Compile("NewDataSet/HO_PROD_MAST/")
+            xtrExp = xNavigator.Compile("NewDataSet/HO_PROD_MAST/" & strAttr)
 
             ' Only Boolean and NodeSet results are read. For String or Number results,
             ' strAttribute stays Nothing and Nothing is returned.
@@ -649,7 +649,7 @@ Partial Public Class FrmPurchase
                 End If
             End If
             ' The cartons block comes later, so it wins. With cartons and ADGEL both TRUE, columns
-            ' 13 and 14 end at 800 even though the ADGEL branch hid them, and column 15 keeps its
+            ' 13 and 14 stay hidden as the ADGEL branch left them, and column 15 keeps its
             ' 800 or 950.
             If UCase(gstrCartonsInGRN) = "TRUE" Then
                 .set_ColWidth(34, 700)
@@ -661,8 +661,10 @@ Partial Public Class FrmPurchase
                 .set_ColWidth(11, 1000)
                 .set_ColWidth(12, 1000)
                 .set_ColWidth(10, 1300)
-                .set_ColWidth(13, 800)
-                .set_ColWidth(14, 800)
+                If UCase(gstrMasterAsPerSYTENIA) <> "TRUE" Then
+                    .set_ColWidth(13, 800)
+                    .set_ColWidth(14, 800)
+                End If
                 .set_ColWidth(19, 800)
                 .set_ColWidth(22, 800)
             Else
