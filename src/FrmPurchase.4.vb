@@ -136,11 +136,11 @@ Partial Public Class FrmPurchase
                         dstSupplierGrnDetails.Tables(0).DefaultView.RowFilter = "LR_DATE <='" & gStrLoginDate & "'"
                     End If
                     If dstSupplierGrnDetails.Tables(0).DefaultView.Count > 0 Then
-                        FillHeaderDetails(dstSupplierGrnDetails.Tables(0).Rows(0))
+                        FillHeaderDetails(dstSupplierGrnDetails.Tables(0).DefaultView(0).Row)
                         ' The ledger query needs the receiving location's state, which is read
                         ' from the location's LOC_STATE column.
                         strDeptStateCode = objPurchaseGrn.GetLocationColumn(gStrCompCode, gStrLocCode, "LOC_STATE")
-                        dstStockDetails = objbsIntDeptGrn.OpenInTransitStockLedger(gStrLOBCode, strDeptStateCode, gStrLocCode, gStrCompCode, dstSupplierGrnDetails.Tables(0).Rows(0).Item("Doc_Id"))
+                        dstStockDetails = objbsIntDeptGrn.OpenInTransitStockLedger(gStrLOBCode, strDeptStateCode, gStrLocCode, gStrCompCode, dstSupplierGrnDetails.Tables(0).DefaultView(0).Row.Item("Doc_Id"))
 
                         If dstStockDetails.Tables("CommonTbl").Rows.Count > 0 Then
                             FillDetailsGrid(dstStockDetails, "CommonTbl")
@@ -319,7 +319,7 @@ Partial Public Class FrmPurchase
         Dim gblnGRNDateValidaiton As String
         Dim strXmlFilePath As String
         Try
-            If dtpGrnDate.Value.ToShortDateString.CompareTo(objUtility.DateInDBFormat(gStrLoginDate)) = -1 Then
+            If dtpGrnDate.Value.Date < CDate(objUtility.DateInDBFormat(gStrLoginDate)).Date Then
                 MsgBox("GRN Date Cannot be less than Login Date.", MsgBoxStyle.Information, "Message")
                 Exit Sub
             End If
@@ -372,7 +372,7 @@ Partial Public Class FrmPurchase
 
             If dtpGpDte.Checked = True Then
                 If UCase(gblnGRNDateValidaiton) = "TRUE" Then
-                    If dtpGpDte.Value.CompareTo(objUtility.DateInDBFormat(gStrLoginDate)) > 1 Then
+                    If dtpGpDte.Value > dtpGrnDate.Value Then
                         MsgBox("Excise Gate Pass Date should be less than GRN Date.", MsgBoxStyle.Information, "Message")
                         Exit Sub
                     End If
