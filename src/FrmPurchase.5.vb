@@ -100,9 +100,9 @@ Partial Public Class FrmPurchase
                         Else
 
                             ' VB's And evaluates both sides, so CDate runs in every transfer mode.
-                            ' An expiry cell that is not a date throws here, and the catch below
-                            ' rethrows it.
-                            If IsDate(Trim(grdGrn.get_TextMatrix(intCol, 11))) Then
+                            ' An expiry cell that is not a date skips these checks and is
+                            ' reported by the date checks further down.
+                            If IsDate(Trim(grdGrn.get_TextMatrix(intCol, 11))) And IsDate(Trim(grdGrn.get_TextMatrix(intCol, 12))) Then
 
 
                                 strms = grdGrn.get_TextMatrix(intCol, 42)
