@@ -172,20 +172,20 @@ Partial Public Class FrmPurchase
                 End If
 
                 ' Runs after the rate columns are filled, so the values written above are
-                ' converted in place by dividing by the factor. This step depends on the block
-                ' above having put numbers in those cells.
+                ' converted in place by dividing by the factor. Cells the block above left blank
+                ' are taken as zero.
                 If is_retail_loc = "Y" And mblnAddFlag = True Then
-                    grdGrn.TextMatrix(grdGrn.Row, 18) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 18) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 21) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 21) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 23) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 23) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 24) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 24) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 25) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 25) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 26) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 26) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 27) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 27) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 28) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 28) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 29) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 29) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 30) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 30) / dr("RETAIL_CONV_FACTOR")), 2)
-                    grdGrn.TextMatrix(grdGrn.Row, 31) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 31) / dr("RETAIL_CONV_FACTOR")), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 18) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 18)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 21) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 21)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 23) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 23)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 24) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 24)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 25) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 25)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 26) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 26)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 27) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 27)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 28) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 28)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 29) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 29)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 30) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 30)) / dr("RETAIL_CONV_FACTOR"), 2)
+                    grdGrn.TextMatrix(grdGrn.Row, 31) = System.Math.Round(Val(grdGrn.TextMatrix(grdGrn.Row, 31)) / dr("RETAIL_CONV_FACTOR"), 2)
                 End If
                 ' Appending a row and moving Row onto it leaves one empty row after the last
                 ' record, ready for the next record or for manual entry.
