@@ -305,6 +305,7 @@ Partial Public Class FrmPurchaseReturn
             obju = Nothing
             dsGrns = Nothing
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             obj = Nothing
             obju = Nothing
             dsGrns = Nothing
