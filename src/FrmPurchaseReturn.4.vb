@@ -87,7 +87,7 @@ Partial Public Class FrmPurchaseReturn
                     Dim intRetCount As Integer
 
                     ' Sums earlier returns. Example: two rows with Qty 10 and 5 and FQty 0 and 2
-                    ' give 15 and 2. With REF_QTY 100, column 15 then gets 100 - 15 - 2 = 83.
+                    ' give 15 and 2. With REF_QTY 100, column 15 then gets 100 - 15 = 85.
                     If dsGRNDetails.Tables("PurRetDetails").Rows.Count <> 0 Then
                         For intRetCount = 0 To dsGRNDetails.Tables("PurRetDetails").Rows.Count - 1
                             intTotGRNQty = intTotGRNQty + dsGRNDetails.Tables("PurRetDetails").Rows(intRetCount).Item("Qty")
@@ -99,11 +99,11 @@ Partial Public Class FrmPurchaseReturn
                     End If
 
                     'Display Qty as a Ref.Qty and just reduce grn quantity by the quantity already returned.
-                    FgDet.TextMatrix(icurrow, 15) = Format(.Item("REF_QTY") - intTotGRNQty - intTotGRNFreeQty, "#00")
+                    FgDet.TextMatrix(icurrow, 15) = Format(.Item("REF_QTY") - intTotGRNQty, "#00")
 
                     ' Continuing the example, this box shows 100 - 15 = 85. When its text changes,
-                    ' TxtGRNQty_TextChanged copies 85 into column 15 and overwrites the 83 written
-                    ' just above.
+                    ' TxtGRNQty_TextChanged copies 85 into column 15, the same value written just
+                    ' above.
                     TxtGRNQty.Text = Format(.Item("REF_QTY") - intTotGRNQty, "#00")
                     TxtGRNFree.Text = Format(.Item("FREE_QTY") - intTotGRNFreeQty, "#00")
                     ' For documents other than "GRN", the free quantity is shown but cannot be
@@ -171,7 +171,8 @@ Partial Public Class FrmPurchaseReturn
             TxtTax.ReadOnly = False
 
         Catch ex As Exception
-
+            txtInformation.Text = "ERROR Occured : " & ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
 
     End Sub
@@ -356,6 +357,7 @@ Partial Public Class FrmPurchaseReturn
                 cmbReason.Text = ""
                 FgDet.TextMatrix(FgDet.Row, 29) = ""
                 FgDet.TextMatrix(FgDet.Row, 28) = ""
+                FgDet.TextMatrix(FgDet.Row, 30) = ""
                 cmbReason.Text = ""
                 Exit Sub
             End If
@@ -434,8 +436,8 @@ Partial Public Class FrmPurchaseReturn
                 TxtGRNFree.Enabled = True
                 TxtRetFree.Enabled = True
 
-            ' Changing the batch leaves the product, the free quantities and the enabled state of
-            ' the free boxes untouched.
+            ' Changing the batch leaves the product untouched, but resets both free-quantity boxes
+            ' and re-enables them.
             Case "cmbBatch"
 
                 CmbGRN.Items.Clear()
@@ -445,6 +447,10 @@ Partial Public Class FrmPurchaseReturn
 
                 TxtGRNQty.Text = "0"
                 TxtRetQty.Text = "0"
+                TxtGRNFree.Text = "0"
+                TxtRetFree.Text = "0"
+                TxtGRNFree.Enabled = True
+                TxtRetFree.Enabled = True
 
                 TxtPrice.Text = "0"
                 TxtMrp.Text = "0"
