@@ -403,7 +403,8 @@ L1:
                 End If
             End If
         Catch ex As Exception
-
+            Set_ControlVisible(True)
+            MsgBox(ex.Message, MsgBoxStyle.Information, TypeName(Me) & "CmdSave_Click()")
         End Try
 
     End Sub
