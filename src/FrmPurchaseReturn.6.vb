@@ -54,8 +54,7 @@ Partial Public Class FrmPurchaseReturn
 
             ' Quantities, prices and the tax columns are Double, while DISC_RATE, OCT_RATE, TOT
             ' and SURCHARGE are String; AddGrdToDataSet writes numbers into some of these text
-            ' columns and grid text into the Double tax columns, and the DataTable converts the
-            ' values.
+            ' columns, and the DataTable converts the values.
             dtCol1.Columns.Add("FREE_QTY", Type.GetType("System.Double"))
             dtCol1.Columns("FREE_QTY").DefaultValue = 0
 
@@ -146,6 +145,8 @@ Partial Public Class FrmPurchaseReturn
 
             dtCol1.Columns.Add("IGST", Type.GetType("System.Double"))
             dtCol1.Columns("IGST").DefaultValue = 0
+
+            Return gridDS
 
         Catch ex As Exception
             ' The reason is shown on the form first, then rethrown with the form's type name and
@@ -316,11 +317,10 @@ Partial Public Class FrmPurchaseReturn
                         .Item("Value") = Val(FgDet.get_TextMatrix(iRow, 26))
                         .Item("Tot") = FgDet.get_TextMatrix(iRow, 24)
                         .Item("Surcharge") = FgDet.get_TextMatrix(iRow, 23)
-                        ' The split columns are copied as grid text; a blank cell is converted by
-                        ' the Double column, not by Val.
-                        .Item("CGST") = FgDet.get_TextMatrix(iRow, 34)
-                        .Item("SGST") = FgDet.get_TextMatrix(iRow, 35)
-                        .Item("IGST") = FgDet.get_TextMatrix(iRow, 36)
+                        ' The split columns are read with Val, so a blank cell is stored as 0.
+                        .Item("CGST") = Val(FgDet.get_TextMatrix(iRow, 34))
+                        .Item("SGST") = Val(FgDet.get_TextMatrix(iRow, 35))
+                        .Item("IGST") = Val(FgDet.get_TextMatrix(iRow, 36))
                     End With
 
                     ' NewRow only creates a detached row, and Add attaches it, so the row counts
