@@ -288,9 +288,9 @@ Optional ByRef OrdQty As Double = 0) As DataTable
                 strCustType_ID = IIf(dr.Item("CUST_TYPE_ID") = "NA", "'NA'", "'" & Trim(dr.Item("CUST_TYPE_ID") & "'"))
                 strExp = strExp & " CUST_TYPE_ID = " & strCustType_ID & " and "
 
-                ' A location of NAN in the first row is replaced by the caller's location, so the
-                ' filter asks for rows with the caller's loc_id.
-                strLocIdFilter = IIf(dr.Item("loc_id") = "NAN", "'" & strLOC_ID & "'", "'" & Trim(dr.Item("loc_id") & "'"))
+                ' A location of NAN in the first row is kept as NAN, so the filter asks for the
+                ' location-independent rows.
+                strLocIdFilter = IIf(dr.Item("loc_id") = "NAN", "'NAN'", "'" & Trim(dr.Item("loc_id") & "'"))
                 strExp = strExp & " loc_id = " & strLocIdFilter & " and "
 
                 dr = Nothing
