@@ -101,9 +101,9 @@ Partial Public Class FrmQuickInvoice
             End If
             rowDtl.Cells("UCP").Value = ""                           'INTERPRET THE PRODUCT INFO.IN THE VARIABLES AND ADD IT IN THE GRDVIEW
             rowDtl.Cells("Octroi").Value = txtOctroi.Text
-            ' Default price when no S000005 scheme applies, e.g. MRP 120 with factor 10 gives
-            ' 12.00.
-            dblPrice = Math.Round(drBatch("MRP") / intConvFact, 2)
+            ' Default price when no S000005 scheme applies is the batch MRP; the MRP cell below
+            ' divides it by the factor, e.g. MRP 120 with factor 10 gives 12.00.
+            dblPrice = drBatch("MRP")
             If dtbFreeDiscDetails.Rows.Count() > 0 AndAlso dtbFreeDiscDetails.Rows(0)("SCHEME_TYPE") = "S000005" Then
                 rowDtl.Cells("DiscRate").Value = dtbFreeDiscDetails.Rows(0)("DISC_RATE")
                 ' Customers whose col4 is "O" have only IGST backed out of the tax-inclusive MRP;
