@@ -124,7 +124,7 @@ Partial Public Class FrmQuickInvoice
                     dtFreeProduct.Rows.Add(drtnew)
                 ElseIf dr("SCHEME_TYPE") = "S000005" Then
                     drtnew = dtFreeProduct.NewRow
-                    drtnew.Item("FREE_PROD_ID") = StrProdID
+                    drtnew.Item("FREE_PROD_ID") = cmbProdCode.SelectedItem.col3
                     drtnew.Item("MAIN_PROD_ID") = cmbProdCode.SelectedItem.col3
                     drtnew.Item("BATCH_ID") = cmbBatch.SelectedItem.col1
                     drtnew.Item("FREE_QTY") = 0
@@ -161,6 +161,7 @@ Partial Public Class FrmQuickInvoice
                 Else
                     GetFreeItemDetails = False
                 End If
+                objScheme.Dispose()
             End If
         Catch ex As Exception
             ' The message is shown on the form, then rethrown with the form type and failing
@@ -327,7 +328,7 @@ Partial Public Class FrmQuickInvoice
             drINV("TRANSTYPE") = "INV"
             drINV("SUBTRANSTYPE") = "RT"
             drINV("TotalAmt") = 0
-            drINV("gstrLocState") = "24"
+            drINV("gstrLocState") = gStrLocState
             dsINV.Tables(0).Rows.Add(drINV)
 
             ' XmlTextWriter created with a file path creates the file or replaces an existing one,
