@@ -258,15 +258,15 @@ Partial Public Class FrmQuickInvoice
             drNew("STATE_ID") = CmbCustName.SelectedItem.col5
             objDt.Rows.Add(drNew)
             objds.Tables.Add(objDt)
-            objdsTaxOctroi = objWSLive.GetProdTaxOctroiInfo(objds)
-
-            ' All boxes are zeroed first. When the service returns no TAX or Octroi row, the
-            ' matching boxes read 0 rather than keeping the previous product's rates.
+            ' All boxes are zeroed first. When the service fails or returns no TAX or Octroi row,
+            ' the matching boxes read 0 rather than keeping the previous product's rates.
             txtTax.Text = 0
             txtOctroi.Text = 0
             txtCgst.Text = 0
             txtSgst.Text = 0
             txtIgst.Text = 0
+            objdsTaxOctroi = objWSLive.GetProdTaxOctroiInfo(objds)
+
             ' Only the first returned row is used. If the TAX or Octroi table itself is absent,
             ' the access throws and the message is shown in the catch.
             If objdsTaxOctroi.Tables("TAX").Rows.Count > 0 Then
@@ -431,6 +431,7 @@ Partial Public Class FrmQuickInvoice
         End If
         dtBilled = Nothing
         dtFree = Nothing
+        frmPack.Dispose()
         frmPack = Nothing
     End Sub
 
