@@ -174,6 +174,7 @@ Public Class FrmRAJournalVoucher
             cmdSave.Enabled = blnLoad And mblnCanAdd
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
 EventExitSub:
@@ -214,6 +215,7 @@ EventExitSub:
                 Case MsgBoxResult.No
                 Case MsgBoxResult.Yes
                     If ValidateForm() = False Then
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
                     Dim wsTrans As New BusServices.WsJournalEntry.WsJournalEntry
