@@ -62,7 +62,7 @@ Partial Public Class FrmRGA
                                     If CmbInvoice.Text = "Inv" Then
                                         Dim strFileNameBatch, strFileNameInvoice As String
                                         ' The file name is "P" plus product col2 plus the trimmed
-                                        ' batch, with spaces and slashes turned into dashes; for
+                                        ' batch, with spaces, slashes and colons turned into dashes; for
                                         ' col2 "AB" and batch "B 12/3" this gives
                                         ' "PABB-12-3RGA.xml". The name without ".xml" is built
                                         ' alongside it.
@@ -72,6 +72,8 @@ Partial Public Class FrmRGA
                                         strFileNameInvoice = Replace(strFileNameInvoice, " ", "-")
                                         strFileNameBatch = Replace(strFileNameBatch, "/", "-")
                                         strFileNameInvoice = Replace(strFileNameInvoice, "/", "-")
+                                        strFileNameBatch = Replace(strFileNameBatch, ":", "-")
+                                        strFileNameInvoice = Replace(strFileNameInvoice, ":", "-")
                                         ' For "Inv" the batch file is read with a row filter of
                                         ' "DOC_NO<>0" rather than a Doc_id match, plus the MAIN_ID
                                         ' filter on invoice col3.
@@ -82,6 +84,8 @@ Partial Public Class FrmRGA
                                         strFileNameInvoice = Replace(strFileNameInvoice, " ", "-")
                                         strFileNameBatch = Replace(strFileNameBatch, "/", "-")
                                         strFileNameInvoice = Replace(strFileNameInvoice, "/", "-")
+                                        strFileNameBatch = Replace(strFileNameBatch, ":", "-")
+                                        strFileNameInvoice = Replace(strFileNameInvoice, ":", "-")
                                         ' The key passed to the tax read is "LP" plus the login
                                         ' location code plus product col3 when location-wise
                                         ' pricing is on, and "LPALL" plus col3 otherwise. With
@@ -172,6 +176,8 @@ Partial Public Class FrmRGA
                                         strFileNameInvoice = Replace(strFileNameInvoice, " ", "-")
                                         strFileNameBatch = Replace(strFileNameBatch, "/", "-")
                                         strFileNameInvoice = Replace(strFileNameInvoice, "/", "-")
+                                        strFileNameBatch = Replace(strFileNameBatch, ":", "-")
+                                        strFileNameInvoice = Replace(strFileNameInvoice, ":", "-")
                                         ReadInvoiceRGA_XMLFile(gstrFilePath_IbisParameter & "ProductData\" & strFileNameBatch, "Doc_id='" & CmbInvoice.SelectedItem.col3 & "'", "MAIN_ID='" & CmbInvoice.SelectedItem.col3 & "'")
                                         ' Batch rate and GST details are re-read only when this
                                         ' flag is on; otherwise the values come from the batch
@@ -183,6 +189,8 @@ Partial Public Class FrmRGA
                                             strFileNameInvoice = Replace(strFileNameInvoice, " ", "-")
                                             strFileNameBatch = Replace(strFileNameBatch, "/", "-")
                                             strFileNameInvoice = Replace(strFileNameInvoice, "/", "-")
+                                            strFileNameBatch = Replace(strFileNameBatch, ":", "-")
+                                            strFileNameInvoice = Replace(strFileNameInvoice, ":", "-")
                                             If UCase(gblnLocationWisePricing) = "TRUE" Then
                                                 ReadInvoiceRGABatchRate_XMLFile(gstrFilePath_IbisParameter & "ProductData\" & strFileNameBatch, "LP" & gStrLocCode & CmbProduct.SelectedItem.col3, strFileNameInvoice, dstTempInv)
                                             Else
@@ -344,6 +352,8 @@ Partial Public Class FrmRGA
             Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
             CmdCancel_Click(sender, e)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
         objBs = Nothing
         objUtility = Nothing
