@@ -12,10 +12,9 @@ Partial Public Class FrmRGA
 		Try
 			If _StrMode = "ADD" Then
 				' A non-empty grid cell counts as not Nothing. Its first five characters seed the
-				' product search box. A cell shorter than five characters makes Substring throw,
-				' and the Catch below reports it.
+				' product search box. A cell shorter than five characters is used whole.
 				If fgDet.TextMatrix(fgDet.Row, 2) <> Nothing Then
-					TxtProd.Text = fgDet.TextMatrix(fgDet.Row, 2).Substring(0, 5)
+					TxtProd.Text = Mid(fgDet.TextMatrix(fgDet.Row, 2), 1, 5)
 				End If
 				TxtBatches.Text = ""
 				' Setting Rows to 1 keeps only the header row, so results from an earlier search
@@ -79,10 +78,11 @@ Partial Public Class FrmRGA
 			End If
 			objDsProdBatchDetails = Nothing
 			objBsRga = Nothing
-			' The cursor is reset only on the success path; an exception leaves AppStarting in
-			' place.
+			' The cursor is reset here on the success path, and in the Catch below when an
+			' exception is raised.
 			Me.Cursor = Cursors.Default
 		Catch ex As Exception
+			Me.Cursor = Cursors.Default
 			txtInformation.Text = ex.Message
 			MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
 		End Try
