@@ -223,6 +223,7 @@ Partial Public Class FrmRGA
                 .Columns.Add("RGA_VALUE", Type.GetType("System.String"))
                 .Columns("RGA_VALUE").DefaultValue = ""
             End With
+            Return gridDSRGA
         Catch ex As Exception
             Me.txtInformation.Text = "ERROR_GetGridDataSet : " & ex.Message
             Throw New System.ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
@@ -302,6 +303,7 @@ Partial Public Class FrmRGA
             ' Each call replaces any RGAHeader.xml already there.
             strPath = ModGlobal.gstrFilePath_IbisParameter + "RGAHeader.xml"
             Dim XmlDocument As New System.Xml.XmlTextWriter(strPath, System.Text.Encoding.UTF8)
+            Try
             XmlDocument.WriteStartDocument(True)
             XmlDocument.WriteStartElement("RGAHeader")
             ' The root element and its one child are both named RGAHeader, and the attributes
@@ -327,6 +329,9 @@ Partial Public Class FrmRGA
             XmlDocument.Flush()
             XmlDocument.Close()
             XmlDocument = Nothing
+            Finally
+                If XmlDocument IsNot Nothing Then XmlDocument.Close()
+            End Try
         Catch ex As Exception
             Me.txtInformation.Text = "ERROR_setBsProperties : " & ex.Message
             Throw New System.ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
