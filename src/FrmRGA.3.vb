@@ -157,7 +157,7 @@ Partial Public Class FrmRGA
                 gblnMRPgreaterthenPTS = UCase(bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
                            gStrLocCode, "gblnMRPgreaterthenPTS", paramFile, "")) = "TRUE"
                 gstrHideVatForCompany = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
-                              gStrLOBCode, "gstrHideVatForCompany", paramFile, "")
+                              gStrLocCode, "gstrHideVatForCompany", paramFile, "")
                 ' This setting later decides whether FillProducts receives "Y" or "%" for its
                 ' master-active argument.
                 gstrActiveProductsOfMasterinRGA = bsMisc.returnParamValue(gStrCompCode, gStrLOBCode, _
@@ -291,9 +291,9 @@ Partial Public Class FrmRGA
                 CmdOfferRatio.Visible = False
                 CmdProductHelp.Visible = False
             End If
-            ' The uppercased setting is converted to a Boolean here. "TRUE" shows the four header
+            ' The uppercased setting is compared to "TRUE" here. "TRUE" shows the four header
             ' carton fields and "FALSE" hides them.
-            If UCase(gstrCartonDetailsinRGA) Then
+            If UCase(gstrCartonDetailsinRGA) = "TRUE" Then
                 lblCartonNo.Visible = True
                 lblCartonRefNo.Visible = True
                 txtCartonNo.Visible = True
