@@ -50,12 +50,14 @@ Partial Public Class FrmRGA
                         fgDet.Row = IntRows
                         Exit Function
                     End If
-                    ' Price in column 20 may equal the MRP in column 19 but not exceed it. Price
-                    ' 50 with MRP 45 fails.
-                    If Val(fgDet.TextMatrix(IntRows, 20)) > Val(fgDet.TextMatrix(IntRows, 19)) Then
-                        MsgBox("MRP of a batch should be greater then Price In Row No " & IntRows & ".", MsgBoxStyle.Information, "Message")
-                        fgDet.Row = IntRows
-                        Exit Function
+                    ' When gblnMRPgreaterthenPTS is on, price in column 20 may equal the MRP in
+                    ' column 19 but not exceed it. Price 50 with MRP 45 fails.
+                    If gblnMRPgreaterthenPTS = True Then
+                        If Val(fgDet.TextMatrix(IntRows, 20)) > Val(fgDet.TextMatrix(IntRows, 19)) Then
+                            MsgBox("MRP of a batch should be greater then Price In Row No " & IntRows & ".", MsgBoxStyle.Information, "Message")
+                            fgDet.Row = IntRows
+                            Exit Function
+                        End If
                     End If
                    
                     If Trim(fgDet.TextMatrix(IntRows, 29)) = "" Then
@@ -128,7 +130,8 @@ Partial Public Class FrmRGA
             ' form, after all rows have passed.
             If DtpLRDate.Value > gStrLoginDate Then
                 MsgBox("Customers LR Date should be less than  " & gStrLoginDate, MsgBoxStyle.Information, "Message")
-                fgDet.Row = IntRows
+                ValidateGrdData = False
+                fgDet.Row = fgDet.Rows - 1
                 DtpLRDate.Focus()
                 Exit Function
             End If
