@@ -155,10 +155,11 @@ Partial Public Class FrmRGA
                 End If
                 ' Builds the name from product col2 and the trimmed batch, with spaces and slashes
                 ' turned into hyphens. For example, col2 "AB 1" and batch "B/7" give
-                ' "PAB-1B-7RGA.xml". Colons are not replaced on this path.
+                ' "PAB-1B-7RGA.xml". Colons are also turned into hyphens.
                 strRGAFileName = "P" & CmbProduct.SelectedItem.col2 & Trim(txtBatchNumber.Text) & "RGA.xml"
                 strRGAFileName = Replace(strRGAFileName, " ", "-")
                 strRGAFileName = Replace(strRGAFileName, "/", "-")
+                strRGAFileName = Replace(strRGAFileName, ":", "-")
                 ' Writes the stamped table, including any surviving placeholder, under the
                 ' parameter path. A later fetch for the same product and batch reuses the same
                 ' name.
@@ -175,6 +176,8 @@ Partial Public Class FrmRGA
 
                     strRGAFileName = Replace(strRGAFileName, "/", "-")
                     strRGAInvFileName_Backup = Replace(strRGAInvFileName_Backup, "/", "-")
+                    strRGAFileName = Replace(strRGAFileName, ":", "-")
+                    strRGAInvFileName_Backup = Replace(strRGAInvFileName_Backup, ":", "-")
                     Call CreateRGAInvTax(LegacyDS, dsAccPop, dsProdPop, gstrFilePath_IbisParameter & "ProductData\" & strRGAFileName, _
                                          strRGAInvFileName_Backup, strDocs)
 
@@ -275,8 +278,8 @@ Partial Public Class FrmRGA
                             strRGAFileName = "P" & CmbProduct.SelectedItem.col2 & Trim(txtBatchNumber.Text) & "RGA.xml"
                             strRGAFileName = Replace(strRGAFileName, " ", "-")
                             strRGAFileName = Replace(strRGAFileName, "/", "-")
-                            ' This path also turns colons into hyphens, so it can produce a
-                            ' different file name than the found path for the same batch.
+                            ' This path also turns colons into hyphens, giving the same file name
+                            ' as the found path for the same batch.
                             strRGAFileName = Replace(strRGAFileName, ":", "-")
                             LegacyDS.WriteXml(gstrFilePath_IbisParameter & "ProductData\" & strRGAFileName)
 
@@ -335,6 +338,7 @@ Partial Public Class FrmRGA
             ' Any exception, including a duplicate column name from Columns.Add or a failed
             ' WriteXml, is shown in the information box and in a message box.
             txtInformation.Text = "ERROR Occured : " & ex.Message
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
