@@ -32,7 +32,14 @@ Partial Public Class FrmRGA
             objXmlTxr.WriteStartDocument(True)
             objXmlTxr.WriteStartElement(StrName)
             intCount = 1
-            If IsNothing(ds) OrElse IsNothing(ds.Tables("BatchRate")) Then Exit Sub
+            If IsNothing(ds) OrElse IsNothing(ds.Tables("BatchRate")) Then
+                objXmlTxr.WriteEndElement()
+                objXmlTxr.WriteEndDocument()
+                objXmlTxr.Flush()
+                objXmlTxr.Close()
+                objXmlTxr = Nothing
+                Exit Sub
+            End If
 
             ' One child element is written per BatchRate row.
             For Each StrRow In ds.Tables("BatchRate").Rows
@@ -43,7 +50,7 @@ Partial Public Class FrmRGA
                     StrLoc = "ALL"
                 End If
                 strPrdId = IIf(IsDBNull(StrRow("Prod_id")) = True, "NULL", StrRow("Prod_id"))
-                dblMrp = IIf(IsDBNull(StrRow("MRP")) = True, "NULL", StrRow("MRP"))
+                dblMrp = IIf(IsDBNull(StrRow("MRP")) = True, 0, StrRow("MRP"))
                 If UCase(gstrAVGRateforLegacyRGA) = "TRUE" Then
                     ' Rows whose USER_DOC_NO is 'Inv' are excluded from the average, matching the
                     ' "Inv" marker used in the invoice combo.
@@ -60,12 +67,12 @@ Partial Public Class FrmRGA
                     ' With no quantity to divide by, the rate falls back to the BatchRate column
                     ' named by strRateType.
                     If dblTotQty = 0 Then
-                        dblRate = IIf(IsDBNull(StrRow(strRateType)) = True, "NULL", StrRow(strRateType))
+                        dblRate = IIf(IsDBNull(StrRow(strRateType)) = True, 0, StrRow(strRateType))
                     Else
                         dblRate = Math.Round(dblTotRate / dblTotQty, 2)
                     End If
                 Else
-                    dblRate = IIf(IsDBNull(StrRow(strRateType)) = True, "NULL", StrRow(strRateType))
+                    dblRate = IIf(IsDBNull(StrRow(strRateType)) = True, 0, StrRow(strRateType))
                 End If
 
                 strBatchId = IIf(IsDBNull(StrRow("Batch_id")) = True, "NULL", StrRow("Batch_id"))
@@ -114,7 +121,7 @@ Partial Public Class FrmRGA
                 If dsTax.Tables(0).Rows.Count > 0 Then
                     For Each DebitRow In dsTax.Tables(0).Rows
                         If IIf(IsDBNull(StrRow("Prod_id")) = True, "NULL", StrRow("Prod_id")) = IIf(IsDBNull(DebitRow("Prod_id")) = True, "NULL", DebitRow("Prod_id")) Then
-                            dblOldSalesTax = IIf(IsDBNull(DebitRow("OldSalesTax")) = True, "NULL", DebitRow("OldSalesTax"))
+                            dblOldSalesTax = IIf(IsDBNull(DebitRow("OldSalesTax")) = True, 0, DebitRow("OldSalesTax"))
                             strUOM = IIf(IsDBNull(DebitRow("UOM")) = True, "NULL", DebitRow("UOM"))
                             Exit For
                         Else
@@ -234,7 +241,7 @@ Partial Public Class FrmRGA
                             TxtInvQty.Text = Dr.Item("OUT_QTY")
                         End If
 
-                        If mblnRgaOnNetRate = True Then
+                        If mblnRgaOnNetRate = True AndAlso (Dr.Item("OUT_QTY") - Dr.Item("FREE_QTY")) <> 0 Then
                             ' In net-rate mode, the value of free goods is spread over paid units:
                             ' rate 90 with OUT_QTY 12 and FREE_QTY 2 shows 90*12/10 = 108. MRP is
                             ' scaled the same way.
@@ -272,7 +279,7 @@ Partial Public Class FrmRGA
                             fgDet.set_TextMatrix(fgDet.Row, 14, Utils.DateInUIFormat((Dr.Item("EXP_DATE"))))
                         End If
                         fgDet.set_TextMatrix(fgDet.Row, 9, Dr.Item("SEQ_ID"))
-                        If UCase(GSTMiscChargeForNonSaleableReturn) Then
+                        If UCase(GSTMiscChargeForNonSaleableReturn) = "TRUE" Then
                             ' Column 43 receives the numeric value of the tax text just set from
                             ' TAX_RATE.
                             fgDet.set_TextMatrix(fgDet.Row, 43, Val(TxtTax.Text)) 'gst_rate
