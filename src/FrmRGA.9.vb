@@ -277,7 +277,7 @@ Partial Public Class FrmRGA
             ' When the customer's col3 is "O", the whole rate goes in column 42 and columns 40 and
             ' 41 are zeroed. The columns are rewritten only when column 42 differs from the typed
             ' rate.
-            If CmbCustName.SelectedItem.col3 = "O" Then
+            If CmbCustName.SelectedItem IsNot Nothing AndAlso CmbCustName.SelectedItem.col3 = "O" Then
                 Dim IntSTPer As Decimal = 0
                 IntSTPer = Val(fgDet.get_TextMatrix(fgDet.Row, 42))
                 If IntSTPer <> Val(TxtTax.Text) Then
@@ -306,7 +306,7 @@ Partial Public Class FrmRGA
             ' Rows dated after a fixed cutoff get the same split as invoice rows. Rows on or
             ' before it have all three tax columns cleared to 0.
             If D > CDate("07/01/2017").ToString("MM/dd/yyyy") Then
-                If CmbCustName.SelectedItem.col3 = "O" Then
+                If CmbCustName.SelectedItem IsNot Nothing AndAlso CmbCustName.SelectedItem.col3 = "O" Then
                     Dim IntSTPer As Decimal = 0
                     IntSTPer = Val(fgDet.get_TextMatrix(fgDet.Row, 42))
                     If IntSTPer <> Val(TxtTax.Text) Then
