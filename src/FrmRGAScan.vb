@@ -20,11 +20,10 @@ Public Class FrmRGAScan
         Try
             Dim strfile1Path As String
             OpenFileDlg.Filter = "Images(*.JPG)| *.jpg"
-            ' The result of ShowDialog is never examined. If the user cancels, FileName keeps the
-            ' preset "File1", so the empty check below does not fire. The existence check then
-            ' resolves "File1" against the current directory and normally rejects it.
+            ' If the user cancels the dialog, the handler leaves without a message and the box
+            ' keeps its previous value.
             OpenFileDlg.FileName = "File1"
-            OpenFileDlg.ShowDialog()
+            If OpenFileDlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             strfile1Path = OpenFileDlg.FileName
             If OpenFileDlg.FileName = "" Then
                 MsgBox("Select File", MsgBoxStyle.Information, "Message")
@@ -61,7 +60,7 @@ Public Class FrmRGAScan
             Dim strfile2Path As String
             OpenFileDlg.Filter = "Images(*.JPG)| *.jpg"
             OpenFileDlg.FileName = "File2"
-            OpenFileDlg.ShowDialog()
+            If OpenFileDlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             strfile2Path = OpenFileDlg.FileName
             If OpenFileDlg.FileName = "" Then
                 MsgBox("Select File", MsgBoxStyle.Information, "Message")
@@ -92,7 +91,7 @@ Public Class FrmRGAScan
             Dim strfile3Path As String
             OpenFileDlg.Filter = "Images(*.JPG)| *.jpg"
             OpenFileDlg.FileName = "File3"
-            OpenFileDlg.ShowDialog()
+            If OpenFileDlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             strfile3Path = OpenFileDlg.FileName
             If OpenFileDlg.FileName = "" Then
                 MsgBox("Select File", MsgBoxStyle.Information, "Message")
@@ -121,7 +120,7 @@ Public Class FrmRGAScan
             Dim strfile4Path As String
             OpenFileDlg.Filter = "Images(*.JPG)| *.jpg"
             OpenFileDlg.FileName = "File4"
-            OpenFileDlg.ShowDialog()
+            If OpenFileDlg.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             strfile4Path = OpenFileDlg.FileName
             If OpenFileDlg.FileName = "" Then
                 MsgBox("Select File", MsgBoxStyle.Information, "Message")
