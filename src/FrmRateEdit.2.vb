@@ -56,8 +56,8 @@ Partial Public Class FrmRateEdit
 
                 ' The loop carries on from the counter the previous loop left behind, which is the
                 ' rate-type count plus one. With three rate types it blanks and hides slots 4 to
-                ' 8. If there are eight or more rate types, it does not run at all.
-                For I = I To 8
+                ' 9. If there are nine or more rate types, it does not run at all.
+                For I = I To 9
                     .LabelArray(I).Text = ""
                     .LabelArray(I).Visible = False
                     .TextBoxArray(I).Visible = False
@@ -248,7 +248,7 @@ Partial Public Class FrmRateEdit
                 .set_ColAlignment(22, MSFlexGridLib.AlignmentSettings.flexAlignRightCenter)
                 .set_FixedAlignment(22, MSFlexGridLib.AlignmentSettings.flexAlignRightCenter)
 
-                .set_TextMatrix(0, 22, "State ID")
+                .set_TextMatrix(0, 3, "State ID")
                 ' Column 3 has width 0 but keeps each row's state ID, so rows can be matched
                 ' against entries in lstState.
                 .set_ColWidth(3, 0) ''''I have Set the Column Width to Zero because this code is given so that We can get State ID to Compare with lstState.Index When we Check State to Edit.
