@@ -137,6 +137,7 @@ Public Class FrmReasonMaster
                 .Chkismisce.Checked = False
                 .txtInformation.Text = ""
                 .txtReasonID.Enabled = True
+                .txtReasonID.ReadOnly = False
                 ' Setting Rows to 1 keeps only the header row written by MainFgColName.
                 .flxReason.Rows = 1
             End With
@@ -441,7 +442,7 @@ Public Class FrmReasonMaster
             If CmdDelete.Visible Then CmdDelete.Enabled = False
             If CmdSave.Visible Then CmdSave.Enabled = False
             Call ClearForm()
-            If Not icmbSourceID.Enabled And icmbSourceID.Enabled And icmbSourceID.Visible Then icmbSourceID.Focus()
+            If icmbSourceID.Enabled And icmbSourceID.Visible Then icmbSourceID.Focus()
         Catch ex As Exception
             txtInformation.Text = "ERROR Occured : " & ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -589,7 +590,8 @@ Public Class FrmReasonMaster
             strFilter = BuildFilterString()
             ReasonRs = bsReasonMaster.OpenReasons(strFilter)
 
-            If ReasonRs.Tables(0).Rows.Count > 0 Then
+            If strFrmType = "REASON" Then ReasonRs.Tables(0).DefaultView.RowFilter = "SOURCE_ID NOT IN ('I')"
+            If ReasonRs.Tables(0).DefaultView.Count > 0 Then
                 If txtReasonName.Enabled And txtReasonName.Visible Then txtReasonName.Focus()
 
                 Call FillFlxReason(ReasonRs)
