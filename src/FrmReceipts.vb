@@ -218,7 +218,9 @@ Public Class FrmReceipts
         Dim blnCanAdd As Boolean = True
         Try
             txtReceiptNo.Clear()
+            txtReceiptNo.ReadOnly = False
             dtpReceiptDate.Checked = False
+            dtpReceiptDate.Enabled = True
             CmbLoc.SelectedIndex = -1
             txtBounceChqNo.Clear()
             DtpBounceChqDate.Checked = False
@@ -477,7 +479,6 @@ Public Class FrmReceipts
 
             cmdFind.Enabled = False
             CmdSave.Enabled = blnCanAdd And mblnCanSave
-            CmdSave.Enabled = True
             cmdAdd.Enabled = False
             CmdDetails.Enabled = True
             disableMenus(True)
@@ -497,7 +498,6 @@ Public Class FrmReceipts
             _StrMode = "EDIT"
             cmdFind.Enabled = False
             CmdSave.Enabled = blnCanAdd And mblnCanSave
-            CmdSave.Enabled = True
             cmdAdd.Enabled = False
             CmdDetails.Enabled = True
         Catch ex As Exception
@@ -531,9 +531,9 @@ Public Class FrmReceipts
                             ''code to update the records
 
                             If _StrMode = "ADD" Then
-                                strResult = ws.InsertBounceInv(txtInvAmt.Tag, txtBounceChqNo.Tag, txtReceiptNo.Text, dtpReceiptDate.Value, txtRecChqNo.Text, dtpReceiptDate.Value, CDbl(txtRecChq_Amt.Text), CDbl(txtBounceCharge.Text), CDbl(txtnstCharge.Text), CDbl(txtCashDisc.Text), gstrUserId)
+                                strResult = ws.InsertBounceInv(txtInvAmt.Tag, txtBounceChqNo.Tag, txtReceiptNo.Text, dtpReceiptDate.Value, txtRecChqNo.Text, dtpRecChq_date.Value, CDbl(txtRecChq_Amt.Text), CDbl(txtBounceCharge.Text), CDbl(txtnstCharge.Text), CDbl(txtCashDisc.Text), gstrUserId)
                             Else
-                                strResult = ws.UpdateBounceInv(txtInvAmt.Tag, txtBounceChqNo.Tag, txtRecChqNo.Text, dtpReceiptDate.Value, CDbl(txtRecChq_Amt.Text), CDbl(txtBounceCharge.Text), CDbl(txtnstCharge.Text), CDbl(txtCashDisc.Text), gstrUserId)
+                                strResult = ws.UpdateBounceInv(txtInvAmt.Tag, txtBounceChqNo.Tag, txtRecChqNo.Text, dtpRecChq_date.Value, CDbl(txtRecChq_Amt.Text), CDbl(txtBounceCharge.Text), CDbl(txtnstCharge.Text), CDbl(txtCashDisc.Text), gstrUserId)
                             End If
                             MsgBox(strResult, MsgBoxStyle.Information, "Message")
 
