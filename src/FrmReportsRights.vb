@@ -18,8 +18,8 @@ Public Class FrmReportsRights
 
     ''' <summary>
     ''' Opens its own connection and closes it at the end of the Try, or in the Catch if a query
-    ''' throws. Open sits inside the Try, so without its SQL Server (the ReportsConnectionString
-    ''' setting) the form still opens, with no reports listed.
+    ''' throws, and then shows the error. Open sits inside the Try, so without its SQL Server (the
+    ''' ReportsConnectionString setting) the form still opens, silently, with no reports listed.
     ''' </summary>
     Private Sub FrmReportsRights_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim primaryConnStringReports As String = System.Configuration.ConfigurationManager.AppSettings("ReportsConnectionString")
@@ -155,6 +155,7 @@ Public Class FrmReportsRights
         Catch ex As Exception
             If (conn.State = ConnectionState.Open) Then
                 conn.Close()
+                MessageBox.Show(ex.Message)
             End If
         End Try
 
@@ -202,12 +203,12 @@ Public Class FrmReportsRights
     End Sub
 
     ''' <summary>
-    ''' Only a click in the Dimensions column does anything. A header click has RowIndex -1, so the
-    ''' Rows lookup throws into the empty Catch, which leaves the wait cursor in place.
+    ''' Only a click on a Dimensions cell does anything; a header click (RowIndex -1) is passed over.
     ''' </summary>
     Private Sub dgvDetails_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvDetails.CellClick
+        Dim wasReadOnly As Boolean = dgvDetails.ReadOnly
         Try
-            If e.ColumnIndex = dgvDetails.Columns("Dimensions").Index Then
+            If e.RowIndex >= 0 And e.ColumnIndex = dgvDetails.Columns("Dimensions").Index Then
                 Me.Cursor = Cursors.AppStarting
                 dgvDetails.ReadOnly = True
 
@@ -248,7 +249,10 @@ Public Class FrmReportsRights
             End If
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+        Finally
+            Me.Cursor = Cursors.Default
+            dgvDetails.ReadOnly = wasReadOnly
         End Try
 
     End Sub
@@ -267,6 +271,8 @@ Public Class FrmReportsRights
     ''' report row first makes the lookup below run against that report's parameters.
     ''' </summary>
     Private Sub dgvParameters_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvParameters.CellClick
+        Dim wasReadOnly As Boolean = dgvDetails.ReadOnly
+        If e.RowIndex < 0 Then Exit Sub
         Try
             Dim rs As New BusServices.WsReportServer.ReportingService2005
             rs.Credentials = System.Net.CredentialCache.DefaultCredentials
@@ -304,9 +310,9 @@ Public Class FrmReportsRights
                     If rptParameter.ValidValues Is Nothing Then
                         For Each rptParameterInfo As ReportParameterInfo In rptParameter.Dependencies
 
-                            ' A dependency whose ValidValues is Nothing makes ToArray throw. The
-                            ' empty Catch then ends the fill with the rows added so far, and the
-                            ' wait cursor stays set.
+                            ' A dependency whose ValidValues is Nothing has no list to show and
+                            ' is skipped.
+                            If rptParameterInfo.ValidValues Is Nothing Then Continue For
                             Dim validValues() As ValidValue = rptParameterInfo.ValidValues.ToArray
                             ' An empty list gives UBound -1, so the loop adds no rows.
                             For j = 0 To UBound(validValues)
@@ -334,7 +340,10 @@ Public Class FrmReportsRights
 
             Me.Cursor = Cursors.Default
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+        Finally
+            Me.Cursor = Cursors.Default
+            dgvDetails.ReadOnly = wasReadOnly
         End Try
     End Sub
 
