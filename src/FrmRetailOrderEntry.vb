@@ -613,7 +613,7 @@ Public Class FrmRetailOrderEntry
                 ' The quantity is passed as both allocated and order quantity, and the order value
                 ' is passed as 0, so value-based slabs are checked against 0. dbltemp is passed by
                 ' reference and comes back holding the order quantity.
-                dtSchemeTable = Get_Scheme(gStrCompCode, gStrLocCode, grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("PROD_ID").Value, Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value), gStrLoginDate, gStrLocCode, "", "", "", "", "D", strFreeProdId, tempSchemename, strSchemeType, dblGrpFreeQty, Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value), dbltemp, gstrFilePath_IbisParameter & "IbisParameters.xml", 0, False, False, 0, dblDiscValue, strRateDiscPercNo, "", False, 0, 0)
+                dtSchemeTable = Get_Scheme(gStrCompCode, gStrLocCode, grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("PROD_ID").Value, Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value), gStrLoginDate, gStrLocCode, "", "", "", "", "D", strFreeProdId, tempSchemename, strSchemeType, dblGrpFreeQty, Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value), dbltemp, gstrFilePath_IbisParameter & "IbisParameters.xml", 0, False, False, 0, dblDiscValue, strRateDiscPercNo, "", False, 0, Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value))
 
                 dblBaseQty = 0
                 ' The whole entered quantity is the base from which the free-goods scheme sets are
@@ -666,16 +666,16 @@ Public Class FrmRetailOrderEntry
                         dblDiscValue = 0
                         strRateDiscPercNo = 0
                         If .DefaultView.Count > 0 Then
-                            dblDiscValue = r.Item("BASE_VALUE")
-                            strRateDiscPercNo = r.Item("scheme_no")
+                            dblDiscValue = .DefaultView(0).Item("BASE_VALUE")
+                            strRateDiscPercNo = .DefaultView(0).Item("scheme_no")
                         End If
                         .DefaultView.RowFilter = " SCHEME_TYPE = 'S000010'"
                         dblFreeQty = 0
                         If .DefaultView.Count > 0 Then
-                            strSchemeType = r.Item("SCHEME_TYPE")
-                            dblFreeQty = r.Item("FREE_VALUE")
-                            dblBaseQty = r.Item("BASE_VALUE")
-                            tempSchemename = r.Item("scheme_no")
+                            strSchemeType = .DefaultView(0).Item("SCHEME_TYPE")
+                            dblFreeQty = .DefaultView(0).Item("FREE_VALUE")
+                            dblBaseQty = .DefaultView(0).Item("BASE_VALUE")
+                            tempSchemename = .DefaultView(0).Item("scheme_no")
                         End If
                     End With
                     r = Nothing
@@ -721,13 +721,13 @@ Public Class FrmRetailOrderEntry
                             grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("SCHEME_TYPE").Value = strSchemeType
                             grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("SCHEME_NO").Value = tempSchemename
                             grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("PRICE").Value = dblBaseQty
-                        ' Works out DISC_RATE as whole sets times free value, divided by quantity.
-                        ' With quantity 25, base 10 and free 5 this is floor(2.5)*5/25 = 0.4,
+                        ' Works out DISC_RATE as whole sets times free value, as a percentage of quantity.
+                        ' With quantity 25, base 10 and free 5 this is floor(2.5)*5*100/25 = 40,
                         ' which element 03 then uses as a percentage of PRICE.
                         Case "S000010"
                             grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("SCHEME_TYPE").Value = strSchemeType
                             grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("SCHEME_NO").Value = tempSchemename
-                            grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("DISC_RATE").Value = Math.Round((Math.Floor(Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value) / dblBaseQty) * (dblFreeQty)) / Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value), 2)
+                            grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("DISC_RATE").Value = Math.Round((Math.Floor(Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value) / dblBaseQty) * (dblFreeQty)) * 100 / Val(grdProduct.Rows(grdProduct.CurrentCell.RowIndex).Cells("QTY").Value), 2)
                     End Select
 
                     ' A rate discount is applied last, so on the same row it replaces the scheme
@@ -1000,6 +1000,7 @@ Public Class FrmRetailOrderEntry
     Private Sub CalculateTaxes()
 
         Dim isDulicateRow As Boolean
+        Dim iDupRow As Integer
         Dim dblTaxableVal As Double
         Dim GrossTaxBeforeIncome As Double
         Dim iCurrentRow As Integer
@@ -1063,6 +1064,7 @@ Public Class FrmRetailOrderEntry
                                 For iSNDFinalRow As Integer = 0 To dsTaxesElements.Tables(0).Rows.Count - 1
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         isDulicateRow = True
+                                        iDupRow = iSNDFinalRow
                                         Exit For
                                     Else
                                         isDulicateRow = False
@@ -1071,9 +1073,9 @@ Public Class FrmRetailOrderEntry
 
 
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("GROSS_AMT").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = 0
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("GROSS_AMT").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = 0
                                 Else
                                     r = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
                                     r("ELE_VALUE") = Val(grdProduct.Rows(itotalRow).Cells("GROSS_AMT").Value)
@@ -1100,6 +1102,7 @@ Public Class FrmRetailOrderEntry
                                 For iSNDFinalRow As Integer = 0 To dsTaxesElements.Tables(0).Rows.Count - 1
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         isDulicateRow = True
+                                        iDupRow = iSNDFinalRow
                                         Exit For
                                     Else
                                         isDulicateRow = False
@@ -1107,9 +1110,9 @@ Public Class FrmRetailOrderEntry
                                 Next
 
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("QTY_DISC").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = 0
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("QTY_DISC").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = 0
                                 Else
                                     r = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
                                     r("ELE_VALUE") = Val(grdProduct.Rows(itotalRow).Cells("QTY_DISC").Value)
@@ -1142,6 +1145,7 @@ Public Class FrmRetailOrderEntry
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         If Val(grdProduct.Rows(itotalRow).Cells("DISC_RATE").Value) = Val(dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_RATE")) Then
                                             isDulicateRow = True
+                                            iDupRow = iSNDFinalRow
                                             Exit For
                                         Else
                                             isDulicateRow = False
@@ -1150,9 +1154,9 @@ Public Class FrmRetailOrderEntry
                                 Next
 
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("PROD_DISC").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = 0
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("PROD_DISC").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = 0
                                 Else
                                     dr = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
                                     dr("ELE_VALUE") = Val(grdProduct.Rows(itotalRow).Cells("PROD_DISC").Value)
@@ -1176,15 +1180,16 @@ Public Class FrmRetailOrderEntry
                                 For iSNDFinalRow As Integer = 0 To dsTaxesElements.Tables(0).Rows.Count - 1
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         isDulicateRow = True
+                                        iDupRow = iSNDFinalRow
                                         Exit For
                                     Else
                                         isDulicateRow = False
                                     End If
                                 Next
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("NET_AMT").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = 0
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("NET_AMT").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = 0
                                 Else
                                     r = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
                                     r("ELE_VALUE") = Val(grdProduct.Rows(itotalRow).Cells("NET_AMT").Value)
@@ -1239,6 +1244,7 @@ Public Class FrmRetailOrderEntry
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         If Val(grdProduct.Rows(itotalRow).Cells("TAX_RATE").Value) = Val(dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_RATE")) Then
                                             isDulicateRow = True
+                                            iDupRow = iSNDFinalRow
                                             Exit For
                                         Else
                                             isDulicateRow = False
@@ -1247,9 +1253,9 @@ Public Class FrmRetailOrderEntry
                                 Next
 
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("SALES_TAX").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = grdProduct.Rows(itotalRow).Cells("TAX_RATE").Value
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("SALES_TAX").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = grdProduct.Rows(itotalRow).Cells("TAX_RATE").Value
                                 Else
 
                                     r = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
@@ -1288,6 +1294,7 @@ Public Class FrmRetailOrderEntry
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         If Val(grdProduct.Rows(itotalRow).Cells("TOT_PER").Value) = Val(dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_RATE")) Then
                                             isDulicateRow = True
+                                            iDupRow = iSNDFinalRow
                                             Exit For
                                         Else
                                             isDulicateRow = False
@@ -1296,9 +1303,9 @@ Public Class FrmRetailOrderEntry
                                 Next
 
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("TOT").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = grdProduct.Rows(itotalRow).Cells("TOT_PER").Value
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("TOT").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = grdProduct.Rows(itotalRow).Cells("TOT_PER").Value
                                 Else
 
                                     r = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
@@ -1331,6 +1338,7 @@ Public Class FrmRetailOrderEntry
                                     If dsElements.Tables(0).Rows(iCurrentRow)("ELE_ID") = dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_ID") Then
                                         If Val(grdProduct.Rows(itotalRow).Cells("SURCHG_PER").Value) = Val(dsTaxesElements.Tables(0).Rows(iSNDFinalRow)("ELE_RATE")) Then
                                             isDulicateRow = True
+                                            iDupRow = iSNDFinalRow
                                             Exit For
                                         Else
                                             isDulicateRow = False
@@ -1339,9 +1347,9 @@ Public Class FrmRetailOrderEntry
                                 Next
 
                                 If isDulicateRow = True Then
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("SURCHARGE").Value)
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iCurrentRow)("BASED_ON") + dblTaxableVal
-                                    dsTaxesElements.Tables(0).Rows(iCurrentRow)("ELE_RATE") = grdProduct.Rows(itotalRow).Cells("SURCHG_PER").Value
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") = dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_VALUE") + Val(grdProduct.Rows(itotalRow).Cells("SURCHARGE").Value)
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") = dsTaxesElements.Tables(0).Rows(iDupRow)("BASED_ON") + dblTaxableVal
+                                    dsTaxesElements.Tables(0).Rows(iDupRow)("ELE_RATE") = grdProduct.Rows(itotalRow).Cells("SURCHG_PER").Value
                                 Else
                                     r = AddNewRow(dsElements, dsTaxesElements, iCurrentRow)
                                     r("ELE_VALUE") = Val(grdProduct.Rows(itotalRow).Cells("SURCHARGE").Value)
@@ -1841,7 +1849,7 @@ Public Class FrmRetailOrderEntry
                 Dim i As Integer
                 strMainProd = grdProduct.Rows(grdProduct.CurrentRow.Index).Cells("PROD_ID").Value
                 For i = grdProduct.Rows.Count - 1 To 0 Step -1
-                    If grdProduct.Rows(i).Cells("MAIN_PROD_ID").Value = strMainProd Then
+                    If Not grdProduct.Rows(i).IsNewRow AndAlso grdProduct.Rows(i).Cells("MAIN_PROD_ID").Value = strMainProd Then
                         grdProduct.Rows.RemoveAt(i)
                     End If
                 Next
