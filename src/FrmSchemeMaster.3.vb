@@ -292,8 +292,11 @@ Partial Public Class FrmSchemeMaster
     ''' </summary>
     Private Sub txtBaseValue_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBaseValue.KeyPress
         Try
-            ' With no scheme type selected, reading col2 throws, so neither filter call runs and
-            ' an error box appears for the key.
+            ' With no scheme type selected, only the numeric filter is applied to the key.
+            If Me.cmbscheme_type.SelectedItem Is Nothing Then
+                AllowNumbersOnly(e)
+                Exit Sub
+            End If
             If Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000004" Or Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000005" Or Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000006" Or Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000007" Or Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000009" Or Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000010" Or Trim(Me.cmbscheme_type.SelectedItem.col2) = "S000011" Then
                 AllowNumbersOnly(e)
             Else
