@@ -121,6 +121,9 @@ Public Class FrmState
     ''' </summary>
     Private Sub CmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAdd.Click
         Dim blnDataAvailable As Boolean = True
+        If Not mblnCanAdd Or Not Me.CmdAdd.Enabled Then
+            Exit Sub
+        End If
         Try
             Me.Cursor = Cursors.AppStarting
             Me.tabState.SelectedTab = Me.sstabDetails
@@ -233,6 +236,7 @@ Public Class FrmState
         Catch ex As Exception
             txtInformation.Text = "ERROR Occured : " & ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
     ''' <summary>
@@ -280,7 +284,7 @@ Public Class FrmState
     ''' <summary>
     ''' KeyPreview is set on the form, so these keys arrive here before the focused text box sees
     ''' them. Ctrl plus a letter yields that letter's alphabet position: A=1, D=4, E=5, F=6, R=18,
-    ''' S=19. Only Visible is checked here; Save, Edit, Find and Delete recheck rights and Enabled
+    ''' S=19. Only Visible is checked here; Add, Save, Edit, Find and Delete recheck rights and Enabled
     ''' themselves. Ctrl+R always runs Cancel.
     ''' </summary>
     Private Sub FrmState_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -332,6 +336,7 @@ Public Class FrmState
                     Dim strValue As String
 
                     strValue = objState.DeleteData(Me.txtCode.Text, gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress)
+                    MsgBox(strValue, MsgBoxStyle.Information, "Message")
                     objState = Nothing
                     Call BrowseState()
                     Call ClearForm()
@@ -451,6 +456,7 @@ Public Class FrmState
             Me.txtCode.Enabled = False
             Me.txtName.Focus()
             If Me.CmdEdit.Visible Then Me.CmdEdit.Enabled = blnDataAvailable And mblnCanEdit
+            If Me.CmdDelete.Visible Then Me.CmdDelete.Enabled = blnDataAvailable And mblnCanDelete
             Me.Cursor = Cursors.Default
         Catch ex As Exception
             txtInformation.Text = "ERROR Occured : " & ex.Message
