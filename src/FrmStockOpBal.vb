@@ -117,8 +117,8 @@ Public Class FrmStockOpBal
     ''' <summary>
     ''' Order matters here. Rights are fetched before ClearForm uses them, and FillLocation fills
     ''' the combo and the state holder. SetGridCaption then builds the view layout before any click
-    ''' can touch the grid. The explicit Enabled settings that follow override what ClearForm chose
-    ''' for Add and Find.
+    ''' can touch the grid. The explicit Enabled settings that follow keep Add and Find tied to the
+    ''' rights flags, as ClearForm set them.
     ''' </summary>
     Private Sub FrmStockOpBal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim objWsOpBal As New wsStkOpBalNew.wsStkOpBalNew
@@ -134,14 +134,14 @@ Public Class FrmStockOpBal
             Call ClearForm()
             Call FillLocation()
             Call SetGridCaption()
-            cmdAdd.Enabled = True
+            cmdAdd.Enabled = mblnCanAdd
             CmdSave.Enabled = False
             cmdView.Enabled = True
             CmdPrint.Enabled = False
             CmdCancel.Enabled = True
             CmdDosPrint.Enabled = False
             CmdDosPrint.Visible = False
-            cmdFind.Enabled = True
+            cmdFind.Enabled = mblnCanFind
             cmdDelete.Enabled = False
 
             ' Users whose global location code is HDOF start with no location and must pick one.
@@ -442,7 +442,7 @@ Public Class FrmStockOpBal
             dgdetails.Columns("Op_Bal").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             dgdetails.Columns(5).HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleRight
             ' Viewing enables Edit, which then works on the rows just loaded.
-            cmdAdd.Enabled = True
+            cmdAdd.Enabled = mblnCanAdd
             CmdSave.Enabled = False
             cmdView.Enabled = True
             CmdPrint.Enabled = True
@@ -691,14 +691,14 @@ Public Class FrmStockOpBal
 
         dgdetails.Rows.Clear()
         blnIsEdit = False
-        cmdAdd.Enabled = True
+        cmdAdd.Enabled = mblnCanAdd
         CmdSave.Enabled = False
         cmdView.Enabled = True
         CmdPrint.Enabled = False
         CmdCancel.Enabled = False
         CmdDosPrint.Enabled = False
         CmdEdit.Enabled = False
-        cmdFind.Enabled = True
+        cmdFind.Enabled = mblnCanFind
         CmdCancel.Enabled = True
         cmdDelete.Enabled = False
     End Sub
@@ -942,8 +942,8 @@ Public Class FrmStockOpBal
                 objDS.Tables.Add(dtFinalDetail)
                 AddGrdTODataset = objDS
             Else
-                ' The edit branch copies the same fields. A zero Op_Bal shows a prompt but the row
-                ' is still added with Op_Bal unset, and the loop goes on to the next row.
+                ' The edit branch copies the same fields. A zero Op_Bal shows a prompt and stops
+                ' the copy, so Nothing is returned.
                 For i = 0 To dgdetails.Rows.Count - 2
                     Dim firstRow As DataRow
 
@@ -956,6 +956,7 @@ Public Class FrmStockOpBal
                     ' the number 0 match.
                     If dgdetails.Rows(i).Cells("Op_Bal").Value = 0 Then
                         MsgBox("Please Insert Quantity")
+                        Exit Function
                     Else
                         firstRow("Op_Bal") = dgdetails.Rows(i).Cells("Op_Bal").Value
                         strOpBal = dgdetails.Rows(i).Cells("Op_Bal").Value
@@ -1036,9 +1037,13 @@ Public Class FrmStockOpBal
                             End If
                         End If
                         ' Success is judged only by the reply containing the exact text
-                        ' Sucessfully. Any other reply shows no message, yet the grid is still
-                        ' cleared below and the entries are gone from the screen.
+                        ' Sucessfully. Any other reply is shown and the entries stay on the
+                        ' screen.
                         str = obj.InsertData(gStrCompCode, LOCCODE, gStrLOBCode, gStrLocState, gStrLOBYear, gStrLoginDate, gstrUserId, locstate, ds, gstrCurrency, gstrExchangeRate, blnIsEdit)
+                        If Not str.Contains("Sucessfully") Then
+                            MsgBox(str, MsgBoxStyle.Information, "Message")
+                            Exit Sub
+                        End If
                         If blnIsEdit = False Then
                             If str.Contains("Sucessfully") Then
                                 MsgBox("Transaction saved sucessfully", MsgBoxStyle.OkOnly)
@@ -1052,7 +1057,7 @@ Public Class FrmStockOpBal
                             dgdetails.Rows.Clear()
                         End If
 
-                        cmdAdd.Enabled = True
+                        cmdAdd.Enabled = mblnCanAdd
                         CmdSave.Enabled = False
                         cmdView.Enabled = True
                         CmdPrint.Enabled = False
@@ -1060,7 +1065,7 @@ Public Class FrmStockOpBal
                         ' again.
                         CmdCancel.Enabled = False
                         CmdDosPrint.Enabled = False
-                        cmdFind.Enabled = True
+                        cmdFind.Enabled = mblnCanFind
                         dgdetails.Rows.Clear()
                     Catch ex As Exception
                         MsgBox(ex.Message)
@@ -1083,6 +1088,9 @@ Public Class FrmStockOpBal
                             Exit Sub
                         Else
                             ds = AddGrdTODataset()
+                            If ds Is Nothing Then
+                                Exit Sub
+                            End If
                             If Not cmbLocation.SelectedItem Is Nothing Then
                                 If cmbLocation.SelectedItem("col1") <> "" Then
                                     LOCCODE = cmbLocation.SelectedItem("col2")
@@ -1090,6 +1098,10 @@ Public Class FrmStockOpBal
                                 End If
                             End If
                             str = obj.InsertData(gStrCompCode, LOCCODE, gStrLOBCode, gStrLocState, gStrLOBYear, gStrLoginDate, gstrUserId, locstate, ds, gstrCurrency, gstrExchangeRate, blnIsEdit)
+                            If Not str.Contains("Sucessfully") Then
+                                MsgBox(str, MsgBoxStyle.Information, "Message")
+                                Exit Sub
+                            End If
                             If blnIsEdit = False Then
                                 If str.Contains("Sucessfully") Then
                                     MsgBox("Transaction saved sucessfully", MsgBoxStyle.OkOnly)
@@ -1102,13 +1114,13 @@ Public Class FrmStockOpBal
                             If gStrLocCode = "HDOF" Then
                                 dgdetails.Rows.Clear()
                             End If
-                            cmdAdd.Enabled = True
+                            cmdAdd.Enabled = mblnCanAdd
                             CmdSave.Enabled = False
                             cmdView.Enabled = True
                             CmdPrint.Enabled = False
                             CmdCancel.Enabled = False
                             CmdDosPrint.Enabled = False
-                            cmdFind.Enabled = True
+                            cmdFind.Enabled = mblnCanFind
                             dgdetails.Rows.Clear()
                             ' Reloading puts the saved values back on screen and re-enables Edit.
                             cmdView_Click(sender, e)
