@@ -364,8 +364,8 @@ Public Class FrmTransporter
 
     ''' <summary>
     ''' Searches with the filter from PrepareSQL, passing gStrLocCode and an empty second argument,
-    ''' then shows the List tab. Only a non-empty result refills the grid and rewrites
-    ''' Transporter.xml; with no matches, the grid and the file keep what they held before. Edit
+    ''' then shows the List tab. The grid is emptied first; only a non-empty result refills it and
+    ''' rewrites Transporter.xml, so with no matches the file keeps what it held before. Edit
     ''' stays disabled until a row is double-clicked.
     ''' </summary>
     Private Sub CmdFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdFind.Click
@@ -380,8 +380,8 @@ Public Class FrmTransporter
             strFieldString = PrepareSQL()
 
             madoResult = objWsTrans.OpenTransporters(gStrLocCode, "", strFieldString)
+            flxTransporter.Rows = 1
             If madoResult.Tables(0).Rows.Count > 0 Then
-                flxTransporter.Rows = 1
                 FillFlxTransporter(madoResult)
             End If
             CmdAdd.Enabled = True And mblnCanAdd
@@ -507,6 +507,7 @@ Public Class FrmTransporter
         Try
             flxTransporter.Rows = 1
             ClearForm()
+            GrpMain.Enabled = True
             CmdAdd.Enabled = True And mblnCanAdd
             CmdEdit.Enabled = False
             CmdSave.Enabled = False
