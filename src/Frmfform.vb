@@ -40,10 +40,10 @@ Public Class FrmFForm
     ''' (Save), 6 is Ctrl+F (View) and 18 is Ctrl+R (Cancel).
     ''' </summary>
     Private Sub FrmFForm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        If Asc(e.KeyChar) = 19 Then
+        If Asc(e.KeyChar) = 19 AndAlso cmdSave.Enabled Then
             Call cmdSave_Click(sender, e)
 
-        ElseIf Asc(e.KeyChar) = 6 Then
+        ElseIf Asc(e.KeyChar) = 6 AndAlso cmdView.Enabled Then
             Call cmdView_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 18 Then
             Call cmdCancel_Click(sender, e)
@@ -223,7 +223,7 @@ Public Class FrmFForm
     ''' </summary>
     Private Function ClearForm()
         Dim blnEnable As Boolean = True
-        dtpFrom.Value = CDate("01/04/2013")
+        dtpFrom.Value = New Date(2013, 4, 1)
         dtpTo.Value = gStrLoginDate
         dtpFrom.Checked = False
         dtpTo.Checked = False
@@ -359,6 +359,7 @@ Public Class FrmFForm
             End If
 
         Catch ex As Exception
+            Throw New ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
         End Try
     End Sub
 
@@ -410,6 +411,8 @@ Public Class FrmFForm
         Catch ex As Exception
             Throw New ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
 
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
