@@ -317,17 +317,17 @@ Module ModGlobal
 
     ''' <summary>
     ''' Returns the key code to keep the key and 0 to drop it. Codes 97–122 (a–z), 65–90 (A–Z),
-    ''' 46–57 (this range covers the digits), Backspace 8 and the dash are kept. Others such as
+    ''' 46–57 apart from 47 (this range covers the digits), Backspace 8 and the dash are kept. Others such as
     ''' space (32) or comma (44) give 0.
     ''' </summary>
     Public Function Alphanumeric(ByVal KeyAscii As Integer) As Integer
 
         'To allow Alphanumerics, Alphabets in Upper Case, Lowercase and Numerics
-        If (KeyAscii > 96 And KeyAscii < 123) Or _
+        If ((KeyAscii > 96 And KeyAscii < 123) Or _
         (KeyAscii > 64 And KeyAscii < 91) Or _
         (KeyAscii > IBIS_KEY_DASH And KeyAscii < 58) Or _
         (KeyAscii = 8) Or _
-        (KeyAscii = IBIS_KEY_DASH) _
+        (KeyAscii = IBIS_KEY_DASH)) _
         And KeyAscii <> IBIS_KEY_COMMA And KeyAscii <> IBIS_KEY_AMPERSAND And KeyAscii <> IBIS_KEY_OPENBRACKET And KeyAscii <> IBIS_KEY_CLOSEBRACKET And KeyAscii <> 47 Then
             KeyAscii = Asc(Chr(KeyAscii))
 
@@ -401,7 +401,7 @@ Module ModGlobal
                             Exit Sub
                         Else
                             ' Sends a Home keystroke to the focused control.
-                            Call SendKeys.Send("{HOME}")
+                            Call SendKeys.SendWait("{HOME}")
                         End If
                     Else
                         Key = 0
@@ -582,6 +582,8 @@ Module ModGlobal
                 If InStr(1, vValue, ".") > 0 Then
                     If Len(Mid(vValue, InStr(1, vValue, ".") + 1, 2)) = 2 Then
                         Key = 0
+                        e.Handled = True
+                        Exit Sub
                     End If
                 End If
             Case Else
@@ -721,10 +723,10 @@ exit_now:
             lbl.text = lbl.text & UCase(Chr(keyint))
         End If
         For vntCount = 1 To msflex.Rows - 1
-            ' A row matches only when its whole cell in the current column equals the typed text,
-            ' ignoring case. For example, "AB" matches "ab" but not "ABC". An empty search text
+            ' A row matches when its cell in the current column starts with the typed text,
+            ' ignoring case. For example, "AB" matches "ab" and "ABC". An empty search text
             ' matches nothing, because Left with length 0 is "".
-            If (UCase(msflex.get_TextMatrix(vntCount, msflex.col)) = UCase(lbl.text)) And Not (Left(msflex.get_TextMatrix(vntCount, msflex.col), Len(lbl.text)) = "") Then
+            If (UCase(Left(msflex.get_TextMatrix(vntCount, msflex.col), Len(lbl.text))) = UCase(lbl.text)) And Not (Left(msflex.get_TextMatrix(vntCount, msflex.col), Len(lbl.text)) = "") Then
                 vntRes = True
                 Exit For
             Else
