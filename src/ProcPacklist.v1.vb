@@ -203,7 +203,7 @@ Partial Public Class FrmPackList
                 flxOrd.TextMatrix(IntRowNo, 52) = drPackListFlxOrd.Item("SP_DISC").ToString
                 ' A "Y" flag shades the BatchID cell (column 9) of this row. The cell is first
                 ' selected through Row and Col, because CellBackColor acts on the current cell.
-                If drPackListFlxOrd.Item("ISUCP") = "Y" Then
+                If drPackListFlxOrd.Item("ISUCP").ToString = "Y" Then
                     flxOrd.Row = IntRowNo
                     flxOrd.Col = 9
                     flxOrd.CellBackColor = Color.Bisque
