@@ -20,11 +20,10 @@ Partial Public Class FrmArap
             Dim ARAPParamObj As New BusServices.WSArap.ARAP
             Dim i As Integer
             Dim blnOk As Boolean
-            ' These are Long, so each Double from Val is rounded to a whole number with banker's
-            ' rounding when assigned. For example, 10.5 becomes 10 and 11.5 becomes 12.
-            Dim lnv_ChequePendingAmt As Long
-            Dim lnv_CashDiscount As Long
-            Dim mLintCount As Long
+            ' These are Double, so each value from Val keeps its fractional part when assigned.
+            Dim lnv_ChequePendingAmt As Double
+            Dim lnv_CashDiscount As Double
+            Dim mLintCount As Double
             ' Nothing is reset, posted or copied unless ValidateForm returns True.
             blnOk = ValidateForm()
             If blnOk = True Then
@@ -45,10 +44,10 @@ Partial Public Class FrmArap
                     ' (column 21) and yn (column 22) from grid row n. Blank or non-numeric cells
                     ' become 0 because Val returns 0 for them.
                     For iCount = 1 To madoArapInsertDataRs.Tables("Details").Rows.Count
-                        madoArapInsertDataRs.Tables("Details").Rows(iCount)("adjustdebitamount") = IIf(Val(Trim(flxArap.TextMatrix(iCount, 20))) = 0, 0, Val(flxArap.TextMatrix(iCount, 20)))
-                        madoArapInsertDataRs.Tables("Details").Rows(iCount)("AdjustDebitAmount") = IIf(Val(Trim(flxArap.TextMatrix(iCount, 20))) = 0, 0, Val(flxArap.TextMatrix(iCount, 20)))
-                        madoArapInsertDataRs.Tables("Details").Rows(iCount)("AdjustCreditAmount") = IIf(Val(Trim(flxArap.TextMatrix(iCount, 21))) = 0, 0, Val(flxArap.TextMatrix(iCount, 21)))
-                        madoArapInsertDataRs.Tables("Details").Rows(iCount)("Yn") = flxArap.TextMatrix(iCount, 22)
+                        madoArapInsertDataRs.Tables("Details").Rows(iCount - 1)("adjustdebitamount") = IIf(Val(Trim(flxArap.TextMatrix(iCount, 20))) = 0, 0, Val(flxArap.TextMatrix(iCount, 20)))
+                        madoArapInsertDataRs.Tables("Details").Rows(iCount - 1)("AdjustDebitAmount") = IIf(Val(Trim(flxArap.TextMatrix(iCount, 20))) = 0, 0, Val(flxArap.TextMatrix(iCount, 20)))
+                        madoArapInsertDataRs.Tables("Details").Rows(iCount - 1)("AdjustCreditAmount") = IIf(Val(Trim(flxArap.TextMatrix(iCount, 21))) = 0, 0, Val(flxArap.TextMatrix(iCount, 21)))
+                        madoArapInsertDataRs.Tables("Details").Rows(iCount - 1)("Yn") = flxArap.TextMatrix(iCount, 22)
                     Next iCount
                 Else
                     ' When Details has no rows, UpdateArapDataIntoRs fills it instead of the loop
@@ -66,7 +65,7 @@ Partial Public Class FrmArap
                     .LogYear = gStrLOBYear
                     .UserId = gstrUserId
                     .CallArapTrasaction = CallArapTrasaction
-                    .TotalAmount = Val(lblAmt.Text)
+                    .TotalAmount = Val(Replace(lblAmt.Text, ",", ""))
                 End With
                 ' Reads the "gblnDirectClearance" entry for the current company, LOB and location
                 ' from IbisParameters.xml in gstrFilePath_IbisParameter. The result is handed to
@@ -78,10 +77,10 @@ Partial Public Class FrmArap
                     ' and 100.
                     For i = 1 To flxArap.Rows - 1
                         If Val(Trim(flxArap.TextMatrix(i, 20))) <> 0 Then
-                            lnv_ChequePendingAmt = Val(flxArap.TextMatrix(i, 20)) + lnv_ChequePendingAmt
+                            lnv_ChequePendingAmt = Val(Replace(flxArap.TextMatrix(i, 20), ",", "")) + lnv_ChequePendingAmt
                         End If
                         If Val(Trim(flxArap.TextMatrix(i, 21))) <> 0 Then
-                            mLintCount = Val(flxArap.TextMatrix(i, 21)) + mLintCount
+                            mLintCount = Val(Replace(flxArap.TextMatrix(i, 21), ",", "")) + mLintCount
                         End If
                     Next i
 
