@@ -137,11 +137,12 @@ Partial Public Class FrmBankPayments
             End If
 
 
-            ' A non-empty result is the validation message and is shown to the user; the checks
-            ' below still run after it.
+            ' A non-empty result is the validation message and is shown to the user; the handler
+            ' then leaves without a reversal.
             strResult = OBusOrder.ValidateTransactDate(gStrCompCode, gStrLocCode, gStrLoginDate, mdatecheck, gStrLOBCode)
             If strResult <> "" Then
                 MsgBox(strResult, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error Message")
+                Exit Sub
             End If
 
             ' If ValidateForm fails, the business objects are released and the handler leaves
@@ -218,6 +219,8 @@ Partial Public Class FrmBankPayments
         Catch ex As Exception
             txtInformation.Text = "ERROR : " & ex.Message
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
+            Me.Cursor = Cursors.Default
+        Finally
             Me.Cursor = Cursors.Default
         End Try
     End Sub
@@ -394,8 +397,8 @@ Partial Public Class FrmBankPayments
                         FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.accountname) = objDataset.Tables(0).DefaultView(IntRowNo).Item("acc_name")
                         FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.AccountId) = objDataset.Tables(0).DefaultView(IntRowNo).Item("acC_id")
                         FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.Description) = ""
-                        FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.Amount) = FormatNumber(objDataset.Tables(0).DefaultView(IntRowNo).Item("DAMOUNT"), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
-                        FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.Deductions) = FormatNumber(objDataset.Tables(0).DefaultView(IntRowNo).Item("CAMOUNT"), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+                        FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.Amount) = Replace((FormatNumber(objDataset.Tables(0).DefaultView(IntRowNo).Item("DAMOUNT"), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)), ",", "")
+                        FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.Deductions) = Replace((FormatNumber(objDataset.Tables(0).DefaultView(IntRowNo).Item("CAMOUNT"), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)), ",", "")
                         FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.FCurrencyAmount) = ""
                         FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.FCurrencyDeductions) = ""
                         FlxBRBP.TextMatrix(FlxBRBP.Row, EnumGridColumns.InvNo) = ""
