@@ -305,6 +305,9 @@ Public Class frmBankReco
 
             dsView = wsBankReco.FillView(strLocID, strAccount)
 
+            flxBank.Rows = 1
+            flxBank.Rows = 2
+
             For i = 0 To dsView.Tables("fillView").Rows.Count - 1
                 drTemp = dsView.Tables("fillView").Rows(i)
                 flxBank.Rows = i + 2
@@ -368,6 +371,9 @@ Public Class frmBankReco
                     '----------------------------------------------------------------------------------------------
 
                     dsSave = CreateDatasetToSave()
+                    If dsSave Is Nothing Then
+                        Exit Try
+                    End If
 
                     wsBankReco.Timeout = -1
                     strOutput = wsBankReco.CmdSave_Click(dsSave)
