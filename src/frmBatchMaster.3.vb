@@ -48,6 +48,11 @@ Partial Public Class frmBatchMaster
                    ' tagged rate boxes: 0 when the selected product's col4 is "Y", otherwise 1.
                    ' For example, an MRP of 0.5 passes when col4 is "Y" but is rejected when it
                    ' is not.
+                   If .icmbprod_name.SelectedItem Is Nothing Then
+                       MsgBox("Select Product.", MsgBoxStyle.Information, "Message")
+                       If .icmbprod_name.Enabled Then .icmbprod_name.Focus()
+                       Exit Try
+                   End If
                    If .icmbprod_name.SelectedItem.col4 = "Y" Then
                        dmrp = 0
                    Else
@@ -162,12 +167,12 @@ Partial Public Class frmBatchMaster
                    For i = 1 To 9
                        If TextBoxArray(i).Tag <> "" Then
                            If Val(Trim(TextBoxArray(i).Text)) < dmrp Then
-                               MsgBox(TextBoxArray(i).Text & " value entered is invalid.", MsgBoxStyle.Information, "Message")
+                               MsgBox(LabelArray(i).Text & " value entered is invalid.", MsgBoxStyle.Information, "Message")
                                TextBoxArray(i).Focus()
                                Exit Try
                            End If
                            If Val(Trim(TextBoxArray(i).Text)) > Val(Trim(.txtmrp.Text)) Then
-                               MsgBox(TextBoxArray(i).Text & " Cannot Be More Than MRP value.", MsgBoxStyle.Information, "Message")
+                               MsgBox(LabelArray(i).Text & " Cannot Be More Than MRP value.", MsgBoxStyle.Information, "Message")
                                TextBoxArray(i).Focus()
                                Exit Try
                            End If
