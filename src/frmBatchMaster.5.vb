@@ -335,13 +335,16 @@ Partial Public Class frmBatchMaster
                     End If
             End Select
             txtInformation.Text = ""
+            Me.Cursor = Cursors.Default
             dsData = Nothing
             dsLoc = Nothing
             dsStat = Nothing
             obj = Nothing
         Catch ex As Exception
             ' Any exception during the save is shown rather than rethrown. The cursor and status
-            ' text are not reset here.
+            ' text are reset here.
+            Me.Cursor = Cursors.Default
+            txtInformation.Text = ""
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
             dsData = Nothing
             dsLoc = Nothing
