@@ -94,7 +94,7 @@ Partial Public Class frmBonusMaster
     ''' Checks the grid for clashing slabs in three passes and returns False at the first failure.
     ''' The first pass checks all complete rows pairwise for duplicates. The second looks for
     ''' duplicates of fgrow's From and Upto text among rows 1 to Rows - 2. The third requires
-    ''' fgrow's From to be greater than the Upto of each of those rows.
+    ''' fgrow's From to be greater than the Upto of each of those rows that lies above fgrow.
     ''' </summary>
     Public Function ValidateSlabOther() As Boolean
         Dim i, j, k, l, ii, Count1 As Integer
@@ -118,7 +118,7 @@ Partial Public Class frmBonusMaster
                                     If i <> k Then
                                         ' For column 1, Val compares the values as numbers, so
                                         ' "10" and "10.0" count as the same From value.
-                                        If Val(VB.Trim(.fgrslab.TextMatrix(k, 1))) = Val(VB.Trim(.fgrslab.TextMatrix(i, 1))) Or Val(VB.Trim(.fgrslab.TextMatrix(k, 2)) = VB.Trim(.fgrslab.TextMatrix(i, 2))) Or Val(VB.Trim(.fgrslab.TextMatrix(k, 3)) = VB.Trim(.fgrslab.TextMatrix(i, 3))) Then
+                                        If Val(VB.Trim(.fgrslab.TextMatrix(k, 1))) = Val(VB.Trim(.fgrslab.TextMatrix(i, 1))) Or Val(VB.Trim(.fgrslab.TextMatrix(k, 2))) = Val(VB.Trim(.fgrslab.TextMatrix(i, 2))) Then
                                             MsgBox(" Duplicate Slab Entries.", MsgBoxStyle.Information, "Message")
                                             ' Selecting row k shows the user which row clashes.
                                             ' fgrow is left unchanged, so typing still edits
@@ -166,11 +166,11 @@ Partial Public Class frmBonusMaster
                 Next ii
 
                 Count1 = 0
-                ' fgrow's From must be strictly above every other compared row's Upto, whether
-                ' that row lies above or below fgrow. With row 1 as 1 to 10, a From of 10 fails
+                ' fgrow's From must be strictly above the Upto of every compared row that lies
+                ' above fgrow. With row 1 as 1 to 10, a From of 10 fails
                 ' because 10 <= 10, while 11 passes.
                 For l = 1 To .fgrslab.Rows - 2
-                    If l <> fgrow Then
+                    If l < fgrow Then
                         If VB.Trim(.fgrslab.TextMatrix(l, 2)) <> "" And VB.Trim(.fgrslab.TextMatrix(fgrow, 1)) <> "" Then
                             ' CDbl throws on non-numeric text, and the Catch below rethrows that
                             ' as an ApplicationException.
