@@ -57,6 +57,10 @@ Partial Public Class frmBonusMaster
     Private Sub txtBaseValue_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBaseValue.KeyPress
         Try
             With Me
+                If cmbscheme_type.SelectedItem Is Nothing Then
+                    AllowNumbersOnly(e)
+                    Exit Sub
+                End If
                 If (Trim(cmbscheme_type.SelectedItem.col2) = "S000004" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000005" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000006" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000007" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000009" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000010" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000011") Then
                     AllowNumbersOnly(e)
                 Else
