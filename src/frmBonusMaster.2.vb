@@ -19,7 +19,7 @@ Partial Public Class frmBonusMaster
             ' inputs are enabled, the deactivation date is hidden and the whole form is cleared.
             ActionState(False)
             With Me
-                .tabBonus.TabIndex = 0
+                .tabBonus.SelectedIndex = 0
                 .txtInformation.Text = "Adding"
                 ' The placeholder "NEW" stands in for a number not yet assigned, and the box is
                 ' disabled again because ActionState has just enabled it.
