@@ -307,9 +307,9 @@ Partial Public Class frmBonusMaster
                 txtInformation.Text = " 0 / 0 "
                 txtscheme_no.Enabled = False
             End If
-            ' This runs for every outcome, so the list tab is the one left selected, even where
+            ' This runs for every outcome, so the list tab is the one left selected, except where
             ' the details tab was chosen above.
-            tabBonus.SelectedTab = sstabList
+            If tabBonus.SelectedTab IsNot sstabDetails Then tabBonus.SelectedTab = sstabList
             CmdEdit.Enabled = False
             CmdCancel.Enabled = True
             CmdDelete.Enabled = True
