@@ -109,7 +109,7 @@ Partial Public Class frmBonusMaster
                         End If
                         ' Val reads only a leading number, so "abc" gives 0 and is rejected, while
                         ' "5 days" gives 5 and passes.
-                        If Val(.txtGrace_period.Text) = 0 Or Trim(.txtGrace_period.Text) < 0 Then
+                        If Val(.txtGrace_period.Text) = 0 OrElse Val(.txtGrace_period.Text) < 0 Then
                             MsgBox("Enter Valid Grace Period.", MsgBoxStyle.Information, "Message")
                             .txtGrace_period.Focus()
                             Exit Function
