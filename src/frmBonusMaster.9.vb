@@ -86,7 +86,7 @@ Partial Public Class frmBonusMaster
             ' machine culture is.
             insertrow1("FROM_DT") = "'" & Format(medfrom_dt.Value, "MM/dd/yyyy") & "'"
             insertrow1("UPTO_DT") = "'" & Format(medupto_dt.Value, "MM/dd/yyyy") & "'"
-            insertrow1("SCHEME_TYPE") = "'" & IIf(cmbscheme_type.Text <> "", cmbscheme_type.SelectedItem.col2, "NULL") & "'"
+            insertrow1("SCHEME_TYPE") = If(cmbscheme_type.Text <> "", "'" & cmbscheme_type.SelectedItem.col2 & "'", "NULL")
             If cmbprod_short_name.Text <> "" Then
                 ' Product, free product, account and CmbDoctor take their id from col3 of the
                 ' selected item, while scheme type, location, customer type and tax base take it
@@ -169,9 +169,9 @@ Partial Public Class frmBonusMaster
             For i = 1 To Me.fgrslab.Rows - 1
                 If Me.fgrslab.get_TextMatrix(i, 1) <> "" Or Me.fgrslab.get_TextMatrix(i, 2) <> "" Or Me.fgrslab.get_TextMatrix(i, 3) <> "" Or Me.fgrslab.get_TextMatrix(i, 4) <> "" Then
                     insertrow2 = dsInsert.Tables("SchemeSlab").NewRow
-                    insertrow2("FROM_SLAB") = IIf(Me.fgrslab.get_TextMatrix(i, 1) <> "", Me.fgrslab.get_TextMatrix(i, 1), "NULL")
-                    insertrow2("UPTO_SLAB") = IIf(Me.fgrslab.get_TextMatrix(i, 2) <> "", Me.fgrslab.get_TextMatrix(i, 2), "NULL")
-                    insertrow2("BASE_VALUE") = IIf(Me.fgrslab.get_TextMatrix(i, 3) <> "", Me.fgrslab.get_TextMatrix(i, 3), "NULL")
+                    insertrow2("FROM_SLAB") = IIf(Me.fgrslab.get_TextMatrix(i, 1) <> "", Me.fgrslab.get_TextMatrix(i, 1), DBNull.Value)
+                    insertrow2("UPTO_SLAB") = IIf(Me.fgrslab.get_TextMatrix(i, 2) <> "", Me.fgrslab.get_TextMatrix(i, 2), DBNull.Value)
+                    insertrow2("BASE_VALUE") = IIf(Me.fgrslab.get_TextMatrix(i, 3) <> "", Me.fgrslab.get_TextMatrix(i, 3), DBNull.Value)
                     ' For the scheme type codes listed, the free value is forced to 0. For
                     ' example, with S000004 selected and 5 in column 4, the row stores 0.
                     If Trim(cmbscheme_type.SelectedItem.col2) = "S000003" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000004" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000005" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000006" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000007" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000010" Or Trim(cmbscheme_type.SelectedItem.col2) = "S000011" Then
