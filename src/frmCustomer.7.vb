@@ -35,11 +35,11 @@ Partial Public Class FrmCustomer
             End If
             ' The existence check runs only when adding. In update mode the code already belongs
             ' to the record being edited.
-            If _StrMode = "ADD" Then
+            If _StrMode = "ADD" AndAlso icmbloc_id.SelectedItem IsNot Nothing Then
                 ' Asks the database whether an account of type 'D' with this code already exists
                 ' at the selected location, using the location's col2 as the key. Single quotes in
                 ' the code are doubled so they stay inside the SQL string literal.
-                Dim exists As Boolean = o.BlnExecuteQry("SELECT * FROM " & "sndAccounts" & " WHERE LOC_ID='" & icmbloc_id.SelectedItem.col2 & "' AND ACC_CODE LIKE  '" & Replace(Trim(TxtCustCode.Text), "'", "''") & "' and ACC_TYPE='D'")
+                Dim exists As Boolean = o.BlnExecuteQry("SELECT * FROM " & "sndAccounts" & " WHERE LOC_ID='" & icmbloc_id.SelectedItem.col2 & "' AND ACC_CODE = '" & Replace(Trim(TxtCustCode.Text), "'", "''") & "' and ACC_TYPE='D'")
                 If exists Then
                     MsgBox("Entered Customer Code already exists.", MsgBoxStyle.Information, "Message")
                     TxtCustCode.Focus()
@@ -153,12 +153,12 @@ Partial Public Class FrmCustomer
             End If
 
 
-            ' Every row with column 1 filled is checked for columns 4 and 5. When both are blank
+            ' Every row with column 1 filled is checked for columns 4 and 5. When column 4 is blank
             ' the branch-name message appears. When column 4 is filled but column 5 is blank the
             ' account-number message appears. Values are trimmed here, so a cell of spaces counts
             ' as empty.
             For ms = 1 To flxBankDetails.Rows - 1
-                If Trim(flxBankDetails.get_TextMatrix(ms, 1)) <> "" And Trim(flxBankDetails.get_TextMatrix(ms, 4)) = "" And Trim(flxBankDetails.get_TextMatrix(ms, 5)) = "" Then
+                If Trim(flxBankDetails.get_TextMatrix(ms, 1)) <> "" And Trim(flxBankDetails.get_TextMatrix(ms, 4)) = "" Then
                     MsgBox("Incomplete Row in Bank Details : BranchName =  ?", MsgBoxStyle.Information, "Message")
                     Exit Try
                 ElseIf Trim(flxBankDetails.get_TextMatrix(ms, 1)) <> "" And (Trim(flxBankDetails.get_TextMatrix(ms, 4)) <> "" And Trim(flxBankDetails.get_TextMatrix(ms, 5)) = "") Then
@@ -209,12 +209,12 @@ Partial Public Class FrmCustomer
                     If icmbfgrSmanPool.Enabled And icmbfgrSmanPool.Visible Then icmbfgrSmanPool.Focus()
                     Exit Try
                 End If
-                ' Without system ratios, each row's column 3 is rescaled in place by 100 / i. With
-                ' i = 4, a cell holding 1 becomes 25. This writes into the grid, so the form's
+                ' Without system ratios, column 3 of each row naming an officer is set to 100 / i.
+                ' With i = 4, each such cell becomes 25. This writes into the grid, so the form's
                 ' contents change as a result of validation.
                 If Not SystemFSORatio Then
                     For ms = 1 To fgrSmanPool.Rows - 1
-                        fgrSmanPool.set_TextMatrix(ms, 3, fgrSmanPool.get_TextMatrix(ms, 3) * 100 / i)
+                        If fgrSmanPool.get_TextMatrix(ms, 2) <> "" Then fgrSmanPool.set_TextMatrix(ms, 3, 100 / i)
                     Next
                 Else
                     ' With system ratios, every row that names an officer needs a non-zero ratio.
