@@ -208,10 +208,11 @@ Partial Public Class FrmCustomer
 										icmbcust_mkth_anal_id.Text = ""
 									End If
 								Else
-									' When the customer has no attribute id, col1 of the selected
-									' item, if there is one, is blanked.
+									' When the customer has no attribute id, any selection in the
+									' combo is cleared.
 									If icmbcust_mkth_anal_id.SelectedItem IsNot Nothing Then
-										icmbcust_mkth_anal_id.SelectedItem.COL1 = ""
+										icmbcust_mkth_anal_id.SelectedIndex = -1
+										icmbcust_mkth_anal_id.Text = ""
 									End If
 								End If
 							End If
@@ -236,6 +237,7 @@ Partial Public Class FrmCustomer
 					Dim drmktsalsmn As New DataSet
 					drmktsalsmn = objCustAttr.TeamSalesMan(Trim(icmbloc_id.SelectedItem.col2), Trim(icmbTeam.SelectedItem.col2))
 					drmktsalsmn.Tables(0).DefaultView.RowFilter = "ACC_ID = '" & Trim(txtacc_id.Text) & "'"
+					fgrSmanPool.Rows = 1
 					If drmktsalsmn.Tables(0).DefaultView.Count > 0 Then
 						' Row 0 is the header, rows 1..n hold the salesmen and one blank row is
 						' left for a new entry. Three salesmen give Rows=5 with rows 1-3 filled.
