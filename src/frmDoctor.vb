@@ -30,7 +30,7 @@ Public Class frmDoctor
     Public strMnuItem As String
     ''' <summary>
     ''' True once the customer combo and list hold the customers of the current location.
-    ''' CmdCancel_Click and a location change reset it, cmdGetCustomers_Click and CmdFind_Click set
+    ''' CmdCancel_Click, CmdAdd_Click and a location change reset it, cmdGetCustomers_Click and CmdFind_Click set
     ''' it, and while it is True neither of them reloads customers.
     ''' </summary>
     Private mblnCustomersAdded As Boolean
@@ -504,6 +504,7 @@ Public Class frmDoctor
         If mblnCanAdd = False Or CmdAdd.Enabled = False Then Exit Sub
         Try
             ClearControls()
+            mblnCustomersAdded = False
             ActionState(False, False, True, False, False)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -720,7 +721,7 @@ Public Class frmDoctor
         End Try
     End Sub
     ''' <summary>
-    ''' A new location invalidates the loaded customers, so the flag is reset and the combo emptied,
+    ''' A new location invalidates the loaded customers, so the flag is reset and the combo and checklist emptied,
     ''' and the next Find or Get Customers reloads them.
     ''' </summary>
     Private Sub CmbLocation_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbLocation.SelectedIndexChanged
@@ -728,6 +729,7 @@ Public Class frmDoctor
             mblnCustomersAdded = False
             CmbCustomer.SelectedIndex = -1
             CmbCustomer.Items.Clear()
+            chkListCustomer.Items.Clear()
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -738,16 +740,17 @@ Public Class frmDoctor
         Dim blnValue As Boolean = True
         Try
             ' A double-click on the header row, outside the selector column, sorts by that column,
-            ' with the grid hidden while FlexSort runs. Anywhere else it loads the current row.
+            ' with the grid hidden while FlexSort runs. On a data row it loads the current row.
             If flxDoctorList.MouseRow = 0 And flxDoctorList.MouseCol <> 0 Then
                 flxDoctorList.Visible = False
                 FlexSort(flxDoctorList)
                 flxDoctorList.Visible = True
-            Else
+            ElseIf flxDoctorList.MouseRow > 0 And flxDoctorList.Row > 0 Then
                 ListData()
-                ' Edit is enabled directly, subject only to the edit right, without going through
-                ' ActionState.
+                ' Edit and Delete are enabled directly, subject only to their rights, without going
+                ' through ActionState.
                 CmdEdit.Enabled = blnValue And mblnCanEdit
+                CmdDelete.Enabled = blnValue And mblnCanDelete
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
