@@ -101,7 +101,10 @@ Public Class frmGroupRights
             cmdFind_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 18 Then
             CmdCancel_Click(sender, e)
+        Else
+            Exit Sub
         End If
+        e.Handled = True
     End Sub
 
     ''' <summary>
@@ -456,12 +459,15 @@ Public Class frmGroupRights
                 tbGroupRights.SelectedTab = tbList
             End If
 
+            flxList.Rows = 1
+            flxList.Rows = 2
+
             For i As Integer = 0 To dsList.Tables(0).Rows.Count - 1
                 With dsList.Tables(0).Rows(i)
                     ' Setting Rows also shrinks the grid: if the last search filled 5 rows (Rows
                     ' 6) and this one returns 2, the first pass sets Rows to 2 and the second to
-                    ' 3. When nothing is returned the loop does not run and the earlier results
-                    ' stay listed.
+                    ' 3. When nothing is returned the loop does not run and the list stays
+                    ' cleared.
                     flxList.Rows = i + 2
                     flxList.TextMatrix(i + 1, enList.GroupID) = .Item("Group_ID").ToString
                     flxList.TextMatrix(i + 1, enList.Name) = .Item("GroupName")
