@@ -26,7 +26,6 @@ Partial Public Class frmIssueToScrap
         Try
             Select Case MsgBox("Save ?", MsgBoxStyle.YesNo)
                 Case vbNo
-                    _StrMode = ""
                     Exit Sub
                 Case vbYes
                     Me.Cursor = Cursors.WaitCursor
@@ -242,6 +241,7 @@ Partial Public Class frmIssueToScrap
         ' a click.
         Call HorizontallyAlignAllControlsOnGrid()
         txtQty.Visible = (CmdSave.Enabled And FlxDet.TextMatrix(FlxDet.Row, 2) <> "")
+        txtQty.Text = FlxDet.TextMatrix(FlxDet.Row, 7)
     End Sub
 
     Private Sub FlxDet_Scroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles FlxDet.Scroll
