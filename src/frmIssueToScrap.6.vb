@@ -73,8 +73,12 @@ Partial Public Class frmIssueToScrap
             ElseIf gstrPrintingCompCode = "EMNX" Then
                 objDP = New DosPrinting.bsIssueToScrapDorrilio
             End If
+            If objDP Is Nothing Then
+                MsgBox("Dos printing is not available for this printing company", MsgBoxStyle.Information, "Message")
+                Exit Sub
+            End If
             ' ZENP and SDMN share a report name. HEXN and PLTI add two date arguments. EMNX uses
-            ' 611 in place of 702. Every other code, including MOLE, ELAN and VSCN, takes the
+            ' 611 in place of 702. Every other listed code, including MOLE, ELAN and VSCN, takes the
             ' final branch.
             If gstrPrintingCompCode = "ZENP" Or gstrPrintingCompCode = "SDMN" Then
                 objDP.PrintDocument(gStrCompCode, gStrLocCode, gStrLOBCode, gstrUserId, stDataPass, 66, 702, "B", "D", "SndRptNonSalebaleStnDocument", gstrFilePath_IbisParameter, stIdsPass)
