@@ -146,8 +146,8 @@ Partial Public Class frmIssueToScrap
     ''' <summary>
     ''' Copies the grid rows with a scrap quantity into a dataset and sets the shared billing
     ''' globals before FrmBilling is shown modally. When the billing form reports a calculation, the
-    ''' screen is cancelled and the mode is cleared. Any exception is swallowed, and the Boolean
-    ''' result is never assigned.
+    ''' screen is cancelled and the mode is cleared. Any exception is reported to the user, and the
+    ''' Boolean result is never assigned.
     ''' </summary>
     Private Function TaxesForNonSaleableSTN(ByVal sender As Object, ByVal e As EventArgs) As Boolean
         Dim objRGADet As New WsRetGoodAdv.ObjRetGoodAdv
@@ -193,7 +193,8 @@ Partial Public Class frmIssueToScrap
             End If
 
         Catch ex As Exception
-
+            txtInformation.Text = ex.Message
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Function
 #End Region
@@ -230,6 +231,7 @@ Partial Public Class frmIssueToScrap
             dtCustomer.Columns("ReasonId").DefaultValue = ""
             dtCustomer.Columns.Add("ReasonCode", Type.GetType("System.String"))
             dtCustomer.Columns("ReasonCode").DefaultValue = ""
+            Return gridDS
         Catch ex As Exception
             txtInformation.Text = "ERROR_GetGridDataSet : " & ex.Message
             ' The error is rethrown with the form's type name and the name of the method that
@@ -263,7 +265,7 @@ Partial Public Class frmIssueToScrap
                         .Item("BatchNo") = FlxDet.TextMatrix(iLoop, EnFlxDet.BatchID)
                         .Item("ExpDate") = FlxDet.TextMatrix(iLoop, EnFlxDet.ExpiryDate)
                         ' The same reason from cmbReason is written to every row.
-                        .Item("Reason") = cmbReason.SelectedItem.col2
+                        .Item("ReasonId") = cmbReason.SelectedItem.col2
                         .Item("ReasonCode") = cmbReason.SelectedItem.col1
                         .Item("AvlQty") = Val(FlxDet.TextMatrix(iLoop, EnFlxDet.AvlQty))
                         .Item("ScrapQty") = Val(FlxDet.TextMatrix(iLoop, EnFlxDet.ScrapQty))
