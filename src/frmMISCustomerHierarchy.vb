@@ -160,13 +160,14 @@ Public NotInheritable Class FrmMISCustomerHierarchy
             End If
             gblnview = False
         Catch ex As Exception
-
+            gblnview = False
+            MsgBox(ex.Message)
         End Try
     End Function
 
     ''' <summary>
     ''' Shows the territory dropdown over the territory-name cell, but only on rows whose isedit
-    ''' flag is 1; entering any other column hides it.
+    ''' flag is 1; entering any other cell hides it.
     ''' </summary>
     Private Sub dgList_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgList.CellEnter
         Try
@@ -188,6 +189,8 @@ Public NotInheritable Class FrmMISCustomerHierarchy
                             cmbTerritory.Text = dgList.CurrentRow.Cells("MKTH_ANAL_NAME").Value
                         Else
                         End If
+                    Else
+                        cmbTerritory.Visible = False
                     End If
                 Else
                     cmbTerritory.Visible = False
@@ -200,7 +203,8 @@ Public NotInheritable Class FrmMISCustomerHierarchy
     End Sub
     ''' <summary>
     ''' A click on the EDIT button marks the current row as unlocked by writing 1 into its isedit
-    ''' cell; a click on any other cell hides the dropdown.
+    ''' cell; a click on any other cell but the territory name, which CellEnter handles, hides the
+    ''' dropdown.
     ''' </summary>
     Private Sub dgList_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgList.CellClick
         Try
@@ -210,7 +214,7 @@ Public NotInheritable Class FrmMISCustomerHierarchy
                 Dim objTerritory As New WsCustomerHierarchy.WsCustomerHierarchy
                 Dim dsLoad As DataSet = New DataSet
                 dgList.CurrentRow.Cells("isedit").Value = 1
-            Else
+            ElseIf e.ColumnIndex <> dgList.Columns("MKTH_ANAL_NAME").Index Then
                 cmbTerritory.Visible = False
             End If
         Catch ex As Exception
@@ -310,7 +314,7 @@ Public NotInheritable Class FrmMISCustomerHierarchy
                     dsToSave = New DataSet
                     dsToSave = AddgridtoDataset()
                     ' An empty grid gives a "No Data Found" message and nothing is sent.
-                    If dsToSave Is Nothing Or dsToSave.Tables(0).Rows.Count = 0 Then
+                    If dsToSave Is Nothing OrElse dsToSave.Tables(0).Rows.Count = 0 Then
                         MsgBox("No Data Found", MsgBoxStyle.Information, "Message")
                         Exit Sub
                     End If
@@ -320,7 +324,7 @@ Public NotInheritable Class FrmMISCustomerHierarchy
                     msg = objTerrWS.CmdSave(gStrCompCode, cmbLOB.SelectedValue, cmbYear.SelectedValue, cmbMonth.SelectedValue, dsToSave)
             End Select
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
