@@ -423,11 +423,11 @@ Public Class FrmMatching
                 flxMatching.set_TextMatrix(introw, EnumMatching.DocumentType, dtr.Item("Doc_Type"))
                 flxMatching.set_TextMatrix(introw, EnumMatching.DocAmount, dtr.Item("DOC_AMT"))
                 ' Column 8 is DocDueDate. When the due date is later than the login date,
-                ' PaintFgRows is called with row bounds 1 to 1 and column bounds 1 to LastColumn,
-                ' and PaintFgRows treats the upper column bound as exclusive.
+                ' PaintFgRows is called with introw as both row bounds and column bounds 1 to
+                ' LastColumn, and PaintFgRows treats the upper column bound as exclusive.
                 If flxMatching.get_TextMatrix(introw, EnumMatching.DocDueDate) <> "" Then
                     If CDate(flxMatching.get_TextMatrix(introw, 8)) > gStrLoginDate Then
-                        PaintFgRows(flxMatching, 1, 1, 1, EnumMatching.LastColumn)
+                        PaintFgRows(flxMatching, introw, introw, 1, EnumMatching.LastColumn)
                     End If
                 End If
                 ' Both branches store user_Doc_No, so the document number always comes from that
