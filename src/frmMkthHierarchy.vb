@@ -67,9 +67,8 @@ Public Class frmMkthHierarchy
     ''' </summary>
     Private gstrLastMarketingAttribute As String
     ''' <summary>
-    ''' Switch for the free limit fields, grid columns and check in the "D" hierarchy. Load compares
-    ''' it case-insensitively, while MainFgColName and FormValidation compare it with the exact text
-    ''' "TRUE".
+    ''' Switch for the free limit fields, grid columns and check in the "D" hierarchy. Load,
+    ''' MainFgColName and FormValidation all compare it with "TRUE" case-insensitively.
     ''' </summary>
     Private gstrFreeLimitInHierarchyMaster As String
     ''' <summary>
@@ -383,15 +382,15 @@ Public Class frmMkthHierarchy
                     .set_ColAlignment(Me.FgrMktAnalysiss.HQ, AlignmentSettings.flexAlignLeftCenter)
                 End If
                 ' In the "D" hierarchy the contact, email, HQ and active columns are hidden. The
-                ' free limit columns appear, 900 twips each, only when the parameter is exactly
-                ' "TRUE".
+                ' free limit columns appear, 900 twips each, only when the parameter is "TRUE" in
+                ' any casing.
                 If gstrstrAttributeId = "D" Then
                     fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.ParentATTB, 2300)
                     fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.HQ, 0)
                     fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.ContactNo, 0)
                     fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.EmailId, 0)
                     fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.IsActive, 0)
-                    If gstrFreeLimitInHierarchyMaster = "TRUE" Then
+                    If UCase(gstrFreeLimitInHierarchyMaster) = "TRUE" Then
                         fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.FreeLimit, 900)
                         fgrMktAnalysis.set_ColWidth(Me.FgrMktAnalysiss.FreeLimitPer, 900)
                     End If
@@ -731,7 +730,7 @@ Public Class frmMkthHierarchy
                     End If
                     ' Only the free limit value is required. Val makes a blank box or "0.00" fail,
                     ' while the percentage may stay blank and is then saved as 0.
-                    If gstrFreeLimitInHierarchyMaster = "TRUE" And gstrstrAttributeId = "D" Then
+                    If UCase(gstrFreeLimitInHierarchyMaster) = "TRUE" And gstrstrAttributeId = "D" Then
                         If Val(txtFreeValue.Text) = 0 Then
                             MsgBox("Enter Free Limit Value", MsgBoxStyle.Information, "Message")
                             txtFreeValue.Focus()
@@ -949,6 +948,7 @@ Public Class frmMkthHierarchy
             chkActive.Visible = False
             LblMKTH_ANAL_PARENT.Visible = False
             CmdEdit.Enabled = False
+            CmdGetInfo.Enabled = False
             iCmbMKTH_ATTB_ID.Focus()
             txtMKTH_ANAL_CODE.ReadOnly = False
             txtMKTH_ANAL_NAME.ReadOnly = False
@@ -959,9 +959,9 @@ Public Class frmMkthHierarchy
         End Try
     End Sub
     ''' <summary>
-    ''' A double-click on a heading (row 0, any column except 0) sorts the grid. Anywhere else it
+    ''' A double-click on a heading (row 0, any column except 0) sorts the grid. On a data row it
     ''' copies the current row into the fields as a read-only view and enables Edit according to the
-    ''' user's rights.
+    ''' user's rights; the selector heading and an empty grid do nothing.
     ''' </summary>
     Private Sub fgrMktAnalysis_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles fgrMktAnalysis.DblClick
         Const blnText As Boolean = True
@@ -974,6 +974,7 @@ Public Class frmMkthHierarchy
                 fgrMktAnalysis.Visible = True
                 Exit Sub
             End If
+            If fgrMktAnalysis.MouseRow = 0 Or fgrMktAnalysis.Rows <= 1 Then Exit Sub
             With Me
                 ' Contact and email are copied in every hierarchy; in "D" those cells are empty,
                 ' because FillGridData fills them only for "M".
