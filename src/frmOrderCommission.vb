@@ -178,10 +178,10 @@ Public Class frmOrderCommission
         If _FormLoad Then
             ' The hidden TextBox1 receives the selected product id.
             TextBox1.Text = cmbProduct.SelectedValue
-            ' Index 0 maps straight to index 0 of the other list; every other index copies the
+            ' Index 0 selects the same product id in the other list; every other index copies the
             ' code text from the matching row, and setting Text on a bound combo can change its
             ' selection and raise that combo's own handler.
-            If cmbProduct.SelectedIndex = 0 Then cmbProductCode.SelectedIndex = 0 Else _
+            If cmbProduct.SelectedIndex = 0 Then cmbProductCode.SelectedValue = cmbProduct.SelectedValue Else _
             cmbProductCode.Text = CType(cmbProduct.DataSource, DataTable).Rows(cmbProduct.SelectedIndex)("PROD_CODE")
         End If
     End Sub
@@ -193,7 +193,7 @@ Public Class frmOrderCommission
     Private Sub cmbProductCode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProductCode.SelectedIndexChanged
         If _FormLoad Then
             TextBox2.Text = cmbProductCode.SelectedValue
-            If cmbProductCode.SelectedIndex = 0 Then cmbProduct.SelectedIndex = 0 Else _
+            If cmbProductCode.SelectedIndex = 0 Then cmbProduct.SelectedValue = cmbProductCode.SelectedValue Else _
             cmbProduct.Text = CType(cmbProductCode.DataSource, DataTable).Rows(cmbProductCode.SelectedIndex)("PROD_NAME")
         End If
     End Sub
@@ -375,9 +375,8 @@ Public Class frmOrderCommission
             ' the service.
             DrNew = dstdetails.Tables("Details").NewRow
             DrNew("ORDER_NO") = txtOrderNo.Text
-            ' The date is written as a day/month/year string into a DateTime column, which the
-            ' DataTable converts when the row is stored.
-            DrNew("ORDER_DATE") = dtOrderDate.Value.ToString("dd/MM/yyyy")
+            ' The date goes into the DateTime column as a date, whatever the machine's date format.
+            DrNew("ORDER_DATE") = dtOrderDate.Value.Date
             DrNew("PROD_ID") = cmbProduct.SelectedValue
             DrNew("Prod_Code") = cmbProductCode.Text
             DrNew("PROD_NAME") = cmbProduct.Text
@@ -574,7 +573,7 @@ Public Class frmOrderCommission
                     Me.Cursor = Cursors.Default
                     ' On any other reply the entered data is kept so the user can correct it and
                     ' save again.
-                    CmdEdit.Enabled = mblnCanEdit
+                    CmdEdit.Enabled = mblnCanEdit And Not strBuilder.Contains("Saved Successfully.")
             End Select
         Catch ex As Exception
             txtInformation.Text = "ERROR Occured : " & ex.Message
@@ -691,10 +690,11 @@ Public Class frmOrderCommission
             ' from the local DetailsType table.
             dsCommissionId = ObjOrderBDS.GetCommissionTypeId(Rw.Cells("OrderBDS_ID").Value, Rw.Cells("OrderBDSDetails_ID").Value)
             Dim DrTyp As DataRow
-            ' Turns on each item whose id appears in the returned rows. It never clears a check,
-            ' so checks left from an earlier entry stay on.
+            ' Clears each item first, then turns on each item whose id appears in the returned
+            ' rows, so checks left from an earlier entry do not stay on.
             For Iterator As Integer = 0 To ChkListComType.Items.Count - 1
                 DrTyp = CType(ChkListComType.DataSource, DataTable).Rows(Iterator)
+                ChkListComType.SetItemChecked(Iterator, False)
                 For Iterator2 As Integer = 0 To dsCommissionId.Tables("DetailsType").Rows.Count - 1
                     If dsCommissionId.Tables("DetailsType").Rows(Iterator2)("CommissionType_ID") = DrTyp("CommissionType_ID") Then
                         ChkListComType.SetItemChecked(Iterator, True)
@@ -846,6 +846,7 @@ Public Class frmOrderCommission
         Dim StrCommissionID As String
         Dim StrCommisionType As String
         Dim drTyp As DataRow
+        Dim strTypeFilter As String
 
         Try
 
@@ -890,10 +891,17 @@ Public Class frmOrderCommission
                 End If
             Next k
 
+            ' Lines added with Add to List have no ids yet; their type rows are found by product.
+            If dgrdOrderCom.CurrentRow.Cells("OrderBDS_ID").Value.ToString = "" Then
+                strTypeFilter = "OrderBDS_ID IS NULL and Prod_ID ='" & dgrdOrderCom.CurrentRow.Cells("PROD_ID").Value.ToString & "'"
+            Else
+                strTypeFilter = "OrderBDS_ID =" & dgrdOrderCom.CurrentRow.Cells("OrderBDS_ID").Value & " and  OrderBDSDetails_ID =" & dgrdOrderCom.CurrentRow.Cells("OrderBDSDetails_ID").Value & ""
+            End If
+
             ' Editing through the grid cells writes into the bound Details rows.
             With dgrdOrderCom.CurrentRow
                 .Cells("ORDER_NO").Value = txtOrderNo.Text
-                .Cells("ORDER_DATE").Value = dtOrderDate.Value.ToString("dd/MM/yyyy")
+                .Cells("ORDER_DATE").Value = dtOrderDate.Value.Date
                 .Cells("PROD_ID").Value = cmbProduct.SelectedValue
                 .Cells("PROD_CODE").Value = cmbProductCode.Text
                 .Cells("PROD_NAME").Value = cmbProduct.Text
@@ -905,7 +913,7 @@ Public Class frmOrderCommission
                 ' Shows only the edited line's type rows. For ids 12 and 40 the filter reads
                 ' "OrderBDS_ID =12 and  OrderBDSDetails_ID =40". The filter stays on the default
                 ' view after this method returns.
-                dstdetails.Tables("DetailsType").DefaultView.RowFilter = "OrderBDS_ID =" & .Cells("OrderBDS_ID").Value & " and  OrderBDSDetails_ID =" & .Cells("OrderBDSDetails_ID").Value & ""
+                dstdetails.Tables("DetailsType").DefaultView.RowFilter = strTypeFilter
                 If (dstdetails.Tables("DetailsType").DefaultView.Count) > 0 Then
                     ' Deletes from the last view row to the first, because a deleted row leaves
                     ' the filtered view and the remaining indexes shift down.
