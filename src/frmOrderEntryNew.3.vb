@@ -131,9 +131,10 @@ Partial Public Class frmOrderEntryNew
                 CmdGetProducts.Enabled = False
                 chkSpecialPrice.Enabled = False
 
-                ' Rows(0) indexes the copied table itself, so the view filters above decide only
-                ' whether loading goes on, not which row is read.
-                drNewRow = mdtCustDetails.Rows(0)
+                ' The active login-division filter is applied again, so the row read is the one
+                ' that passed the first check.
+                mdtCustDetails.DefaultView.RowFilter = "ISACTIVE='Y' and LOB_ID = '" & gStrLOBCode & "'"
+                drNewRow = mdtCustDetails.DefaultView(0).Row
                 chkOctroi.Checked = drNewRow.Item("Octroi")
                 ' Example: a CASH_DISC of 2.5 ticks the box and stores 2.5, while 0 leaves it
                 ' unticked and stores 0.
