@@ -91,7 +91,7 @@ Partial Public Class frmOrderEntryNew
             End If
             ' Clicking Cancel in code resets the controls, so the form always starts on an empty
             ' order.
-            CmdCancel.PerformClick()
+            Me.InvokeOnClick(CmdCancel, EventArgs.Empty)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
