@@ -183,7 +183,7 @@ Partial Public Class frmOrderEntryNew
                     For intRow = 0 To dgrdOrder.RowCount - 1
                         If intRow <> dgrdOrder.CurrentRow.Index Then
                             If dgrdOrder.CurrentRow.Cells("PROD_ID").Value = dgrdOrder.Rows(intRow).Cells("PROD_ID").Value Then
-                                If dgrdOrder.CurrentRow.Cells("NEAR_EXP").Value <> dgrdOrder.Rows(intRow).Cells("NEAR_EXP").Value Then
+                                If Not Object.Equals(dgrdOrder.CurrentRow.Cells("NEAR_EXP").Value, dgrdOrder.Rows(intRow).Cells("NEAR_EXP").Value) Then
                                     Debug.Print("36")
                                     MsgBox("Same Product : With different near expiry In Row No : " & intRow + 1 & ".", MsgBoxStyle.Information, "Message")
                                     dgrdOrder.CurrentCell = .Cells("NEAR_EXP")
@@ -196,7 +196,7 @@ Partial Public Class frmOrderEntryNew
                     Next
                     ' Upper bound of one calendar month. DateAdd clamps to the month's last day,
                     ' so an order dated 31 January allows delivery up to 28 or 29 February.
-                    If .Cells("DEL_DATE").Value > DateAdd(DateInterval.Month, 1, DtpOrderDate.Value) Then
+                    If Not IsDBNull(.Cells("DEL_DATE").Value) AndAlso .Cells("DEL_DATE").Value > DateAdd(DateInterval.Month, 1, DtpOrderDate.Value) Then
                         MsgBox("Delivery Date should not extend 1 Month beyond Document Date", MsgBoxStyle.Information, "Message")
                         dgrdOrder.CurrentCell = .Cells("DEL_DATE")
                         e.Cancel = True
