@@ -142,8 +142,8 @@ Public Class frmOrderOpenClose
     Private Sub SaveData()
         Dim bln As Boolean = True
         ' The button is disabled on entry so a second click cannot start another save while the
-        ' dialog or the service call is pending. It is turned back on only when validation fails
-        ' or the service reports success.
+        ' dialog or the service call is pending. It is turned back on when the dialog is declined,
+        ' validation fails or the service call ends.
         If Not mblnCanEdit Or Not cmdOpen.Enabled Then Exit Sub
         cmdOpen.Enabled = False
         Try
@@ -172,12 +172,19 @@ Public Class frmOrderOpenClose
                         ' shown and all ticks are cleared.
                         getViewData()
 
+                    Else
+                        MsgBox(strRes, MsgBoxStyle.Information, "Message")
+                        cmdOpen.Enabled = bln And mblnCanEdit
+                        Me.Cursor = Cursors.Arrow
                     End If
-                Case MsgBoxResult.No
+                Case MsgBoxResult.No, MsgBoxResult.Cancel
+                    cmdOpen.Enabled = bln And mblnCanEdit
                     Exit Sub
 
             End Select
         Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
+            cmdOpen.Enabled = bln And mblnCanEdit
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -188,7 +195,7 @@ Public Class frmOrderOpenClose
             Validate = False
 
             Dim dtTemp As DateTime
-            If Trim(CStr(cmbLobNM.SelectedValue)) Is Nothing Then
+            If String.IsNullOrEmpty(Trim(CStr(cmbLobNM.SelectedValue))) Then
                 MsgBox("Please select Division Name.", MsgBoxStyle.Information, "Message")
                 Exit Function
             ElseIf dgvLocData.Rows.Count <= 0 Then
