@@ -345,6 +345,7 @@ Partial Public Class FrmPackList
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         Finally
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
