@@ -249,6 +249,8 @@ Partial Public Class frmPacklistNew
             Dim dblSTCK_MARGIN As Decimal = 0
             Dim dblMTApplicablePTR As Decimal = 0
             Dim dblMT_Margin As Decimal = 0
+            Dim dblAccSTCK_MARGIN As Decimal = 0
+            Dim dblAccMT_Margin As Decimal = 0
             If dsview.Tables.Contains("ACCOUNTS") Then
                 If dsview.Tables("ACCOUNTS").Rows.Count > 0 Then
                     cmbTransporter.Text = dsview.Tables("ACCOUNTS").Rows(0).Item("TRANSPORTER_NAME")
@@ -257,10 +259,12 @@ Partial Public Class frmPacklistNew
 
                     End If
                     ' The account margins act as defaults; a product's MTMargin row replaces them,
-                    ' and those values carry over to later products that have no row of their own.
+                    ' and products that have no row of their own use the account defaults.
                     If UCase(gstrMTPrice) = "TRUE" Then
                         dblSTCK_MARGIN = CDec(dsview.Tables("ACCOUNTS").Rows(0).Item("STCK_MARGIN"))
                         dblMT_Margin = CDec(dsview.Tables("ACCOUNTS").Rows(0).Item("MT_MARGIN"))
+                        dblAccSTCK_MARGIN = dblSTCK_MARGIN
+                        dblAccMT_Margin = dblMT_Margin
                     End If
                 End If
             End If
@@ -298,6 +302,9 @@ Partial Public Class frmPacklistNew
                     If dsview.Tables("MTMargin").DefaultView.Count > 0 Then
                         dblMT_Margin = Val(dsview.Tables("MTMargin").DefaultView(0)("MT_MARGIN"))
                         dblSTCK_MARGIN = Val(dsview.Tables("MTMargin").DefaultView(0)("STCK_MARGIN"))
+                    Else
+                        dblMT_Margin = dblAccMT_Margin
+                        dblSTCK_MARGIN = dblAccSTCK_MARGIN
                     End If
 
                     ' Rows where either margin is not positive keep the rate the service sent.
