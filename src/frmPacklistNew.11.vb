@@ -22,6 +22,7 @@ Partial Public Class frmPacklistNew
             Dim dsProdDet As New DataSet
             Dim strprodid As String
             Dim strPrevProdid As String
+            Dim strFilledProdid As String = "'"
             strprodid = "'"
             Dim bsBatch As New BusServices.bsBatch
             Dim dsBatch As DataSet
@@ -63,7 +64,7 @@ Partial Public Class frmPacklistNew
                             If Val(.Rows(RowInd).Item("ToTAlocQty")) <> 0 Then
                                 If .Rows(RowInd).Item("LOBID") <> "" Then
                                     If Val(.Rows(RowInd).Item("FreeProdQty")) > 0 Then
-                                        If strprodid.Contains(CStr(.Rows(RowInd).Item("FREEPRODID"))) = False Then
+                                        If strprodid.Contains("'" & CStr(.Rows(RowInd).Item("FREEPRODID")) & "'") = False Then
                                             strprodid = strprodid & .Rows(RowInd).Item("FREEPRODID") & "','"
                                         End If
                                     End If
@@ -97,17 +98,17 @@ Partial Public Class frmPacklistNew
                                                                                 False, _
                                                                                 strprodid, _
                                                                                 "")
-                        ' Second pass over every row with a positive free quantity. Only
-                        ' consecutive rows with the same free product are merged, because
-                        ' strPrevProdid holds just the previous row's id: rows A, A, B fill A
-                        ' once, but A, B, A fill A twice.
+                        ' Second pass over every row with a positive free quantity. Each free
+                        ' product is filled once, on its first row, because strFilledProdid
+                        ' lists the products already filled: rows A, B, A fill A once.
                         For RowNum As Integer = 0 To .Rows.Count - 1
                             If Val(.Rows(RowNum).Item("FreeProdQty")) > 0 Then
                                 ' Totals the free quantity over every row of the snapshot with
                                 ' this free product, not just consecutive ones; rows with 2 and 3
                                 ' give 5 in column 12.
                                 Dim lngOrdQty As Double = 0
-                                If strPrevProdid <> .Rows(RowNum).Item("FreeProdid") Then
+                                If strPrevProdid <> .Rows(RowNum).Item("FreeProdid") And strFilledProdid.Contains("'" & CStr(.Rows(RowNum).Item("FREEPRODID")) & "'") = False Then
+                                    strFilledProdid = strFilledProdid & CStr(.Rows(RowNum).Item("FREEPRODID")) & "','"
                                     ' Chooses the target grid row: data row 0 reuses the grid's
                                     ' last row, a different product otherwise appends a row, and
                                     ' the same product as the last grid row overwrites it. Blank
@@ -237,8 +238,7 @@ Partial Public Class frmPacklistNew
                                     End If
                                 End If
                             End If
-                            ' Updated for every row, including those with no free quantity, which
-                            ' ends a run of the same product.
+                            ' Updated for every row, including those with no free quantity.
                             strPrevProdid = .Rows(RowNum).Item("FREEPRODID")
                         Next
                     End With
