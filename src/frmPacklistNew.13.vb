@@ -178,7 +178,7 @@ Partial Public Class frmPacklistNew
                                 End If
                                 ' Quantity is the product's TotAlocQty, value is RATE2 ×
                                 ' TotAlocQty, and OrdQty is passed last.
-                                cm.Get_Scheme(ModGlobal.gStrCompCode, ModGlobal.gStrLocCode, strProdID, Val(dtbl.Rows(i).Item("TotAlocQty")), ModGlobal.gStrLoginDate, ModGlobal.gStrLocCode, strCustType, _
+                                cm.Get_Scheme(ModGlobal.gStrCompCode, ModGlobal.gStrLOBCode, strProdID, Val(dtbl.Rows(i).Item("TotAlocQty")), ModGlobal.gStrLoginDate, ModGlobal.gStrLocCode, strCustType, _
                                 strTaxBase, strOblAccCode, "", "D", strFreeProdID, strSchemeNo, _
                                 strSchemeType, DiscPrice, Val(dtbl.Rows(i).Item("TotAlocQty")), dblSchemeRate, StrFilePath, Val(dtbl.Rows(i).Item(StrProrataRate)) * Val(dtbl.Rows(i).Item("TotAlocQty")), _
                                 False, False, 0, Discrate, struserSchemeNo, strCall, _
