@@ -296,10 +296,9 @@ Partial Public Class FrmProdInfo
                 Next
             End If
 
-            ' The grid is widened and cmbTaxType refilled only when at least one other tax exists.
-            ' With none, the grid keeps 25 columns and cmbTaxType is neither cleared nor filled
-            ' here.
-            If dsOtherTaxes.Tables(0).DefaultView.Count > 0 Then
+            ' The grid is widened by the other taxes and the key column, and cmbTaxType is
+            ' refilled. With no other taxes, the grid gets 26 columns with the key column in 25.
+            If dsOtherTaxes.Tables(0) IsNot Nothing Then
                 Dim Utils As Utilities.Utilities
 
                 mintOtherTaxes = dsOtherTaxes.Tables(0).DefaultView.Count
