@@ -15,9 +15,9 @@ Partial Public Class FrmProdInfo
                 txtTax3.Focus()
             End If
 
-            ' Only Escape, Up, Right and Down get past this guard; every other key, Enter
+            ' Only Escape, Left, Up, Right and Down get past this guard; every other key, Enter
             ' included, ends the handler here.
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -62,7 +62,7 @@ Partial Public Class FrmProdInfo
                 txtTax4.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -96,7 +96,7 @@ Partial Public Class FrmProdInfo
                 txtTax5.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -131,7 +131,7 @@ Partial Public Class FrmProdInfo
                 txtTax6.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -167,7 +167,7 @@ Partial Public Class FrmProdInfo
                 txtTax7.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -201,7 +201,7 @@ Partial Public Class FrmProdInfo
                 txtTax8.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -235,7 +235,7 @@ Partial Public Class FrmProdInfo
                 txtTax9.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -288,7 +288,7 @@ Partial Public Class FrmProdInfo
     ''' </summary>
     Private Sub txtCentralTax_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtCentralTax.KeyDown
         Try
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -321,7 +321,7 @@ Partial Public Class FrmProdInfo
     Private Sub txtOctroi_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtOctroi.KeyDown
 
         Try
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -353,7 +353,7 @@ Partial Public Class FrmProdInfo
     Private Sub txtTax9_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTax9.KeyDown
 
         Try
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -470,7 +470,7 @@ Partial Public Class FrmProdInfo
     ''' </summary>
     Private Sub txtExcisePer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtExcisePer.KeyDown
         Try
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then Exit Sub
             Select Case e.KeyCode
                 Case Keys.Left
                     If flxTax.Col <> 1 Then flxTax.Col = flxTax.Col - 1
@@ -517,7 +517,7 @@ Partial Public Class FrmProdInfo
         ' Text that is blank or all spaces clears the cell instead of being formatted.
         If Trim(txtExcisePer.Text) = "" Then
             flxTax.TextMatrix(flxTax.RowSel, 16) = ""
-        Else
+        ElseIf IsNumeric(txtExcisePer.Text) Then
             ' Stored with exactly two decimals: typing "12.5" stores "12.50", and "7" stores
             ' "7.00".
             flxTax.TextMatrix(flxTax.RowSel, 16) = FormatNumber(txtExcisePer.Text, 2)
