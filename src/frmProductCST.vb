@@ -760,7 +760,7 @@ Public Class frmProductCST
 
 
     ''' <summary>
-    ''' Enter sends focus to the Old CST editor. Up, Down and Right move the grid's current cell
+    ''' Enter sends focus to the Old CST editor. Left, Up, Down and Right move the grid's current cell
     ''' within its bounds and then call flxTax_EnterCell directly to move the editors, and all other
     ''' keys are left to the text box.
     ''' </summary>
@@ -770,7 +770,7 @@ Public Class frmProductCST
                 txtflxOldCST.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then
                 Exit Sub
             End If
 
@@ -821,7 +821,7 @@ Public Class frmProductCST
                 txtflxCST.Focus()
             End If
 
-            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then
+            If e.KeyCode <> Keys.Escape And e.KeyCode <> Keys.Left And e.KeyCode <> Keys.Up And e.KeyCode <> Keys.Right And e.KeyCode <> Keys.Down Then
                 Exit Sub
             End If
 
