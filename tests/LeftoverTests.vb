@@ -123,6 +123,25 @@ Public Class LeftoverTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ProdInfoSavesForALocationWithoutOtherTaxes()
+        BusServices.Db.Execute("DELETE FROM SndHoOtherTax")
+        Dim frm As FrmProdInfo = OpenProdInfo()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.cmdTeamDataView.PerformClick()
+        ' With no other taxes the "Select" column is column 25.
+        frm.CmdEdit.PerformClick()
+        Ui.Pick(frm.cmbTaxType, "LST")
+        frm.flxTax.TextMatrix(GridRow(frm.flxTax, "LT001"), 25) = "Y"
+        frm.txtNewTax.Text = "5"
+        frm.cmdApply.PerformClick()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(5.0, CDbl(BusServices.Db.Scalar("SELECT LocalTaxRate FROM SndHoProdInfo WHERE PROD_ID = 'LT001'")))
+        frm.Close()
+    End Sub
+
     ''' <summary>A double click on a data cell of the grid, as the mouse gives it.</summary>
     Private Sub DoubleClickCell(ByVal flx As AxMSFlexGridLib.AxMSFlexGrid, ByVal intRow As Integer, ByVal intCol As Integer)
         flx.Row = intRow

@@ -163,6 +163,29 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ProductAnalysisKeepsTheListedValuesAfterASave()
+        Dim frm As FrmProductAnalysis = OpenProductAnalysis()
+        AddAnalysis(frm, "ANALGESIC")
+        AddAnalysis(frm, "ANTIBIOTIC")
+        frm.icmbprod_attb_id.SelectedIndex = -1
+        Ui.Pick(frm.icmbprod_attb_id, "THERAPEUTIC GROUP")
+        frm.cmdTeamDataView.PerformClick()
+        AddAnalysis(frm, "ANTACID")
+        Assert.Equal(4, frm.fgrProdAnal.Rows)
+        frm.fgrProdAnal.Row = 1
+        Raise(frm.fgrProdAnal, "OnClick")
+        frm.CmdEdit.PerformClick()
+        frm.txtprod_anal_name.Text = "ANALGESICS"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(4, frm.fgrProdAnal.Rows)
+        Assert.Equal("ANALGESICS", frm.fgrProdAnal.TextMatrix(1, 1))
+        Assert.Equal("ANTACID", frm.fgrProdAnal.TextMatrix(3, 1))
+        frm.Close()
+    End Sub
+
     Private Sub SeedProductsAndCustomer()
         BusServices.Db.Execute("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, UOM, ISACTIVE) VALUES " &
             "('C01', 'L01', 'P00011', 'CET10', 'CETIRIZINE 10 TAB', 'STRIP', 'Y'), ('C01', 'L01', 'P00012', 'AZI500', 'AZITHROMYCIN 500 TAB', 'STRIP', 'Y')")
