@@ -72,9 +72,9 @@ Partial Public Class frmBatchMaster
 
                 Next lngCount
                 ' The For variable keeps its exit value, count+1, so this loop carries on from the
-                ' first unused slot. For example, with 3 rate types, slots 4 to 8 are blanked and
+                ' first unused slot. For example, with 3 rate types, slots 4 to 9 are blanked and
                 ' hidden.
-                For lngCount = lngCount To 8
+                For lngCount = lngCount To 9
                     .LabelArray(lngCount).Text = ""
                     .LabelArray(lngCount).Visible = False
                     .TextBoxArray(lngCount).Visible = False
@@ -284,15 +284,14 @@ Partial Public Class frmBatchMaster
                 .set_ColAlignment(1, MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter)
                 .set_FixedAlignment(1, MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter)
 
-                ' Column 23 ends with the header "State ID" because the second set_TextMatrix
-                ' below replaces "Key Column". The width 0 set here keeps it hidden.
+                ' Column 23 is the key column. The width 0 set here keeps it hidden.
                 .set_TextMatrix(0, 23, "Key Column")
                 .set_ColWidth(23, 0)
                 .set_ColAlignment(23, MSFlexGridLib.AlignmentSettings.flexAlignRightCenter)
                 .set_FixedAlignment(23, MSFlexGridLib.AlignmentSettings.flexAlignRightCenter)
 
-                .set_TextMatrix(0, 23, "State ID")
-                ' Column 2 is hidden with width 0; no header text is given to it here.
+                .set_TextMatrix(0, 2, "State ID")
+                ' Column 2 keeps each row's state ID and is hidden with width 0.
                 .set_ColWidth(2, 0)
                 .set_ColAlignment(2, MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter)
                 .set_FixedAlignment(2, MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter)
