@@ -232,6 +232,27 @@ Public Class ReturnTests
     End Sub
 
     <Fact>
+    Public Sub IssueToScrapSavesAfterTheSavePromptWasAnsweredNo()
+        LoginAtDepot()
+        BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) VALUES " & _
+            "('C01', 'L01', 'PNDP', 'PNDP/RGA/000003', '2026-04-01 00:00:00', 'P00001', 'PB001', 'A000005', 'A000005', 5)")
+        Dim frm As frmIssueToScrap = OpenIssueToScrap("I", "mnuIssueToScrap", "Issue To Scrap")
+        Ui.Pick(frm.cmbReason, "BREAKAGE/DAMAGE")
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        frm.FlxDet.set_TextMatrix(1, 7, "2")
+        frm.txtRemark.Text = "torn cartons"
+        Ui.Answer("No")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Issue To Scrap No. ") AndAlso m.Contains("Successfully"))
+        Assert.Equal(2.0, CDbl(Rows("SELECT OUT_QTY FROM SndNonSaleableStock WHERE DOC_ID = 'PNDP/RGA/000003'")(0)("OUT_QTY")))
+    End Sub
+
+    <Fact>
     Public Sub IssueToLocationSendsTheStockToTheChosenLocation()
         LoginAtDepot()
         BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) VALUES " & _
