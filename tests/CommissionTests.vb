@@ -183,6 +183,29 @@ Public Class CommissionTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub OrderBdssUpdatesTheTypesOfALineAddedWhileEditing()
+        Ui.Login()
+        AddAgent("AG1", "AGENT ONE")
+        Dim frm As frmOrderCommission = SaveOrderBdss("AG1")
+        frm.cmbPartyName.SelectedValue = "AG1"
+        frm.CmdFind.PerformClick()
+        frm.dgrdOrderComDetails.CurrentCell = frm.dgrdOrderComDetails.Rows(0).Cells("ACC_NAME")
+        DoubleClick(frm.dgrdOrderComDetails)
+        frm.CmdEdit.PerformClick()
+        OrderLine(frm, "ORD3", "P00001", "2", "30", 0)
+        frm.dgrdOrderCom.CurrentCell = frm.dgrdOrderCom.Rows(2).Cells("ORDER_NO")
+        Raise(frm.dgrdOrderCom, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 2))
+        frm.ChkListComType.SetItemChecked(0, False)
+        frm.ChkListComType.SetItemChecked(1, True)
+        frm.cmdUpdate.PerformClick()
+        Save(frm.CmdSave)
+        Dim drType As DataRowCollection = Rows("SELECT t.COMMISSIONTYPE_ID FROM SndOrderBDSType t JOIN SndOrderBDSDetails d ON d.ORDERBDSDETAILS_ID = t.ORDERBDSDETAILS_ID WHERE d.ORDER_NO = 'ORD3'")
+        Assert.Equal(1, drType.Count)
+        Assert.Equal(CLng(CType(frm.ChkListComType.DataSource, DataTable).Rows(1)("CommissionType_ID")), CLng(drType(0)(0)))
+        frm.Close()
+    End Sub
+
     ' ---------------------------------------------------------------- BDSS payment
 
     Private Shared Function OpenPay() As FrmCommissionPayment
