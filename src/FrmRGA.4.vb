@@ -509,8 +509,8 @@ Partial Public Class FrmRGA
                     If CmbProduct.SelectedItem.col1 <> "" And Not Trim(txtBatchNumber.Text) = "" Then
                         Dim strXMLFileName_RGA As String
                         Dim strXMLFileName_RGA_XS As String
-                        ' The file name is "P" + product col2 + trimmed batch + "RGA", with spaces
-                        ' and slashes turned into hyphens so it forms one file name. For example,
+                        ' The file name is "P" + product col2 + trimmed batch + "RGA", with spaces,
+                        ' slashes and colons turned into hyphens so it forms one file name. For example,
                         ' col2 "A12" and batch "B 01/2" give "PA12B-01-2RGA.xml".
                         strXMLFileName_RGA = "P" & CmbProduct.SelectedItem.col2 & Trim(txtBatchNumber.Text) & "RGA" & ".xml"
                         strXMLFileName_RGA_XS = "P" & CmbProduct.SelectedItem.col2 & Trim(txtBatchNumber.Text) & "RGA"
@@ -520,6 +520,8 @@ Partial Public Class FrmRGA
 
                         strXMLFileName_RGA = Replace(strXMLFileName_RGA, "/", "-")
                         strXMLFileName_RGA_XS = Replace(strXMLFileName_RGA_XS, "/", "-")
+                        strXMLFileName_RGA = Replace(strXMLFileName_RGA, ":", "-")
+                        strXMLFileName_RGA_XS = Replace(strXMLFileName_RGA_XS, ":", "-")
 
                         ' In EDIT mode the invoice list is not reloaded from the product file
                         ' under the ProductData folder.
