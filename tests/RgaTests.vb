@@ -119,4 +119,35 @@ Public Class RgaTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ABlankCartonSettingStillLetsAReturnBeSaved()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = '' WHERE PARAM_ID = 'gstrCartonDetailsinRGA'")
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = OpenRga(False)
+        FillReturn(frm, "4", "SALEABLE RETURN")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.True(Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.False(frm.txtCartonNo.Visible)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub APriceAboveTheMrpIsSavedWhenTheMrpCheckIsOff()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = 'FALSE' WHERE PARAM_ID = 'gblnMRPgreaterthenPTS'")
+        LoginAtDepot()
+        ' The invoice's price 60 is above its MRP 50.
+        Ui.SeedInvoice("RGC01", "RGA TEST CHEMISTS", 71, 60)
+        Exec("UPDATE SndBatch SET QTY = 20 WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")
+        Dim frm As FrmRGA = OpenRga(False)
+        FillReturn(frm, "4", "SALEABLE RETURN")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.True(Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count = 1, String.Join(" | ", Ui.Messages))
+        frm.Close()
+    End Sub
+
 End Class
