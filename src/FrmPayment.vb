@@ -41,8 +41,9 @@ Public Class FrmPayment
     Dim blnOSDeduct As Boolean
     Dim blnVATDeduct As Boolean
     ''' <summary>
-    ''' Totals returned by the OS and VAT reimbursement dialogs. GetOSVatReimbursmentAmount adds
-    ''' them to the net amount, and the ADD branch of CmdSave_Click adds them to the header totals.
+    ''' Totals returned by the OS and VAT reimbursement dialogs. The OS total reaches the net through
+    ''' txtOSReimburse. GetOSVatReimbursmentAmount adds the VAT total to the net amount, and the ADD
+    ''' branch of CmdSave_Click adds it to the header OS total.
     ''' </summary>
     Public TotalOSAmt As Double
     Public TotalVatAmt As Double
@@ -465,10 +466,13 @@ Public Class FrmPayment
 
             cmdVATDeduction.Enabled = True
             cmdOSDeduction.Enabled = True
-            ' These zero the totals held on FrmOSVATDetails. This form's own TotalOSAmt and
-            ' TotalVatAmt fields are not changed here.
+            ' These zero the totals held on FrmOSVATDetails and this form's own TotalOSAmt and
+            ' TotalVatAmt fields, and start a fresh set of reimbursement picks.
             FrmOSVATDetails.TotalOSAmt = 0
             FrmOSVATDetails.TotalVatAmt = 0
+            TotalOSAmt = 0
+            TotalVatAmt = 0
+            dsReimbursement = New DataSet
             cmdOSDeduction.Enabled = True
             cmdVATDeduction.Enabled = True
             cmdVatReimbursment.Enabled = True
@@ -608,9 +612,9 @@ Public Class FrmPayment
 
                     If dgRow.Cells("Interest_Days").Value > 0 Then
                         ' The calculation runs in this order. Net_Amt times the Interest rate over
-                        ' 100, then divided by the interest days, then by 365. Example: 10000 × 18
-                        ' / 100 = 1800, then 1800 / 20 = 90, then 90 / 365 ≈ 0.25.
-                        dgRow.Cells("Interest_Amt").Value = ((dgRow.Cells("Net_Amt").Value * Val(dgRow.Cells("Interest").Value)) / 100) / intInterestDate / 365
+                        ' 100, then multiplied by the interest days, then divided by 365. Example:
+                        ' 10000 × 18 / 100 = 1800, then 1800 × 20 = 36000, then 36000 / 365 ≈ 98.63.
+                        dgRow.Cells("Interest_Amt").Value = ((dgRow.Cells("Net_Amt").Value * Val(dgRow.Cells("Interest").Value)) / 100) * intInterestDate / 365
 
                     ElseIf dgRow.Cells("Chk").Value = "True" Then
                         dgRow.Cells("Interest_Amt").Value = 0
@@ -718,14 +722,15 @@ Public Class FrmPayment
 
 #Region "Cancel Commission Combo "
     ''' <summary>
-    ''' When the agent combo loses focus, that agent's credit period is fetched and shown. Any error
-    ''' is swallowed, and an empty result leaves the box unchanged, so the previous agent's value
-    ''' can remain.
+    ''' When the agent combo loses focus, that agent's credit period is fetched and shown. The box is
+    ''' cleared first, so an error or an empty result leaves it empty; an error is shown in the
+    ''' status box.
     ''' </summary>
     Private Sub cmbPartyName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmbPartyName.Validating
         Try
             Dim objWscmp As New BusServices.WsPayment.WsPayment
             Dim dstcredit As New DataSet
+            txtCreditPeriod.Text = ""
             dstcredit = objWscmp.GetCreditPeriod(cmbPartyName.SelectedValue)
             If dstcredit.Tables("Commission").Rows.Count > 0 Then
                 With dstcredit.Tables("Commission").Rows(0)
@@ -734,6 +739,7 @@ Public Class FrmPayment
             End If
 
         Catch exp As Exception
+            txtInformation.Text = "ERROR Occured : " & exp.Message
         End Try
     End Sub
 #End Region
@@ -792,8 +798,8 @@ Public Class FrmPayment
                         dttOSVAT = CType(dgrdOSDeduction.DataSource, DataTable).Copy()
                         dstPayment.Tables.Add(dttOSVAT)
                     End If
-                    ' ADD builds a fresh header row from the form. Here TotalNet_Amt adds the OS
-                    ' reimbursement dialog total and TotalOS_Amt adds the VAT dialog total. EDIT
+                    ' ADD builds a fresh header row from the form. Here TotalOS_Amt adds the VAT
+                    ' dialog total. EDIT
                     ' changes only the amount columns of the loaded header row and keeps its
                     ' account, date and credit period. It also writes the box values without those
                     ' dialog totals.
@@ -807,7 +813,7 @@ Public Class FrmPayment
                         drHead("TotalST_Amt") = Val(TxtSTAmt.Text)
                         drHead("TotalBDSPayable_Amt") = Val(TxtBDSPayAmt.Text)
                         drHead("TotalTDS_Amt") = Val(txtTDSAmt.Text)
-                        drHead("TotalNet_Amt") = Val(txtNetAmt.Text) + Val(TotalOSAmt)
+                        drHead("TotalNet_Amt") = Val(txtNetAmt.Text)
                         drHead("TotalOS_Amt") = Val(txtOSAmt.Text) + Val(TotalVatAmt)
                         drHead("TotalVat_Amt") = 0
                         drHead("TotalAdvance_Amt") = Val(txtAdvanceAmt.Text)
@@ -843,7 +849,7 @@ Public Class FrmPayment
                     ' leaves nothing on screen to retry.
                     CmdCancel.PerformClick()
                     Me.Cursor = Cursors.Default
-                    CmdEdit.Enabled = mblnCanEdit
+                    CmdEdit.Enabled = False
             End Select
 
         Catch exp As Exception
@@ -1095,13 +1101,14 @@ Public Class FrmPayment
     End Sub
 
     ''' <summary>
-    ''' Adds both dialog totals to the net shown on screen, on top of whatever GetAmount last wrote.
+    ''' Adds the VAT dialog total to the net shown on screen, on top of whatever GetAmount last
+    ''' wrote. The OS dialog total already reaches the net through txtOSReimburse.
     ''' </summary>
     Private Sub GetOSVatReimbursmentAmount()
         Dim dblNetAmt As Double
 
         dblNetAmt = Val(txtNetAmt.Text)
-        txtNetAmt.Text = Math.Round(Val(dblNetAmt) + Val(TotalOSAmt) + Val(TotalVatAmt), 2)
+        txtNetAmt.Text = Math.Round(Val(dblNetAmt) + Val(TotalVatAmt), 2)
 
 
     End Sub
@@ -1148,6 +1155,7 @@ Public Class FrmPayment
                 cmdOSReimbursment.Enabled = False
 
             End If
+            objFrmOSVAT.Dispose()
             objFrmOSVAT = Nothing
 
         Catch ex As Exception
@@ -1173,6 +1181,7 @@ Public Class FrmPayment
             objFrmOSVAT.dsReimbursement = dsReimbursement
             objFrmOSVAT.ShowDialog()
             TotalVatAmt = objFrmOSVAT.TotalVatAmt
+            objFrmOSVAT.Dispose()
             objFrmOSVAT = Nothing
 
             cmdVatReimbursment.Enabled = False
