@@ -62,6 +62,8 @@ Partial Public Class FrmCRDE
                         End If
                     End If
                 Next
+                ' Drops the spare slot past the last customer added.
+                If CustDocCount > 0 Then ReDim Preserve objWSCDMisc(CustDocCount - 1)
                 '[End] Added Code for R3-29398
                 GoTo NextStep
             End If
@@ -75,9 +77,9 @@ Partial Public Class FrmCRDE
                     For c = 0 To objWSCDMisc.Length - 1
                         If objWSCDMisc(c).CustNo = flxCNDN.TextMatrix(k, 5).Trim Then
                             If objWSCDMisc(c).InvoiceId = flxCNDN.TextMatrix(k, 3).Trim Then
-                                objWSCDMisc(CustDocCount).CGSTAMT = CDbl(flxCNDN.TextMatrix(k, 54))
-                                objWSCDMisc(CustDocCount).SGSTAMT = CDbl(flxCNDN.TextMatrix(k, 55))
-                                objWSCDMisc(CustDocCount).IGSTAMT = CDbl(flxCNDN.TextMatrix(k, 56))
+                                objWSCDMisc(c).CGSTAMT = objWSCDMisc(c).CGSTAMT + CDbl(flxCNDN.TextMatrix(k, 54))
+                                objWSCDMisc(c).SGSTAMT = objWSCDMisc(c).SGSTAMT + CDbl(flxCNDN.TextMatrix(k, 55))
+                                objWSCDMisc(c).IGSTAMT = objWSCDMisc(c).IGSTAMT + CDbl(flxCNDN.TextMatrix(k, 56))
                                 flg = True
                                 Exit For
                             End If
