@@ -239,6 +239,29 @@ Public Class ChequeTests
     End Sub
 
     <Fact>
+    Public Sub PDCMasterListsAnOpenInvoiceAfterSettledOnes()
+        Ui.Login()
+        SeedCustomer()
+        For Each strNo In New String() {"2", "3"}
+            Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT) VALUES (?, 'C01', 'HDOF', 'L01', 'IN', ?, ?, ?, 'C0001', 500)", "HDOF/IN/00000" & strNo, CInt(strNo), strNo, gStrLoginDate.Date)
+        Next
+        ' Invoices 1 and 2 are settled in full by a deposited PDC; invoice 3 is open.
+        Exec("INSERT INTO SndBlankcheque (DOC_ID, COM_ID, LOC_ID, STATUS) VALUES ('HDOF/PD/000009', 'C01', 'HDOF', 'Y')")
+        Exec("INSERT INTO SndPDCInvoice (DOC_ID, SEQ_ID, INV_ID, ADJAMT) VALUES ('HDOF/PD/000009', 1, 'HDOF/IN/000001', 10000), ('HDOF/PD/000009', 2, 'HDOF/IN/000002', 500)")
+        Dim frm As New FrmPDCheques
+        frm.strMnuItem = "mnuPDC"
+        frm.Show()
+        Ui.Pump()
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.icmbcustName, "APOLLO PHARMACY")
+        frm.cmdView.PerformClick()
+        Assert.Equal(3, frm.FlxList.Rows)
+        Assert.Equal("3", frm.FlxList.TextMatrix(1, 6))
+        Assert.Equal("500.00", frm.FlxList.TextMatrix(1, 11))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ChequeDepositTurnsDuePDCsIntoBankReceipts()
         Ui.Login()
         SeedCustomer()
