@@ -370,6 +370,40 @@ Public Class ReceiptTests
     End Sub
 
     <Fact>
+    Public Sub BounceReceiptKeepsTheChequeDateGiven()
+        LoginAtBranch()
+        BouncedReceipt()
+        Dim frm As New FrmReceipts
+        frm.strMnuItem = "mnuBounceReceipts"
+        frm.Text = "Bounce Receipts"
+        frm.Show()
+        Ui.Pump()
+        frm.cmdAdd.PerformClick()
+        frm.CmbLoc.SelectedValue = "KTH1"
+        frm.CmbLob.SelectedValue = "L01"
+        frm.txtInvNo.Text = "901"
+        frm.DtpInvDate.Checked = True
+        frm.DtpInvDate.Value = gStrLoginDate
+        frm.CmdDetails.PerformClick()
+        Ui.Pump()
+        frm.txtRecChqNo.Text = "222334"
+        frm.dtpRecChq_date.Checked = True
+        frm.dtpRecChq_date.Value = CDate(gStrLoginDate).AddDays(-3)
+        frm.txtRecChq_Amt.Text = "1000"
+        frm.txtBounceCharge.Text = "0"
+        frm.txtnstCharge.Text = "0"
+        frm.txtCashDisc.Text = "0"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Ui.Answer("OK")
+        Dim r As DataRowCollection = Rows("SELECT CHQ_DATE FROM SndBounceInv WHERE LOC_ID = 'KTH1'")
+        Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
+        Assert.Equal(CDate(gStrLoginDate).AddDays(-3).Date, CDate(r(0)("CHQ_DATE")).Date)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ConfirmationLetterIsWrittenForTheBouncedCheque()
         LoginAtBranch()
         Dim strBounced As String = BouncedReceipt()
