@@ -208,6 +208,23 @@ Public Class Leftover3Tests
     End Sub
 
     <Fact>
+    Public Sub Payment_InterestGrowsWithTheDaysBeyondTheCreditPeriod()
+        Ui.Login()
+        SeedAgent("AGP5", "MEHTA AGENCIES")
+        SeedLinkedInvoice("AGP5", "8007", "777777")
+        Dim frm As FrmPayment = OpenPayment()
+        ViewAgent(frm, "AGP5")
+        Tick(frm.dgrdPayment, 0)
+        ' Interest days times the yearly rate (18 %) over 365.
+        With frm.dgrdPayment.Rows(0)
+            Dim dblDays As Double = CDbl(.Cells("Interest_Days").Value)
+            Assert.True(dblDays > 0)
+            Assert.Equal(Math.Round(CDbl(.Cells("Net_Amt").Value) * 18 / 100 * dblDays / 365, 4), Math.Round(CDbl(.Cells("Interest_Amt").Value), 4))
+        End With
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub Payment_NoPartyOrNoChequeShowsMessageAndSavesNothing()
         Ui.Login()
         SeedAgent("AGP3", "RAVI AGENCIES")
