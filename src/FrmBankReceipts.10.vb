@@ -355,11 +355,15 @@ Partial Public Class FrmBankReceipts
 			End If
 
 			Dim ErrorString As String
-			' strStartDate is passed with its default value; a non-empty result is only displayed,
-			' and ValidateForm then decides whether to stop.
+			' strStartDate is passed with its default value; a non-empty result is shown and the
+			' handler leaves without a reversal.
 			ErrorString = obsOrder.ValidateTransactDate(gStrCompCode, gStrLocCode, gStrLoginDate, strStartDate, gStrLOBCode)
 
-			If ErrorString <> "" Then MsgBox(ErrorString, MsgBoxStyle.Information, "Error Message")
+			If ErrorString <> "" Then
+				MsgBox(ErrorString, MsgBoxStyle.Information, "Error Message")
+				Me.Cursor = System.Windows.Forms.Cursors.Default
+				Exit Sub
+			End If
 			If ValidateForm() = False Then
 				DdBusService = Nothing
 				utils = Nothing
