@@ -91,6 +91,42 @@ Public Class Leftover2Tests
     End Sub
 
     <Fact>
+    Public Sub PurchaseReturn_GrnLoadedTwice_SavesTheReceivedQuantityLessPaidReturns()
+        ' 20 received with 4 free; an earlier return took back 5 and 2 free.
+        SeedGrn("906")
+        BusServices.Db.Execute("UPDATE SndFGRNDetail SET FREE_QTY = 4 WHERE DOC_ID = 'PNDP/PGRN/906'")
+        BusServices.Db.Execute("INSERT INTO SndRGA (DOC_ID, COM_ID, LOC_ID, DOC_TYPE, DOC_SUB_TYPE) VALUES ('PNDP/RGAP/1', 'C01', 'PNDP', 'RGAP', 'PR')")
+        BusServices.Db.Execute("INSERT INTO SndRGADetail (DOC_ID, SEQ_ID, PROD_ID, BATCH_ID, MAIN_ID, QTY, FQTY) VALUES ('PNDP/RGAP/1', 1, 'P00001', 'PB001', 'PNDP/PGRN/906', 5, 2)")
+        LoginAtDepot()
+        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(False)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
+        frm.txtLRNo.Text = "LR-57"
+        frm.DtpLRDate.Checked = True
+        frm.FgDet.Row = 1
+        frm.FgDet.Col = 5
+        Ui.Pick(frm.cmbProduct, "PARACETAMOL 500MG TAB")
+        Ui.Pick(frm.cmbBatch, "PB001")
+        frm.CmdView.PerformClick()
+        Ui.Pick(frm.CmbGRN, "906")
+        ' Focus leaves the receipt box twice: the receipt is loaded again.
+        Raise(frm.CmbGRN, "OnValidated", EventArgs.Empty)
+        Raise(frm.CmbGRN, "OnValidated", EventArgs.Empty)
+        frm.TxtRetQty.Text = "5"
+        Raise(frm.TxtRetQty, "OnValidated", EventArgs.Empty)
+        Ui.Pick(frm.cmbReason, "DAMAGED IN TRANSIT")
+        Raise(frm.cmbReason, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Ui.Pump()
+        WhenShown(Of FrmBilling)(Sub(b) b.CmdOK.PerformClick())
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim drLine As DataRowCollection = Rows("SELECT INV_QTY FROM SndRGADetail WHERE DOC_ID <> 'PNDP/RGAP/1'")
+        Assert.True(drLine.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(15.0, CDbl(drLine(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub PurchaseReturn_BlankLrNo_ShowsMessageAndSavesNothing()
         SeedGrn("902")
         LoginAtDepot()
