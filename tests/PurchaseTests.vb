@@ -116,6 +116,26 @@ Public Class PurchaseTests
     End Sub
 
     <Fact>
+    Public Sub NewBatchTakesTheRatesOfTheLocationsState()
+        LoginAtDepot()
+        ' The latest batch also has Gujarat's rates, which sort before Maharashtra's.
+        BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF) VALUES ('C01', 'L01', 'PNDP', 'P00001', 'PB001', 'GJ', 70, 65, 60, 55)")
+        Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
+        AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-103", "400")
+        WhenShown(Of FrmNewBatchEntry)(Sub(dlg)
+                                          dlg.dtpMfgDate.Value = New Date(2026, 3, 1)
+                                          dlg.dtpExpDate.Value = New Date(2028, 2, 1)
+                                          dlg.btnOk.PerformClick()
+                                      End Sub)
+        Ui.Answer("Yes")
+        AddLine(frm, "PARACETAMOL 500MG TAB", "PB778", "10", "0")
+        SaveThroughTaxDetails(frm)
+        Dim drLine As DataRowCollection = Rows("SELECT MRP FROM SndFGRNDetail WHERE BATCH_ID = 'PB778'")
+        Assert.True(drLine.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(50.0, CDbl(drLine(0)(0)))
+    End Sub
+
+    <Fact>
     Public Sub PurchaseGrnWithoutTransporterShowsTheFormsMessageAndSavesNothing()
         LoginAtDepot()
         Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
