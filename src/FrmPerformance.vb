@@ -66,8 +66,9 @@ Public Class FrmPerformance
     End Sub
 
     ''' <summary>
-    ''' Months depend on both division and year, so they are loaded only when both combos have a
-    ''' selection. The division's col2 and the year's col2 are the keys sent to GetMonth.
+    ''' Months depend on both division and year: the list is emptied, then loaded only when both
+    ''' combos have a selection; a division change runs this too. The division's col2 and the year's
+    ''' col2 are the keys sent to GetMonth.
     ''' </summary>
     Private Sub cmbYear_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbYear.SelectedIndexChanged
         Try
@@ -75,6 +76,7 @@ Public Class FrmPerformance
             Dim objUtility As New Utilities.Utilities
             Dim dsMonth As DataSet
             Dim strComboArray() As String
+            cmbMonth.Items.Clear()
             If cmbLOB.SelectedItem IsNot Nothing And cmbYear.SelectedItem IsNot Nothing Then
                 dsMonth = objPerformance.GetMonth(gStrCompCode, cmbLOB.SelectedItem.col2, "HDOF", cmbYear.SelectedItem.col2)
                 If dsMonth.Tables(0).Rows.Count > 0 Then
@@ -98,7 +100,8 @@ Public Class FrmPerformance
 
     ''' <summary>
     ''' Changing division clears the zone and HQ selections first, so a zone from the old division
-    ''' is never paired with the new one. Zones are then reloaded from the division's col2.
+    ''' is never paired with the new one. Zones are then reloaded from the division's col2, and the
+    ''' months for the new division.
     ''' </summary>
     Private Sub cmbLOB_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLOB.SelectedIndexChanged
         Try
@@ -122,6 +125,7 @@ Public Class FrmPerformance
                     objUtility.Fill_IBISCombo(cmbZoneName, dsZone, strComboArray1)
                 End If
             End If
+            cmbYear_SelectedIndexChanged(sender, e)
             dgDetails.DataSource = Nothing
             dsZone = Nothing
             objPerformance = Nothing
@@ -156,6 +160,8 @@ Public Class FrmPerformance
                     objUtility.Fill_IBISCombo(cmbHQCode, dsHQ, strComboArray)
                     strComboArray1 = New String() {"MKTH_ANAL_NAME", "MKTH_ANAL_CODE", "MKTH_ANAL_ID"}
                     objUtility.Fill_IBISCombo(cmbHQName, dsHQ, strComboArray1)
+                Else
+                    cmbHQCode.Items.Clear() : cmbHQName.Items.Clear()
                 End If
                 dsHQ = Nothing
                 objPerformance = Nothing
@@ -194,6 +200,8 @@ Public Class FrmPerformance
                     objUtility.Fill_IBISCombo(cmbHQCode, dsHQ, strComboArray)
                     strComboArray1 = New String() {"MKTH_ANAL_NAME", "MKTH_ANAL_CODE", "MKTH_ANAL_ID"}
                     objUtility.Fill_IBISCombo(cmbHQName, dsHQ, strComboArray1)
+                Else
+                    cmbHQCode.Items.Clear() : cmbHQName.Items.Clear()
                 End If
             End If
             dgDetails.DataSource = Nothing
@@ -288,6 +296,7 @@ Public Class FrmPerformance
             ' month's col3 and col4 are converted with CDate into the period's start and end, so
             ' text CDate cannot parse throws and ends in the catch.
             dsPerformance = objPerformance.GetSales(gStrCompCode, cmbLOB.SelectedItem.col2, cmbHQName.SelectedItem.col2, cmbYear.SelectedItem.col2, CDate(cmbMonth.SelectedItem.col3), CDate(cmbMonth.SelectedItem.col4))
+            CmdSave.Enabled = False
             ' An empty result clears the grid, leaving the Edit button as it was.
             If dsPerformance.Tables(0).Rows.Count > 0 Then
                 dgDetails.DataSource = dsPerformance.Tables(0)
@@ -337,6 +346,7 @@ Public Class FrmPerformance
             End If
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
     End Sub
