@@ -29,8 +29,8 @@ Public Class FrmTarget
     ''' </summary>
     Public strMnuItem As String
     ''' <summary>
-    ''' CmdEdit_Click sets this to "EDIT" and CmdCancel_Click clears it. dgList_KeyDown acts on
-    ''' Delete only while it is "EDIT".
+    ''' CmdEdit_Click sets this to "EDIT" and CmdCancel_Click and View clear it. dgList_KeyDown
+    ''' acts on Delete only while it is "EDIT".
     ''' </summary>
     Private strMode As String
 #End Region
@@ -87,7 +87,7 @@ Public Class FrmTarget
     ''' <summary>
     ''' Checks that a territory code, a territory name and a year are chosen, focusing the first one
     ''' missing. It then fetches that territory's targets for that year and binds them read-only.
-    ''' Edit becomes enabled only if the user has edit rights.
+    ''' Edit becomes enabled only if the user has edit rights, and Save waits for Edit.
     ''' </summary>
     Private Sub btnView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnView.Click
         Dim ds As DataSet
@@ -145,8 +145,11 @@ Public Class FrmTarget
             Next
             Me.Cursor = Cursors.Default
             dgList.ReadOnly = True
+            strMode = ""
+            CmdSave.Enabled = False
             CmdEdit.Enabled = mblnCanEdit
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
     End Sub
@@ -355,6 +358,8 @@ Public Class FrmTarget
     ''' </summary>
     Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
         strMode = ""
+        CmdSave.Enabled = False
+        dgList.ReadOnly = True
         Me.dgList.DataSource = Nothing
         Me.icmbTerritoryName.SelectedIndex = -1
         Me.icmbTerritoryCode.SelectedIndex = -1
