@@ -25,8 +25,8 @@ Public Class FrmMISTarget
     ''' </summary>
     Public strMnuItem As String
     ''' <summary>
-    ''' Set to "EDIT" by CmdEdit and to "" by CmdCancel, and read only by dgList_KeyDown; until Edit
-    ''' is pressed it is Nothing, so the Delete key does nothing.
+    ''' Set to "EDIT" by CmdEdit and to "" by CmdCancel and View, and read only by dgList_KeyDown;
+    ''' until Edit is pressed it is Nothing, so the Delete key does nothing.
     ''' </summary>
     Dim strMode As String
 
@@ -138,8 +138,11 @@ Public Class FrmMISTarget
             ' The grid opens read-only, and Edit is offered by rights alone, even when no rows
             ' were returned.
             dgList.ReadOnly = True
+            strMode = ""
+            CmdSave.Enabled = False
             CmdEdit.Enabled = mblnCanEdit
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
     End Sub
@@ -331,9 +334,11 @@ Public Class FrmMISTarget
     End Sub
 
     Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
-        ' Resets the mode and all four selectors and unbinds the grid; the button states are left
-        ' as they are.
+        ' Resets the mode and all four selectors, locks Save and the grid and unbinds it; Edit is
+        ' left as it is.
         strMode = ""
+        CmdSave.Enabled = False
+        dgList.ReadOnly = True
         dgList.DataSource = Nothing
         icmbTerritoryName.SelectedIndex = -1
         icmbTerritoryCode.SelectedIndex = -1
