@@ -165,6 +165,17 @@ Public Class CustomerTests
     End Sub
 
     <Fact>
+    Public Sub ABankRowWithoutItsBranchIsRefused()
+        Dim frm As FrmCustomer = Open()
+        Fill(frm, "CUST07", "NO BRANCH MEDICALS", "STOCKIST", "MAHARASHTRA", "Local")
+        frm.txtBranchName.Text = ""
+        Save(frm)
+        Assert.Contains("Incomplete Row in Bank Details : BranchName =  ?", Ui.Messages)
+        Assert.Equal(0, Accounts().Rows.Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub TheTaxBaseMustFollowTheStatesAndTheCreditLimitIsRequired()
         Dim frm As FrmCustomer = Open()
         Fill(frm, "CUST05", "OUTSIDE MEDICALS", "STOCKIST", "GUJARAT", "Local")

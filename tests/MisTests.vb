@@ -170,6 +170,29 @@ Public Class MisTests
     End Sub
 
     <Fact>
+    Public Sub SaveAfterEditAndCancelDoesNotWipeTheTargets()
+        Ui.Login()
+        Products()
+        Dim frm As FrmTarget = OpenTarget()
+        Ui.Pick(frm.icmbTerritoryCode, "T001")
+        Ui.Pick(frm.icmbYear, "2026-2027")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        frm.CmdEdit.PerformClick()
+        RowOf(frm.dgList, "AMOXY 500").Cells("APR").Value = 100
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' Cancel, the same choice again and Save without View: nothing is sent.
+        frm.CmdCancel.PerformClick()
+        Ui.Pick(frm.icmbTerritoryCode, "T001")
+        Ui.Pick(frm.icmbYear, "2026-2027")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(100.0, CDbl(Q("SELECT M1 FROM SndSalesTarget WHERE TERRITORY_ID = 'T001' AND YEAR_ID = '2026' AND PROD_ID = 'P1'").Rows(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub MisTargetsAreSavedByTypeWithARate()
         Ui.Login()
         Products()
@@ -457,6 +480,25 @@ Public Class MisTests
         Assert.Equal(45000.0, CDbl(dtb.Rows(0)("NET_VALUE")))
         Assert.Equal(50000.0, CDbl(dtb.Rows(0)("TARGET_VALUE")))
         Assert.Equal("T001", dtb.Rows(0)("HQ_CODE"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PerformanceMonthsLoadWhenTheDivisionIsPickedAfterTheYear()
+        Ui.Login()
+        Employees()
+        Dim frm As New FrmPerformance
+        frm.strMnuItem = "mnuDueDate"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbYear, "2026-2027")
+        Ui.Pick(frm.cmbLOB, "PHARMA")
+        Ui.Pick(frm.cmbMonth, "APR-2026")
+        Ui.Pick(frm.cmbZoneCode, "Z01")
+        Ui.Pick(frm.cmbHQCode, "T001")
+        frm.btnView.PerformClick()
+        Ui.Pump()
+        Assert.Equal("ASHOK RAO", frm.dgDetails.Rows(0).Cells("EMPLOYEE_NAME").Value)
         frm.Close()
     End Sub
 
