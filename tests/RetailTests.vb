@@ -104,6 +104,40 @@ Public Class RetailTests
     End Sub
 
     <Fact>
+    Public Sub QuantityDiscountSchemeTakesItsPercentageOffThePrice()
+        LoginAtDepot()
+        ' Five free for every ten of paracetamol, given as a discount (S000010).
+        Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
+             "VALUES ('RS0002', 'C01', 'L01', 'S000010', 'PARA 10+5 DISC', '2020-01-01', '2099-12-31', 'P00001', '', 'PNDP', 'N', 'Y')")
+        Exec("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE) VALUES ('RS0002', 1, 1, 1000, 10, 5, 'N')")
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        EditQty(frm, 0, "25")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' 2 sets of 5 free on 25 is 40% off: 25 x 50 = 1250 less 500 is 750, + 12% = 840.
+        Assert.Equal(840.0, CDbl(Rows("SELECT DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'IN' AND LOC_ID = 'PNDP'")(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SecondProductsTaxGoesToItsOwnElementWhenTheMasterHasAnElementNotWorkedOut()
+        ' Element 04 is in the depot's master but is not worked out per product.
+        Exec("INSERT INTO SndHoLocElement (COM_ID, LOC_ID, ELE_ID, ELE_NAME, ELE_POSITION, EFFECT, BASIS4CAL, ROUNDING, ACC_ID, PRODUCT_DEPENDENT) VALUES ('C01', 'PNDP', '04', 'OTHER DISCOUNT', 4, 'L', 'P', 'N', '', 'Y')")
+        LoginAtDepot()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        Scan(frm, "8902222000021")
+        EditQty(frm, 0, "3")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' As in the first sale: 18 tax at 12% and 5 at 5%.
+        Dim strDocId As String = CStr(Rows("SELECT DOC_ID FROM SndDocument WHERE DOC_TYPE = 'IN' AND LOC_ID = 'PNDP'")(0)(0))
+        Assert.Equal(23.0, CDbl(Rows("SELECT SUM(EL_VAL) FROM SndDocTax WHERE DOC_ID = ?", strDocId)(0)(0)))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnknownBarCodeAndEmptySaleShowTheFormsMessagesAndSaveNothing()
         LoginAtDepot()
         Dim frm As FrmRetailOrderEntry = OpenRetail()
