@@ -193,8 +193,7 @@ Partial Public Class FrmPackList
             End If
 
             MydataRow("TotalAmt") = Val(LblValue.Text)
-            ' The location state is always written as the fixed "24", whatever gStrLocState holds.
-            MydataRow("gstrLocState") = "24"
+            MydataRow("gstrLocState") = gStrLocState
             MydsData.Tables(0).Rows.Add(MydataRow)
             ' The file name is appended directly to gstrFilePath_IbisParameter, so that prefix
             ' must already end with a path separator.
@@ -346,6 +345,7 @@ Partial Public Class FrmPackList
             End Select
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            Cursor = Cursors.Default
         End Try
     End Sub
 
