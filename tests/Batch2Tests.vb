@@ -253,6 +253,23 @@ Public Class Batch2Tests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub StockOpeningBalanceEditKeepsTheStoredBalanceWhenAQuantityIsZero()
+        Ui.Login()
+        SeedBatches(False)
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_TYPE, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'OP1', 'OPBAL', '2026-04-01 00:00:00', 'PB2', 'X1', 5)")
+        Dim frm As FrmStockOpBal = OpenStockOpBal()
+        frm.cmdView.PerformClick()
+        frm.CmdEdit.PerformClick()
+        frm.dgdetails.Rows(0).Cells("Op_Bal").Value = "0"
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Please Insert Quantity", Ui.Messages)
+        Assert.Equal(5.0, CDbl(Rows("SELECT SUM(QTY) FROM SndStockLedger WHERE LOC_ID = 'HDOF' AND PROD_ID = 'PB2' AND BATCH_ID = 'X1'")(0)(0)))
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenMfgExpUpdate() As FrmBatchMfgExpUpdate
         Dim frm As New FrmBatchMfgExpUpdate
         frm.strMnuItem = "mnuMfgExpDateUpdation"
