@@ -121,6 +121,20 @@ Public Class OrderProcessTests
         frm.Close()
     End Sub
 
+    ''' <summary>With cash-discount credit notes on, an invoice without a cash discount yet is listed at its whole amount.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_ListsAnInvoiceWithoutCashDiscountInCashDiscountMode()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE PARAM_ID = 'gblnCashDiscCrNote'")
+        Ui.Login()
+        SeedMasters()
+        Dim strInv As String = Post("OPC01", 10)
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessINV", "Order Process(Invoice)", "INV", "IN")
+        Assert.True(2 = frm.FgrInvoice.Rows, String.Join(" | ", Ui.Messages))
+        Assert.Equal(strInv, frm.FgrInvoice.TextMatrix(1, 0))
+        Assert.Equal(Val(frm.FgrInvoice.TextMatrix(1, 6)), Val(frm.FgrInvoice.TextMatrix(1, 40)))
+        frm.Close()
+    End Sub
+
     ''' <summary>Printing with no invoice ticked shows the form's message and prints nothing.</summary>
     <Fact>
     Public Sub OrderProcessINV_PrintWithoutTick_SaysSo()
