@@ -149,6 +149,41 @@ Public Class Leftover3Tests
         frm.Close()
     End Sub
 
+    ''' <summary>Two order BDSS lines of the product (15 and 10) against invoices of 20: a ticked line is allocated no more than its own quantity.</summary>
+    <Fact>
+    Public Sub CommissionLink_AllocatesATickedOrderLineNoMoreThanItsOwnQuantity()
+        Ui.LoginAtDepot()
+        SeedAgent("AGP1", "PRAKASH AGENCIES")
+        Exec("INSERT INTO SndOrderBDS (ACC_ID, ORDERBDS_DATE) VALUES ('AGP1', '2026-04-05 00:00:00')")
+        For Each intQty As Integer In New Integer() {15, 10}
+            Exec("INSERT INTO SndOrderBDSDetails (ORDERBDS_ID, ORDER_NO, ORDER_DATE, PROD_ID, QTY, RATE, VALUE, COMMISSIONTYPE) SELECT MAX(ORDERBDS_ID), 'ORD1', '2026-04-05 00:00:00', 'P00001', ?, 100, ?, '3' FROM SndOrderBDS", intQty, intQty * 100)
+        Next
+        For i As Integer = 1 To 2
+            Ui.SeedInvoice("AGP1", "", i)
+            Exec("INSERT INTO SndDocDispatch (DOC_ID, LR_NO, LR_DATE) VALUES (?, 'LR', '2026-05-12 00:00:00')", "PNDP/IN/00000" & i)
+        Next
+        Dim frmOp As New FrmOrderProcess With {.TranType = "INV", .gstrSubTranType = "IN", .strMnuItem = "mnuOrderProcessINV", .Text = "Order Process(Invoice)"}
+        frmOp.Show()
+        Ui.Pump()
+        Ui.Pick(frmOp.CmbLob, "PHARMA")
+        Raise(frmOp.CmbLob, "OnValidated")
+        frmOp.DtpFrom.Value = CDate(gStrLoginDate).AddDays(-3)
+        frmOp.optAllDCInv.Checked = True
+        frmOp.CmdView.PerformClick()
+        frmOp.FgrInvoice.TextMatrix(1, 34) = "Y"
+        frmOp.FgrInvoice.TextMatrix(2, 34) = "Y"
+        frmOp.CmdCommission.PerformClick()
+        Ui.Pump()
+        frmOp.cmbPartyName.SelectedValue = "AGP1"
+        frmOp.CmdCommissionView.PerformClick()
+        Assert.True(2 = frmOp.dgrdOrderList.Rows.Count, String.Join(" | ", Ui.Messages))
+        Tick(frmOp.dgrdOrderList, 0)
+        With frmOp.dgrdOrderList.Rows(0)
+            Assert.Equal(CDbl(.Cells("QTY").Value), CDbl(.Cells("Allocated_Qty").Value))
+        End With
+        frmOp.Close()
+    End Sub
+
     <Fact>
     Public Sub Payment_OutstandingHeldBackIsPaidBackByTheNextPayment()
         Ui.Login()
