@@ -185,10 +185,8 @@ Public Class ChequeTests
         Assert.StartsWith("PDC No", strMsg)
     End Sub
 
-    <Fact>
-    Public Sub PDCMasterAttachesAChequeToAnInvoiceAndFindsIt()
-        Ui.Login()
-        SeedCustomer()
+    ''' <summary>The PDC master opened from its menu: Add, the customer, and its invoices viewed.</summary>
+    Private Function ViewPDCInvoices() As FrmPDCheques
         Dim frm As New FrmPDCheques
         frm.strMnuItem = "mnuPDC"
         frm.Show()
@@ -196,6 +194,14 @@ Public Class ChequeTests
         frm.CmdAdd.PerformClick()
         Ui.Pick(frm.icmbcustName, "APOLLO PHARMACY")
         frm.cmdView.PerformClick()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub PDCMasterAttachesAChequeToAnInvoiceAndFindsIt()
+        Ui.Login()
+        SeedCustomer()
+        Dim frm As FrmPDCheques = ViewPDCInvoices()
         Assert.Equal("1", frm.FlxList.TextMatrix(1, 6))
         frm.txtchqNo.Text = "345678"
         frm.dtpChqDate.Value = gStrLoginDate.AddDays(5)
@@ -248,13 +254,7 @@ Public Class ChequeTests
         ' Invoices 1 and 2 are settled in full by a deposited PDC; invoice 3 is open.
         Exec("INSERT INTO SndBlankcheque (DOC_ID, COM_ID, LOC_ID, STATUS) VALUES ('HDOF/PD/000009', 'C01', 'HDOF', 'Y')")
         Exec("INSERT INTO SndPDCInvoice (DOC_ID, SEQ_ID, INV_ID, ADJAMT) VALUES ('HDOF/PD/000009', 1, 'HDOF/IN/000001', 10000), ('HDOF/PD/000009', 2, 'HDOF/IN/000002', 500)")
-        Dim frm As New FrmPDCheques
-        frm.strMnuItem = "mnuPDC"
-        frm.Show()
-        Ui.Pump()
-        frm.CmdAdd.PerformClick()
-        Ui.Pick(frm.icmbcustName, "APOLLO PHARMACY")
-        frm.cmdView.PerformClick()
+        Dim frm As FrmPDCheques = ViewPDCInvoices()
         Assert.Equal(3, frm.FlxList.Rows)
         Assert.Equal("3", frm.FlxList.TextMatrix(1, 6))
         Assert.Equal("500.00", frm.FlxList.TextMatrix(1, 11))

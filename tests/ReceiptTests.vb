@@ -333,34 +333,46 @@ Public Class ReceiptTests
         Return strDocId
     End Function
 
-    <Fact>
-    Public Sub BounceReceiptIsSavedForTheInvoice()
-        LoginAtBranch()
-        Dim strBounced As String = BouncedReceipt()
-        Dim frm As New FrmReceipts
-        frm.strMnuItem = "mnuBounceReceipts"
-        frm.Text = "Bounce Receipts"
-        frm.Show()
+    ''' <summary>Bounce Receipts opened from its menu: Add, the branch's invoice 901 of its date, and its details shown.</summary>
+    Private Function BounceReceiptDetails() As FrmReceipts
+        Dim frmForm As New FrmReceipts
+        frmForm.strMnuItem = "mnuBounceReceipts"
+        frmForm.Text = "Bounce Receipts"
+        frmForm.Show()
         Ui.Pump()
-        frm.cmdAdd.PerformClick()
-        frm.CmbLoc.SelectedValue = "KTH1"
-        frm.CmbLob.SelectedValue = "L01"
-        frm.txtInvNo.Text = "901"
-        frm.DtpInvDate.Checked = True
-        frm.DtpInvDate.Value = gStrLoginDate
-        frm.CmdDetails.PerformClick()
+        frmForm.cmdAdd.PerformClick()
+        frmForm.CmbLoc.SelectedValue = "KTH1"
+        frmForm.CmbLob.SelectedValue = "L01"
+        frmForm.txtInvNo.Text = "901"
+        frmForm.DtpInvDate.Checked = True
+        frmForm.DtpInvDate.Value = gStrLoginDate
+        frmForm.CmdDetails.PerformClick()
         Ui.Pump()
-        Assert.Equal("100601", frm.txtBounceChqNo.Text)
-        frm.txtRecChqNo.Text = "222333"
+        Return frmForm
+    End Function
+
+    ''' <summary>The cheque received for the bounced one (1000, no cash discount; its date given, or the picker's own), the charges, then Save answering Yes and OK.</summary>
+    Private Sub SaveBounceReceipt(ByVal frm As FrmReceipts, ByVal strChqNo As String, ByVal strBounceCharge As String, ByVal strNstCharge As String, Optional ByVal dtmChq As Date = Nothing)
+        frm.txtRecChqNo.Text = strChqNo
         frm.dtpRecChq_date.Checked = True
+        If dtmChq <> Nothing Then frm.dtpRecChq_date.Value = dtmChq
         frm.txtRecChq_Amt.Text = "1000"
-        frm.txtBounceCharge.Text = "150"
-        frm.txtnstCharge.Text = "20"
+        frm.txtBounceCharge.Text = strBounceCharge
+        frm.txtnstCharge.Text = strNstCharge
         frm.txtCashDisc.Text = "0"
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
         Ui.Answer("OK")
+    End Sub
+
+    <Fact>
+    Public Sub BounceReceiptIsSavedForTheInvoice()
+        LoginAtBranch()
+        Dim strBounced As String = BouncedReceipt()
+        Dim frm As FrmReceipts = BounceReceiptDetails()
+        Assert.Equal("100601", frm.txtBounceChqNo.Text)
+        SaveBounceReceipt(frm, "222333", "150", "20")
         Dim r As DataRowCollection = Rows("SELECT INV_ID, BOUNCE_DOC_ID, CHQ_NO, BOUNCE_CHRG FROM SndBounceInv WHERE LOC_ID = 'KTH1'")
         Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
         Assert.Equal("KTH1/IN/000901", r(0)("INV_ID"))
@@ -373,30 +385,8 @@ Public Class ReceiptTests
     Public Sub BounceReceiptKeepsTheChequeDateGiven()
         LoginAtBranch()
         BouncedReceipt()
-        Dim frm As New FrmReceipts
-        frm.strMnuItem = "mnuBounceReceipts"
-        frm.Text = "Bounce Receipts"
-        frm.Show()
-        Ui.Pump()
-        frm.cmdAdd.PerformClick()
-        frm.CmbLoc.SelectedValue = "KTH1"
-        frm.CmbLob.SelectedValue = "L01"
-        frm.txtInvNo.Text = "901"
-        frm.DtpInvDate.Checked = True
-        frm.DtpInvDate.Value = gStrLoginDate
-        frm.CmdDetails.PerformClick()
-        Ui.Pump()
-        frm.txtRecChqNo.Text = "222334"
-        frm.dtpRecChq_date.Checked = True
-        frm.dtpRecChq_date.Value = CDate(gStrLoginDate).AddDays(-3)
-        frm.txtRecChq_Amt.Text = "1000"
-        frm.txtBounceCharge.Text = "0"
-        frm.txtnstCharge.Text = "0"
-        frm.txtCashDisc.Text = "0"
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
-        Ui.Answer("OK")
+        Dim frm As FrmReceipts = BounceReceiptDetails()
+        SaveBounceReceipt(frm, "222334", "0", "0", CDate(gStrLoginDate).AddDays(-3))
         Dim r As DataRowCollection = Rows("SELECT CHQ_DATE FROM SndBounceInv WHERE LOC_ID = 'KTH1'")
         Assert.True(1 = r.Count, String.Join(" | ", Ui.Messages))
         Assert.Equal(CDate(gStrLoginDate).AddDays(-3).Date, CDate(r(0)("CHQ_DATE")).Date)
