@@ -234,14 +234,20 @@ Public Class Batch2Tests
         frm.Close()
     End Sub
 
-    <Fact>
-    Public Sub StockOpeningBalanceEditAsksForAQuantityTypedAsZero()
-        Ui.Login()
-        SeedBatches(False)
+    ''' <summary>An opening balance of 5 of PB2 batch X1 stored at HEAD OFFICE, the form opened on it, View and Edit.</summary>
+    Private Shared Function EditStoredOpBal() As FrmStockOpBal
         Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_TYPE, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'OP1', 'OPBAL', '2026-04-01 00:00:00', 'PB2', 'X1', 5)")
         Dim frm As FrmStockOpBal = OpenStockOpBal()
         frm.cmdView.PerformClick()
         frm.CmdEdit.PerformClick()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub StockOpeningBalanceEditAsksForAQuantityTypedAsZero()
+        Ui.Login()
+        SeedBatches(False)
+        Dim frm As FrmStockOpBal = EditStoredOpBal()
         frm.dgdetails.CurrentCell = frm.dgdetails.Rows(0).Cells("Op_Bal")
         Assert.True(frm.dgdetails.BeginEdit(True))
         frm.dgdetails.EditingControl.Text = "0"
@@ -257,10 +263,7 @@ Public Class Batch2Tests
     Public Sub StockOpeningBalanceEditKeepsTheStoredBalanceWhenAQuantityIsZero()
         Ui.Login()
         SeedBatches(False)
-        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_TYPE, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'HDOF', 'OP1', 'OPBAL', '2026-04-01 00:00:00', 'PB2', 'X1', 5)")
-        Dim frm As FrmStockOpBal = OpenStockOpBal()
-        frm.cmdView.PerformClick()
-        frm.CmdEdit.PerformClick()
+        Dim frm As FrmStockOpBal = EditStoredOpBal()
         frm.dgdetails.Rows(0).Cells("Op_Bal").Value = "0"
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()

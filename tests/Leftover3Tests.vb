@@ -75,18 +75,8 @@ Public Class Leftover3Tests
         Ui.Answer("OK")
     End Sub
 
-    ''' <summary>Two invoices linked to the agent's order BDSS line (20 at 100) in Order Process: each link line carries its invoice, and the payment lists, pays and finds them.</summary>
-    <Fact>
-    Public Sub Payment_PaysTheInvoicesLinkedInOrderProcessAndFindsThemAgain()
-        Ui.LoginAtDepot()
-        SeedAgent("AGP1", "PRAKASH AGENCIES")
-        Exec("INSERT INTO SndOrderBDS (ACC_ID, ORDERBDS_DATE) VALUES ('AGP1', '2026-04-05 00:00:00')")
-        Exec("INSERT INTO SndOrderBDSDetails (ORDERBDS_ID, ORDER_NO, ORDER_DATE, PROD_ID, QTY, RATE, VALUE, COMMISSIONTYPE) SELECT MAX(ORDERBDS_ID), 'ORD1', '2026-04-05 00:00:00', 'P00001', 20, 100, 2000, '3' FROM SndOrderBDS")
-        For i As Integer = 1 To 2
-            Ui.SeedInvoice("AGP1", "", i)
-            Exec("INSERT INTO SndDocDispatch (DOC_ID, LR_NO, LR_DATE) VALUES (?, 'LR', '2026-05-12 00:00:00')", "PNDP/IN/00000" & i)
-            SeedReceipt("AGP1", "PNDP/IN/00000" & i, "900" & i, "12345" & i)
-        Next
+    ''' <summary>Order Process (Invoice) opened from its menu, PHARMA's invoices of the last three days viewed, the first two ticked, and Commission pressed.</summary>
+    Private Shared Function OpenCommissionLink() As FrmOrderProcess
         Dim frmOp As New FrmOrderProcess With {.TranType = "INV", .gstrSubTranType = "IN", .strMnuItem = "mnuOrderProcessINV", .Text = "Order Process(Invoice)"}
         frmOp.Show()
         Ui.Pump()
@@ -99,6 +89,22 @@ Public Class Leftover3Tests
         frmOp.FgrInvoice.TextMatrix(2, 34) = "Y"
         frmOp.CmdCommission.PerformClick()
         Ui.Pump()
+        Return frmOp
+    End Function
+
+    ''' <summary>Two invoices linked to the agent's order BDSS line (20 at 100) in Order Process: each link line carries its invoice, and the payment lists, pays and finds them.</summary>
+    <Fact>
+    Public Sub Payment_PaysTheInvoicesLinkedInOrderProcessAndFindsThemAgain()
+        Ui.LoginAtDepot()
+        SeedAgent("AGP1", "PRAKASH AGENCIES")
+        Exec("INSERT INTO SndOrderBDS (ACC_ID, ORDERBDS_DATE) VALUES ('AGP1', '2026-04-05 00:00:00')")
+        Exec("INSERT INTO SndOrderBDSDetails (ORDERBDS_ID, ORDER_NO, ORDER_DATE, PROD_ID, QTY, RATE, VALUE, COMMISSIONTYPE) SELECT MAX(ORDERBDS_ID), 'ORD1', '2026-04-05 00:00:00', 'P00001', 20, 100, 2000, '3' FROM SndOrderBDS")
+        For i As Integer = 1 To 2
+            Ui.SeedInvoice("AGP1", "", i)
+            Exec("INSERT INTO SndDocDispatch (DOC_ID, LR_NO, LR_DATE) VALUES (?, 'LR', '2026-05-12 00:00:00')", "PNDP/IN/00000" & i)
+            SeedReceipt("AGP1", "PNDP/IN/00000" & i, "900" & i, "12345" & i)
+        Next
+        Dim frmOp As FrmOrderProcess = OpenCommissionLink()
         Assert.True(frmOp.CmdCommissionView.Visible)
         frmOp.cmbPartyName.SelectedValue = "AGP1"
         frmOp.CmdCommissionView.PerformClick()
@@ -162,18 +168,7 @@ Public Class Leftover3Tests
             Ui.SeedInvoice("AGP1", "", i)
             Exec("INSERT INTO SndDocDispatch (DOC_ID, LR_NO, LR_DATE) VALUES (?, 'LR', '2026-05-12 00:00:00')", "PNDP/IN/00000" & i)
         Next
-        Dim frmOp As New FrmOrderProcess With {.TranType = "INV", .gstrSubTranType = "IN", .strMnuItem = "mnuOrderProcessINV", .Text = "Order Process(Invoice)"}
-        frmOp.Show()
-        Ui.Pump()
-        Ui.Pick(frmOp.CmbLob, "PHARMA")
-        Raise(frmOp.CmbLob, "OnValidated")
-        frmOp.DtpFrom.Value = CDate(gStrLoginDate).AddDays(-3)
-        frmOp.optAllDCInv.Checked = True
-        frmOp.CmdView.PerformClick()
-        frmOp.FgrInvoice.TextMatrix(1, 34) = "Y"
-        frmOp.FgrInvoice.TextMatrix(2, 34) = "Y"
-        frmOp.CmdCommission.PerformClick()
-        Ui.Pump()
+        Dim frmOp As FrmOrderProcess = OpenCommissionLink()
         frmOp.cmbPartyName.SelectedValue = "AGP1"
         frmOp.CmdCommissionView.PerformClick()
         Assert.True(2 = frmOp.dgrdOrderList.Rows.Count, String.Join(" | ", Ui.Messages))
