@@ -447,14 +447,20 @@ Public Class MisTests
         frm.Close()
     End Sub
 
-    <Fact>
-    Public Sub PerformanceOfTheHQEmployeesIsSavedForTheMonth()
+    ''' <summary>Logged in, the two employees made, and Performance opened from its menu.</summary>
+    Private Shared Function OpenPerformanceWithEmployees() As FrmPerformance
         Ui.Login()
         Employees()
         Dim frm As New FrmPerformance
         frm.strMnuItem = "mnuDueDate"
         frm.Show()
         Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub PerformanceOfTheHQEmployeesIsSavedForTheMonth()
+        Dim frm As FrmPerformance = OpenPerformanceWithEmployees()
         Ui.Pick(frm.cmbLOB, "PHARMA")
         Ui.Pick(frm.cmbYear, "2026-2027")
         Ui.Pick(frm.cmbMonth, "APR-2026")
@@ -485,12 +491,7 @@ Public Class MisTests
 
     <Fact>
     Public Sub PerformanceMonthsLoadWhenTheDivisionIsPickedAfterTheYear()
-        Ui.Login()
-        Employees()
-        Dim frm As New FrmPerformance
-        frm.strMnuItem = "mnuDueDate"
-        frm.Show()
-        Ui.Pump()
+        Dim frm As FrmPerformance = OpenPerformanceWithEmployees()
         Ui.Pick(frm.cmbYear, "2026-2027")
         Ui.Pick(frm.cmbLOB, "PHARMA")
         Ui.Pick(frm.cmbMonth, "APR-2026")

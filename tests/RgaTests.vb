@@ -43,15 +43,21 @@ Public Class RgaTests
         Ui.Pump()
     End Sub
 
+    ''' <summary>Sales Returns (or its request) opened, a return line of the quantity and reason added, and Save answered Yes.</summary>
+    Private Shared Function SaveReturn(ByVal blnRequest As Boolean, ByVal strQty As String, ByVal strReason As String) As FrmRGA
+        Dim frm As FrmRGA = OpenRga(blnRequest)
+        FillReturn(frm, strQty, strReason)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Return frm
+    End Function
+
     <Fact>
     Public Sub SaleableReturnTakesStockBackAndIsFoundAgain()
         LoginAtDepot()
         SeedInvoice()
-        Dim frm As FrmRGA = OpenRga(False)
-        FillReturn(frm, "4", "SALEABLE RETURN")
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmRGA = SaveReturn(False, "4", "SALEABLE RETURN")
         Dim dr As DataRowCollection = Rows("SELECT H.DOC_ID, H.USER_DOC_NO, H.CUST_LR_NO, H.RGA_FRC_VALUE, D.QTY, D.MAIN_ID FROM SndRGA H JOIN SndRGADetail D ON D.DOC_ID = H.DOC_ID WHERE H.ACC_ID = 'RGC01'")
         Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
         Assert.Equal("LR-501", dr(0)("CUST_LR_NO"))
@@ -91,11 +97,7 @@ Public Class RgaTests
     Public Sub ReturnQtyAboveTheInvoiceIsRefused()
         LoginAtDepot()
         SeedInvoice()
-        Dim frm As FrmRGA = OpenRga(False)
-        FillReturn(frm, "12", "SALEABLE RETURN")
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmRGA = SaveReturn(False, "12", "SALEABLE RETURN")
         Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Return Qty Cannot Be Greater Than Invoice Qty"))
         Assert.Equal(0, Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count)
         frm.Close()
@@ -105,11 +107,7 @@ Public Class RgaTests
     Public Sub RequestWaitsForApprovalWithoutStock()
         LoginAtDepot()
         SeedInvoice()
-        Dim frm As FrmRGA = OpenRga(True)
-        FillReturn(frm, "3", "DAMAGED IN TRANSIT")
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmRGA = SaveReturn(True, "3", "DAMAGED IN TRANSIT")
         Dim dr As DataRowCollection = Rows("SELECT H.DOC_SUB_TYPE, H.APPROVAL_STATUS, D.QTY FROM SndRGA H JOIN SndRGADetail D ON D.DOC_ID = H.DOC_ID WHERE H.ACC_ID = 'RGC01'")
         Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
         Assert.Equal("OA", dr(0)("DOC_SUB_TYPE"))
@@ -124,11 +122,7 @@ Public Class RgaTests
         Exec("UPDATE SndIbisParameter SET PARAM_VALUE = '' WHERE PARAM_ID = 'gstrCartonDetailsinRGA'")
         LoginAtDepot()
         SeedInvoice()
-        Dim frm As FrmRGA = OpenRga(False)
-        FillReturn(frm, "4", "SALEABLE RETURN")
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmRGA = SaveReturn(False, "4", "SALEABLE RETURN")
         Assert.True(Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count = 1, String.Join(" | ", Ui.Messages))
         Assert.False(frm.txtCartonNo.Visible)
         frm.Close()
@@ -141,11 +135,7 @@ Public Class RgaTests
         ' The invoice's price 60 is above its MRP 50.
         Ui.SeedInvoice("RGC01", "RGA TEST CHEMISTS", 71, 60)
         Exec("UPDATE SndBatch SET QTY = 20 WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'")
-        Dim frm As FrmRGA = OpenRga(False)
-        FillReturn(frm, "4", "SALEABLE RETURN")
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        Dim frm As FrmRGA = SaveReturn(False, "4", "SALEABLE RETURN")
         Assert.True(Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count = 1, String.Join(" | ", Ui.Messages))
         frm.Close()
     End Sub
