@@ -33,6 +33,16 @@ Public Class Leftover2Tests
         Return frm
     End Function
 
+    ''' <summary>Opens the form (blnRequest: the request menu's), presses Add and enters the seeded supplier and the supplier's LR number, dated.</summary>
+    Private Shared Function AddReturnWithLr(ByVal blnRequest As Boolean, ByVal strLrNo As String) As FrmPurchaseReturn
+        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(blnRequest)
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
+        frm.txtLRNo.Text = strLrNo
+        frm.DtpLRDate.Checked = True
+        Return frm
+    End Function
+
     ''' <summary>Enters one line against the receipt: product, batch, the receipt (after View), the quantity and the reason, then Enter.</summary>
     Private Shared Sub EnterLine(ByVal frm As FrmPurchaseReturn, ByVal strGrnNo As String, ByVal intQty As Integer, ByVal strReason As String)
         frm.FgDet.Row = 1
@@ -98,11 +108,7 @@ Public Class Leftover2Tests
         BusServices.Db.Execute("INSERT INTO SndRGA (DOC_ID, COM_ID, LOC_ID, DOC_TYPE, DOC_SUB_TYPE) VALUES ('PNDP/RGAP/1', 'C01', 'PNDP', 'RGAP', 'PR')")
         BusServices.Db.Execute("INSERT INTO SndRGADetail (DOC_ID, SEQ_ID, PROD_ID, BATCH_ID, MAIN_ID, QTY, FQTY) VALUES ('PNDP/RGAP/1', 1, 'P00001', 'PB001', 'PNDP/PGRN/906', 5, 2)")
         LoginAtDepot()
-        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(False)
-        frm.CmdAdd.PerformClick()
-        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
-        frm.txtLRNo.Text = "LR-57"
-        frm.DtpLRDate.Checked = True
+        Dim frm As FrmPurchaseReturn = AddReturnWithLr(False, "LR-57")
         frm.FgDet.Row = 1
         frm.FgDet.Col = 5
         Ui.Pick(frm.cmbProduct, "PARACETAMOL 500MG TAB")
@@ -157,11 +163,7 @@ Public Class Leftover2Tests
     Public Sub PurchaseReturnRequest_IsPendingAndLeavesStock()
         SeedGrn("904")
         LoginAtDepot()
-        Dim frm As FrmPurchaseReturn = OpenPurchaseReturn(True)
-        frm.CmdAdd.PerformClick()
-        Ui.Pick(frm.CmbCustName, "MEDILINK PHARMA SUPPLIERS")
-        frm.txtLRNo.Text = "LR-77"
-        frm.DtpLRDate.Checked = True
+        Dim frm As FrmPurchaseReturn = AddReturnWithLr(True, "LR-77")
         EnterLine(frm, "904", 4, "DAMAGED IN TRANSIT")
         WhenShown(Of FrmBilling)(Sub(b) b.CmdOK.PerformClick())
         frm.CmdSave.PerformClick()

@@ -72,6 +72,17 @@ Public Class PurchaseTests
         Ui.Pump()
     End Sub
 
+    ''' <summary>A grid line of a batch the depot has not had yet: Yes to the offer to create it, and the new batch dialog's dates (made 01/03/2026, expiring 01/02/2028), then OK.</summary>
+    Private Shared Sub AddNewBatchLine(ByVal frm As FrmPurchase, ByVal strProduct As String, ByVal strBatch As String, ByVal strQty As String, ByVal strFree As String)
+        WhenShown(Of FrmNewBatchEntry)(Sub(dlg)
+                                          dlg.dtpMfgDate.Value = New Date(2026, 3, 1)
+                                          dlg.dtpExpDate.Value = New Date(2028, 2, 1)
+                                          dlg.btnOk.PerformClick()
+                                      End Sub)
+        Ui.Answer("Yes")
+        AddLine(frm, strProduct, strBatch, strQty, strFree)
+    End Sub
+
     <Fact>
     Public Sub PurchaseGrnSavesLinesBatchesStockAndTaxesAndIsFoundAgain()
         LoginAtDepot()
@@ -79,13 +90,7 @@ Public Class PurchaseTests
         AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-101", "1000")
         AddLine(frm, "PARACETAMOL 500MG TAB", "PB001", "20", "2")
         ' A batch the depot has not had yet: the form offers to create it (dates in the dialog).
-        WhenShown(Of FrmNewBatchEntry)(Sub(dlg)
-                                          dlg.dtpMfgDate.Value = New Date(2026, 3, 1)
-                                          dlg.dtpExpDate.Value = New Date(2028, 2, 1)
-                                          dlg.btnOk.PerformClick()
-                                      End Sub)
-        Ui.Answer("Yes")
-        AddLine(frm, "PARACETAMOL 500MG TAB", "PB777", "10", "0")
+        AddNewBatchLine(frm, "PARACETAMOL 500MG TAB", "PB777", "10", "0")
         SaveThroughTaxDetails(frm)
         Assert.Contains(Ui.Messages, Function(m) m.Contains("GRN No. 1 Saved Successfully"))
 
@@ -122,13 +127,7 @@ Public Class PurchaseTests
         BusServices.Db.Execute("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF) VALUES ('C01', 'L01', 'PNDP', 'P00001', 'PB001', 'GJ', 70, 65, 60, 55)")
         Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
         AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-103", "400")
-        WhenShown(Of FrmNewBatchEntry)(Sub(dlg)
-                                          dlg.dtpMfgDate.Value = New Date(2026, 3, 1)
-                                          dlg.dtpExpDate.Value = New Date(2028, 2, 1)
-                                          dlg.btnOk.PerformClick()
-                                      End Sub)
-        Ui.Answer("Yes")
-        AddLine(frm, "PARACETAMOL 500MG TAB", "PB778", "10", "0")
+        AddNewBatchLine(frm, "PARACETAMOL 500MG TAB", "PB778", "10", "0")
         SaveThroughTaxDetails(frm)
         Dim drLine As DataRowCollection = Rows("SELECT MRP FROM SndFGRNDetail WHERE BATCH_ID = 'PB778'")
         Assert.True(drLine.Count = 1, String.Join(" | ", Ui.Messages))

@@ -79,13 +79,18 @@ Public Class RetailTests
         frm.Close()
     End Sub
 
+    ''' <summary>A scheme on paracetamol at the depot, in force 2020 to 2099, with one slab (1 to 1000) of intFree for every intBase; strExclusive goes on the scheme and its slab.</summary>
+    Private Shared Sub AddScheme(ByVal strSchemeNo As String, ByVal strType As String, ByVal strDesc As String, ByVal strFreeProdId As String, ByVal strExclusive As String, ByVal intBase As Integer, ByVal intFree As Integer)
+        Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
+             "VALUES (?, 'C01', 'L01', ?, ?, '2020-01-01', '2099-12-31', 'P00001', ?, 'PNDP', ?, 'Y')", strSchemeNo, strType, strDesc, strFreeProdId, strExclusive)
+        Exec("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE) VALUES (?, 1, 1, 1000, ?, ?, ?)", strSchemeNo, intBase, intFree, strExclusive)
+    End Sub
+
     <Fact>
     Public Sub FreeGoodsSchemeRaisesTheQuantityAndBillsOnlyThePaidUnits()
         LoginAtDepot()
         ' One free for every ten of paracetamol at the depot.
-        Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
-             "VALUES ('RS0001', 'C01', 'L01', 'S000001', 'PARA 10+1', '2020-01-01', '2099-12-31', 'P00001', 'P00001', 'PNDP', 'Y', 'Y')")
-        Exec("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE) VALUES ('RS0001', 1, 1, 1000, 10, 1, 'Y')")
+        AddScheme("RS0001", "S000001", "PARA 10+1", "P00001", "Y", 10, 1)
         Dim frm As FrmRetailOrderEntry = OpenRetail()
         Scan(frm, "8901111000011")
         EditQty(frm, 0, "20")
@@ -107,9 +112,7 @@ Public Class RetailTests
     Public Sub QuantityDiscountSchemeTakesItsPercentageOffThePrice()
         LoginAtDepot()
         ' Five free for every ten of paracetamol, given as a discount (S000010).
-        Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
-             "VALUES ('RS0002', 'C01', 'L01', 'S000010', 'PARA 10+5 DISC', '2020-01-01', '2099-12-31', 'P00001', '', 'PNDP', 'N', 'Y')")
-        Exec("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE) VALUES ('RS0002', 1, 1, 1000, 10, 5, 'N')")
+        AddScheme("RS0002", "S000010", "PARA 10+5 DISC", "", "N", 10, 5)
         Dim frm As FrmRetailOrderEntry = OpenRetail()
         Scan(frm, "8901111000011")
         EditQty(frm, 0, "25")

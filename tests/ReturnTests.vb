@@ -231,20 +231,25 @@ Public Class ReturnTests
         Assert.Equal("broken strips", frm.dgvFind.Rows(0).Cells("REMARKS").Value)
     End Sub
 
+    ''' <summary>The reason's stock viewed, the quantity and the remark on its first line, then Save with the save prompt answered by the button.</summary>
+    Private Shared Sub SaveFirstLine(ByVal frm As frmIssueToScrap, ByVal strReason As String, ByVal strQty As String, ByVal strRemark As String, ByVal strAnswer As String)
+        Ui.Pick(frm.cmbReason, strReason)
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        frm.FlxDet.set_TextMatrix(1, 7, strQty)
+        frm.txtRemark.Text = strRemark
+        Ui.Answer(strAnswer)
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+    End Sub
+
     <Fact>
     Public Sub IssueToScrapSavesAfterTheSavePromptWasAnsweredNo()
         LoginAtDepot()
         BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) VALUES " & _
             "('C01', 'L01', 'PNDP', 'PNDP/RGA/000003', '2026-04-01 00:00:00', 'P00001', 'PB001', 'A000005', 'A000005', 5)")
         Dim frm As frmIssueToScrap = OpenIssueToScrap("I", "mnuIssueToScrap", "Issue To Scrap")
-        Ui.Pick(frm.cmbReason, "BREAKAGE/DAMAGE")
-        frm.cmdView.PerformClick()
-        Ui.Pump()
-        frm.FlxDet.set_TextMatrix(1, 7, "2")
-        frm.txtRemark.Text = "torn cartons"
-        Ui.Answer("No")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        SaveFirstLine(frm, "BREAKAGE/DAMAGE", "2", "torn cartons", "No")
         Ui.Answer("Yes")
         frm.CmdSave.PerformClick()
         Ui.Pump()
@@ -258,14 +263,7 @@ Public Class ReturnTests
         BusServices.Db.Execute("INSERT INTO SndNonSaleableStock (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, REASON_ID, STORAGE_ID, QTY) VALUES " & _
             "('C01', 'L01', 'PNDP', 'PNDP/RGA/000007', '2026-04-01 00:00:00', 'P00001', 'PB001', 'A000006', 'A000006', 10)")
         Dim frm As frmIssueToScrap = OpenIssueToScrap("L", "mnuIssueToLocation", "Nonsalable Stock Transfer")
-        Ui.Pick(frm.cmbReason, "EXPIRED STOCK")
-        frm.cmdView.PerformClick()
-        Ui.Pump()
-        frm.FlxDet.set_TextMatrix(1, 7, "10")
-        frm.txtRemark.Text = "to head office"
-        Ui.Answer("Yes")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
+        SaveFirstLine(frm, "EXPIRED STOCK", "10", "to head office", "Yes")
         Assert.Contains("Please Select To Location", Ui.Messages)
         Ui.Pick(frm.cmbToLoc, "HEAD OFFICE")
         frm.CmdSave.PerformClick()
