@@ -428,11 +428,6 @@ Public Class FrmProductAnalysis
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.prod_anal_convert, .txtprod_anal_convert.Text)
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.key_column, NewDataSet.Tables(0).DefaultView.Item(0).Item("PROD_ANAL_ID"))
                         End With
-                        txtprod_anal_id.Text = ""
-                        txtprod_anal_name.Text = ""
-                        txtprod_anal_convert.Text = ""
-                        txtInformation.Text = ""
-                        Call SetButtons()
                     Else
                         Dim UpdationDataSet As New DataSet
                         UpdationDataSet = UpdateDataSet()
@@ -457,12 +452,12 @@ Public Class FrmProductAnalysis
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.prod_anal_convert, .txtprod_anal_convert.Text)
                             .fgrProdAnal.set_TextMatrix(.fgrProdAnal.Row, fgrProdAnalConst.key_column, UpdationDataSet.Tables(0).DefaultView.Item(0).Item("PROD_ANAL_ID"))
                         End With
-                        txtprod_anal_id.Text = ""
-                        txtprod_anal_name.Text = ""
-                        txtprod_anal_convert.Text = ""
-                        txtInformation.Text = ""
-                        Call SetButtons()
                     End If
+                    txtprod_anal_id.Text = ""
+                    txtprod_anal_name.Text = ""
+                    txtprod_anal_convert.Text = ""
+                    txtInformation.Text = ""
+                    Call SetButtons()
             End Select
             ' Reached after No or a completed Yes: both modes end and Edit waits for a new row
             ' click.
