@@ -336,7 +336,7 @@ Public Class frmProductCST
             End If
             ' Clears the editor flag so that moving through the freshly loaded grid does not bring
             ' up the floating editors in browse mode.
-            blnEnter_Cell = False
+            If Not mblnEditFlag Then blnEnter_Cell = False
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
@@ -371,10 +371,10 @@ Public Class frmProductCST
                     Exit Sub
                 End If
 
-                ' Both combos are enabled, then the location is locked again below for users
-                ' outside HDOF.
+                ' The location is enabled, then locked again below for users outside HDOF; the
+                ' To-State stays locked while editing so rates are saved under the loaded state.
                 .cmbLocation.Enabled = True
-                .cmbState.Enabled = True
+                .cmbState.Enabled = False
             End With
             ' ActionState runs with its default True, so it disables Edit and enables Save without
             ' clearing the form.
@@ -518,6 +518,9 @@ Public Class frmProductCST
                     ' Back to browse mode: the grid is emptied and the selections cleared, so the
                     ' user must View again to see the saved rates.
                     BrowseState()
+                    If gStrLocCode <> "HDOF" Then
+                        cmbLocation.Text = gstrLocationName
+                    End If
                 Case MsgBoxResult.Cancel
                     Exit Sub
                 Case MsgBoxResult.No
@@ -717,6 +720,7 @@ Public Class frmProductCST
                 .CmdEdit.Enabled = False
                 .CmdSave.Enabled = False
                 If gStrLocCode <> "HDOF" Then .cmbLocation.Enabled = False
+                .cmbState.Enabled = True
                 mblnEditFlag = False
                 blnEnter_Cell = False
                 CmdApplyToAll.Text = "&View"
