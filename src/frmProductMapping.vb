@@ -210,12 +210,14 @@ Public Class frmProductMapping
                     cmbLocation.SelectedIndex = 0
                     cmbLocation.Enabled = False
                 Else
+                    cmbLocation.Enabled = True
                     cmbLocation.SelectedIndex = -1
                 End If
                 If cmbTeam.Items.Count = 1 Then
                     cmbTeam.SelectedIndex = 0
                     cmbTeam.Enabled = False
                 Else
+                    cmbTeam.Enabled = True
                     cmbTeam.SelectedIndex = -1
                 End If
             End If
@@ -281,7 +283,7 @@ Public Class frmProductMapping
             ' This is the only call that fetches mappings. Exit Try above skips it but still
             ' reaches the cursor reset after End Try.
             rs = ObjBus.getRsProductRights(cmbCompany.SelectedItem.col2, strLob, strLocation, strProdId, strStatus, strAccross_Lob, strSingle, strProdCode)
-            ' An empty result leaves the grid and the buttons as they were, so earlier rows stay
+            ' An empty result clears the grid and disables Edit and Save, so no earlier rows stay
             ' on screen.
             If rs.Tables(0).Rows.Count > 0 Then
                 FillFlx(rs)
@@ -289,6 +291,9 @@ Public Class frmProductMapping
                     CmdEdit.Enabled = mblnCanEdit
                     CmdSave.Enabled = False
                 End If
+            Else
+                SetFlxHeader()
+                CmdSave.Enabled = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -482,10 +487,10 @@ Public Class frmProductMapping
             If Not CmdSave.Enabled Then Exit Sub
             With Me
                 If .flx.Rows > 1 Then
-                    ' The space key (code 32) toggles whatever cell is current, in any column.
+                    ' The space key (code 32) toggles the current cell when it is a flag column.
                     ' Anything other than "Y" becomes "Y". This path does not apply the
                     ' Invoice/GRN coupling that double-click keeps.
-                    If (e.keyAscii = 32) Then
+                    If (e.keyAscii = 32) And .flx.Col >= EnumFlx.Invoice And .flx.Col <= EnumFlx.GRN Then
                         .flx.TextMatrix(.flx.Row, .flx.Col) = IIf(.flx.TextMatrix(.flx.Row, .flx.Col) = "Y", "N", "Y")
                     End If
                 Else
@@ -501,6 +506,7 @@ Public Class frmProductMapping
         Dim rs As DataSet
         Dim intResponse As Microsoft.VisualBasic.MsgBoxResult
         Dim strMsg As String
+        Dim strTeam As String
         ' Keyboard shortcuts call this handler directly, so the handler repeats the rights and
         ' button-state check itself.
         If Not mblnCanSave Or Not CmdSave.Enabled Then Exit Sub
@@ -522,12 +528,16 @@ Public Class frmProductMapping
                         Cursor = Cursors.Default
                         Exit Sub
                     End If
-                    ' With no location selected, "%" is sent in its place. The company and team
-                    ' keys are always read from col2 of the selected items.
+                    ' With no location or team selected, "%" is sent in its place. The company
+                    ' key is always read from col2 of the selected item.
+                    strTeam = "%"
+                    If Not IsNothing(cmbTeam.SelectedItem) Then
+                        strTeam = cmbTeam.SelectedItem.col2
+                    End If
                     If Not IsNothing(cmbLocation.SelectedItem) Then
-                        strMsg = objPrdMapping.insertData(rs, cmbCompany.SelectedItem.col2, cmbTeam.SelectedItem.col2, cmbLocation.SelectedItem.col2, gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress)
+                        strMsg = objPrdMapping.insertData(rs, cmbCompany.SelectedItem.col2, strTeam, cmbLocation.SelectedItem.col2, gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress)
                     Else
-                        strMsg = objPrdMapping.insertData(rs, cmbCompany.SelectedItem.col2, cmbTeam.SelectedItem.col2, "%", gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress)
+                        strMsg = objPrdMapping.insertData(rs, cmbCompany.SelectedItem.col2, strTeam, "%", gStrLocCode, gstrUserId, gStrLoginDate, gstrSystemIPAddress)
                     End If
                     MsgBox(strMsg, MsgBoxStyle.Information, "Message")
                     ' After a save the screen is reset and Save is disabled again, so the user has
