@@ -183,7 +183,6 @@ Public Class frmProductOctroi
                     Dim i As Integer
                     For i = 1 To Flx.Rows - 1
                         With Flx
-                            .TextMatrix(i, enflx.OLD_OCTROI) = Val(.TextMatrix(i, enflx.OCTROI))
                             .TextMatrix(i, enflx.OCTROI) = Val(txtOctroiPer.Text)
                         End With
                     Next i
@@ -254,6 +253,7 @@ Public Class frmProductOctroi
             MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Error")
         End Try
 [Mybase]:
+        Me.Cursor = Cursors.Default
         dstCustomers = Nothing
         objCustomer = Nothing
         objUtilities = Nothing
@@ -350,6 +350,9 @@ Public Class frmProductOctroi
         Dim i As Integer
         For i = 1 To Flx.Rows - 1
             Flx.TextMatrix(i, enflx.OLD_OCTROI) = Flx.TextMatrix(i, enflx.OCTROI)
+            Flx.TextMatrix(i, enflx.OLDOCTROI_ONMRP) = Flx.TextMatrix(i, enflx.OCTROI_ONMRP)
+            Flx.TextMatrix(i, enflx.OLDINCLUDE_FREE) = Flx.TextMatrix(i, enflx.INCLUDE_FREE)
+            Flx.TextMatrix(i, enflx.OLD_INCLUDETAX) = Flx.TextMatrix(i, enflx.INCLUDE_TAX)
         Next i
     End Sub
     Private Function GetData(ByVal dstProductOctroi As DataSet) As String
