@@ -87,10 +87,10 @@ Partial Public Class FrmPurchase
                     If gstrTransferMode <> "T" And gstrTransferMode <> "N" And UCase(gblnPurchasegrnforSapImport) = "TRUE" Then
                         If blnIsInEnterCell = True Then
                             blnIsInEnterCell = False
-                            ' This branch shows the received-quantity box when the flag is False
-                            ' and hides it when True; the T-mode branch below does the opposite.
+                            ' This branch shows the received-quantity box when the flag is True
+                            ' and hides it when False, as the T-mode branch below does.
                             ' Both branches still position and fill the box.
-                            If gblnRecQtyEditableInGRN = False Then
+                            If gblnRecQtyEditableInGRN = True Then
                                 txtRecQty.Visible = True
                                 txtRecQty.ReadOnly = False
                             Else
@@ -335,6 +335,7 @@ Partial Public Class FrmPurchase
                 mblnAddFlag = False
                 ClearForm()
             End If
+            objTaxDetailsForm.Dispose()
             objTaxDetailsForm = Nothing
         Catch Ex As Exception
             Me.Cursor = Cursors.Default
