@@ -79,6 +79,8 @@ Public Class frmQuickInvoiceCombi
                 MsgBox("Enter valid quantity")
                 Exit Sub
             End If
+            ' OK stays disabled unless this pass completes with no message.
+            cmdOk.Enabled = False
             ' The service takes a one-row table named "prod" inside a DataSet; every column is a
             ' string, so the numbers below are stored as text.
             dtTemp.Columns.Add("LOC_ID", Type.GetType("System.String"))
