@@ -216,6 +216,7 @@ Public Class frmQuickInvoiceDetails
                             ' This is the greedy split. With 10 free and 6 available, the row gets
                             ' 6 and 4 remain. A later batch with 8 available gets 4, and every
                             ' batch after that gets 0.
+                            If .Cells("AVL_QTY").Value < 0 Then .Cells("AVL_QTY").Value = 0
                             If intOrdQty > .Cells("AVL_QTY").Value Then
                                 .Cells("ALLOC_QTY").Value = .Cells("AVL_QTY").Value
                                 intOrdQty = intOrdQty - .Cells("AVL_QTY").Value
@@ -282,7 +283,7 @@ Public Class frmQuickInvoiceDetails
                             .Cells("RATE7").Value = Math.Round(drNew("RATE7") / decfactor, 2)
                             .Cells("RATE8").Value = Math.Round(drNew("RATE8") / decfactor, 2)
                             .Cells("RATE9").Value = Math.Round(drNew("RATE9") / decfactor, 2)
-                            .Cells("RATE").Value = Math.Round(drNew("RATE2") / decfactor, 2)
+                            .Cells("RATE").Value = Math.Round(dblrate / decfactor, 2)
                             ' The other-batch rows subtract only the invoice's existing
                             ' allocation, not the ordered quantity on the invoice form.
                             .Cells("AVL_QTY").Value = Val(drNew("AVL_QTY")) - CDbl(mobjFrmQuickInvoice.GetAllocQty(strFreeProdId, drNew("Batch_ID")))
@@ -428,12 +429,15 @@ ExitFunction:
                     ' Cells with no value are skipped, which covers the separator rows. Val later
                     ' counts such cells as zero in validate's sums.
                     If .Cells("ALLOC_QTY").Value IsNot Nothing Then
-                        ' IsNumeric accepts any numeric text, including decimals. The check is for
-                        ' a number, not specifically a whole number.
+                        ' IsNumeric accepts any numeric text, including decimals, so values that
+                        ' are not whole numbers are rejected separately.
                         If Not IsNumeric(.Cells("ALLOC_QTY").Value) Then
                             MsgBox("Please enter valid quantity for " & .Cells("FREE_PROD_NAME").Value & " Color " & .Cells("BATCH_ID").Value)
                             GoTo ExitFunction
                         ElseIf Val(.Cells("ALLOC_QTY").Value) < 0 Then
+                            MsgBox("Please enter valid quantity for " & .Cells("FREE_PROD_NAME").Value & " Color " & .Cells("BATCH_ID").Value)
+                            GoTo ExitFunction
+                        ElseIf CDbl(.Cells("ALLOC_QTY").Value) <> Math.Floor(CDbl(.Cells("ALLOC_QTY").Value)) Then
                             MsgBox("Please enter valid quantity for " & .Cells("FREE_PROD_NAME").Value & " Color " & .Cells("BATCH_ID").Value)
                             GoTo ExitFunction
                         End If
