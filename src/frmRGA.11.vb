@@ -362,6 +362,7 @@ Partial Public Class FrmRGA
                                             ' "MM/yyyy" text. Example: expiry 25 January with RGA
                                             ' date 10 January gives "01/yyyy" on both sides, so
                                             ' the row passes.
+                                            blnIsSameMonthExpiry = False
                                             If gblnAllowExpiryReturnCurrenrtMonth = True Then
                                                 If Format(CDate(Trim(fgDet.TextMatrix(IntRows, 14))), "MM/yyyy") = Format(DtpRGADate.Value, "MM/yyyy") Then
                                                     blnIsSameMonthExpiry = True
@@ -467,7 +468,7 @@ Partial Public Class FrmRGA
                     ' leaves the loop with False, so the later rows are never checked.
                     If CDate(fgDet.TextMatrix(IntRows, 14)) < DtpLRDate.Value Then
                         If Not fgDet.TextMatrix(IntRows, 29) = "R000001" Then
-                            MsgBox("Returns in row no " & IntRows + 1 & " has expired. Please select reason as Expiry")
+                            MsgBox("Returns in row no " & IntRows & " has expired. Please select reason as Expiry")
                             ValidateDetail = False
                             Exit Try
                         End If
