@@ -276,6 +276,8 @@ Partial Public Class FrmRGA
                     If ds.Tables(0).Rows.Count Then
                     Else
                         MsgBox("Could Not Fill The Data From The Grid", MsgBoxStyle.Information, "Message")
+                        txtInformation.Text = "Failed to Save Data..."
+                        Me.Cursor = Cursors.Default
                         Exit Sub
                     End If
 
