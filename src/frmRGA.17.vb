@@ -112,7 +112,7 @@ Partial Public Class FrmRGA
                                             ' Only reasons that updated stock need stock still on
                                             ' hand to undo. Rows with other reasons pass through
                                             ' unchecked.
-                                            If adoReasonsRs.Tables(0).DefaultView(0).Item("update_stock") = "Y" Then
+                                            If adoReasonsRs.Tables(0).DefaultView.Count > 0 AndAlso adoReasonsRs.Tables(0).DefaultView(0).Item("update_stock") = "Y" Then
                                                 ' The returned quantity must not exceed current
                                                 ' stock. For example, a returned quantity of 5
                                                 ' against avl_qty 5 passes, while 5 against 3 jumps
@@ -206,12 +206,14 @@ Partial Public Class FrmRGA
             ' message box, with the cursor restored.
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
             Me.Cursor = Cursors.Default
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
     ''' <summary>
     ''' Copies product id (column 1), batch number (column 5) and reason code (column 29) of each
-    ''' detail grid row, from row 0 up, into the table that GetDataSetRGA created. Returns "" unless
+    ''' detail grid row, from row 1 up, into the table that GetDataSetRGA created. Returns "" unless
     ''' an exception is raised.
     ''' </summary>
     Private Function FillGrdData(ByVal DSGrd As DataSet) As String
@@ -219,7 +221,7 @@ Partial Public Class FrmRGA
         Try
             FillGrdData = ""
             Dim DSRow As DataRow
-            For Me.IntRows = 0 To fgDet.Rows - 1
+            For Me.IntRows = 1 To fgDet.Rows - 1
                 DSRow = DSGrd.Tables(0).NewRow
                 DSRow("PRODID") = fgDet.TextMatrix(IntRows, 1)
                 DSRow("BATCHNO") = fgDet.TextMatrix(IntRows, 5)
