@@ -126,6 +126,7 @@ Partial Public Class FrmRGA
                     GetDataSetRGA(dsrga)
                     strMsg = FillGrdData(dsrga)
                     If strMsg <> "" Then
+                        MsgBox(strMsg, MsgBoxStyle.Critical, "Message")
                         Return
                     End If
                     objBsRGA = New ObjRetGoodAdv()
@@ -150,6 +151,9 @@ Partial Public Class FrmRGA
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
 
     End Sub
@@ -307,7 +311,7 @@ Partial Public Class FrmRGA
                         ' one call and the stream is closed before the next file.
                         fStream = New System.IO.FileStream(dsFileName.Tables(0).Rows(i)("FILE"), System.IO.FileMode.Open, System.IO.FileAccess.Read)
                         NumBytes = Convert.ToInt32(fStream.Length)
-                        ReDim Scandata(NumBytes)
+                        ReDim Scandata(NumBytes - 1)
                         fStream.Read(Scandata, 0, NumBytes)
                         fStream.Close()
                         ' Stores the bytes at the index matching the dataset row.
@@ -439,7 +443,7 @@ Partial Public Class FrmRGA
                             .StrPklID = StrDoc_id_code(IntRows)
                             .StrPklCustBillBase = rsRGADocId.Tables("Document").Rows(0).Item("TAX_BASE")
                             .strPklCustName = rsRGADocId.Tables("Document").Rows(0).Item("ACC_NAME")
-                            .StrPklLOBID = Mid(StrDoc_id, 9, 4)
+                            .StrPklLOBID = Mid(StrDoc_id_code(IntRows), 9, 4)
                             .CONST_DOCTYPE_CN_Price_Overcharged = "CRNT"
                             .TRANSTYPE = "CRNT"
                             .SUBTRANSTYPE = "CN"
