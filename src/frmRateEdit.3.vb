@@ -31,6 +31,11 @@ Partial Public Class FrmRateEdit
                 ' product needs at least 1. Because each check below runs only when the value is
                 ' nonzero, with a minimum of 1 an entry of 0.5 fails, while with 0 only negative
                 ' entries fail.
+                If IsNothing(.icmbprod_name.SelectedItem) Then
+                    MsgBox("Select a Product.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Message")
+                    If .icmbprod_name.Enabled Then .icmbprod_name.Focus()
+                    GoTo LblExit
+                End If
                 If .icmbprod_name.SelectedItem.col4 = "Y" Then
                     DefaultRate = 0
                 Else
