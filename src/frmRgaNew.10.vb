@@ -167,7 +167,14 @@ Partial Public Class frmRgaNew
                         drDetails("TAX_RATE") = Val(.Cells("STAX").Value)
                         drDetails("OCT_RATE") = Val(.Cells("OCT_RATE").Value)
                         drDetails("DISC_RATE") = Val(.Cells("DISC_RATE").Value)
-                        drDetails("DISC_PRICE") = Val(.Cells("RATE").Value)
+                        ' A line keyed in here carries no discounted price of its own (the ADD
+                        ' grid has no DISC_PRICE column, and a line added while editing leaves it
+                        ' empty), so it takes the line's rate.
+                        If dgrdDetails.Columns.Contains("DISC_PRICE") AndAlso Not IsDBNull(.Cells("DISC_PRICE").Value) Then
+                            drDetails("DISC_PRICE") = Val(.Cells("DISC_PRICE").Value)
+                        Else
+                            drDetails("DISC_PRICE") = Val(.Cells("RATE").Value)
+                        End If
                         drDetails("VALUE") = Val(.Cells("VALUE").Value)
                         drDetails("UCP") = .Cells("UCP").Value
                         drDetails("SP_DISC") = Val(.Cells("SP_DISC").Value)
