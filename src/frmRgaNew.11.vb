@@ -161,7 +161,7 @@ Partial Public Class frmRgaNew
         Try
             For i As Integer = 0 To dgrdDetails.Columns.Count - 1
                 With dgrdDetails.Columns(i)
-                    If .Name = "INV_ID" Or .Name = "INV_NO" Or .Name = "INV_DATE" Or .Name = "INV_NO" Or .Name = "BATCH_ID" Or .Name = "MRP" Or .Name = "RATE" Or .Name = "PRICE" Or .Name = "TAX_RATE" Or .Name = "INV_QTY" Or .Name = "INV_FQTY" Or .Name = "LOB_ID" Or _
+                    If .Name = "INV_ID" Or .Name = "INV_NO" Or .Name = "INV_DATE" Or .Name = "INV_NO" Or .Name = "BATCH_ID" Or .Name = "MRP" Or .Name = "RATE" Or .Name = "PRICE" Or .Name = "STAX" Or .Name = "INV_QTY" Or .Name = "INV_FQTY" Or .Name = "LOB_ID" Or _
                     .Name = "RET_FQTY" Or .Name = "BATCH_ID" Or .Name = "PROD_CODE" Or .Name = "PROD_NAME" Or .Name = "VALUE" Or .Name = "REASON" Then
                         .ReadOnly = True
                     End If
