@@ -46,6 +46,10 @@ Partial Public Class frmRgaNew
                             End If
                         End With
                     Next
+                    If strMsgVariable = "" Then
+                        MsgBox("Select at least one document to print.", MsgBoxStyle.Information, "Message")
+                        Exit Sub
+                    End If
                     ' Mid starting at position 2 drops the leading comma added for the first
                     ' ticked row. A length of Len past the end just returns the rest of the
                     ' string. For example, ",101,102" becomes "101,102".
@@ -233,8 +237,8 @@ Partial Public Class frmRgaNew
                 End If
 
 
-                ' The default cursor is restored only after the chosen layout's PrintDocument has
-                ' returned.
+                ' The default cursor is restored after the chosen layout's PrintDocument has
+                ' returned, and again in Finally on every path.
                 Me.Cursor = Cursors.Default
             End If
 
@@ -243,6 +247,8 @@ Partial Public Class frmRgaNew
             ' including a late-bound call failure, ends the print at that point and is shown as a
             ' critical message box.
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
