@@ -424,7 +424,7 @@ Partial Public Class frmRgaNew
 	''' <summary>
 	''' Asks the order service to check the login date against the last transaction date for this
 	''' company, location and line of business; non-empty error text is shown with that date in the
-	''' UI format. It returns True once the service call completes; any exception is rethrown as an
+	''' UI format. It returns True only when the service reports no error; any exception is rethrown as an
 	''' ApplicationException carrying the form type and failing method name.
 	''' </summary>
 	Private Function ValidateLastTransactDate() As Boolean
@@ -439,7 +439,7 @@ Partial Public Class frmRgaNew
 			If strErr <> "" Then
 				MsgBox(strErr & "" & objUtil.DateInUIFormat(dtLastTrans), MsgBoxStyle.Information, "Error Message")
 			End If
-			ValidateLastTransactDate = True
+			ValidateLastTransactDate = (strErr = "")
 
 			objBOrder = Nothing
 			objUtil = Nothing
