@@ -168,6 +168,7 @@ Partial Public Class frmRgaNew
             For rowindex = dgrdInvDetails.RowCount - 1 To 0 Step -1
                 If (Val(dgrdInvDetails.Rows(rowindex).Cells("INV_QTY").Value) = 0) And dgrdInvDetails.Rows(rowindex).Cells("INV_NO").Value <> "Inv" Then
                     dgrdInvDetails.Rows.RemoveAt(rowindex)
+                    Continue For
                 End If
                 If (Val(dgrdInvDetails.Rows(rowindex).Cells("RET_QTY").Value) > 0) Then
                     dgrdInvDetails.Rows(rowindex).Cells("Select").Value = True
@@ -197,6 +198,8 @@ Partial Public Class frmRgaNew
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
