@@ -446,11 +446,11 @@ Partial Public Class frmRgaNew
 
                                         End If
                                     ElseIf Trim(.Rows(IinNew).Cells("REASON_ID").Value) = "R000001" Then
-                                        ' This expiry test is not guarded by gintRGAExpDateDiff >
-                                        ' 0. With a limit of 0, an expiry even one day before the
-                                        ' LR date gives 1 > 0 and clears both STAX and PRICE,
+                                        ' This expiry test runs only when gintRGAExpDateDiff >
+                                        ' 0. An expiry more days than that limit before the
+                                        ' LR date clears both STAX and PRICE,
                                         ' silently and whatever chkCST says.
-                                        If DateDiff("d", CDate(Trim(.Rows(IinNew).Cells("EXP_DATE").Value)), DtpLRDate.Value) > gintRGAExpDateDiff Then
+                                        If gintRGAExpDateDiff > 0 AndAlso DateDiff("d", CDate(Trim(.Rows(IinNew).Cells("EXP_DATE").Value)), DtpLRDate.Value) > gintRGAExpDateDiff Then
                                             .Rows(IinNew).Cells("STAX").Value = 0
                                             .Rows(IinNew).Cells("PRICE").Value = 0
                                         End If
