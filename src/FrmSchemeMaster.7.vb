@@ -290,12 +290,21 @@ Partial Public Class FrmSchemeMaster
     End Sub
 
     ''' <summary>
-    ''' When a line-of-business code is present, the product cells of the grid's current row are
-    ''' blanked and its cell formatting reset before FillProduct runs; when it is empty, the product
-    ''' combo loses both its text and its items.
+    ''' The business line the product grid was last filled for; Nothing at load, when the grid
+    ''' holds every product.
+    ''' </summary>
+    Private mobjProductLob As Object
+
+    ''' <summary>
+    ''' When a line-of-business code is present and differs from the one the grid was filled for,
+    ''' the product cells of the grid's current row are blanked and its cell formatting reset before
+    ''' FillProduct refills the grid; leaving the combo on the same line keeps the grid and its
+    ''' ticks. When it is empty, the product combo loses both its text and its items.
     ''' </summary>
     Private Sub CmbLobCode_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbLobCode.Validated
         If Not CmbLobCode.Text = "" Then
+            If Object.Equals(CmbLobCode.SelectedValue, mobjProductLob) Then Exit Sub
+            mobjProductLob = CmbLobCode.SelectedValue
 
             With FlxProduct
 
@@ -321,6 +330,7 @@ Partial Public Class FrmSchemeMaster
         Else
             icmbProduct.Text = ""
             icmbProduct.Items.Clear()
+            mobjProductLob = Nothing
         End If
     End Sub
 

@@ -270,9 +270,10 @@ Partial Public Class FrmSchemeMaster
             Dim ar_strStatic() As String
 
             dsProduct = objBonus.OpenProduct(CmbLobCode.SelectedValue, "%")
-            ' The combo is cleared before the row check, so a business line with no products
-            ' leaves the product combo empty.
+            ' The combo and the grid (back to its header row) are cleared before the row check, so a
+            ' business line with no products leaves both empty.
             icmbProduct.Items.Clear()
+            FlxProduct.Rows = 1
             If dsProduct.Tables(0).Rows.Count > 0 Then
                 For col = 0 To dsProduct.Tables(0).Rows.Count - 1
                     With FlxProduct
