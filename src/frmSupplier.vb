@@ -565,6 +565,8 @@ Public Class frmSupplier
                     ' Refills the grid from the database; the returned row count decides what
                     ' follows.
                     mdoEditSupplier = FillflxSupplierList(mdoEditSupplier)
+                    ' No records: FillflxSupplierList has already returned the form to browse mode.
+                    If mdoEditSupplier Is Nothing Then Exit Sub
 
                     ' With at most one supplier, the double-click handler runs: it clears the
                     ' fields and, when its mouse-position test passes, reloads them from the
@@ -596,7 +598,7 @@ Public Class frmSupplier
     ''' <summary>
     ''' Reloads every account for the current location and company and writes one grid row per
     ''' record; the incoming parameter is replaced, not read. Dataset row n goes to grid row n+1
-    ''' because row 0 is the header, and SetData undoes that offset with Row - 1.
+    ''' because row 0 is the header; SetData finds a grid row's record again by its Acc_id cell.
     ''' </summary>
     Function FillflxSupplierList(ByVal madoSupplierRs As DataSet) As DataSet
         '*********************************************************************************
@@ -770,9 +772,16 @@ Public Class frmSupplier
 
             objbsStore = New BusServices.bsSupplier
 
-            ' Grid row r maps to view row r-1, undoing the header offset. For example, the first
-            ' data row, Row 1, reads view row 0.
+            ' The view row is the one whose Acc_id matches the grid row's hidden id cell, so a
+            ' sorted grid still loads the chosen supplier. Row - 1 is kept when no id matches.
             mintRow = flxSupplierList.Row - 1
+            Dim strGridAccId As String = flxSupplierList.get_TextMatrix(flxSupplierList.Row, EnumSupplierList.mstrAccId)
+            For intIdx As Integer = 0 To madoSupplierRs.Tables(0).DefaultView.Count - 1
+                If CStr(IIf(IsDBNull(madoSupplierRs.Tables(0).DefaultView(intIdx).Item("Acc_id")), "", madoSupplierRs.Tables(0).DefaultView(intIdx).Item("Acc_id"))) = strGridAccId Then
+                    mintRow = intIdx
+                    Exit For
+                End If
+            Next
             With Me
                 If madoSupplierRs.Tables(0).DefaultView.Count > 0 Then
                     .txtACC_ID.Text = IIf(IsDBNull(madoSupplierRs.Tables(0).DefaultView(mintRow).Item("Acc_id")), "", madoSupplierRs.Tables(0).DefaultView(mintRow).Item("Acc_id"))
