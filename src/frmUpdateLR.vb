@@ -151,15 +151,15 @@ Public Class frmUpdateLR
     End Sub
     ''' <summary>
     ''' Checks run in a fixed order and stop at the first failure, which then gets focus. Combos are
-    ''' judged by their display text. Text boxes are trimmed, so a value of only spaces counts as
-    ''' empty.
+    ''' judged by their display text; location and division must also match a list item. Text boxes
+    ''' are trimmed, so a value of only spaces counts as empty.
     ''' </summary>
     Private Function ValidateForm() As Boolean
         Dim blnDataOkay As Boolean = False
-        If cmbLocation.Text = "" Then
+        If cmbLocation.Text = "" OrElse cmbLocation.SelectedValue Is Nothing Then
             MsgBox("Select a Location.", MsgBoxStyle.Information, "Message")
             If cmbLocation.Visible Then cmbLocation.Focus()
-        ElseIf cmbDivision.Text = "" Then
+        ElseIf cmbDivision.Text = "" OrElse cmbDivision.SelectedValue Is Nothing Then
             MsgBox("Select a Division.", MsgBoxStyle.Information, "Message")
             If cmbDivision.Visible Then cmbDivision.Focus()
         ElseIf cmbDocType.Text = "" Then
