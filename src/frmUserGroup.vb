@@ -61,9 +61,9 @@ Public Class frmUserGroup
                 flxGroup.Rows = lngTotalRow + 2
                 flxGroup.TextMatrix(lngTotalRow + 1, 1) = dv.Item("Loc_ID").ToString
                 flxGroup.TextMatrix(lngTotalRow + 1, 2) = dv.Item("Group_ID").ToString
-                flxGroup.TextMatrix(lngTotalRow + 1, 3) = dv.Item("GroupName")
-                flxGroup.TextMatrix(lngTotalRow + 1, 4) = dv.Item("GroupDescription")
-                flxGroup.TextMatrix(lngTotalRow + 1, 5) = dv.Item("YN")
+                flxGroup.TextMatrix(lngTotalRow + 1, 3) = dv.Item("GroupName").ToString
+                flxGroup.TextMatrix(lngTotalRow + 1, 4) = dv.Item("GroupDescription").ToString
+                flxGroup.TextMatrix(lngTotalRow + 1, 5) = dv.Item("YN").ToString
                 dv = Nothing
             Next
 
@@ -182,7 +182,7 @@ Public Class frmUserGroup
                         DataTable = mdataset.Tables("GroupLocation")
                         With DataTable
                             .DefaultView.RowFilter = "Loc_ID = '" & flxGroup.TextMatrix(i, 1) & "' and Group_ID = '" & flxGroup.TextMatrix(i, 2) & "' "
-                            flxGroup.TextMatrix(i, 5) = .DefaultView.Item(0)("YN")
+                            flxGroup.TextMatrix(i, 5) = .DefaultView.Item(0)("YN").ToString
                         End With
                     Next
             End Select
