@@ -144,6 +144,7 @@ Public Class frmUserRights
             dtbUser.Columns.Add("User_Pwd", Type.GetType("System.String"))
             dtbUser.Columns.Add("YN", Type.GetType("System.Char"))
 
+            If mdataset.Tables.Contains("user") = True Then mdataset.Tables.Remove("user")
             If mdataset.Tables.Contains("user") = False Then
                 mdataset.Tables.Add(dtbUser)
                 Dim drwUser As DataRow
@@ -354,7 +355,7 @@ Public Class frmUserRights
                 drwDiv = Nothing
             Next
 
-            chkIsActive.Checked = True
+            chkIsActive.Checked = (flxList.TextMatrix(flxList.Row, enList.UserActive) = "Y")
             CmdEdit.Enabled = mblnCanEdit
             CmdDelete.Enabled = mblnCanDelete
             Me.txtUserID.ReadOnly = True
