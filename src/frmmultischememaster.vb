@@ -1335,8 +1335,8 @@ Public Class FrmMultiSchemeMaster
     ''' <summary>
     ''' Runs the search. An empty result from PrepareSQL stops it; otherwise OpenBonus returns a
     ''' Count table along with the results. More than 10000 hits is refused, and zero hits clears
-    ''' the form. In every case except that refusal the list tab ends up shown and Delete is
-    ''' enabled.
+    ''' the form. In every case except that refusal the list tab ends up shown; Delete stays off
+    ''' until a scheme is opened from the list.
     ''' </summary>
     Private Sub CmdFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdFind.Click
 
@@ -1392,7 +1392,7 @@ Public Class FrmMultiSchemeMaster
             tabBonus.SelectedTab = tbList
             CmdEdit.Enabled = False
             CmdCancel.Enabled = True
-            CmdDelete.Enabled = True
+            CmdDelete.Enabled = False
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -1476,6 +1476,7 @@ Public Class FrmMultiSchemeMaster
                 DsOpenBonus.Tables.Remove("Count")
                 If DsOpenBonus.Tables(0).DefaultView.Count > 0 Then
                     Call Listdata(DsOpenBonus)
+                    CmdDelete.Enabled = True
                     tabBonus.SelectedTab = tbDetails
                 End If
             End If
