@@ -289,17 +289,20 @@ Partial Public Class frmRgaNew
                     dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("RATE").Index Then
                 Dim tb As System.Windows.Forms.TextBox
                 tb = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler tb.KeyPress, AddressOf InvQty_KeyPress
                 RemoveHandler tb.KeyPress, AddressOf TextBox_KeyPress
                 AddHandler tb.KeyPress, AddressOf TextBox_KeyPress
             ElseIf dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("INV_QTY").Index Then
                 Dim textInv As System.Windows.Forms.TextBox
                 'to differentiate invoice qty & others.
                 textInv = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler textInv.KeyPress, AddressOf TextBox_KeyPress
                 RemoveHandler textInv.KeyPress, AddressOf InvQty_KeyPress
                 AddHandler textInv.KeyPress, AddressOf InvQty_KeyPress
             ElseIf dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("INV_FQTY").Index Then
                 Dim textInv As System.Windows.Forms.TextBox
                 textInv = CType(e.Control, System.Windows.Forms.TextBox)
+                RemoveHandler textInv.KeyPress, AddressOf TextBox_KeyPress
                 RemoveHandler textInv.KeyPress, AddressOf InvQty_KeyPress
                 AddHandler textInv.KeyPress, AddressOf InvQty_KeyPress
             End If
@@ -366,8 +369,9 @@ Partial Public Class frmRgaNew
                 End If
                 ' dblFQty is already whole after Floor or Round, so rounding to two places leaves
                 ' it unchanged. Because Val yields Double, an INV_QTY of 0 raises no error: the
-                ' division gives Infinity, or NaN when the product is also 0, and that value is
-                ' returned.
+                ' division gives Infinity, or NaN when the product is also 0, and such a result is
+                ' returned as 0.
+                If Double.IsInfinity(dblFQty) Or Double.IsNaN(dblFQty) Then dblFQty = 0
                 Return Math.Round(dblFQty, 2)
             End With
         Catch ex As Exception
