@@ -305,4 +305,89 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ProductOctroiStoresAnOctroiAppliedTwice()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Dim frm As New frmProductOctroi
+        frm.strMnuItem = "mnuProductOctroi"
+        frm.Text = "Product Octroi Master"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.CmbLocation, "HEAD OFFICE")
+        frm.cmdGetCustomers.PerformClick()
+        Ui.Pick(frm.CmbCustomer, "ABC CHEMISTS")
+        frm.CmdView.PerformClick()
+        frm.CmdEdit.PerformClick()
+        frm.txtOctroiPer.Text = "3"
+        Ui.Answer("Yes")
+        frm.CmdView.PerformClick()      ' Apply, and Apply again before saving
+        frm.CmdView.PerformClick()
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Octroi Updates Sucessfully", Ui.Messages)
+        Assert.Equal(3.0, CDbl(BusServices.Db.Scalar("SELECT OCTROI FROM SndHoProductOctroi WHERE PROD_ID = 'P00012'")))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProductMappingSavesTheFlagsOfAProductWithoutATeam()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        BusServices.Db.Execute("INSERT INTO SndHoLob VALUES ('L02', 'GENERICS', 'C01')")
+        Dim frm As New frmProductMapping
+        frm.strMnuItem = "mnuProductMapping"
+        frm.Text = "Product Mapping Master"
+        frm.Show()
+        Ui.Pump()
+        Assert.Equal(-1, frm.cmbTeam.SelectedIndex)     ' two teams: none is picked
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbProd_Name, "AZITHROMYCIN 500 TAB")
+        frm.cmdView.PerformClick()
+        Dim intRow As Integer = RowOf(frm.flx, 4, "L01")
+        frm.CmdEdit.PerformClick()
+        frm.flx.Row = intRow
+        frm.flx.Col = 9                                 ' the space bar on the product's name changes nothing
+        Ui.Raise(frm.flx, "OnKeyPress", New KeyPressEventArgs(" "c))
+        Assert.Equal("AZITHROMYCIN 500 TAB", frm.flx.TextMatrix(intRow, 9))
+        frm.flx.Col = 11                                ' and sets the Active flag
+        Ui.Raise(frm.flx, "OnKeyPress", New KeyPressEventArgs(" "c))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim ds As DataSet = BusServices.Db.GetDataSet("R", "SELECT * FROM SndHoProductRights WHERE PROD_ID = 'P00012' AND LOB_ID = 'L01' AND LOC_ID = 'HDOF'")
+        Assert.Equal(1, ds.Tables(0).Rows.Count)
+        Assert.Equal("Y", ds.Tables(0).Rows(0)("INV"))
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProductCstAtADepotSavesUnderTheViewedStateAndViewsAgain()
+        Ui.LoginAtDepot()
+        SeedProductsAndCustomer()
+        Dim frm As New frmProductCST
+        frm.strMnuItem = "mnuProductCST"
+        frm.Text = "Product Tax Master(CST)"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbState, "GUJARAT")
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        frm.CmdApplyToAll.PerformClick()
+        frm.CmdEdit.PerformClick()
+        Assert.False(frm.cmbState.Enabled)              ' the viewed rates go to the viewed state
+        frm.txtCST.Text = "4"
+        Ui.Answer("Yes")
+        frm.cmdApply.PerformClick()
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal("GJ", BusServices.Db.Scalar("SELECT STATE_ID FROM SndHoProductCST WHERE LOC_ID = 'PNDP' AND PROD_ID = 'P00011'"))
+
+        Ui.Pick(frm.cmbState, "GUJARAT")                ' the depot's own location stays chosen
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        frm.CmdApplyToAll.PerformClick()
+        Assert.Equal(1 + ProductCount(), frm.flxTax.Rows)
+        Assert.Equal("4", frm.flxTax.TextMatrix(RowOf(frm.flxTax, 2, "P00011"), 4))
+        frm.Close()
+    End Sub
+
 End Class
