@@ -195,6 +195,35 @@ Public Class AdminTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub AnInactiveUserIsShownInactive()
+        Ui.Login()
+        Ui.Exec("INSERT INTO SndHoUser VALUES ('OLD', 'OLD CLERK', 'old123', 'HDOF', 'C01', 'ADMIN', 'N')")
+        Dim frm As frmUserRights = OpenUserRights()
+        frm.txtUserID.Text = "OLD"
+        frm.cmdFind.PerformClick()
+        DblClick(frm.flxList, 1, 1)
+        Assert.Equal("OLD CLERK", frm.txtUserName.Text)
+        Assert.False(frm.chkIsActive.Checked)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TheGroupsOfALocationListAGroupWithoutDescription()
+        Ui.Login()
+        Ui.Exec("INSERT INTO SndHoGroup (GROUP_ID, GROUPNAME) VALUES ('0000', 'CASHIER')")
+        Dim frm As frmUserRights = OpenUserRights()
+        ClickCell(frm.flxLocation, RowOf(frm.flxLocation, 1, "HDOF"), 3)
+        Dim intRows As Integer = 0
+        WhenShown(Of frmUserGroup)(Sub(dlg)
+                                       intRows = dlg.flxGroup.Rows
+                                       dlg.cmdOK.PerformClick()
+                                   End Sub)
+        frm.cmdShow.PerformClick()
+        Assert.Equal(1 + CInt(Q("SELECT COUNT(*) FROM SndHoGroup").Rows(0)(0)), intRows)
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenMonthCloseController() As FrmMonthCloseController
         Dim frm As New FrmMonthCloseController
         frm.strMnuItem = "mnuMonthCloseController"
