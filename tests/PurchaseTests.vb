@@ -184,6 +184,19 @@ Public Class PurchaseTests
         Assert.Equal(20.0, CDbl(Rows("SELECT QTY FROM SndBatch WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'AB001'")(0)(0)))
     End Sub
 
+    ''' <summary>With GRNs from the SAP import and the received quantity set editable, the received-quantity box is offered to type in.</summary>
+    <Fact>
+    Public Sub SapImportGrnOffersTheReceivedQuantityWhenItIsEditable()
+        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gblnPurchasegrnviewenableforSapImport'")
+        LoginAtDepot()
+        Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.txtRecQty.Visible)
+        Assert.False(frm.txtRecQty.ReadOnly)
+        frm.Close()
+    End Sub
+
     ''' <summary>Mumbai depot sends 12 of batch PB001 to the Pune depot: a stock transfer note (DOC_TYPE ST) posted as the STN pack list posts it.</summary>
     Private Shared Function SendTransferFromMumbai() As String
         BusServices.Db.Execute("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES ('C01', 'L01', 'MBDP', 'P00001', 'PB001', '2026-01-01', '2028-12-31', 50)")
