@@ -132,6 +132,57 @@ Public Class QuickInvoiceTests
         frm.Close()
     End Sub
 
+    ''' <summary>The depot's one-free-for-ten paracetamol scheme, and a second paracetamol batch QB102 (30 in stock, RATE2 50) that the free units may also come from.</summary>
+    Private Shared Sub SeedSchemeAndASecondBatch()
+        Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
+             "VALUES ('QS0001', 'C01', 'L01', 'S000001', 'PARA 10+1', '2020-01-01', '2099-12-31', 'P00001', 'P00001', 'PNDP', 'Y', 'Y')")
+        Exec("INSERT INTO SndHoSchemeSlab (SCHEME_NO, SLAB_NO, FROM_SLAB, UPTO_SLAB, BASE_VALUE, FREE_VALUE, IS_EXCLUSIVE) VALUES ('QS0001', 1, 1, 1000, 10, 1, 'Y')")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, MFG_DATE, EXP_DATE, QTY) VALUES ('C01', 'L01', 'PNDP', 'P00001', 'QB102', '2026-03-01', '2028-12-31', 30)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, UED, NRP, TRF, RATE1, RATE2) VALUES ('C01', 'L01', 'PNDP', 'P00001', 'QB102', 'MH', 70, 60, 55, 45, 48, 50)")
+    End Sub
+
+    ''' <summary>Free units offered from another batch show the customer's rate less the trade discount, as those of the scheme's batch do.</summary>
+    <Fact>
+    Public Sub FreeGoodsFromAnotherBatchShowTheCustomersDiscountedRate()
+        LoginAtDepot()
+        SeedSchemeAndASecondBatch()
+        Dim frm As FrmQuickInvoice = OpenQuickInvoice()
+        StartInvoice(frm, "SHIV MEDICALS, PUNE")
+        Dim strRates As String = ""
+        WhenShown(Of frmQuickInvoiceDetails)(Sub(dlg)
+                                                 strRates = dlg.dgFreeDetails.Rows(0).Cells("BATCH_ID").Value & " " & dlg.dgFreeDetails.Rows(0).Cells("RATE").Value & ", " & _
+                                                            dlg.dgFreeDetails.Rows(1).Cells("BATCH_ID").Value & " " & dlg.dgFreeDetails.Rows(1).Cells("RATE").Value
+                                                 dlg.cmdAdd.PerformClick()
+                                             End Sub)
+        AddProduct(frm, "PARACETAMOL 500MG TAB", "QB101", "20")
+        ' RATE2 less SHIV MEDICALS' 10%: 40 gives 36 and 50 gives 45.
+        Assert.Equal("QB101 36, QB102 45", strRates)
+        frm.Close()
+    End Sub
+
+    ''' <summary>Free units are whole: of the 9 free with 95 ordered, 4.5 and 5 are refused and the dialog stays; 4 and 5 go to the invoice.</summary>
+    <Fact>
+    Public Sub FreeGoodsAllocationsInFractionsAreRefused()
+        LoginAtDepot()
+        SeedSchemeAndASecondBatch()
+        Dim frm As FrmQuickInvoice = OpenQuickInvoice()
+        StartInvoice(frm, "QUICK CARE PHARMACY, PUNE")
+        WhenShown(Of frmQuickInvoiceDetails)(Sub(dlg)
+                                                 For Each strQty As String In New String() {"4.5", "4"}
+                                                     If Not dlg.Visible Then Exit For
+                                                     Ui.TypeInCell(dlg.dgFreeDetails, 0, "ALLOC_QTY", strQty)
+                                                     dlg.dgFreeDetails.EndEdit()
+                                                     Ui.TypeInCell(dlg.dgFreeDetails, 1, "ALLOC_QTY", "5")
+                                                     dlg.dgFreeDetails.EndEdit()
+                                                     dlg.cmdAdd.PerformClick()
+                                                 Next
+                                             End Sub)
+        AddProduct(frm, "PARACETAMOL 500MG TAB", "QB101", "95")
+        Assert.Contains("Please enter valid quantity for PARACETAMOL 500MG TAB Color QB101", Ui.Messages)
+        Assert.Equal("4 5", frm.dgFreeDetails.Rows(0).Cells("ALLOC_QTY").Value & " " & frm.dgFreeDetails.Rows(1).Cells("ALLOC_QTY").Value)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub ACombinationPackAddsItsComponentsPaidAndFree()
         LoginAtDepot()
