@@ -214,6 +214,33 @@ Public Class QuickInvoiceTests
         frm.Close()
     End Sub
 
+    ''' <summary>A pack refused because a component is already billed cannot be confirmed, though a pack viewed before it could.</summary>
+    <Fact>
+    Public Sub APackWithAComponentAlreadyBilledCannotBeConfirmed()
+        LoginAtDepot()
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, ISCOMBI_PACK) VALUES ('C01', 'L01', 'PQK01', 'KIT01', 'FEVER CARE KIT', 'Y'), ('C01', 'L01', 'PQK02', 'KIT02', 'AMOXY KIT', 'Y')")
+        Exec("INSERT INTO SndHoProductCombi (PROD_ID, COMBI_PROD_ID, BATCH_ID, QTY, FREE_QTY) VALUES ('PQK01', 'P00001', 'QB101', 2, 0), ('PQK02', 'P00002', 'QB201', 1, 0)")
+        Dim frm As FrmQuickInvoice = OpenQuickInvoice()
+        StartInvoice(frm, "QUICK CARE PHARMACY, PUNE")
+        AddProduct(frm, "PARACETAMOL 500MG TAB", "QB101", "10")
+        Dim strOk As String = ""
+        WhenShown(Of frmQuickInvoiceCombi)(Sub(dlg)
+                                               dlg.cmbPackCode.SelectedValue = "PQK02"
+                                               dlg.txtQty.Text = "1"
+                                               dlg.cmdView.PerformClick()
+                                               strOk = dlg.cmdOk.Enabled.ToString
+                                               dlg.cmbPackCode.SelectedValue = "PQK01"
+                                               dlg.cmdView.PerformClick()
+                                               strOk &= " " & dlg.cmdOk.Enabled.ToString
+                                               dlg.Close()
+                                           End Sub)
+        GetType(FrmQuickInvoice).GetMethod("cmdPack_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.cmdPack, EventArgs.Empty})
+        Ui.Pump()
+        Assert.Contains("Cannot add as product PARACETAMOL 500MG TAB already added in the billed list", Ui.Messages)
+        Assert.Equal("True False", strOk)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub MistakesShowTheFormsMessagesAndSaveNothing()
         LoginAtDepot()
