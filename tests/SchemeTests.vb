@@ -241,6 +241,29 @@ Public Class SchemeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub SchemeEntrySavesOnlyTheProductsOfTheBusinessLinePickedLast()
+        Ui.Exec("INSERT INTO SndHoLob VALUES ('L02', 'GENERICS', 'C01')")
+        Ui.Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME) VALUES ('C01', 'L02', 'GNP1', 'GN01', 'GENERIC PARA 500')")
+        Dim frm As FrmSchemeMaster = OpenSchemeEntry()
+        Ui.Pick(frm.cmbscheme_type, "BONUS - ADD ON")
+        frm.dtpfrom_dt.Checked = True
+        frm.dtpupto_dt.Checked = True
+        frm.CmbLobCode.SelectedValue = "L01"
+        Ui.Raise(frm.CmbLobCode, "OnValidated")
+        TickProduct(frm, "SCHEME TAB 10", "10", "49", "10", "1")
+        ' The user changes the business line and ticks a product of it.
+        frm.CmbLobCode.SelectedValue = "L02"
+        Ui.Raise(frm.CmbLobCode, "OnValidated")
+        TickProduct(frm, "GENERIC PARA 500", "5", "20", "5", "1")
+        frm.cmdSave.PerformClick()
+        Ui.Pump()
+        Dim dt As DataTable = Q("SELECT PROD_ID FROM SndHoScheme")
+        Assert.True(1 = dt.Rows.Count, dt.Rows.Count & " " & String.Join(" | ", Ui.Messages))
+        Assert.Equal("GNP1", dt.Rows(0)("PROD_ID"))
+        frm.Close()
+    End Sub
+
 #End Region
 
 #Region "Multiple schemes"
