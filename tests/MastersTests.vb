@@ -317,6 +317,27 @@ Public Class MastersTests
     End Sub
 
     <Fact>
+    Public Sub ASortedSupplierListOpensTheSupplierPicked()
+        Ui.Login()
+        Ui.Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, ACC_SHORT, ACC_TYPE) VALUES " & _
+            "('SUPA', 'C01', 'HDOF', 'SUPA', 'ALPHA PHARMA', 'ALPHA', 'C'), ('SUPZ', 'C01', 'HDOF', 'SUPZ', 'ZETA LABS', 'ZETA', 'C')")
+        Dim frm As frmSupplier = OpenSupplier()
+        frm.CmdFind.PerformClick()
+        Assert.Equal("ALPHA PHARMA", frm.flxSupplierList.get_TextMatrix(1, 1))
+        ' The name header double-clicked twice sorts the list by name, descending.
+        For i As Integer = 1 To 2
+            ClickCell(frm.flxSupplierList, 0, 1)
+            DoubleClick(frm.flxSupplierList)
+        Next
+        Assert.Equal("ZETA LABS", frm.flxSupplierList.get_TextMatrix(1, 1))
+        ClickCell(frm.flxSupplierList, 1, 1)
+        DoubleClick(frm.flxSupplierList)
+        Assert.Equal("SUPZ", frm.txtACC_ID.Text)
+        Assert.Equal("ZETA LABS", frm.txtACC_NAME.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ASupplierNeedsAFreshNameAndItsGstNumber()
         Ui.Login()
         Dim intBefore As Integer = Rows("SELECT * FROM SndAccounts").Count
