@@ -381,11 +381,10 @@ Partial Public Class frmRgaNew
                                     If Trim(dgrdDetails.Rows(iCntGrid).Cells("Reason_ID").Value) = "R000001" Then
 
                                         ' For expiry returns the expiry-to-LR-date gap is measured
-                                        ' against gintRGAExpDateDiff even when that limit is 0.
-                                        ' STAX and PRICE are zeroed without a message and
-                                        ' regardless of chkCST, so with a limit of 0 an expiry one
-                                        ' day before the LR date already zeroes both.
-                                        If DateDiff("d", CDate(Trim(dgrdDetails.Rows(iCntGrid).Cells("EXP_DATE").Value)), DtpLRDate.Value) > gintRGAExpDateDiff Then
+                                        ' against gintRGAExpDateDiff only when that limit is above
+                                        ' 0 (0 means no limit). Past it, STAX and PRICE are zeroed
+                                        ' without a message and regardless of chkCST.
+                                        If gintRGAExpDateDiff > 0 AndAlso DateDiff("d", CDate(Trim(dgrdDetails.Rows(iCntGrid).Cells("EXP_DATE").Value)), DtpLRDate.Value) > gintRGAExpDateDiff Then
                                             dgrdDetails.Rows(iCntGrid).Cells("STAX").Value = 0
                                             dgrdDetails.Rows(iCntGrid).Cells("PRICE").Value = 0
                                         End If
