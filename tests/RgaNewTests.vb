@@ -204,6 +204,19 @@ Public Class RgaNewTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub AddIsRefusedWhenStockMovedAfterTheLoginDate()
+        LoginAtDepot()
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'PNDP', 'GRN9', ?, 'P00001', 'PB001', 5)", BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(2))
+        Dim frm As frmRgaNew = OpenRgaNew(False)
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Transactions exist after the login date."))
+        Assert.NotEqual("New", frm.txtRgaNo.Text)
+        Assert.False(frm.CmdSave.Enabled)
+        frm.Close()
+    End Sub
+
     ''' <summary>Two stand alone FRCs (SAMF documents, as the stock adjustment screen posts them) for a stockist.</summary>
     Private Shared Sub SeedFrcs()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE, CUST_TYPE_ID) VALUES ('FRC01', 'C01', 'PNDP', 'L01', 'FRC01', 'FRC TEST STOCKIST', 'D', 'PUNE', 'L', 'MH', 'Y', 2)")
