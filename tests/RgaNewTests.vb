@@ -217,6 +217,28 @@ Public Class RgaNewTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub EditedRequestKeepsItsLinesDiscountedPrice()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As frmRgaNew = OpenRgaNew(True)
+        FillReturn(frm, "3", "R000005")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        ' The line's discounted price (36) is below its rate (40).
+        Exec("UPDATE SndRGADetail SET DISC_PRICE = 36")
+        FindAndOpen(frm)
+        frm.CmdEdit.PerformClick()
+        frm.dgrdDetails.Rows(0).Cells("RET_QTY").Value = 2
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT QTY, DISC_PRICE FROM SndRGADetail")
+        Assert.True(CDbl(dr(0)("QTY")) = 2, String.Join(" | ", Ui.Messages))
+        Assert.Equal(36.0, CDbl(dr(0)("DISC_PRICE")))
+        frm.Close()
+    End Sub
+
     ''' <summary>Two stand alone FRCs (SAMF documents, as the stock adjustment screen posts them) for a stockist.</summary>
     Private Shared Sub SeedFrcs()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE, CUST_TYPE_ID) VALUES ('FRC01', 'C01', 'PNDP', 'L01', 'FRC01', 'FRC TEST STOCKIST', 'D', 'PUNE', 'L', 'MH', 'Y', 2)")
