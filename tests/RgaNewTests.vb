@@ -239,6 +239,26 @@ Public Class RgaNewTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ExpiredGoodsKeepTheirPriceWhenTheExpiryLimitIsZero()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = '0' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gintRGAExpDateDifference'")
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = '9999' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gintRGAInvoiceDateDifference'")
+        LoginAtDepot()
+        SeedInvoice()
+        ' The batch expired ten days before the LR date (the login date).
+        Exec("UPDATE SndBatch SET EXP_DATE = ? WHERE LOC_ID = 'PNDP' AND BATCH_ID = 'PB001'", Format(BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(-10), "yyyy-MM-dd"))
+        Dim frm As frmRgaNew = OpenRgaNew(False)
+        FillReturn(frm, "4", "R000001")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT H.RGA_FRC_VALUE, D.PRICE FROM SndRGA H JOIN SndRGADetail D ON D.DOC_ID = H.DOC_ID WHERE H.ACC_ID = 'RNC01'")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(40.0, CDbl(dr(0)("PRICE")))
+        Assert.Equal(160.0, CDbl(dr(0)("RGA_FRC_VALUE")))
+        frm.Close()
+    End Sub
+
     ''' <summary>Two stand alone FRCs (SAMF documents, as the stock adjustment screen posts them) for a stockist.</summary>
     Private Shared Sub SeedFrcs()
         BusServices.Db.Execute("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, LOB_ID, ACC_CODE, ACC_NAME, ACC_TYPE, CITY, TAX_BASE, STATE_ID, ACTIVE, CUST_TYPE_ID) VALUES ('FRC01', 'C01', 'PNDP', 'L01', 'FRC01', 'FRC TEST STOCKIST', 'D', 'PUNE', 'L', 'MH', 'Y', 2)")
