@@ -140,4 +140,63 @@ Public Class RgaTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub AnExpiryReturnOfABatchNotYetExpiredIsRefusedAfterASameMonthOne()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE PARAM_ID = 'gblnAllowExpiryReturnCurrenrtMonth'")
+        Exec("UPDATE SndHoAccPeriod SET LAST_LOGIN_DATE = '2026-12-10 00:00:00'")
+        LoginAtDepot()
+        SeedInvoice()
+        ' PB001 expires later in the return's month, AB001 (also on the invoice) two months on.
+        Exec("INSERT INTO SndDocDetail (DOC_ID, LINE_NO, PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, TAX_PER, AMOUNT, MRP) VALUES ('PNDP/IN/000071', 2, 'P00002', 'AB001', 10, 0, 60, 5, 600, 80)")
+        Exec("UPDATE SndBatch SET EXP_DATE = '2026-12-25' WHERE BATCH_ID = 'PB001'")
+        Exec("UPDATE SndBatch SET EXP_DATE = '2027-02-28' WHERE BATCH_ID = 'AB001'")
+        Dim frm As FrmRGA = OpenRga(False)
+        FillReturn(frm, "2", "EXPIRED GOODS")
+        Raise(frm.CmbReason, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Ui.Pump()
+        Ui.Pick(frm.CmbProduct, "AMOXYCILLIN 250MG CAP")
+        frm.txtBatchNumber.Focus()
+        frm.txtBatchNumber.Text = "AB001"
+        frm.CmdView.Focus()
+        frm.CmdView.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.CmbInvoice, "71")
+        Raise(frm.CmbInvoice, "OnValidated")
+        frm.TxtRetQty.Text = "2"
+        Ui.Pick(frm.CmbReason, "EXPIRED GOODS")
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Check Expiry date for AMOXYCILLIN 250MG CAP Batch No: AB001", Ui.Messages)
+        Assert.Equal(0, Rows("SELECT * FROM SndRGA WHERE ACC_ID = 'RGC01'").Count)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AScanAttachedToARequestIsStoredAsTheFileIs()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = SaveReturn(True, "3", "DAMAGED IN TRANSIT")
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        frm.CmdEdit.PerformClick()
+        Ui.Pump()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "caldemex-scan-" & Guid.NewGuid().ToString("N") & ".jpg")
+        IO.File.WriteAllBytes(strFile, New Byte() {255, 216, 255, 217})
+        Ui.WhenShown(Of FrmRGAScan)(Sub(f)
+                                        f.txtFile1.Text = strFile
+                                        f.cmdOK.PerformClick()
+                                    End Sub)
+        frm.cmdAttachScanDoc.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim dr As DataRowCollection = Rows("SELECT FILE_DATA FROM SndRGAScanDoc")
+        Assert.True(dr.Count = 1, String.Join(" | ", Ui.Messages))
+        Assert.Equal(New Byte() {255, 216, 255, 217}, CType(dr(0)(0), Byte()))
+        frm.Close()
+    End Sub
+
 End Class
