@@ -74,14 +74,13 @@ Partial Public Class FrmRGA
                         ' pass through untouched.
                         If Trim(Me.fgDet.TextMatrix(i, 17)) <> "" Then
                             If adoReasonsRs.Tables(0).Rows.Count > 0 Then
-                                ' Item(0) below expects the filter to match. A reason ID missing
-                                ' from the table raises an error, which ends the click in the
-                                ' outer Catch.
+                                ' A reason ID missing from the table matches no row; such a line
+                                ' is taken as one that did not update stock and passes unchecked.
                                 adoReasonsRs.Tables(0).DefaultView.RowFilter = "source_id='R' AND REASON_ID ='" & Trim(Me.fgDet.TextMatrix(i, 29)) & "'"
                                 ' Only stock-updating reasons need the returned goods still on
                                 ' hand to undo the return. For example, returned 10 with 6
                                 ' available is blocked, while returned 6 with 6 available passes.
-                                If adoReasonsRs.Tables(0).DefaultView.Item(0).Item("update_stock") = "Y" Then
+                                If adoReasonsRs.Tables(0).DefaultView.Count > 0 AndAlso adoReasonsRs.Tables(0).DefaultView.Item(0).Item("update_stock") = "Y" Then
                                     If Val(Trim(Me.fgDet.TextMatrix(i, 17))) <= cn_qty Then
                                         If Trim(Me.fgDet.TextMatrix(i, 29)) <> "" Then
                                             ' With the flag on, the scrap check covers three
