@@ -283,7 +283,6 @@ Public Class frmQuickInvoiceDetails
                             .Cells("RATE7").Value = Math.Round(drNew("RATE7") / decfactor, 2)
                             .Cells("RATE8").Value = Math.Round(drNew("RATE8") / decfactor, 2)
                             .Cells("RATE9").Value = Math.Round(drNew("RATE9") / decfactor, 2)
-                            .Cells("RATE").Value = Math.Round(dblrate / decfactor, 2)
                             ' The other-batch rows subtract only the invoice's existing
                             ' allocation, not the ordered quantity on the invoice form.
                             .Cells("AVL_QTY").Value = Val(drNew("AVL_QTY")) - CDbl(mobjFrmQuickInvoice.GetAllocQty(strFreeProdId, drNew("Batch_ID")))
