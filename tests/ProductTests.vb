@@ -192,15 +192,38 @@ Public Class ProductTests
         BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOB_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'L01', 'HDOF', 'D0001', 'ABC01', 'ABC CHEMISTS', 'D')")
     End Sub
 
-    <Fact>
-    Public Sub ProductOctroiSetsOctroiForACustomersProducts()
-        Ui.Login()
-        SeedProductsAndCustomer()
+    Private Shared Function OpenProductOctroi() As frmProductOctroi
         Dim frm As New frmProductOctroi
         frm.strMnuItem = "mnuProductOctroi"
         frm.Text = "Product Octroi Master"
         frm.Show()
         Ui.Pump()
+        Return frm
+    End Function
+
+    Private Shared Function OpenProductMapping() As frmProductMapping
+        Dim frm As New frmProductMapping
+        frm.strMnuItem = "mnuProductMapping"
+        frm.Text = "Product Mapping Master"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    Private Shared Function OpenProductCst() As frmProductCST
+        Dim frm As New frmProductCST
+        frm.strMnuItem = "mnuProductCST"
+        frm.Text = "Product Tax Master(CST)"
+        frm.Show()
+        Ui.Pump()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub ProductOctroiSetsOctroiForACustomersProducts()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Dim frm As frmProductOctroi = OpenProductOctroi()
         frm.CmdView.PerformClick()
         Assert.Contains("Please select a location and customer", Ui.Messages)
 
@@ -235,11 +258,7 @@ Public Class ProductTests
     Public Sub ProductMappingSetsWhatALocationMayInvoice()
         Ui.Login()
         SeedProductsAndCustomer()
-        Dim frm As New frmProductMapping
-        frm.strMnuItem = "mnuProductMapping"
-        frm.Text = "Product Mapping Master"
-        frm.Show()
-        Ui.Pump()
+        Dim frm As frmProductMapping = OpenProductMapping()
         Assert.Equal("PHARMA", frm.cmbTeam.Text)
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")     ' one of several locations
         frm.cmdView.PerformClick()
@@ -271,11 +290,7 @@ Public Class ProductTests
     Public Sub ProductCstSetsRatesIntoAnotherState()
         Ui.Login()
         SeedProductsAndCustomer()
-        Dim frm As New frmProductCST
-        frm.strMnuItem = "mnuProductCST"
-        frm.Text = "Product Tax Master(CST)"
-        frm.Show()
-        Ui.Pump()
+        Dim frm As frmProductCST = OpenProductCst()
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
         Ui.Pick(frm.cmbState, "MAHARASHTRA")
         Ui.Pick(frm.cmbDivision, "PHARMA")
@@ -309,11 +324,7 @@ Public Class ProductTests
     Public Sub ProductOctroiStoresAnOctroiAppliedTwice()
         Ui.Login()
         SeedProductsAndCustomer()
-        Dim frm As New frmProductOctroi
-        frm.strMnuItem = "mnuProductOctroi"
-        frm.Text = "Product Octroi Master"
-        frm.Show()
-        Ui.Pump()
+        Dim frm As frmProductOctroi = OpenProductOctroi()
         Ui.Pick(frm.CmbLocation, "HEAD OFFICE")
         frm.cmdGetCustomers.PerformClick()
         Ui.Pick(frm.CmbCustomer, "ABC CHEMISTS")
@@ -335,11 +346,7 @@ Public Class ProductTests
         Ui.Login()
         SeedProductsAndCustomer()
         BusServices.Db.Execute("INSERT INTO SndHoLob VALUES ('L02', 'GENERICS', 'C01')")
-        Dim frm As New frmProductMapping
-        frm.strMnuItem = "mnuProductMapping"
-        frm.Text = "Product Mapping Master"
-        frm.Show()
-        Ui.Pump()
+        Dim frm As frmProductMapping = OpenProductMapping()
         Assert.Equal(-1, frm.cmbTeam.SelectedIndex)     ' two teams: none is picked
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
         Ui.Pick(frm.cmbProd_Name, "AZITHROMYCIN 500 TAB")
@@ -365,11 +372,7 @@ Public Class ProductTests
     Public Sub ProductCstAtADepotSavesUnderTheViewedStateAndViewsAgain()
         Ui.LoginAtDepot()
         SeedProductsAndCustomer()
-        Dim frm As New frmProductCST
-        frm.strMnuItem = "mnuProductCST"
-        frm.Text = "Product Tax Master(CST)"
-        frm.Show()
-        Ui.Pump()
+        Dim frm As frmProductCST = OpenProductCst()
         Ui.Pick(frm.cmbState, "GUJARAT")
         Ui.Pick(frm.cmbDivision, "PHARMA")
         frm.CmdApplyToAll.PerformClick()
