@@ -1,4 +1,0 @@
-Partial Public Class FrmBankReceipts
-    Inherits System.Windows.Forms.Form
-
-End Class

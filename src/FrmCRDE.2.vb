@@ -1,5 +1,0 @@
-Partial Public Class FrmCRDE
-    Inherits System.Windows.Forms.Form
-
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class FrmPurchaseReturn
-    Inherits System.Windows.Forms.Form
-
-End Class
