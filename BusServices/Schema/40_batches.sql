@@ -1,4 +1,4 @@
--- Batches, batch rates, rate types, batch holds, stock opening balances (issue 8).
+-- Batches, batch rates, rate types, batch holds, stock opening balances.
 -- The product master is 30_products.sql's SndHoProduct; manufacturer accounts go in 01_core's
 -- SndAccounts, reasons (the manufacturing types below, SOURCE_ID 'M') in 10_masters' SndHoReason.
 CREATE TABLE SndHoRateType (COM_ID TEXT, LOB_ID TEXT, ATTB_ID INTEGER, ATTB_NAME TEXT);

@@ -1,4 +1,4 @@
--- Retail sales (issue 10): FrmRetailOrderEntry. A sale is scanned by bar code and saved as an
+-- Retail sales: FrmRetailOrderEntry. A sale is scanned by bar code and saved as an
 -- invoice: SndDocument (DOC_TYPE IN, DOC_SUB_TYPE RS), SndDocDetail, SndDocElement, SndDocTax,
 -- SndStockLedger and SndBatch.QTY (later files), through bsPackList.PostDocument.
 

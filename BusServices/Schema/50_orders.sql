@@ -1,4 +1,4 @@
--- Sales and transfer orders (issue 10): order header and lines, the branch where orders are entered
+-- Sales and transfer orders: order header and lines, the branch where orders are entered
 -- (order entry refuses the head office), and the parameters the order forms read.
 
 -- One row an order. COMP_DOC_ID = company, team, location, year (12 characters) + DOC_TYPE + number,

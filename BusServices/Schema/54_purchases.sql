@@ -1,4 +1,4 @@
--- Purchases (issue 16): goods receipt notes for purchase (PGRN), inter-depot (TGRN), factory
+-- Purchases: goods receipt notes for purchase (PGRN), inter-depot (TGRN), factory
 -- (FGRN) and non-saleable purchase (NGRN) receipts. A GRN is a SndDocument row (DOC_TYPE the
 -- form's gDocType, DOC_SUB_TYPE 'GR'), its header in SndFGRN (the name the find filter uses),
 -- its lines in SndFGRNDetail and its tax elements in SndGrnTaxData; the received quantity is

@@ -1,4 +1,4 @@
--- Returns (issue 17): non-saleable stock, its transfer to another location and receipt there, issue to
+-- Returns: non-saleable stock, its transfer to another location and receipt there, issue to
 -- scrap, division transfer and purchase returns.
 -- Non-saleable stock at a location, one row a document line that brought it in (a customer's return
 -- and its credit note CN_ID, or a non-saleable receipt): QTY came in, OUT_QTY has since been sent on

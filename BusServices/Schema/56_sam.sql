@@ -1,4 +1,4 @@
--- Stock adjustments (issue 18): shortage, excess, sample, breakage, expiry, batch transfer, stand-alone
+-- Stock adjustments: shortage, excess, sample, breakage, expiry, batch transfer, stand-alone
 -- FRC and sales return to free replacement. One header a document (or approval entry), one line a
 -- product batch. A document posts its lines to SndBatch.QTY and SndStockLedger (40_batches, 30_products).
 -- IS_ENTRY 'Y': an entry (request) made from an entry menu; STATUS P pending approval, A approved

@@ -1,4 +1,4 @@
--- Sales returns (issue 14): return goods advices (RGA, DOC_SUB_TYPE 'RG') and RGA requests
+-- Sales returns: return goods advices (RGA, DOC_SUB_TYPE 'RG') and RGA requests
 -- (DOC_SUB_TYPE 'OA', sent for HO approval). Header in SndRGA, lines in SndRGADetail. An RGA is also
 -- a SndDocument row (DOC_TYPE 'RG') with its paid/free quantities in SndDocDetail (what the billing
 -- dialog reads for the credit note, bsBilling.AssignParametersRGA); saleable lines (reason

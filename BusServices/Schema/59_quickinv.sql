@@ -1,4 +1,4 @@
--- Quick (retail) invoices (issue 13): FrmQuickInvoice with its free-goods and combination-pack
+-- Quick (retail) invoices: FrmQuickInvoice with its free-goods and combination-pack
 -- dialogs. An invoice is a SndDocument row (DOC_TYPE IN, DOC_SUB_TYPE RT) with its lines in
 -- SndDocDetail, its billing elements in SndDocElement / SndDocTax, and the stock it takes in
 -- SndStockLedger and SndBatch.QTY (all from earlier files). Products come from SndHoProduct

@@ -1,4 +1,4 @@
--- The new sales return screen (frmRgaNew, issue 15) keeps its returns and requests where the old
+-- The new sales return screen (frmRgaNew) keeps its returns and requests where the old
 -- one does (57_rga.sql: SndRGA, SndRGADetail, the 'RG' SndDocument, stock in SndStockLedger/SndBatch).
 -- It adds whether the CST of an other-state customer's return is reimbursed.
 ALTER TABLE SndRGA ADD COLUMN CST_REIMBURSEMENT TEXT DEFAULT 'N';

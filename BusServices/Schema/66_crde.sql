@@ -1,4 +1,4 @@
--- Credit and debit notes against invoices (issue 19, FrmCRDE): price overcharge/undercharge (C000002/D000002),
+-- Credit and debit notes against invoices (FrmCRDE): price overcharge/undercharge (C000002/D000002),
 -- sales tax over/undercharge (C000003/D000003), scheme discount (C000005), price difference (C000017) and
 -- interest on overdue invoices (D000004). A note is a SndDocument (DOC_TYPE CRNT credit, DBNT debit; requests
 -- CNRQ/DNRQ sent for HO approval) with its billing elements (SndDocElement/SndDocTax) and account lines

@@ -1,5 +1,5 @@
--- Approvals (issue 24): the head office approves what the branches send for approval.
---  * stop-supply requests of sales orders (SndStopSupplyApproval, 53_packlist2.sql: STATUS P pending,
+-- Approvals: the head office approves what the branches send for approval.
+--  * stop-supply requests of sales orders (SndStopSupplyApproval, 53_packlist_new.sql: STATUS P pending,
 --    A approved, R rejected; APPROVAL_TYPE C credit limit, O overdue, B bounced cheque, 6/7 free value);
 --  * RGA requests (SndRGA DOC_SUB_TYPE 'OA', APPROVAL_STATUS N pending, Y approved, R rejected);
 --  * credit / debit note requests (SndDocument DOC_TYPE CNRQ / DNRQ, job work DBNT/DA) and purchase

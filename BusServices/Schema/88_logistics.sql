@@ -1,4 +1,4 @@
--- Logistics and finished goods (issue 27): dispatch confirmation, LR update, F and C forms,
+-- Logistics and finished goods: dispatch confirmation, LR update, F and C forms,
 -- finished goods entry and approval.
 -- Invoices (DOC_TYPE 'IN') and stock transfer notes ('ST') are SndDocument rows; their dispatch
 -- details live on that row: the LR (lorry receipt) number and date and the transporter, the

@@ -1,4 +1,4 @@
--- Order entry (new), order open/close and retail order entry (issue 10, second part). Orders are
+-- Order entry (new), order open/close and retail order entry. Orders are
 -- kept in 50_orders.sql's SndSalesOrder / SndSOD.
 
 -- Parameters frmOrderEntryNew reads (the branches copy the head office's rows).

@@ -1,4 +1,4 @@
--- Masters II: doctors (institutions) and their customers, bank books, road permits and the
+-- More masters: doctors (institutions) and their customers, bank books, road permits and the
 -- location master's extra columns.
 
 -- Accounts (shared: customers ACC_TYPE 'D', suppliers 'C', ledgers 'G', banks 'B'); only if no

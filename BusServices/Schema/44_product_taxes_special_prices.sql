@@ -1,4 +1,4 @@
--- Leftovers of the product and batch areas: product tax details per location (FrmProdInfo) with the
+-- Product and batch areas: product tax details per location (FrmProdInfo) with the
 -- location's other taxes (each naming the SndHoProdInfo column that holds its rate).
 CREATE TABLE IF NOT EXISTS SndHoProdInfo (INFO_PROD_ID INTEGER PRIMARY KEY AUTOINCREMENT, COM_ID TEXT, LOB_ID TEXT, LOC_ID TEXT, PROD_ID TEXT,
   ROQ DOUBLE DEFAULT 0, LocalTaxRate DOUBLE DEFAULT 0, CentralTaxRate DOUBLE DEFAULT 0, OldSalesTax DOUBLE DEFAULT 0, OCT_RATE DOUBLE DEFAULT 0,

@@ -1,4 +1,4 @@
--- Batch holds and stock opening balances (issue 8, second part). SndBatch, SndBatchRate (40_batches)
+-- Batch holds and stock opening balances. SndBatch, SndBatchRate (40_batches)
 -- and SndStockLedger (30_products) are shared: opening balances are SndStockLedger rows with
 -- DOC_TYPE OPBAL (DOC_ID OPBAL/<location>); stock is the sum of a batch's SndStockLedger QTY.
 -- Hold and release history of the batch hold screen (Q quantity-wise, G global, L location-wise);

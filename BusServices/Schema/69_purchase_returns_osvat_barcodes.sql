@@ -1,4 +1,4 @@
--- Leftovers 2: purchase returns (issue 17), payments and OS VAT (issue 25), barcodes (issue 16).
+-- Purchase returns, payments and OS VAT, barcodes.
 
 -- A purchase return is an RGA of type RGAP (sub type PR; PQ for a request awaiting approval): its
 -- transporter and the supplier it goes to, beside the sales returns' columns.
