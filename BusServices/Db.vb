@@ -9,7 +9,7 @@ Imports Mono.Data.Sqlite
 ''' </summary>
 Public Module Db
 
-    Private mblnReady As String = ""
+    Private mstrReadyFile As String = ""
 
     Public ReadOnly Property DatabaseFile() As String
         Get
@@ -26,11 +26,11 @@ Public Module Db
         Dim cn As New SqliteConnection("Data Source=" & strFile & ";Version=3;")
         cn.Open()
         SqlServerFunctions.Register()
-        If mblnReady <> strFile Then
+        If mstrReadyFile <> strFile Then
             Using cmd As New SqliteCommand("SELECT COUNT(*) FROM sqlite_master WHERE type='table'", cn)
                 If CInt(cmd.ExecuteScalar()) = 0 Then ApplySchema(cn)
             End Using
-            mblnReady = strFile
+            mstrReadyFile = strFile
         End If
         Return cn
     End Function

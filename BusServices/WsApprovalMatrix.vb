@@ -171,8 +171,7 @@ Namespace WsApprovalMatrix
                         If strStatus = "R" OrElse intLevel >= intMax Then
                             Select Case strDocType
                                 Case "O"
-                                    Dim strType As String = Select1(strSub)
-                                    bsOrderApproval.ApproveStopSupply(cn, strDocId, strType, strStatus, strNo, objDate, strBy, strRemarks, Val(Txt(dr("CreditLimitInc"))), strUserId)
+                                    bsOrderApproval.ApproveStopSupply(cn, strDocId, StopSupplyType(strSub), strStatus, strNo, objDate, strBy, strRemarks, Val(Txt(dr("CreditLimitInc"))), strUserId)
                                 Case "R"
                                     bsOrderApproval.ApproveRGA(cn, strDocId, If(strStatus = "A", "Y", "R"), strNo, objDate, strBy, strRemarks, strUserId)
                                 Case Else
@@ -192,7 +191,7 @@ Namespace WsApprovalMatrix
         End Function
 
         ''' <summary>The stop-supply type (SndStopSupplyApproval.APPROVAL_TYPE) of a sales order sub type.</summary>
-        Private Shared Function Select1(ByVal strSub As String) As String
+        Private Shared Function StopSupplyType(ByVal strSub As String) As String
             Select Case strSub
                 Case "CQBC" : Return "B"
                 Case "1" : Return "O"

@@ -67,9 +67,9 @@ Namespace WsClaimSettlement
                 Dim dtLines As DataTable = dsLines.Tables(0)
                 If dtLines.Rows.Count = 0 Then Return "No invoice line selected"
                 Dim blnCN As Boolean = (strDocType = "CRNT")
-                Dim dtRef As Object = DBNull.Value
+                Dim objRefDate As Object = DBNull.Value
                 Dim dtParsed As Date
-                If Trim(strRefDate & "") <> "" AndAlso Date.TryParse(strRefDate, dtParsed) Then dtRef = dtParsed
+                If Trim(strRefDate & "") <> "" AndAlso Date.TryParse(strRefDate, dtParsed) Then objRefDate = dtParsed
                 Dim lstSuppliers As New List(Of String)
                 For Each dr As DataRow In dtLines.Rows
                     If Not lstSuppliers.Contains(dr("ACC_ID") & "") Then lstSuppliers.Add(dr("ACC_ID") & "")
@@ -90,11 +90,11 @@ Namespace WsClaimSettlement
                             Dim strUserNo As String = strDocType & "/" & Format(intNo, "000000")
                             Db.Execute(cn, "INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, DUE_DATE, " & _
                                 "ORDER_REF_NO, ORDER_REF_DATE, REMARKS, STATUS, DR_CR, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, 'N', ?, ?, ?)", _
-                                strDocId, strCompId, strLocId, strLobId, strDocType, strSubType, intNo, strUserNo, dtDocDate.Date, strSupp, dblTotal, dtDocDate.Date, strRefNo & "", dtRef, _
+                                strDocId, strCompId, strLocId, strLobId, strDocType, strSubType, intNo, strUserNo, dtDocDate.Date, strSupp, dblTotal, dtDocDate.Date, strRefNo & "", objRefDate, _
                                 strRemarks & "", IIf(blnCN, "C", "D"), strUserId, Now)
                             Db.Execute(cn, "INSERT INTO SndCNDN (DOC_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, REASON_ID, GL_ACC_ID, REF_NO, REF_DATE, BASE_AMOUNT, CGST_AMT, SGST_AMT, IGST_AMT, " & _
                                 "DOC_VALUE, STATUS, CURRENCY, EXCHANGE_RATE, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, ?, ?, 'GG00000013', ?, ?, ?, ?, ?, ?, ?, 'CS', ?, ?, ?, ?)", _
-                                strDocId, strCompId, strLocId, strLobId, strSupp, strReasonId & "", strRefNo & "", dtRef, dblValue, dblCgst, dblSgst, dblIgst, dblTotal, strCurrency & "", _
+                                strDocId, strCompId, strLocId, strLobId, strSupp, strReasonId & "", strRefNo & "", objRefDate, dblValue, dblCgst, dblSgst, dblIgst, dblTotal, strCurrency & "", _
                                 IIf(Val(strExchangeRate & "") = 0, 1, Val(strExchangeRate & "")), strUserId, Now)
                             Dim intSeq As Integer = 0
                             For Each dr As DataRow In drs

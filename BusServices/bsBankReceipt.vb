@@ -256,7 +256,6 @@ Partial Public Class bsBankReceipt
                         IIf(objBR.gblnDirectClearance, dtDoc.Date, Nothing), IIf(strChqTag = "", Nothing, strChqTag))
                     ' The bank book line (SEQ_ID 0) takes the other side of the grid lines.
                     Dim intSeq As Integer = 0
-                    Dim lstEntries As New List(Of bsARAP.ArapEntry)
                     Dim dblNet As Double = 0
                     For Each dr As DataRow In dsGrid.Tables(0).Rows
                         ' Amount (the grid's debit column) debits the account, Deductions credits it, receipts and payments alike.

@@ -114,14 +114,14 @@ Partial Public Class bsBatchMaster
             Dim drBatch As DataRow = dsData.Tables(0).Rows(0)
             Dim strProdId As String = CStr(drBatch("PROD_ID"))
             Dim strBatchId As String = Trim(CStr(drBatch("BATCH_ID")))
-            Dim strStates As New List(Of String)
+            Dim lstStates As New List(Of String)
             If CStr(drBatch("ISUCP") & "") = "Y" Then
                 For Each drState As DataRow In dsState.Tables(0).Rows
-                    strStates.Add(CStr(drState("STATE_ID")))
+                    lstStates.Add(CStr(drState("STATE_ID")))
                 Next
-                If strStates.Count = 0 Then Return "Select atleast one State."
+                If lstStates.Count = 0 Then Return "Select atleast one State."
             Else
-                strStates.Add("ALL")
+                lstStates.Add("ALL")
             End If
             Using cn = Db.Open()
                 Using tx = cn.BeginTransaction()
@@ -134,7 +134,7 @@ Partial Public Class bsBatchMaster
                             strCompId, strLobId, strLoc, strProdId, strBatchId, Nz(drBatch("BATCH_HOLD"), "N"), Nz(drBatch("TAX_PAID"), "N"), _
                             ToDate(drBatch("MFG_DATE")), ToDate(drBatch("EXP_DATE")), Nz(drBatch("MFG_NAME"), ""), Nz(drBatch("MFG_TYPE"), ""), _
                             Nz(drBatch("ISUCP"), "N"), Nz(drBatch("REF_NO"), ""), ToDate(drBatch("REF_DATE")), strUserId, Now, strIPAddress)
-                        For Each strState As String In strStates
+                        For Each strState As String In lstStates
                             SaveRate(cn, strCompId, strLobId, strLoc, strProdId, strBatchId, strState, drBatch, strUserId, strIPAddress)
                         Next
                     Next

@@ -166,19 +166,19 @@ Partial Public Class bsBilling
                 Dim strBatch As String = CStr(If(Pick(dr, "BATCH_ID", "BatchId", "Batch"), ""))
                 Dim dblQty As Double = Val(If(Pick(dr, "QTY", "Qty", "ALLOCATED_QTY"), 0))
                 Dim dblRate As Double = Val(If(Pick(dr, "RATE", "Price", "PRICE", "Rate"), 0))
-                Dim dblDp As Double = Val(If(Pick(dr, "DISC_PER", "DISC_RATE", "DiscRate", "Disc"), 0))
+                Dim dblLineDiscPc As Double = Val(If(Pick(dr, "DISC_PER", "DISC_RATE", "DiscRate", "Disc"), 0))
                 Dim objTaxPc As Object = Pick(dr, "TAX_PER", "TAX_RATE", "STax", "TaxRate")
-                Dim dblTp As Double = If(objTaxPc Is Nothing, ProductTaxRate(strProd, strBillBase), Val(objTaxPc))
+                Dim dblLineTaxPc As Double = If(objTaxPc Is Nothing, ProductTaxRate(strProd, strBillBase), Val(objTaxPc))
                 Dim dblAmt As Double = Math.Round(dblQty * dblRate, 2)
-                Dim dblD As Double = Math.Round(dblAmt * dblDp / 100, 2)
-                Dim dblBase As Double = dblAmt - dblD
-                Dim dblT As Double = Math.Round(dblBase * dblTp / 100, 2)
-                dblGross += dblAmt : dblDisc += dblD : dblTax += dblT
-                If dblDp > dblDiscPc Then dblDiscPc = dblDp
-                If Not htBase.ContainsKey(dblTp) Then lstRates.Add(dblTp) : htBase(dblTp) = 0.0 : htTax(dblTp) = 0.0
-                htBase(dblTp) = CDbl(htBase(dblTp)) + dblBase
-                htTax(dblTp) = CDbl(htTax(dblTp)) + dblT
-                dtProd.Rows.Add(dblBase, strDocNo, EL_TAX, dblTp, dblT, "GST", "RATE", strProd, strBatch, strDocNo)
+                Dim dblLineDisc As Double = Math.Round(dblAmt * dblLineDiscPc / 100, 2)
+                Dim dblBase As Double = dblAmt - dblLineDisc
+                Dim dblLineTax As Double = Math.Round(dblBase * dblLineTaxPc / 100, 2)
+                dblGross += dblAmt : dblDisc += dblLineDisc : dblTax += dblLineTax
+                If dblLineDiscPc > dblDiscPc Then dblDiscPc = dblLineDiscPc
+                If Not htBase.ContainsKey(dblLineTaxPc) Then lstRates.Add(dblLineTaxPc) : htBase(dblLineTaxPc) = 0.0 : htTax(dblLineTaxPc) = 0.0
+                htBase(dblLineTaxPc) = CDbl(htBase(dblLineTaxPc)) + dblBase
+                htTax(dblLineTaxPc) = CDbl(htTax(dblLineTaxPc)) + dblLineTax
+                dtProd.Rows.Add(dblBase, strDocNo, EL_TAX, dblLineTaxPc, dblLineTax, "GST", "RATE", strProd, strBatch, strDocNo)
             Next
         End If
 
@@ -186,8 +186,8 @@ Partial Public Class bsBilling
         Dim dblAfterTax As Double = dblAfterDisc + dblTax
         Dim dblNet As Double = Math.Round(dblAfterTax, 0, MidpointRounding.AwayFromZero)
         Dim dblRound As Double = Math.Round(dblNet - dblAfterTax, 2)
-        For Each dblTp As Double In lstRates
-            dtTax.Rows.Add(Math.Round(CDbl(htBase(dblTp)), 2), strDocNo, EL_TAX, dblTp, Math.Round(CDbl(htTax(dblTp)), 2), "GST", CStr(dblTp))
+        For Each dblTaxPc As Double In lstRates
+            dtTax.Rows.Add(Math.Round(CDbl(htBase(dblTaxPc)), 2), strDocNo, EL_TAX, dblTaxPc, Math.Round(CDbl(htTax(dblTaxPc)), 2), "GST", CStr(dblTaxPc))
         Next
         dtEl.Rows.Add(strDocNo, EL_GROSS, "GROSS VALUE", "1", "A", 0, dblGross, "A", "N", 0, dblGross, dblNet)
         dtEl.Rows.Add(strDocNo, EL_DISCOUNT, "TRADE DISCOUNT", "2", "P", dblDiscPc, Math.Round(dblDisc, 2), "L", "Y", 0, Math.Round(dblAfterDisc, 2), dblNet)

@@ -87,10 +87,10 @@ Partial Public Class bsCDMiscelleanous
         Return dt.Year <= 1900
     End Function
 
-    Friend Shared Function Wild(ByVal str As Object) As String
-        If str Is Nothing OrElse IsDBNull(str) Then Return "%"
-        Dim s As String = CStr(str).Trim
-        Return If(s = "", "%", s)
+    Friend Shared Function Wild(ByVal objValue As Object) As String
+        If objValue Is Nothing OrElse IsDBNull(objValue) Then Return "%"
+        Dim strValue As String = CStr(objValue).Trim
+        Return If(strValue = "", "%", strValue)
     End Function
 
     Friend Shared Function Num(ByVal dr As DataRow, ByVal strCol As String) As Double

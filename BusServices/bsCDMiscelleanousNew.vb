@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Price difference credit notes (FrmCRDENew with FrmCRDEDetails, and FrmCRDE_InstNew for
-''' institutions, issue 20): the invoice lines a customer may get a note on, their price difference
+''' institutions): the invoice lines a customer may get a note on, their price difference
 ''' elements (value and GST), and saving, finding and showing notes and requests. The notes are those
 ''' of bsCDMiscelleanous (SndDocument CRNT/CNRQ, SndCNDN, SndCNDNDetail with the special price party),
 ''' their product-wise elements kept in SndDocTax and the note's in SndDocElement.

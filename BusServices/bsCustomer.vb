@@ -209,17 +209,17 @@ Partial Public Class bsCustomer
         Return CDate(strDate).Date
     End Function
 
-    Private Function Save(ByVal blnNew As Boolean, ByVal o As ObjCustomerDetails, ByVal dsBank As DataSet, ByVal dsFO As DataSet, ByVal strSystemIp As String, ByVal blnCityFromCMS As Boolean, _
+    Private Function Save(ByVal blnNew As Boolean, ByVal objCust As ObjCustomerDetails, ByVal dsBank As DataSet, ByVal dsFO As DataSet, ByVal strSystemIp As String, ByVal blnCityFromCMS As Boolean, _
                           ByVal dsDetails As DataSet, ByVal dsCustHierarchy As DataSet, ByVal dsMTDetails As DataSet) As String
         Try
-            Dim strAccId As String = o.txtacc_id
-            Dim strLoc As String = o.icmbloc_id
-            Dim strBillTo As String = IIf(o.chkBillToDestination, "D", "B")
+            Dim strAccId As String = objCust.txtacc_id
+            Dim strLoc As String = objCust.icmbloc_id
+            Dim strBillTo As String = IIf(objCust.chkBillToDestination, "D", "B")
             Using cn As SqliteConnection = Db.Open()
                 Using tx As SqliteTransaction = cn.BeginTransaction()
                     If blnNew Then
-                        If CLng(Db.Scalar(cn, "SELECT COUNT(*) FROM SndAccounts WHERE LOC_ID = ? AND ACC_CODE = ? AND ACC_TYPE = 'D'", strLoc, o.TxtCustCode)) > 0 Then
-                            Return "ERR : Customer Code " & o.TxtCustCode & " already exists."
+                        If CLng(Db.Scalar(cn, "SELECT COUNT(*) FROM SndAccounts WHERE LOC_ID = ? AND ACC_CODE = ? AND ACC_TYPE = 'D'", strLoc, objCust.TxtCustCode)) > 0 Then
+                            Return "ERR : Customer Code " & objCust.TxtCustCode & " already exists."
                         End If
                         Dim lngNo As Long = CLng(Db.Scalar(cn, "SELECT COUNT(*) FROM SndAccounts WHERE LOC_ID = ?", strLoc)) + 1
                         Do
@@ -228,7 +228,7 @@ Partial Public Class bsCustomer
                             lngNo += 1
                         Loop
                         Db.Execute(cn, "INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_TYPE, START_DATE, CREATED_BY, CREATED_DATE) VALUES (?, ?, ?, ?, 'D', ?, ?, ?)", _
-                                   strAccId, o.CompanyCode, strLoc, o.TxtCustCode, o.DtpStartDate.Date, o.UserID, Now)
+                                   strAccId, objCust.CompanyCode, strLoc, objCust.TxtCustCode, objCust.DtpStartDate.Date, objCust.UserID, Now)
                     ElseIf CLng(Db.Scalar(cn, "SELECT COUNT(*) FROM SndAccounts WHERE ACC_ID = ?", strAccId)) = 0 Then
                         Return "ERR : Customer " & strAccId & " not found."
                     End If
@@ -238,26 +238,26 @@ Partial Public Class bsCustomer
                                "PAN_NO = ?, CE_NO = ?, CE_DIVISION = ?, RANGE = ?, CHEQUE_DEPOSIT_PERIOD = ?, LEDGER_POSTING_PERIOD = ?, CASH_DISC = ?, TRADE_DISC = ?, " & _
                                "ISTAX_DISC = ?, SP_DISC = ?, STAXTYPE_ID = ?, TaxOnMaster = ?, TaxOnMRP = ?, TaxOnFree = ?, STCK_MARGIN = ?, MT_MARGIN = ?, " & _
                                "MODIFIED_BY = ?, MODIFIED_DATE = ?, SYSTEM_IP = ? WHERE ACC_ID = ?", _
-                               o.txtacc_name, o.icmb3cust_type_id, o.icmbCustSubtypeid, o.icmbtax_base, strBillTo, o.ChkIsActive, _
-                               o.txtlst, ToDate(o.DtpLstValidDate), o.txtCst, ToDate(o.DtpCstValidDate), o.txtdln, ToDate(o.DtpDln1validDate), o.txtdln1, ToDate(o.DtpDln2validDate), o.txtdln2, ToDate(o.DtpDln3validDate), _
-                               o.txtpan_no, o.txtce_no, o.txtce_division, o.txtrange, o.txtDepositPeriod, o.txtClearancePeriod, o.CASH_DISC, o.TRADE_DISC, _
-                               o.TAX_DISC, o.SP_DISC, o.icmbCust_STax, o.TaxOnMaster, o.TaxOnMRP, o.TaxOnFree, o.STCK_MARGIN, o.MT_MARGIN, _
-                               o.UserID, Now, strSystemIp, strAccId)
+                               objCust.txtacc_name, objCust.icmb3cust_type_id, objCust.icmbCustSubtypeid, objCust.icmbtax_base, strBillTo, objCust.ChkIsActive, _
+                               objCust.txtlst, ToDate(objCust.DtpLstValidDate), objCust.txtCst, ToDate(objCust.DtpCstValidDate), objCust.txtdln, ToDate(objCust.DtpDln1validDate), objCust.txtdln1, ToDate(objCust.DtpDln2validDate), objCust.txtdln2, ToDate(objCust.DtpDln3validDate), _
+                               objCust.txtpan_no, objCust.txtce_no, objCust.txtce_division, objCust.txtrange, objCust.txtDepositPeriod, objCust.txtClearancePeriod, objCust.CASH_DISC, objCust.TRADE_DISC, _
+                               objCust.TAX_DISC, objCust.SP_DISC, objCust.icmbCust_STax, objCust.TaxOnMaster, objCust.TaxOnMRP, objCust.TaxOnFree, objCust.STCK_MARGIN, objCust.MT_MARGIN, _
+                               objCust.UserID, Now, strSystemIp, strAccId)
                     ' The business and delivery addresses.
                     Db.Execute(cn, "DELETE FROM SndAccAddress WHERE ACC_ID = ?", strAccId)
                     Const SQL_ADDR As String = "INSERT INTO SndAccAddress (ACC_ID, ACC_ADDR_ID, COM_ID, PERSON, ADD1, ADD2, CITY, STATE_ID, PIN, TEL_NO, FAX_NO, EMAIL_ID, URL, GSTNO, GST_TYPE, DISTANCE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)"
-                    Db.Execute(cn, SQL_ADDR, strAccId, "B", o.CompanyCode, o.txtbperson, o.txtbadd1, o.txtbadd2, IIf(blnCityFromCMS, o.cmbbcity, o.txtbcity), o.icmbbstate_id, o.txtbpin, _
-                               o.txtbtel_no, o.txtbfax_no, o.txtbemail_id, o.txtburl, o.txtbGSTNo, o.CmbbGSTType, o.txtbDistance)
-                    Db.Execute(cn, SQL_ADDR, strAccId, "D", o.CompanyCode, o.txtdperson, o.txtdadd1, o.txtdadd2, IIf(blnCityFromCMS, o.cmbdcity, o.txtdcity), o.icmbdstate_id, o.txtdpin, _
-                               o.txtdtel_no, o.txtdfax_no, o.txtdemail_id, o.txtdurl, o.txtdGSTNo, o.CmbdGSTType, o.txtdDistance)
+                    Db.Execute(cn, SQL_ADDR, strAccId, "B", objCust.CompanyCode, objCust.txtbperson, objCust.txtbadd1, objCust.txtbadd2, IIf(blnCityFromCMS, objCust.cmbbcity, objCust.txtbcity), objCust.icmbbstate_id, objCust.txtbpin, _
+                               objCust.txtbtel_no, objCust.txtbfax_no, objCust.txtbemail_id, objCust.txtburl, objCust.txtbGSTNo, objCust.CmbbGSTType, objCust.txtbDistance)
+                    Db.Execute(cn, SQL_ADDR, strAccId, "D", objCust.CompanyCode, objCust.txtdperson, objCust.txtdadd1, objCust.txtdadd2, IIf(blnCityFromCMS, objCust.cmbdcity, objCust.txtdcity), objCust.icmbdstate_id, objCust.txtdpin, _
+                               objCust.txtdtel_no, objCust.txtdfax_no, objCust.txtdemail_id, objCust.txtdurl, objCust.txtdGSTNo, objCust.CmbdGSTType, objCust.txtdDistance)
                     ' The account carries its business address's state and city too, as order entry reads them.
-                    Db.Execute(cn, "UPDATE SndAccounts SET STATE_ID = ?, CITY = ? WHERE ACC_ID = ?", o.icmbbstate_id, IIf(blnCityFromCMS, o.cmbbcity, o.txtbcity), strAccId)
+                    Db.Execute(cn, "UPDATE SndAccounts SET STATE_ID = ?, CITY = ? WHERE ACC_ID = ?", objCust.icmbbstate_id, IIf(blnCityFromCMS, objCust.cmbbcity, objCust.txtbcity), strAccId)
                     ' The terms for the team.
-                    Db.Execute(cn, "DELETE FROM SndCustLimit WHERE ACC_ID = ? AND LOB_ID = ?", strAccId, o.icmbTeam)
+                    Db.Execute(cn, "DELETE FROM SndCustLimit WHERE ACC_ID = ? AND LOB_ID = ?", strAccId, objCust.icmbTeam)
                     Db.Execute(cn, "INSERT INTO SndCustLimit (ACC_ID, LOB_ID, LOC_ID, COM_ID, CUST_CREDIT_LIMIT, CUST_CREDIT_DAYS, CUST_MIN_DESP_LIMIT, CUST_MAX_INV_LIMIT, OCTROI, " & _
                                "OVERDUE_INTEREST, TRANSPORTER_ID, BANK_ACC_ID, CUST_MKTH_ANAL_ID, CQ_DD, ISACTIVE) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", _
-                               strAccId, o.icmbTeam, strLoc, o.CompanyCode, o.txtcust_credit_limit, o.txtcust_credit_days, o.txtcust_min_desp_limit, o.txtcust_max_desp_limit, o.txtOctroi, _
-                               o.txtInterest, o.icmb3TransporterID, IIf(o.BANK_BOOK = "NULL", Nothing, o.BANK_BOOK), o.icmbcust_mkth_anal_id, IIf(o.cmbMandatory = "", "N", o.cmbMandatory), o.ChkIsActive)
+                               strAccId, objCust.icmbTeam, strLoc, objCust.CompanyCode, objCust.txtcust_credit_limit, objCust.txtcust_credit_days, objCust.txtcust_min_desp_limit, objCust.txtcust_max_desp_limit, objCust.txtOctroi, _
+                               objCust.txtInterest, objCust.icmb3TransporterID, IIf(objCust.BANK_BOOK = "NULL", Nothing, objCust.BANK_BOOK), objCust.icmbcust_mkth_anal_id, IIf(objCust.cmbMandatory = "", "N", objCust.cmbMandatory), objCust.ChkIsActive)
                     ' Bank accounts.
                     Db.Execute(cn, "DELETE FROM SndAccBankDetails WHERE ACC_ID = ?", strAccId)
                     If dsBank IsNot Nothing AndAlso dsBank.Tables.Count > 0 Then
@@ -266,15 +266,15 @@ Partial Public Class bsCustomer
                             If Trim(dr("BankName") & "") = "" Or Trim(dr("BankName") & "") = "--" Then Continue For
                             intSr += 1
                             Db.Execute(cn, "INSERT INTO SndAccBankDetails (ACC_ID, SR_NO, COM_ID, BANK_NAME, BANK_BRANCH, BANK_ACCNO) VALUES (?, ?, ?, ?, ?, ?)", _
-                                       strAccId, intSr, o.CompanyCode, dr("BankName") & "", dr("BranchName") & "", dr("AccountNo") & "")
+                                       strAccId, intSr, objCust.CompanyCode, dr("BankName") & "", dr("BranchName") & "", dr("AccountNo") & "")
                         Next
                     End If
                     ' Field officers.
-                    If o.FieldOfficer AndAlso dsFO IsNot Nothing AndAlso dsFO.Tables.Count > 0 Then
-                        Db.Execute(cn, "DELETE FROM SndCustFSO WHERE ACC_ID = ? AND LOB_ID = ?", strAccId, o.icmbTeam)
+                    If objCust.FieldOfficer AndAlso dsFO IsNot Nothing AndAlso dsFO.Tables.Count > 0 Then
+                        Db.Execute(cn, "DELETE FROM SndCustFSO WHERE ACC_ID = ? AND LOB_ID = ?", strAccId, objCust.icmbTeam)
                         For Each dr As DataRow In dsFO.Tables(0).Rows
                             If Trim(dr("SMAN_ID") & "") = "" Then Continue For
-                            Db.Execute(cn, "INSERT INTO SndCustFSO (ACC_ID, LOB_ID, LOC_ID, SMAN_ID, RATIO) VALUES (?, ?, ?, ?, ?)", strAccId, o.icmbTeam, strLoc, dr("SMAN_ID"), dr("Ratio"))
+                            Db.Execute(cn, "INSERT INTO SndCustFSO (ACC_ID, LOB_ID, LOC_ID, SMAN_ID, RATIO) VALUES (?, ?, ?, ?, ?)", strAccId, objCust.icmbTeam, strLoc, dr("SMAN_ID"), dr("Ratio"))
                         Next
                     End If
                     ' Legal partners.
@@ -303,16 +303,16 @@ Partial Public Class bsCustomer
                             If dr.RowState = DataRowState.Deleted Then Continue For
                             If Val(dr("MT_MARGIN") & "") = 0 And Val(dr("STCK_MARGIN") & "") = 0 Then Continue For
                             Db.Execute(cn, "INSERT INTO SndCustMTMargin (ACC_ID, COM_ID, LOC_ID, PROD_ID, MT_MARGIN, STCK_MARGIN) VALUES (?, ?, ?, ?, ?, ?)", _
-                                       strAccId, o.CompanyCode, strLoc, dr("PROD_ID"), Val(dr("MT_MARGIN") & ""), Val(dr("STCK_MARGIN") & ""))
+                                       strAccId, objCust.CompanyCode, strLoc, dr("PROD_ID"), Val(dr("MT_MARGIN") & ""), Val(dr("STCK_MARGIN") & ""))
                         Next
                     End If
                     tx.Commit()
                 End Using
             End Using
             If blnNew Then
-                Return "Customer " & o.txtacc_name & " Saved With Customer ID " & strAccId
+                Return "Customer " & objCust.txtacc_name & " Saved With Customer ID " & strAccId
             End If
-            Return "Customer " & o.txtacc_name & " Updated Successfully"
+            Return "Customer " & objCust.txtacc_name & " Updated Successfully"
         Catch ex As Exception
             Return "ERR : " & ex.Message
         End Try

@@ -81,15 +81,15 @@ Partial Public Class bsMonthClose
                     If strMonth = "" Then strMonth = WsMonthClose.WsMonthClose.MonthName(dtEnd)
                     For Each strLob As String In strLobs
                         If blnClosed Then Db.Execute(cn, "INSERT INTO SndMonthCloseLog VALUES (?, ?, ?, 'MONTH', ?, ?, ?, ?)", strCompId, strLocCode, strLob, strMonth, strTags, strUserId, dtNow)
-                        Dim dsYear As New DataTable
+                        Dim dtYear As New DataTable
                         Using da As New Mono.Data.Sqlite.SqliteDataAdapter(New Mono.Data.Sqlite.SqliteCommand("SELECT * FROM SndHoAccPeriod WHERE COM_ID = @c AND LOB_ID = @b AND LOC_ID = @l AND UPPER(PARAM_VALUE) = 'OPEN' AND date(UPTO_DATE) = date(@d)", cn))
                             da.SelectCommand.Parameters.AddWithValue("@c", strCompId)
                             da.SelectCommand.Parameters.AddWithValue("@b", strLob)
                             da.SelectCommand.Parameters.AddWithValue("@l", strLocCode)
                             da.SelectCommand.Parameters.AddWithValue("@d", dtEnd.ToString("yyyy-MM-dd HH:mm:ss"))
-                            da.Fill(dsYear)
+                            da.Fill(dtYear)
                         End Using
-                        For Each dtrYear As DataRow In dsYear.Rows
+                        For Each dtrYear As DataRow In dtYear.Rows
                             ' The year ends with this month: close it, open the next year and its first month.
                             Dim dtFrom As Date = CDate(dtrYear("UPTO_DATE")).Date.AddDays(1)
                             Dim strNextYear As String = CStr(Val(dtrYear("YEAR_ID").ToString) + 1)

@@ -101,8 +101,8 @@ Partial Public Class bsOrderApproval
 
     Private Shared Function Cell(ByVal dr As DataRow, ByVal strCol As String) As String
         If Not dr.Table.Columns.Contains(strCol) OrElse IsDBNull(dr(strCol)) Then Return ""
-        Dim str As String = CStr(dr(strCol)).Trim
-        Return If(str = "Null", "", str)
+        Dim strValue As String = CStr(dr(strCol)).Trim
+        Return If(strValue = "Null", "", strValue)
     End Function
 
     Private Shared Function CellDate(ByVal dr As DataRow, ByVal strCol As String) As Object

@@ -96,7 +96,7 @@ Partial Public Class bsOrderProcess
             Dim lstValues As New List(Of Object) From {strCompId, strLocId, DocType(strTranType, strSub), strSub, strSub, _
                 IIf(Trim(strAccId & "") = "", "%", Trim(strAccId & "")), LobPattern(strLobId), strCustPattern, strCustPattern, IIf(blnPending, 1, 0)}
             If intNoOfDocs > 0 Then
-                strSql &= "ORDER BY d.DOC_DATE DESC, d.DOC_NO DESC LIMIT " & CInt(intNoOfDocs)
+                strSql &= "ORDER BY d.DOC_DATE DESC, d.DOC_NO DESC LIMIT " & intNoOfDocs
             Else
                 strSql &= "AND date(d.DOC_DATE) BETWEEN date(?) AND date(?) ORDER BY d.DOC_DATE, d.DOC_NO"
                 lstValues.Add(dtFrom.Date) : lstValues.Add(dtTo.Date)

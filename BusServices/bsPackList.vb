@@ -79,9 +79,9 @@ Partial Public Class bsPackList
                                ByVal strCurrency As String, ByVal strExchangeRate As String) As String
         Dim blnTransfer As Boolean = (objInfo.CONST_DOCTYPE_TRANSFERINVOICE = "INST") OrElse (objInfo.TRANSTYPE = "STN")
         Try
-            Dim strStatus As Object = Db.Scalar("SELECT STATUS FROM SndPackList WHERE PKL_ID = ?", objInfo.StrPklID)
-            If strStatus Is Nothing OrElse IsDBNull(strStatus) Then Throw New ApplicationException("Packlist not found.")
-            If CStr(strStatus) <> "P" Then Throw New ApplicationException("Packlist is already processed.")
+            Dim objStatus As Object = Db.Scalar("SELECT STATUS FROM SndPackList WHERE PKL_ID = ?", objInfo.StrPklID)
+            If objStatus Is Nothing OrElse IsDBNull(objStatus) Then Throw New ApplicationException("Packlist not found.")
+            If CStr(objStatus) <> "P" Then Throw New ApplicationException("Packlist is already processed.")
             Dim dsLines As DataSet = Db.GetDataSet("Lines", "SELECT PROD_ID, BATCH_ID, QTY, FREE_QTY, RATE, DISC_PER, TAX_PER FROM SndPackListDetail WHERE PKL_ID = ? ORDER BY LINE_NO", objInfo.StrPklID)
             Dim dtLines As DataTable = NewPostLines()
             For Each dr As DataRow In dsLines.Tables(0).Rows

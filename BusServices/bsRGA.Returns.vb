@@ -332,8 +332,8 @@ Partial Public Class bsRGA
         Try
             Dim obj As Object = Db.Scalar("SELECT DOC_DATE FROM SndRGA WHERE DOC_ID = ?", If(strDocId, ""))
             If obj Is Nothing OrElse IsDBNull(obj) Then Return False
-            Dim objLogin As Object = Db.Scalar("SELECT MAX(LAST_LOGIN_DATE) FROM SndHoAccPeriod WHERE COM_ID = ? AND LOC_ID = ?", strCompId, strLocId)
-            Dim dtNow As Date = If(objLogin Is Nothing OrElse IsDBNull(objLogin), Today, CDate(objLogin))
+            Dim objLoginDate As Object = Db.Scalar("SELECT MAX(LAST_LOGIN_DATE) FROM SndHoAccPeriod WHERE COM_ID = ? AND LOC_ID = ?", strCompId, strLocId)
+            Dim dtNow As Date = If(objLoginDate Is Nothing OrElse IsDBNull(objLoginDate), Today, CDate(objLoginDate))
             Dim dtDoc As Date = CDate(obj)
             Return dtDoc.Year * 12 + dtDoc.Month < dtNow.Year * 12 + dtNow.Month
         Catch ex As Exception
@@ -362,7 +362,7 @@ Partial Public Class bsRGA
             Dim strSql As String = "SELECT P.PROD_CODE AS Prod_code, P.PROD_NAME AS Prod_Name, B.BATCH_ID AS Batch_id FROM SndBatch B JOIN SndHoProduct P ON P.PROD_ID = B.PROD_ID " & _
                 "WHERE B.LOC_ID = ? AND (P.PROD_NAME LIKE ? OR P.PROD_CODE LIKE ?) AND B.BATCH_ID LIKE ? "
             Dim lst As New ArrayList From {strLocId, strProd, strProd, strBatch}
-            If Trim(strExpDate) <> "" Then strSql &= "AND DATE(B.EXP_DATE) <= DATE(?) " : lst.Add(CDate(Date.ParseExact(strExpDate, "M/d/yyyy", Globalization.CultureInfo.InvariantCulture)))
+            If Trim(strExpDate) <> "" Then strSql &= "AND DATE(B.EXP_DATE) <= DATE(?) " : lst.Add(Date.ParseExact(strExpDate, "M/d/yyyy", Globalization.CultureInfo.InvariantCulture))
             Return Db.GetDataSet("ProdBatch", strSql & "ORDER BY P.PROD_NAME, B.BATCH_ID", lst.ToArray())
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)

@@ -17,7 +17,7 @@ Namespace wsGroupRights
             Try
                 Return Db.GetDataSet("GroupRights", "SELECT M.MENU_ITEM AS Form_ID, M.MENU_ITEM AS FormName, CASE WHEN IFNULL(M.MENU_CAPTION, '') = '' THEN M.MENU_ITEM ELSE M.MENU_CAPTION END AS FormDescription, " &
                     "IFNULL(R.CANADD, 'N') AS CanAdd, IFNULL(R.CANEDIT, 'N') AS CanEdit, IFNULL(R.CANDELETE, 'N') AS CanDelete, IFNULL(R.CANFIND, 'N') AS CanFind, IFNULL(R.CANREFRESH, 'N') AS CanRefresh, IFNULL(R.CANPRINT, 'N') AS CanPrint " &
-                    "FROM SndHoMenu M LEFT JOIN SndHoGroupRights R ON R.FORM_ID = M.MENU_ITEM AND R.GROUP_ID = ? ORDER BY M.MENU_ITEM", CStr(strGroupId))
+                    "FROM SndHoMenu M LEFT JOIN SndHoGroupRights R ON R.FORM_ID = M.MENU_ITEM AND R.GROUP_ID = ? ORDER BY M.MENU_ITEM", strGroupId)
             Catch ex As Exception
                 Throw New ApplicationException(ex.Message)
             End Try

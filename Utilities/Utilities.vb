@@ -349,7 +349,7 @@ Namespace Utilities
             Dim lstCols As New List(Of Integer)
             Dim intWidths() As Integer
             Dim strHead As New List(Of String)
-            Dim strLine As String, strRule As String
+            Dim strRule As String
             Try
                 If objGrid Is Nothing Then Return "Nothing to print."
                 If intPageLines < 10 Then intPageLines = 66
@@ -388,8 +388,7 @@ Namespace Utilities
                             intPage += 1
                             intLine = WriteHead(swFile, strHead, intPage)
                         End If
-                        strLine = RowText(objGrid, intRow, lstCols, intWidths)
-                        swFile.WriteLine(strLine)
+                        swFile.WriteLine(RowText(objGrid, intRow, lstCols, intWidths))
                         intLine += 1
                     Next
                     swFile.WriteLine(strRule)

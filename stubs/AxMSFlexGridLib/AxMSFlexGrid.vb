@@ -980,7 +980,7 @@ Namespace AxMSFlexGridLib
                 If fixed AndAlso m_cols(c).FixedAlign >= 0 Then align = m_cols(c).FixedAlign
                 If align < 0 OrElse align > 8 Then
                     Dim d As Double
-                    align = If(Not fixed AndAlso Double.TryParse(text, d), 7, 1)
+                    align = If(Not fixed AndAlso Double.TryParse(text, d), MSFlexGridLib.AlignmentSettings.flexAlignRightCenter, MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter)
                 End If
                 Using sf As New StringFormat()
                     sf.Alignment = CType(align \ 3, StringAlignment)
