@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Approvals (issue 24): sales order, RGA and CN/DN approval, document approval by levels, the approval matrix and the pending approvals note.</summary>
+''' <summary>Approvals: sales order, RGA and CN/DN approval, document approval by levels, the approval matrix and the pending approvals note.</summary>
 <Collection("UI")>
 Public Class ApprovalTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Batches, batch prices, rate edit, batch holds, stock opening balances and the rest of issue 8.</summary>
+''' <summary>Batches, batch prices and rate edit; batch holds and stock opening balances are in BatchHoldOpeningAndDateTests.</summary>
 <Collection("UI")>
 Public Class BatchTests
 

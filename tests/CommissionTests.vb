@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Commission (issue 25): the BDSS screens, payments, OS-VAT held, incentives and advance payments, opened as FrmMDI does.</summary>
+''' <summary>Commission: the BDSS screens, payments, OS-VAT held, incentives and advance payments, opened as FrmMDI does.</summary>
 <Collection("UI")>
 Public Class CommissionTests
 

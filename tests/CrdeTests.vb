@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Credit and debit notes against invoices (issue 19, FrmCRDE): each job as its FrmMDI handler opens it.</summary>
+''' <summary>Credit and debit notes against invoices (FrmCRDE): each job as its FrmMDI handler opens it.</summary>
 <Collection("UI")>
 Public Class CrdeTests
 

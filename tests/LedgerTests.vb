@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Issue 38: cheque deposit posts the ledger, month close on the month's last day, cheque number updation, LR details of Order Process.</summary>
+''' <summary>Cheque deposit posts the ledger, month close on the month's last day, cheque number updation, LR details of Order Process.</summary>
 <Collection("UI")>
 Public Class LedgerTests
 

@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Dispatch confirmation, LR update, F and C forms, finished goods entry and approval (issue 27).</summary>
+''' <summary>Dispatch confirmation, LR update, F and C forms, finished goods entry and approval.</summary>
 <Collection("UI")>
 Public Class LogisticsTests
 

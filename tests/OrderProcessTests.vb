@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Order processing (issue 12): FrmOrderProcess over the invoices and transfers pack lists post, and FrmAttach.</summary>
+''' <summary>Order processing: FrmOrderProcess over the invoices and transfers pack lists post, and FrmAttach.</summary>
 <Collection("UI")>
 Public Class OrderProcessTests
     Implements IDisposable

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Sales and stock transfer orders (issue 10): order entry, scheme and stock status.</summary>
+''' <summary>Sales and stock transfer orders: order entry, scheme and stock status.</summary>
 <Collection("UI")>
 Public Class OrderTests
 

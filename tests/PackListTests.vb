@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Pack lists (issue 11): the billing dialog, the free-product dialog, FrmPackList and frmPacklistNew.</summary>
+''' <summary>Pack lists: the billing dialog, the free-product dialog, FrmPackList and frmPacklistNew.</summary>
 <Collection("UI")>
 Public Class PackListTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Price difference credit notes (issue 20): for institutions (FrmCRDE_InstNew) and the new form with its details dialog (FrmCRDENew, FrmCRDEDetails).</summary>
+''' <summary>Price difference credit notes: for institutions (FrmCRDE_InstNew) and the new form with its details dialog (FrmCRDENew, FrmCRDEDetails).</summary>
 <Collection("UI")>
 Public Class PriceDiffTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Goods receipt notes (issue 16): purchase, non-saleable purchase, factory and inter-depot receipts.</summary>
+''' <summary>Goods receipt notes: purchase, non-saleable purchase, factory and inter-depot receipts.</summary>
 <Collection("UI")>
 Public Class PurchaseTests
 

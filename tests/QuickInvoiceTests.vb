@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Quick (retail) invoices (issue 13): FrmQuickInvoice with its free-goods and combination-pack dialogs.</summary>
+''' <summary>Quick (retail) invoices: FrmQuickInvoice with its free-goods and combination-pack dialogs.</summary>
 <Collection("UI")>
 Public Class QuickInvoiceTests
 
@@ -71,7 +71,7 @@ Public Class QuickInvoiceTests
         Assert.Equal("648", frm.txtOrderValue.Text)
         SaveThroughBilling(frm)
 
-        ' 10 x 40 at paracetamol's 12% and 4 x 62 at amoxycillin's 5% (issue 39): 448 + 260.40, 708.
+        ' 10 x 40 at paracetamol's 12% and 4 x 62 at amoxycillin's 5%: 448 + 260.40, 708.
         Dim dr As DataRowCollection = Rows("SELECT DOC_ID, DOC_SUB_TYPE, DOC_AMT FROM SndDocument WHERE DOC_TYPE = 'IN' AND ACC_ID = 'QC001'")
         Assert.Equal(1, dr.Count)
         Assert.Equal("RT", dr(0)("DOC_SUB_TYPE"))

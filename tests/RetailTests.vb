@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Retail sales (issue 10): FrmRetailOrderEntry, a bar-code scanned sale saved as an invoice.</summary>
+''' <summary>Retail sales: FrmRetailOrderEntry, a bar-code scanned sale saved as an invoice.</summary>
 <Collection("UI")>
 Public Class RetailTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Purchase returns, issue to scrap / location / received, non-saleable STN and GRN, division transfer, the tax dialog (issue 17).</summary>
+''' <summary>Purchase returns, issue to scrap / location / received, non-saleable STN and GRN, division transfer, the tax dialog.</summary>
 <Collection("UI")>
 Public Class ReturnTests
 

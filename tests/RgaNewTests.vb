@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports CALDEMEX
 
 ''' <summary>
-''' The new sales returns (issue 15): an RGA and an RGA request on frmRgaNew against a customer's
+''' The new sales returns: an RGA and an RGA request on frmRgaNew against a customer's
 ''' invoice, found again, the form's own checks, and the FRC LR update.
 ''' </summary>
 <Collection("UI")>

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Sales returns (issue 14): RGA against a customer's invoice, finding it again, requests, and the form's own checks.</summary>
+''' <summary>Sales returns: RGA against a customer's invoice, finding it again, requests, and the form's own checks.</summary>
 <Collection("UI")>
 Public Class RgaTests
 

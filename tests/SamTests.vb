@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Stock adjustments (issue 18): FrmSam as the FrmMDI handlers open it.</summary>
+''' <summary>Stock adjustments: FrmSam as the FrmMDI handlers open it.</summary>
 <Collection("UI")>
 Public Class SamTests
 
@@ -18,7 +18,7 @@ Public Class SamTests
             strBatch, dtmExp.AddYears(-2), dtmExp, dblQty)
     End Sub
 
-    ''' <summary>Opens FrmSam as the handler of strMnuItem does (FrmMDI.5, .6 and .8).</summary>
+    ''' <summary>Opens FrmSam as the handler of strMnuItem does in FrmMDI.</summary>
     Private Shared Function OpenSam(ByVal strMnuItem As String, ByVal strText As String, ByVal strDocType As String, ByVal strSamType As String, ByVal strReason As String, Optional ByVal blnEntry As Boolean = False, Optional ByVal blnApproval As Boolean = False) As FrmSam
         Dim frm As New FrmSam
         frm.mstrdoctype = strDocType

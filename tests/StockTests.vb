@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Non-saleable stock fed by customer returns, batch price edit, finished goods entry (issue 37).</summary>
+''' <summary>Non-saleable stock fed by customer returns, batch price edit, finished goods entry.</summary>
 <Collection("UI")>
 Public Class StockTests
 

@@ -1,6 +1,6 @@
 Imports CALDEMEX
 
-''' <summary>Stock transfers (issue 36): order, pack list, order process and the receiving location's inter-depot GRN.</summary>
+''' <summary>Stock transfers: order, pack list, order process and the receiving location's inter-depot GRN.</summary>
 <Collection("UI")>
 Public Class TransferTests
 

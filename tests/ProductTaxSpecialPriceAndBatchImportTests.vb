@@ -1,9 +1,9 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Product tax details, special (institutional) prices, batch and in-transit imports.</summary>
+''' <summary>Product tax details, special (institutional) prices and batch imports.</summary>
 <Collection("UI")>
-Public Class LeftoverTests
+Public Class ProductTaxSpecialPriceAndBatchImportTests
 
     Public Sub New()
         Ui.NewDatabase()

@@ -1,8 +1,8 @@
 Imports CALDEMEX
 
-''' <summary>frmPacklistNew (issue 11): pack lists of invoices, STNs, stockist / retailer / no-tax invoices and non-saleable STNs.</summary>
+''' <summary>frmPacklistNew: pack lists of invoices, STNs, stockist / retailer / no-tax invoices and non-saleable STNs.</summary>
 <Collection("UI")>
-Public Class PackList2Tests
+Public Class PackListNewTests
 
     Public Sub New()
         Ui.NewDatabase()

@@ -1,9 +1,9 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Purchase returns and their requests (issue 17), payments and OS VAT (issue 25), barcodes (issue 16).</summary>
+''' <summary>Purchase returns and their requests, payments and OS VAT, and barcodes.</summary>
 <Collection("UI")>
-Public Class Leftover2Tests
+Public Class PurchaseReturnOsVatAndBarcodeTests
 
     Public Sub New()
         Ui.NewDatabase()

@@ -1,9 +1,9 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Masters II: doctors, bank books, road permits and locations, driven as FrmMDI opens them.</summary>
+''' <summary>Masters: doctors, bank books, road permits and locations, driven as FrmMDI opens them.</summary>
 <Collection("UI")>
-Public Class Masters2Tests
+Public Class DoctorBankBookLocationPermitTests
 
     Public Sub New()
         Ui.NewDatabase()

@@ -1,8 +1,8 @@
 Imports CALDEMEX
 
-''' <summary>Batch holds, stock opening balances, special prices, mfg/expiry dates, due dates and the imports (issue 8).</summary>
+''' <summary>Batch holds, stock opening balances, mfg/expiry dates and due dates.</summary>
 <Collection("UI")>
-Public Class Batch2Tests
+Public Class BatchHoldOpeningAndDateTests
 
     Public Sub New()
         Ui.NewDatabase()

@@ -1,9 +1,9 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Commission payment with its OS-VAT dialog (issue 25) and the in-transit data import (issue 8).</summary>
+''' <summary>Commission payment with its OS-VAT dialog and the in-transit data import.</summary>
 <Collection("UI")>
-Public Class Leftover3Tests
+Public Class CommissionPaymentAndIntransitImportTests
 
     Public Sub New()
         Ui.NewDatabase()

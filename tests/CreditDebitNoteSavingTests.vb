@@ -1,8 +1,8 @@
 Imports CALDEMEX
 
-''' <summary>Notes that saved wrong or nothing (issues 38 and 41): interest, price overcharge, claim settlement, a return's credit note.</summary>
+''' <summary>Notes that saved wrong or nothing: interest, price overcharge, claim settlement, a return's credit note.</summary>
 <Collection("UI")>
-Public Class Crde2Tests
+Public Class CreditDebitNoteSavingTests
 
     Public Sub New()
         Ui.NewDatabase()

@@ -1,9 +1,9 @@
 Imports System.Reflection
 Imports CALDEMEX
 
-''' <summary>Order entry (new form), order open/close and retail order entry (issue 10, second part).</summary>
+''' <summary>Order entry (new form), order open/close and retail order entry.</summary>
 <Collection("UI")>
-Public Class Order2Tests
+Public Class OrderEntryNewCloseAndRetailTests
 
     Public Sub New()
         Ui.NewDatabase()
