@@ -165,9 +165,9 @@ Public Class frmRoadPermit
                 objBsRoadPermit = New BusServices.bsRoadPermit
                 Try
                     If txtPermitNo.Tag = "" Then
-                        strRet = objBsRoadPermit.InsertData(gStrCompCode, gStrLocCode, Trim(txtPermitNo.Text), CType(cmbState.SelectedItem, Object).col2, IIf(chkActive.Checked, "Y", "N"), gstrUserId, gStrLoginDate, gstrSystemIPAddress)
+                        strRet = objBsRoadPermit.InsertData(gStrCompCode, gStrLocCode, Trim(txtPermitNo.Text), cmbState.SelectedItem.col2, IIf(chkActive.Checked, "Y", "N"), gstrUserId, gStrLoginDate, gstrSystemIPAddress)
                     Else
-                        strRet = objBsRoadPermit.UpdateData(txtPermitNo.Tag, gStrCompCode, gStrLocCode, Trim(txtPermitNo.Text), CType(cmbState.SelectedItem, Object).col2, IIf(chkActive.Checked, "Y", "N"), gstrUserId, gStrLoginDate, gstrSystemIPAddress)
+                        strRet = objBsRoadPermit.UpdateData(txtPermitNo.Tag, gStrCompCode, gStrLocCode, Trim(txtPermitNo.Text), cmbState.SelectedItem.col2, IIf(chkActive.Checked, "Y", "N"), gstrUserId, gStrLoginDate, gstrSystemIPAddress)
                     End If
                     If strRet <> "" Then
                         MsgBox(strRet, MsgBoxStyle.Information, "Message")
@@ -207,7 +207,7 @@ Public Class frmRoadPermit
         If mblnCanFind = False Or CmdFind.Enabled = False Then Exit Sub
         Try
             objBsRoadPermit = New BusServices.bsRoadPermit
-            If cmbState.SelectedIndex <> -1 Then strStateId = CType(cmbState.SelectedItem, Object).col2
+            If cmbState.SelectedIndex <> -1 Then strStateId = cmbState.SelectedItem.col2
             dsPermits = objBsRoadPermit.GetRoadPermits(gStrCompCode, gStrLocCode, Trim(txtPermitNo.Text), strStateId)
             flxList.Rows = 1
             For Each dtrPermit As DataRow In dsPermits.Tables("SndRoadPermit").Rows
