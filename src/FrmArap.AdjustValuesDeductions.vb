@@ -213,7 +213,7 @@ Partial Public Class FrmArap
     Private Function HasMarkedDebitRow() As Boolean
         Dim i As Integer
         For i = 1 To flxArap.Rows - 1
-            If Trim(flxArap.get_TextMatrix(i, 22)) = "Y" And Trim(flxArap.get_TextMatrix(i, 16)) <> "" Then
+            If Trim(flxArap.get_TextMatrix(i, EnumGridColumns.yn)) = "Y" And Trim(flxArap.get_TextMatrix(i, EnumGridColumns.DebitBalanceAmount)) <> "" Then
                 Return True
             End If
         Next i

@@ -272,7 +272,7 @@ Partial Public Class FrmAttach
     Private Function HasMarkedDebitRow() As Boolean
         Dim I As Integer
         For I = 1 To flxArap.Rows - 1
-            If flxArap.TextMatrix(I, 22) = "Y" And flxArap.TextMatrix(I, 16) <> "" Then Return True
+            If flxArap.TextMatrix(I, EnumAttach.yn) = "Y" And flxArap.TextMatrix(I, EnumAttach.DebitBalanceAmount) <> "" Then Return True
         Next
         Return False
     End Function

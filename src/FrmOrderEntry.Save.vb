@@ -325,18 +325,18 @@ Partial Public Class FrmOrderEntry
     Private Function AddGrdToDataSet(ByVal ds As DataSet) As DataSet
         Dim objUtil As New Utilities.Utilities
         For intRow As Integer = 1 To grdOrder.Rows - 1
-            If Trim(grdOrder.get_TextMatrix(intRow, 2)) <> "" And Val(grdOrder.get_TextMatrix(intRow, 9)) > 0 Then
+            If Trim(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.ProdID)) <> "" And Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.Qty)) > 0 Then
                 Dim dr As DataRow = ds.Tables("SOD").NewRow()
-                dr("PROD_ID") = grdOrder.get_TextMatrix(intRow, 2)
-                dr("LOB_ID") = grdOrder.get_TextMatrix(intRow, 18)
-                dr("QTY") = Val(grdOrder.get_TextMatrix(intRow, 9))
-                dr("FREE_QTY") = Val(grdOrder.get_TextMatrix(intRow, 8))
-                dr("DELI_DATE") = objUtil.returnAsDateType(grdOrder.get_TextMatrix(intRow, 12))
-                dr("RATE") = If(Val(grdOrder.get_TextMatrix(intRow, 21)) > 0, Val(grdOrder.get_TextMatrix(intRow, 21)), Val(grdOrder.get_TextMatrix(intRow, 19)))
-                dr("DISCOUNT") = Val(grdOrder.get_TextMatrix(intRow, 15))
-                dr("OCTROI") = Val(grdOrder.get_TextMatrix(intRow, 14))
-                dr("NEAR_EXPIRY") = If(grdOrder.get_TextMatrix(intRow, 20) = "Y", "Y", "N")
-                dr("DOCTOR_ID") = grdOrder.get_TextMatrix(intRow, 23)
+                dr("PROD_ID") = grdOrder.get_TextMatrix(intRow, EnumOrderDetails.ProdID)
+                dr("LOB_ID") = grdOrder.get_TextMatrix(intRow, EnumOrderDetails.Lobid)
+                dr("QTY") = Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.Qty))
+                dr("FREE_QTY") = Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.FreeQty))
+                dr("DELI_DATE") = objUtil.returnAsDateType(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.Deli_Date))
+                dr("RATE") = If(Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.SpecialPrice)) > 0, Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.SpecialPrice)), Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.ProductRate)))
+                dr("DISCOUNT") = Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.Discount))
+                dr("OCTROI") = Val(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.Octroi))
+                dr("NEAR_EXPIRY") = If(grdOrder.get_TextMatrix(intRow, EnumOrderDetails.NearExpiry) = "Y", "Y", "N")
+                dr("DOCTOR_ID") = grdOrder.get_TextMatrix(intRow, EnumOrderDetails.DoctorListID)
                 ds.Tables("SOD").Rows.Add(dr)
             End If
         Next
