@@ -351,7 +351,7 @@ Partial Public Class FrmOrderEntry
         objOrder.TranType = TranType
         objOrder.SubTranType = gstrSubTranType
         objOrder.DocType = gstrDocType
-        objOrder.COM_DOC_ID = CStr(txtOrderNo.Tag & "")
+        objOrder.COM_DOC_ID = txtOrderNo.Tag & ""
         Return objOrder
     End Function
 
