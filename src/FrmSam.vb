@@ -396,7 +396,7 @@ Public Class FrmSam
         Dim ds As DataSet = objSam.GetDocument(strDocId)
         If ds.Tables("HEADER").Rows.Count = 0 Then Exit Sub
         Dim drH As DataRow = ds.Tables("HEADER").Rows(0)
-        Dim blnWas As Boolean = mblnLoading
+        Dim blnWasLoading As Boolean = mblnLoading
         mblnLoading = True
         Try
             txtDocNo.Text = drH("DOC_ID")
@@ -418,7 +418,7 @@ Public Class FrmSam
                 dgvDetails.Rows.Add(dr("PROD_CODE"), dr("PROD_NAME"), dr("BATCH_ID"), dr("TO_BATCH_ID"), dr("AVL_QTY"), dr("QTY"), dr("PROD_ID"))
             Next
         Finally
-            mblnLoading = blnWas
+            mblnLoading = blnWasLoading
         End Try
         If blnReadOnly Then
             Call EnableEntry(False)
