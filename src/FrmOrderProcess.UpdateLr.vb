@@ -170,12 +170,12 @@ Partial Public Class FrmOrderProcess
                             ' No skips this row and leaves it out of the DataSet. Yes falls
                             ' through and saves the other details.
                             If strMessage = MsgBoxResult.No Then
-                                FgrInvoice.TextMatrix(FgrInvoice.Row, 13) = ""
-                                FgrInvoice.TextMatrix(FgrInvoice.Row, 14) = ""
+                                .TextMatrix(rowNumber, 13) = ""
+                                .TextMatrix(rowNumber, 14) = ""
                                 Continue For
                             ElseIf strMessage = MsgBoxResult.Cancel Then
-                                FgrInvoice.TextMatrix(FgrInvoice.Row, 13) = ""
-                                FgrInvoice.TextMatrix(FgrInvoice.Row, 14) = ""
+                                .TextMatrix(rowNumber, 13) = ""
+                                .TextMatrix(rowNumber, 14) = ""
                                 ' Cancel sets IsSaveCanceled, which stops UpdateLr from calling
                                 ' LrUpdate. The jump leaves the loop with whatever rows were
                                 ' already added.
@@ -248,7 +248,7 @@ Partial Public Class FrmOrderProcess
 
                         ' Cash discount, tax discount and freight are written only while the
                         ' invoice is not yet adjusted; otherwise they keep their defaults of 0.
-                        If Not objOrdProc.IsAdjusted(FgrInvoice.TextMatrix(FgrInvoice.Row, 0), TranType, TxMsgOrd, "") Then
+                        If Not objOrdProc.IsAdjusted(.TextMatrix(rowNumber, 0), TranType, TxMsgOrd, "") Then
 
                             ' Cash discount fields are filled only when column 19 differs from its
                             ' saved copy in column 20.

@@ -121,6 +121,53 @@ Public Class OrderProcessTests
         frm.Close()
     End Sub
 
+    ''' <summary>Freight typed on one invoice is saved while an adjusted invoice is the selected row.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_FreightOfARowIsSavedWhileAnAdjustedRowIsSelected()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv1 As String = Post("OPC01", 10)
+        Dim strInv2 As String = Post("OPC01", 5)
+        Exec("INSERT INTO SndArap (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, ACC_ID, DR_ID, CR_ID, AMOUNT, REVERSED) VALUES ('RC1', 1, 'C01', 'HDOF', 'OPC01', ?, 'RC1', 112, 'N')", strInv1)
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessINV", "Order Process(Invoice)", "INV", "IN")
+        Assert.Equal(strInv2, frm.FgrInvoice.TextMatrix(2, 0))
+        frm.FgrInvoice.TextMatrix(2, 16) = "150"
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        Ui.Pick(frm.CmbTransport, "OP ROADWAYS")
+        Ui.Answer("Yes")
+        frm.BtnSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(150.0, CDbl(Rows("SELECT FREIGHT FROM SndDocDispatch WHERE DOC_ID = ?", strInv2)(0)("FREIGHT")))
+        frm.Close()
+    End Sub
+
+    ''' <summary>Answering No for an invoice without LR (its cash discount changed) leaves the transporter of the selected invoice, which is saved.</summary>
+    <Fact>
+    Public Sub OrderProcessINV_NoForAnotherRowKeepsTheSelectedRowsTransporter()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv1 As String = Post("OPC01", 10)
+        Post("OPC01", 5)
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessINV", "Order Process(Invoice)", "INV", "IN")
+        frm.FgrInvoice.TextMatrix(2, 19) = "5"
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        Dim txtLr As TextBox = CType(GetType(FrmOrderProcess).GetField("_TxtLrNo", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), TextBox)
+        txtLr.Text = "LR-55"
+        Leave(txtLr)
+        frm.DtpLr.Checked = True
+        frm.DtpLr.Value = CDate(gStrLoginDate)
+        Leave(frm.DtpLr)
+        Ui.Pick(frm.CmbTransport, "OP ROADWAYS")
+        Ui.Pump()
+        Ui.Answer("No")
+        frm.UpdateLr()
+        Ui.Pump()
+        Assert.Equal("OPT1", Rows("SELECT TRANSPORTER_ID FROM SndDocDispatch WHERE DOC_ID = ?", strInv1)(0)("TRANSPORTER_ID") & "")
+        frm.Close()
+    End Sub
+
     ''' <summary>With cash-discount credit notes on, an invoice without a cash discount yet is listed at its whole amount.</summary>
     <Fact>
     Public Sub OrderProcessINV_ListsAnInvoiceWithoutCashDiscountInCashDiscountMode()
