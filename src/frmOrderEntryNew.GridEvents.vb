@@ -61,9 +61,9 @@ Partial Public Class frmOrderEntryNew
             CmdGetProducts_Click(sender, e)
             txtOrderValue.Text = drTemp.Cells("Order Value").Value
             If IsDBNull(drTemp.Cells("CREDIT_DAYS").Value) Then
-                txtOrderValue.Text = ""
+                TxtCreditDays.Text = ""
             Else
-                txtOrderValue.Text = drTemp.Cells("Credit_Days").Value
+                TxtCreditDays.Text = drTemp.Cells("Credit_Days").Value
             End If
             ' For SOIN documents the shared combos hold institution and tax form, and the cheque
             ' and cash discount fields are filled. Other types use the same combos for PF customer

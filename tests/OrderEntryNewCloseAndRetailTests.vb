@@ -166,6 +166,39 @@ Public Class OrderEntryNewCloseAndRetailTests
         frm.Close()
     End Sub
 
+    ''' <summary>Saves an invoice order of the customer with credit days, finds it and opens it.</summary>
+    Private Shared Function SaveAndOpenInvoiceOrder() As frmOrderEntryNew
+        Dim frm As frmOrderEntryNew = OpenOrder("SOIN", "SI", "mnuSaleOrder", "Order Entry(Invoice)")
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        frm.cmbCustLocCode.SelectedValue = "DN001"
+        Ui.Pump()
+        frm.CmdGetProducts.PerformClick()
+        Ui.Pump()
+        frm.TxtCreditDays.Text = "30"
+        AddLine(frm, "P00001", 10)
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.cmbCustLocCode.SelectedValue = "DN001"
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        DoubleClickFound(frm, 0)
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub FoundOrderShowsItsValueAndCreditDays()
+        LoginAtDepot()
+        Seed()
+        Dim frm As frmOrderEntryNew = SaveAndOpenInvoiceOrder()
+        Dim dblValue As Double = CDbl(Rows("SELECT SO_VALUE FROM SndSalesOrder WHERE ACC_ID = 'DN001'")(0)("SO_VALUE"))
+        Assert.True(dblValue > 0, String.Join(" | ", Ui.Messages))
+        Assert.Equal(dblValue, Val(frm.txtOrderValue.Text))
+        Assert.Equal("30", frm.TxtCreditDays.Text)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub StockTransferOrderGoesToAnotherLocation()
         LoginAtDepot()
