@@ -309,13 +309,12 @@ Partial Public Class frmOrderEntryNew
             dgrdOrder.Columns("PROD_CODE").ReadOnly = False
             dgrdOrder.Columns("PROD_NAME").ReadOnly = False
             dgrdOrder.Columns("QTY").ReadOnly = False
-            ' Evaluated before CmdSave is enabled on the next lines. Free quantity is therefore
-            ' editable only if Save was already enabled on entry, the setting is True, and the
-            ' type is "SOIN".
+            CmdSave.Enabled = True
+            ' Evaluated after CmdSave is enabled. Free quantity is therefore editable when the
+            ' setting is True and the type is "SOIN".
             dgrdOrder.Columns("FREE_QTY").ReadOnly = Not (CmdSave.Enabled = True And gstrFreeQtyforInv = True And mstrDocType = "SOIN")
             dgrdOrder.Columns("DEL_DATE").ReadOnly = False
             dgrdOrder.Columns("NEAR_EXP").ReadOnly = False
-            CmdSave.Enabled = True
             ' CmdSave is already enabled here. The rate is editable only with Special Price ticked
             ' and either "SOIN" with the exact "TRUE" setting or "SOST" with the station setting
             ' "true" in any case.

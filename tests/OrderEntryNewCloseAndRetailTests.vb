@@ -200,6 +200,19 @@ Public Class OrderEntryNewCloseAndRetailTests
     End Sub
 
     <Fact>
+    Public Sub EditedInvoiceOrderOpensFreeQuantityWhenTheSettingIsOn()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE PARAM_ID = 'gstrFreeQtyforInv'")
+        LoginAtDepot()
+        Seed()
+        Dim frm As frmOrderEntryNew = SaveAndOpenInvoiceOrder()
+        Assert.True(frm.dgrdOrder.Columns("FREE_QTY").ReadOnly)
+        frm.CmdEdit.PerformClick()
+        Ui.Pump()
+        Assert.False(frm.dgrdOrder.Columns("FREE_QTY").ReadOnly)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub StockTransferOrderGoesToAnotherLocation()
         LoginAtDepot()
         Seed()
