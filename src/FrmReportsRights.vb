@@ -223,7 +223,7 @@ Public Class FrmReportsRights
                 rptView.ServerReport.ReportServerUrl = New Uri(dgvDetails.Rows(e.RowIndex).Cells("ReportServerURL").Value)
 
                 rptView.ServerReport.ReportPath = dgvDetails.Rows(e.RowIndex).Cells("ReportPath").Value
-                rptView.ServerReport.ReportServerCredentials.NetworkCredentials = New NetworkCredential("administrator", "<password>", "<domain>")
+                rptView.ServerReport.ReportServerCredentials.NetworkCredentials = New NetworkCredential(System.Configuration.ConfigurationManager.AppSettings("ReportServerUser"), System.Configuration.ConfigurationManager.AppSettings("ReportServerPassword"), System.Configuration.ConfigurationManager.AppSettings("ReportServerDomain"))
 
                 Dim rptParameters As ReportParameterInfoCollection = Me.rptView.ServerReport.GetParameters
 
@@ -290,7 +290,7 @@ Public Class FrmReportsRights
             rptView.ServerReport.ReportServerUrl = New Uri(dgvDetails.Rows(dgvDetails.CurrentRow.Index).Cells("ReportServerURL").Value)
 
             rptView.ServerReport.ReportPath = dgvDetails.Rows(dgvDetails.CurrentRow.Index).Cells("ReportPath").Value
-            rptView.ServerReport.ReportServerCredentials.NetworkCredentials = New NetworkCredential("administrator", "<password>", "<domain>")
+            rptView.ServerReport.ReportServerCredentials.NetworkCredentials = New NetworkCredential(System.Configuration.ConfigurationManager.AppSettings("ReportServerUser"), System.Configuration.ConfigurationManager.AppSettings("ReportServerPassword"), System.Configuration.ConfigurationManager.AppSettings("ReportServerDomain"))
 
             Dim rptParameters As ReportParameterInfoCollection = Me.rptView.ServerReport.GetParameters
 

@@ -204,6 +204,31 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ReportRightsGivesTheReportServerTheConfiguredAccount()
+        ' The test runner's configuration names no report server account either, so the
+        ' credentials given with a Dimensions click are empty.
+        Ui.Login()
+        Dim frm As FrmReportsRights = CALDEMEX.My.MyProject.Forms.FrmReportsRights
+        frm.Show()
+        Ui.Pump()
+        Dim dtbReports As New DataTable
+        For Each strCol As String In New String() {"ReportID", "ReportName", "ReportServerUrl", "ReportPath", "ExternalServerUrl", "Dimensions"}
+            dtbReports.Columns.Add(strCol)
+        Next
+        dtbReports.Rows.Add("1", "Stock Statement", "http://localhost/ReportServer", "/CALDEMEX/StockStatement", "http://reports.example/ReportServer", "...")
+        frm.dgvDetails.DataSource = dtbReports
+        Ui.Pump()
+        Ui.Raise(frm.dgvDetails, "OnCellClick", New DataGridViewCellEventArgs(frm.dgvDetails.Columns("Dimensions").Index, 0))
+        Assert.Empty(Ui.Messages)
+        Assert.Equal("/CALDEMEX/StockStatement", frm.rptView.ServerReport.ReportPath)
+        Dim objCredential As Net.NetworkCredential = frm.rptView.ServerReport.ReportServerCredentials.NetworkCredentials
+        Assert.Equal("", objCredential.UserName & "")
+        Assert.Equal("", objCredential.Password & "")
+        Assert.Equal("", objCredential.Domain & "")
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ThePayInSlipReportOpensAtTheLoginDate()
         Ui.Login()
         Dim frm As New Report
