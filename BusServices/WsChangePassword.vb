@@ -12,7 +12,7 @@ Namespace WsChangePassword
 
         Public Function FillUsers(ByVal strLocId As String, ByVal strCompId As String) As DataSet
             Try
-                Return Db.GetDataSet("USER", "SELECT USER_NAME, USER_ID, USER_PWD FROM SndHoUser WHERE LOC_ID = ? AND COM_ID = ? ORDER BY USER_NAME", strLocId, strCompId)
+                Return Db.GetDataSet("USER", "SELECT USER_NAME, USER_ID FROM SndHoUser WHERE LOC_ID = ? AND COM_ID = ? ORDER BY USER_NAME", strLocId, strCompId)
             Catch ex As Exception
                 Throw New ApplicationException(ex.Message)
             End Try

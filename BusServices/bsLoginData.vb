@@ -39,7 +39,7 @@ Public Class bsLoginData
 
     Public Function GetUserInfo(ByVal strLocId As String) As DataSet
         Try
-            Dim dsUser As DataSet = Db.GetDataSet("USER", "SELECT USER_NAME, USER_ID, USER_PWD FROM SndHoUser WHERE LOC_ID = ? AND IS_ACTIVE = 'Y' ORDER BY USER_NAME", strLocId)
+            Dim dsUser As DataSet = Db.GetDataSet("USER", "SELECT USER_NAME, USER_ID FROM SndHoUser WHERE LOC_ID = ? AND IS_ACTIVE = 'Y' ORDER BY USER_NAME", strLocId)
             Return Db.Fill(dsUser, "ServerLoginDate", CONST_LOGINDATE_SQL)
         Catch ex As Exception
             Throw New ApplicationException(ex.Message)

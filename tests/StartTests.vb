@@ -30,6 +30,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub TheLoginsUserListHoldsNoPasswordsAndTheDepotUserLogsIn()
+        gstrUserId = Nothing
+        Dim frm As FrmLogin = Ui.Login("wrong1", "PUNE DEPOT", "DEPOT")
+        Assert.Contains("Invalid Password", Ui.Messages)
+        Assert.Null(gstrUserId)
+        Assert.Equal(New String() {"USER_NAME", "USER_ID"}, frm.CmbUserName.SourceDataTable.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray())
+        frm.Close()
+        Ui.LoginAtDepot()
+        Assert.Equal("DEP", gstrUserId)
+    End Sub
+
+    <Fact>
     Public Sub TheMainWindowShowsTheSessionAndChangesThePassword()
         Ui.Login()
         Dim mdi As New FrmMDI()
@@ -47,6 +59,7 @@ Public Class StartTests
         Ui.Pump()
         Dim frmPwd As FrmChangePassword = mdi.MdiChildren.OfType(Of FrmChangePassword)().Single()
         Assert.False(mdi.mnuChangePassword.Enabled)
+        Assert.False(frmPwd.cmbUser.SourceDataTable.Columns.Contains("USER_PWD"))
         frmPwd.txtOldPwd.Text = "wrong"
         frmPwd.txtNewPWD.Text = "secret9"
         frmPwd.cmdChagePwd.PerformClick()
