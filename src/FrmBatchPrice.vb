@@ -46,9 +46,9 @@ Public Class FrmBatchPrice
         ' and 18 Ctrl+R; codes 1 and 4 are matched but run nothing.
         If Asc(e.KeyChar) = 1 Then
         ElseIf Asc(e.KeyChar) = 19 Then
-            ' Save and Cancel shortcuts go through only while their buttons are visible, while
-            ' Edit and View run unconditionally and do their own checks.
-            If CmdSave.Visible = True Then
+            ' Save goes through only while its button is enabled and visible, and Cancel only
+            ' while it is visible, while Edit and View run unconditionally and do their own checks.
+            If CmdSave.Enabled And CmdSave.Visible = True Then
                 CmdSave_Click(sender, e)
             End If
         ElseIf Asc(e.KeyChar) = 5 Then

@@ -132,6 +132,33 @@ Public Class BatchTests
     End Sub
 
     <Fact>
+    Public Sub BatchPriceCtrlSSavesNothingForAUserWithoutSaveRights()
+        Ui.Login()
+        Dim frmMaster As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frmMaster, "B101", "50", "40", "35")
+        frmMaster.Close()
+        ' Neither add nor edit: no save rights, so Save stays disabled.
+        Ui.Exec("UPDATE SndHoUserRights SET CANADD = 'N', CANEDIT = 'N' WHERE MENU_ITEM = 'mnuBatchPrice'")
+        Dim frm As New FrmBatchPrice
+        frm.strMnuItem = "mnuBatchPrice"
+        frm.Text = "Batch Price"
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbprod_name, "PARACETAMOL 500MG TAB")
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txtOldBatchNo.Text = "B101"
+        frm.cmdView.PerformClick()
+        Assert.True(frm.dgRate.Rows.Count > 0)
+        frm.txtBatchNo.Text = "B201"
+        Assert.False(frm.CmdSave.Enabled)
+        Ui.Raise(frm, "OnKeyPress", New KeyPressEventArgs(ChrW(19)))
+        Ui.Pump()
+        Assert.Empty(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201'"))
+        Assert.Empty(Rows("SELECT * FROM SndBatch WHERE BATCH_ID = 'B201'"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub RateEditChangesTheRatesOfATickedBatch()
         Ui.Login()
         Dim frmMaster As frmBatchMaster = OpenBatchMaster()
