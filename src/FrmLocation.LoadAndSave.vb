@@ -24,9 +24,9 @@ Partial Public Class FrmLocation
             ' exits when add rights are missing.
             If cmdAdd.Visible = True Then cmdAdd_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 19 Then
-            If CmdSave.Visible = True Then CmdSave_Click(sender, e)
+            If CmdSave.Enabled And CmdSave.Visible = True Then CmdSave_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 5 Then
-            If CmdEdit.Visible = True Then CmdEdit_Click(sender, e)
+            If CmdEdit.Enabled And CmdEdit.Visible = True Then CmdEdit_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 6 Then
             If cmdFind.Visible = True Then cmdFind_Click(sender, e)
         ElseIf Asc(e.KeyChar) = 18 Then

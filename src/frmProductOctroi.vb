@@ -34,11 +34,11 @@ Public Class frmProductOctroi
             Exit Sub
         End If
         If Asc(e.KeyChar) = 19 Then
-            If Me.CmdSave.Visible = True Then
+            If Me.CmdSave.Enabled And Me.CmdSave.Visible = True Then
                 Call CmdSave_Click(sender, e)
             End If
         ElseIf Asc(e.KeyChar) = 5 Then
-            If Me.CmdEdit.Visible = True Then
+            If Me.CmdEdit.Enabled And Me.CmdEdit.Visible = True Then
                 Call CmdEdit_Click(sender, e)
             End If
         ElseIf Asc(e.KeyChar) = 6 Then
