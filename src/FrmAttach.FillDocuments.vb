@@ -20,12 +20,13 @@ Partial Public Class FrmAttach
             Else
                 dsArap = objbsAttach.GetArapDocuments(AccLobID, AccountID, CallArapTrasaction, gStrCompCode, Param, gStrLocCode, gStrLoginDate)
             End If
-            ' With no rows returned, the grid keeps its old rows and the adjustable and balance
-            ' text boxes are left unchanged.
+            ' Keeps only the header row, so no rows of an earlier fill stay beside the zeroed
+            ' totals. Every row added below is then addressed as Rows - 1.
+            flxArap.Rows = 1
+            ' With no rows returned, the grid keeps only its header row and the adjustable and
+            ' balance text boxes are left unchanged.
             If dsArap.Tables(0).Rows.Count > 0 Then
                 Dim i As Long
-                ' Keeps only the header row. Every row added below is then addressed as Rows - 1.
-                flxArap.Rows = 1
                 For i = 0 To dsArap.Tables(0).Rows.Count - 1
                     Dim intFirstNewRow As Integer = flxArap.Rows
                     ' A debit row is listed only when DAmount is nonzero and differs from

@@ -310,6 +310,61 @@ Public Class OrderProcessTests
         Assert.True(New BusServices.bsOrderProcess().IsAttached(strInv, "INV", New BusServices.WsOrdProcess.OrdProcPar))
     End Sub
 
+    ''' <summary>The attach dialog set up as AttachDoc sets it up, on the customer's invoice.</summary>
+    Private Shared Function NewAttach(ByVal strInv As String, ByVal dblAmt As Double) As FrmAttach
+        Dim frm As New FrmAttach
+        frm.ViewArap = False
+        frm.CallArapTrasaction = "AT"
+        frm.AccLobID = Mid(strInv, 9, 4)
+        frm.AccountID = "OPC01"
+        frm.AccountName = "OP MEDICALS"
+        frm.AccAmount = dblAmt
+        frm.CallArapFromAmtOrDeduc = "Amount"
+        frm.InvDocId = strInv
+        frm.InvDocDate = CDate(gStrLoginDate)
+        frm.LblAccountname.Text = "OP MEDICALS"
+        frm.LblAmt.Text = dblAmt
+        Return frm
+    End Function
+
+    ''' <summary>A receipt of the customer (ledger credit) of the amount, dated the given days after the login date.</summary>
+    Private Shared Sub SeedReceipt(ByVal strNo As String, ByVal dblAmt As Double, Optional ByVal intDays As Integer = 0)
+        Exec("INSERT INTO SndDocument (DOC_ID, COM_ID, LOC_ID, LOB_ID, DOC_TYPE, DOC_NO, USER_DOC_NO, DOC_DATE, ACC_ID, DOC_AMT, STATUS) VALUES (?, 'C01', 'HDOF', 'L01', 'BR', ?, ?, ?, 'OPC01', ?, 'A')", "HDOF/BR/OP000" & strNo, CInt(strNo), strNo, CDate(gStrLoginDate).AddDays(intDays), dblAmt)
+        Exec("INSERT INTO SndTransact (TRANSACT_ID, SEQ_ID, COM_ID, LOC_ID, LOB_ID, ACC_ID, DOC_DATE, DR_AMT, CR_AMT) VALUES (?, 1, 'C01', 'HDOF', 'L01', 'OPC01', ?, 0, ?)", "HDOF/BR/OP000" & strNo, CDate(gStrLoginDate).AddDays(intDays), dblAmt)
+    End Sub
+
+    ''' <summary>The grid row of the document (-1 when it is not listed).</summary>
+    Private Shared Function GridRow(ByVal frm As FrmAttach, ByVal strDocId As String) As Integer
+        For i As Integer = 1 To frm.flxArap.Rows - 1
+            If frm.flxArap.TextMatrix(i, 4) = strDocId Then Return i
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>The attach dialog opened again on an invoice that a receipt now settles in full lists nothing: no blank row to tick.</summary>
+    <Fact>
+    Public Sub Attach_SettledInvoice_ListsNoRow()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv As String = Post("OPC01", 10)
+        SeedReceipt("1", 112)
+        Dim frm As FrmAttach = NewAttach(strInv, 112)
+        frm.Show()
+        Ui.Pump()
+        Dim intRow As Integer = GridRow(frm, "HDOF/BR/OP0001")
+        frm.flxArap.TextMatrix(intRow, 22) = "Y"
+        frm.flxArap.TextMatrix(intRow, 21) = "112"
+        frm.CmdOK.PerformClick()
+        Ui.Pump()
+        Assert.Equal(112.0, CDbl(Rows("SELECT SUM(AMOUNT) FROM SndArap WHERE TRANSACT_ID = ?", strInv)(0)(0)))
+        frm = NewAttach(strInv, 112)
+        frm.Show()
+        Ui.Pump()
+        Assert.Equal(1, frm.flxArap.Rows)
+        Assert.False(frm.flxArap.Enabled)
+        frm.Close()
+    End Sub
+
     ''' <summary>Opened from the main window (MdiParent set), an invoice listed and a tax discount typed, then closed: the main window goes on and opens the next form.</summary>
     <Fact>
     Public Sub OrderProcessINV_ClosedInMainWindow_MainWindowGoesOn()
