@@ -23,56 +23,56 @@ Partial Public Class FrmAttach
             ' For example, a table with 3 rows gives Rows = 4, and the loop fills rows 1 to 3.
             flxArap.Rows = madoArapInsertDataRs.Tables(0).Rows.Count + 1
             For i = 1 To flxArap.Rows - 1
-                flxArap.TextMatrix(i, 23) = madoArapInsertDataRs.Tables(0).Rows(0).Item("ArapTransactID")
-                flxArap.TextMatrix(i, 24) = madoArapInsertDataRs.Tables(0).Rows(0).Item("ArapSeqID")
-                flxArap.TextMatrix(i, 3) = madoArapInsertDataRs.Tables(0).Rows(0).Item("TransactID")
-                flxArap.TextMatrix(i, 27) = madoArapInsertDataRs.Tables(0).Rows(0).Item("SeqID")
-                flxArap.TextMatrix(i, 4) = madoArapInsertDataRs.Tables(0).Rows(0).Item("DocID")
-                flxArap.TextMatrix(i, 5) = madoArapInsertDataRs.Tables(0).Rows(0).Item("TranAccountID")
-                flxArap.TextMatrix(i, 2) = madoArapInsertDataRs.Tables(0).Rows(0).Item("Lob")
-                flxArap.TextMatrix(i, 6) = madoArapInsertDataRs.Tables(0).Rows(0).Item("DocLobID")
-                flxArap.TextMatrix(i, 1) = madoArapInsertDataRs.Tables(0).Rows(0).Item("DocumentType")
-                flxArap.TextMatrix(i, 8) = madoArapInsertDataRs.Tables(0).Rows(0).Item("DocumentDate")
+                flxArap.TextMatrix(i, 23) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("ArapTransactID")
+                flxArap.TextMatrix(i, 24) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("ArapSeqID")
+                flxArap.TextMatrix(i, 3) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("TransactID")
+                flxArap.TextMatrix(i, 27) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("SeqID")
+                flxArap.TextMatrix(i, 4) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocID")
+                flxArap.TextMatrix(i, 5) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("TranAccountID")
+                flxArap.TextMatrix(i, 2) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Lob")
+                flxArap.TextMatrix(i, 6) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocLobID")
+                flxArap.TextMatrix(i, 1) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocumentType")
+                flxArap.TextMatrix(i, 8) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocumentDate")
                 ' A null due date shows as a blank cell instead of a date.
-                flxArap.TextMatrix(i, 9) = IIf(IsDBNull(madoArapInsertDataRs.Tables(0).Rows(0).Item("DocDueDate")), "", madoArapInsertDataRs.Tables(0).Rows(0).Item("DocDueDate"))
-                flxArap.TextMatrix(i, 7) = Trim(madoArapInsertDataRs.Tables(0).Rows(0).Item("DocumentNo"))
+                flxArap.TextMatrix(i, 9) = IIf(IsDBNull(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocDueDate")), "", madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocDueDate"))
+                flxArap.TextMatrix(i, 7) = Trim(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocumentNo"))
                 ' Zero amounts show as blank and others with two decimals, for example 1234.5
                 ' shows as "1234.50". Blank adjust cells are skipped by the totals below, and Val
                 ' reads them as 0 in CmdOK_Click.
-                flxArap.TextMatrix(i, 12) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("DebitAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("DebitAmount"), "0.00"))
-                flxArap.TextMatrix(i, 13) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("CreditAMount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("CreditAMount"), "0.00"))
-                flxArap.TextMatrix(i, 10) = Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("DebitCreditAmount"), "0.00")
-                flxArap.TextMatrix(i, 11) = madoArapInsertDataRs.Tables(0).Rows(0).Item("Drcr2")
-                flxArap.TextMatrix(i, 11) = madoArapInsertDataRs.Tables(0).Rows(0).Item("Drcr")
-                flxArap.TextMatrix(i, 19) = madoArapInsertDataRs.Tables(0).Rows(0).Item("Drcr1")
+                flxArap.TextMatrix(i, 12) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitAmount"), "0.00"))
+                flxArap.TextMatrix(i, 13) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditAMount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditAMount"), "0.00"))
+                flxArap.TextMatrix(i, 10) = Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitCreditAmount"), "0.00")
+                flxArap.TextMatrix(i, 11) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr2")
+                flxArap.TextMatrix(i, 11) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr")
+                flxArap.TextMatrix(i, 19) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr1")
                 ' Unlike the other amount columns, a zero adjusted amount shows as 0 rather than
                 ' blank.
-                flxArap.TextMatrix(i, 14) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustedAmount") = 0, 0, Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustedAmount"), "0.00"))
-                flxArap.TextMatrix(i, 16) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("DebitBalanceAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("DebitBalanceAmount"), "0.00"))
-                flxArap.TextMatrix(i, 15) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("CreditBalanceAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("CreditBalanceAmount"), "0.00"))
-                flxArap.TextMatrix(i, 18) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("BalanceAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("BalanceAmount"), "0.00"))
-                flxArap.TextMatrix(i, 20) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustDebitAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustDebitAmount"), "0.00"))
-                flxArap.TextMatrix(i, 21) = IIf(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustCreditAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustCreditAmount"), "0.00"))
-                flxArap.TextMatrix(i, 22) = madoArapInsertDataRs.Tables(0).Rows(0).Item("Yn")
+                flxArap.TextMatrix(i, 14) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustedAmount") = 0, 0, Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustedAmount"), "0.00"))
+                flxArap.TextMatrix(i, 16) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitBalanceAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitBalanceAmount"), "0.00"))
+                flxArap.TextMatrix(i, 15) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditBalanceAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditBalanceAmount"), "0.00"))
+                flxArap.TextMatrix(i, 18) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("BalanceAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("BalanceAmount"), "0.00"))
+                flxArap.TextMatrix(i, 20) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustDebitAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustDebitAmount"), "0.00"))
+                flxArap.TextMatrix(i, 21) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustCreditAmount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustCreditAmount"), "0.00"))
+                flxArap.TextMatrix(i, 22) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Yn")
                 If CallArapTrasaction = "IN" Or CallArapTrasaction = "AT" Then
-                    If InvDocId = madoArapInsertDataRs.Tables(0).Rows(0).Item("DocID") Then
-                        flxArap.RowHeight(flxArap.Rows - 1) = 0
+                    If InvDocId = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DocID") Then
+                        flxArap.RowHeight(i) = 0
                     End If
                 End If
                 ' The outstanding balance on each side is the amount less what is already
                 ' adjusted; a Dr document of 500 with 200 adjusted adds 300 to txtTotDebitBal.
                 If flxArap.TextMatrix(i, 17) = "Dr" Then
-                    txtTotDebitBal.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(0).Item("DebitAmount")) - CDbl(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustedAmount")) + CDbl(txtTotDebitBal.Text), "0.00")
+                    txtTotDebitBal.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitAmount")) - CDbl(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustedAmount")) + CDbl(txtTotDebitBal.Text), "0.00")
                 End If
                 If flxArap.TextMatrix(i, 17) = "Cr" Then
-                    txtTotCreditBal.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(0).Item("CreditAMount")) - CDbl(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustedAmount")) + CDbl(txtTotCreditBal.Text), "0.00")
+                    txtTotCreditBal.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditAMount")) - CDbl(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustedAmount")) + CDbl(txtTotCreditBal.Text), "0.00")
                 End If
                 ' Only flagged rows count toward the adjusted amount: debit-side adjust debits in
                 ' Deductions mode, credit-side adjust credits in Amount mode.
-                If madoArapInsertDataRs.Tables(0).Rows(0).Item("Yn") = "Y" And (flxArap.TextMatrix(i, 17) = "Dr") And CallArapFromAmtOrDeduc = "Deductions" Then
-                    txtAdjustedAmt.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustDebitAmount")) + CDbl(txtAdjustedAmt.Text), "0.00")
-                ElseIf madoArapInsertDataRs.Tables(0).Rows(0).Item("Yn") = "Y" And (flxArap.TextMatrix(i, 17) = "Cr") And CallArapFromAmtOrDeduc = "Amount" Then
-                    txtAdjustedAmt.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(0).Item("AdjustCreditAmount")) + CDbl(txtAdjustedAmt.Text), "0.00")
+                If madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Yn") = "Y" And (flxArap.TextMatrix(i, 17) = "Dr") And CallArapFromAmtOrDeduc = "Deductions" Then
+                    txtAdjustedAmt.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustDebitAmount")) + CDbl(txtAdjustedAmt.Text), "0.00")
+                ElseIf madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Yn") = "Y" And (flxArap.TextMatrix(i, 17) = "Cr") And CallArapFromAmtOrDeduc = "Amount" Then
+                    txtAdjustedAmt.Text = Format(CDbl(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("AdjustCreditAmount")) + CDbl(txtAdjustedAmt.Text), "0.00")
                 End If
                 If flxArap.TextMatrix(i, 22) = "Y" And flxArap.TextMatrix(i, 20) <> "" Then
                     DblTotalDebits = Format(CDbl(flxArap.TextMatrix(i, 20)) + DblTotalDebits, "0.00")
@@ -177,12 +177,13 @@ Partial Public Class FrmAttach
             "' AND TranAccountID = '" & AccountID & "' AND CallArapTrasaction ='" & CallArapTrasaction & "' AND CallArapFromAmtOrDeduc ='" & CallArapFromAmtOrDeduc & "'"
                 If madoArapInsertDataRs.Tables(0).DefaultView.Count <> 0 Then
                     ' Each filtered view row takes its adjust amounts and flag from the grid row
-                    ' with the same index; a blank or zero cell is stored as 0.
+                    ' below the header that holds it (view row 0 from grid row 1); a blank or
+                    ' zero cell is stored as 0.
                     For intCt = 0 To madoArapInsertDataRs.Tables(0).DefaultView.Count - 1
                         madoArapInsertDataRs.Tables(0).DefaultView(intCt).BeginEdit()
-                        madoArapInsertDataRs.Tables(0).DefaultView(intCt).Item("AdjustDebitAmount") = IIf(Val(Trim(flxArap.TextMatrix(intCt, 20))) = 0, 0, Val(flxArap.TextMatrix(intCt, 20)))
-                        madoArapInsertDataRs.Tables(0).DefaultView(intCt).Item("AdjustCreditAmount") = IIf(Val(Trim(flxArap.TextMatrix(intCt, 21))) = 0, 0, Val(flxArap.TextMatrix(intCt, 21)))
-                        madoArapInsertDataRs.Tables(0).DefaultView(intCt).Item("Yn") = flxArap.TextMatrix(intCt, 22)
+                        madoArapInsertDataRs.Tables(0).DefaultView(intCt).Item("AdjustDebitAmount") = IIf(Val(Trim(flxArap.TextMatrix(intCt + 1, 20))) = 0, 0, Val(flxArap.TextMatrix(intCt + 1, 20)))
+                        madoArapInsertDataRs.Tables(0).DefaultView(intCt).Item("AdjustCreditAmount") = IIf(Val(Trim(flxArap.TextMatrix(intCt + 1, 21))) = 0, 0, Val(flxArap.TextMatrix(intCt + 1, 21)))
+                        madoArapInsertDataRs.Tables(0).DefaultView(intCt).Item("Yn") = flxArap.TextMatrix(intCt + 1, 22)
                         madoArapInsertDataRs.Tables(0).DefaultView(intCt).EndEdit()
                         madoArapInsertDataRs.Tables(0).DefaultView(intCt).Row.AcceptChanges()
                     Next intCt

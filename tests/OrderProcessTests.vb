@@ -365,6 +365,52 @@ Public Class OrderProcessTests
         frm.Close()
     End Sub
 
+    ''' <summary>
+    ''' The attach dialog shown again after OK lists the documents it holds, each in its own row, with
+    ''' the invoice's own row hidden, and a receipt ticked then is the one attached.
+    ''' </summary>
+    <Fact>
+    Public Sub Attach_ShownAgain_ListsEachHeldDocumentAndAttachesTheTickedOne()
+        Ui.Login()
+        SeedMasters()
+        Dim strInv As String = Post("OPC01", 10)
+        SeedReceipt("1", 50)
+        SeedReceipt("2", 30, 1)
+        Dim frm As FrmAttach = NewAttach(strInv, 112)
+        ' The team of the documents, as the held rows record it.
+        frm.AccLobID = "L01"
+        Ui.WhenShown(Of FrmAttach)(Sub(d)
+                                       Dim intRow As Integer = GridRow(d, "HDOF/BR/OP0002")
+                                       d.flxArap.TextMatrix(intRow, 22) = "Y"
+                                       d.flxArap.TextMatrix(intRow, 21) = "30"
+                                       d.CmdOK.PerformClick()
+                                   End Sub)
+        frm.ShowDialog()
+        Ui.Pump()
+        Dim lstListed As New List(Of String)
+        Dim lstHidden As New List(Of String)
+        Ui.WhenShown(Of FrmAttach)(Sub(d)
+                                       For i As Integer = 1 To d.flxArap.Rows - 1
+                                           lstListed.Add(d.flxArap.TextMatrix(i, 4))
+                                           If d.flxArap.RowHeight(i) = 0 Then lstHidden.Add(d.flxArap.TextMatrix(i, 4))
+                                       Next
+                                       Dim intRow As Integer = GridRow(d, "HDOF/BR/OP0002")
+                                       d.flxArap.TextMatrix(intRow, 22) = ""
+                                       d.flxArap.TextMatrix(intRow, 21) = ""
+                                       intRow = GridRow(d, "HDOF/BR/OP0001")
+                                       d.flxArap.TextMatrix(intRow, 22) = "Y"
+                                       d.flxArap.TextMatrix(intRow, 21) = "50"
+                                       d.CmdOK.PerformClick()
+                                   End Sub)
+        frm.ShowDialog()
+        Ui.Pump()
+        Assert.Equal(New String() {"HDOF/BR/OP0001", "HDOF/BR/OP0002", strInv}, lstListed.OrderBy(Function(x) x).ToArray())
+        Assert.Equal(New String() {strInv}, lstHidden.ToArray())
+        Assert.Equal(50.0, CDbl(Rows("SELECT IFNULL(SUM(AMOUNT), 0) FROM SndArap WHERE TRANSACT_ID = ? AND CR_ID = 'HDOF/BR/OP0001'", strInv)(0)(0)))
+        Assert.Equal(30.0, CDbl(Rows("SELECT IFNULL(SUM(AMOUNT), 0) FROM SndArap WHERE TRANSACT_ID = ? AND CR_ID = 'HDOF/BR/OP0002'", strInv)(0)(0)))
+        frm.Dispose()
+    End Sub
+
     ''' <summary>Opened from the main window (MdiParent set), an invoice listed and a tax discount typed, then closed: the main window goes on and opens the next form.</summary>
     <Fact>
     Public Sub OrderProcessINV_ClosedInMainWindow_MainWindowGoesOn()
