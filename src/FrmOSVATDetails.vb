@@ -160,9 +160,9 @@ Public Class FrmOSVATDetails
 
     Private Sub dgrdOSVATDetails_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgrdOSVATDetails.CellEndEdit
         Try
-            ' Totals are recomputed from all ticked rows only when the current row's CHK value
-            ' matches "TRUE".
-            If dgrdOSVATDetails.CurrentRow.Cells("CHK").Value = "TRUE" Then
+            ' Totals are recomputed from all ticked rows whenever a tick is set or cleared, so an
+            ' unticked row's amounts leave the boxes.
+            If e.ColumnIndex = dgrdOSVATDetails.Columns("Chk").Index Then
                 GetAmount()
             End If
 

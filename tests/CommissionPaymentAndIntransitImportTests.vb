@@ -219,6 +219,33 @@ Public Class CommissionPaymentAndIntransitImportTests
         frm.Close()
     End Sub
 
+    ''' <summary>An amount ticked in the OS reimbursement dialog and unticked again is not paid back: the dialog's total falls back to 0 and the payment keeps no reimbursement.</summary>
+    <Fact>
+    Public Sub Payment_OutstandingTickedThenUntickedIsNotPaidBack()
+        Ui.Login()
+        SeedAgent("AGP6", "NEW AGENCIES")
+        SeedLinkedInvoice("AGP6", "8010", "101010")
+        ' 15 of outstanding held back on invoice 8011 by an earlier payment.
+        Exec("INSERT INTO SndCommissionOSVAT (ACC_ID, DOC_DATE) VALUES ('AGP6', '2026-04-20 00:00:00')")
+        Exec("INSERT INTO SndCommissionOSVATDtls (COMMISSIONOSVAT_ID, DOC_ID, USER_DOC_NO, DOC_DATE, ACC_ID, IS_OS, OSVAT_AMOUNT, DEDUCT_PAY_ID) SELECT MAX(COMMISSIONOSVAT_ID), 'HDOF/IN/8011', '8011', '2026-04-01 00:00:00', 'AGP6', 'True', 15, '1' FROM SndCommissionOSVAT")
+        Dim frm As FrmPayment = OpenPayment()
+        ViewAgent(frm, "AGP6")
+        Tick(frm.dgrdPayment, 0)
+        Dim strTotal As String = Nothing
+        WhenShown(Of FrmOSVATDetails)(Sub(d)
+                                          Tick(d.dgrdOSVATDetails, 0)
+                                          d.dgrdOSVATDetails.Rows(0).Cells("Chk").Value = False
+                                          Raise(d.dgrdOSVATDetails, "OnCellEndEdit", New DataGridViewCellEventArgs(d.dgrdOSVATDetails.CurrentCell.ColumnIndex, 0))
+                                          strTotal = d.txtOSAmt.Text
+                                          d.CmdOk.PerformClick()
+                                      End Sub)
+        frm.cmdOSReimbursment.PerformClick()
+        Ui.Pump()
+        Assert.Equal("0", strTotal)
+        Assert.Equal(0.0, Val(frm.txtOSReimburse.Text))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub Payment_TwoPaymentsInARowWithACellCurrent()
         Ui.Login()
