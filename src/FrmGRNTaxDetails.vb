@@ -203,6 +203,8 @@ Public Class FrmGRNTaxDetails
                     .Item("NetValue") = dblNetValue
                 End With
             Next
+            ' The read-only Net Value box shows the net after the last line.
+            txtProdValue.Text = dblNetValue
             dtDummy.DefaultView.RowFilter = "ELE_ID=10"
             ' Hides zero-valued lines, including a round-off of 0, after the totals have already
             ' been computed over every row.

@@ -120,6 +120,30 @@ Public Class PurchaseTests
         Assert.Equal("SAFE CARRIERS", frm.txtTransporter.Text)
     End Sub
 
+    ''' <summary>The GRN tax details dialog shows the net of the tax lines, round off included, in its Net Value box.</summary>
+    <Fact>
+    Public Sub GrnTaxDetailsShowTheNetValue()
+        LoginAtDepot()
+        Dim dt As New DataTable("TaxDetails")
+        For Each strCol As String In New String() {"DOC_ID", "SEQ_ID", "ELE_ID", "ELE_NAME", "EFFECT", "ELE_TYPE"}
+            dt.Columns.Add(strCol, GetType(String))
+        Next
+        dt.Columns.Add("ELE_POSITION", GetType(Integer))
+        For Each strCol As String In New String() {"ELE_RATE", "BASED_ON", "ELE_VALUE"}
+            dt.Columns.Add(strCol, GetType(Double))
+        Next
+        ' Goods 980, input tax 12 % = 117.60, then the round off to 1098.
+        dt.Rows.Add("G1", "1", "01", "GOODS VALUE", "A", "V", 1, 0, 980, 980)
+        dt.Rows.Add("G1", "2", "05", "INPUT TAX", "A", "P", 5, 12, 980, 117.6)
+        dt.Rows.Add("G1", "3", "98", "ROUND OFF", "A", "V", 98, 0, 0, 0)
+        Dim frm As New FrmGRNTaxDetails
+        frm.dstTaxDetails.Tables.Add(dt)
+        frm.Show()
+        Ui.Pump()
+        Assert.Equal(1098.0, Val(frm.txtProdValue.Text), 2)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub NewBatchTakesTheRatesOfTheLocationsState()
         LoginAtDepot()
