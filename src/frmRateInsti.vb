@@ -837,8 +837,9 @@ Errorhandler:
                         ' Looks for a stored list at this location whose INST_ID matches the
                         ' doctor's col2 and whose REF_NO equals the entered number; single quotes
                         ' are doubled so the values stay inside the SQL literals. Any match
-                        ' refuses the save.
-                        blnDataRec = bsCustomerMaster.BlnExecuteQry("SELECT * FROM SNDHOINSTPRICE WHERE LOC_ID='" & Replace(Me.cmbPlantName.SelectedItem.col2 & "", "'", "''") & "' AND INST_ID LIKE  '" & Replace(Me.cmbDoctorName.SelectedItem.col2 & "", "'", "''") & "' and REF_NO ='" & Replace(Trim(TxtRefNo.Text), "'", "''") & "'")
+                        ' refuses the save. With no doctor chosen the ID is empty, as the save
+                        ' sends it.
+                        blnDataRec = bsCustomerMaster.BlnExecuteQry("SELECT * FROM SNDHOINSTPRICE WHERE LOC_ID='" & Replace(Me.cmbPlantName.SelectedItem.col2 & "", "'", "''") & "' AND INST_ID LIKE  '" & Replace(If(Me.cmbDoctorName.SelectedItem Is Nothing, "", Me.cmbDoctorName.SelectedItem.col2) & "", "'", "''") & "' and REF_NO ='" & Replace(Trim(TxtRefNo.Text), "'", "''") & "'")
                         If blnDataRec Then
                             MsgBox("Entered Quation No is already exists.", MsgBoxStyle.Information, "Message")
                             TxtRefNo.Focus()

@@ -218,6 +218,23 @@ Public Class ProductTaxSpecialPriceAndBatchImportTests
     End Sub
 
     <Fact>
+    Public Sub RateInstiSavesAQuotedListWithoutADoctor()
+        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE LOC_ID = 'HDOF' AND PARAM_ID = 'gblnIsRefNoMandatoryForSPPriceandPDCN'")
+        Dim frm As frmRateInsti = OpenRateInsti()
+        Ui.Pick(frm.cmbInstName, "LT CITY HOSPITAL")
+        frm.TxtRefNo.Text = "Q-18"
+        frm.CmdEdit.PerformClick()
+        frm.mskUpTo.Value = frm.mskFrom.Value.AddDays(30)
+        EnterPrice(frm, 1, "PARACETAMOL 500 TAB", "12.5")
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Special Prices Saved Successfully for 1 product(s).", Ui.Messages)
+        Assert.Equal("", BusServices.Db.Scalar("SELECT INST_ID FROM SndHoInstPrice WHERE REF_NO = 'Q-18'"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub RateInstiWantsACustomerAndPrices()
         Dim frm As frmRateInsti = OpenRateInsti()
         frm.CmdEdit.PerformClick()
