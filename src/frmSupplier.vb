@@ -702,7 +702,7 @@ Public Class frmSupplier
     End Sub
     ''' <summary>
     ''' A header double-click sorts the grid. A data-row double-click loads that supplier into the
-    ''' Details tab and enables Edit.
+    ''' Details tab and enables Edit and Delete.
     ''' </summary>
     Private Sub flxSupplierList_DblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles flxSupplierList.DblClick
         Dim mintCurrRow As Long
@@ -754,8 +754,9 @@ Public Class frmSupplier
                 End If
             End With
             ' Reached after a load, and also when add or edit mode skipped the load; either way
-            ' Edit follows the permission flag.
+            ' Edit and Delete follow their permission flags.
             CmdEdit.Enabled = mblnEdit And mblnCanEdit
+            CmdDelete.Enabled = mblnEdit And mblnCanDelete
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try

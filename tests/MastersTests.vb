@@ -294,7 +294,7 @@ Public Class MastersTests
         Assert.Equal("N", dtr("GST_TYPE"))
         Assert.Equal("GJ", dtr("STATE_ID"))
 
-        ' Find lists both; pick the first, edit it (the form never enables Delete).
+        ' Find lists both; pick the first, edit it.
         frm.CmdFind.PerformClick()
         Assert.Equal(3, frm.flxSupplierList.Rows)
         Assert.Equal("CIPLA LTD", frm.flxSupplierList.get_TextMatrix(1, 1))
@@ -334,6 +334,26 @@ Public Class MastersTests
         DoubleClick(frm.flxSupplierList)
         Assert.Equal("SUPZ", frm.txtACC_ID.Text)
         Assert.Equal("ZETA LABS", frm.txtACC_NAME.Text)
+        frm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ASupplierPickedFromTheListIsDeleted()
+        Ui.Login()
+        Ui.Exec("INSERT INTO SndAccounts (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, ACC_SHORT, ACC_TYPE) VALUES " & _
+            "('SUPA', 'C01', 'HDOF', 'SUPA', 'ALPHA PHARMA', 'ALPHA', 'C'), ('SUPZ', 'C01', 'HDOF', 'SUPZ', 'ZETA LABS', 'ZETA', 'C')")
+        Dim frm As frmSupplier = OpenSupplier()
+        frm.CmdFind.PerformClick()
+        ClickCell(frm.flxSupplierList, 2, 1)
+        DoubleClick(frm.flxSupplierList)
+        Assert.Equal("SUPZ", frm.txtACC_ID.Text)
+        Assert.True(frm.CmdDelete.Enabled)
+        Ui.Answer("Yes")
+        frm.CmdDelete.PerformClick()
+        Ui.Pump()
+        Assert.Equal(0, Rows("SELECT * FROM SndAccounts WHERE ACC_ID = 'SUPZ'").Count)
+        Assert.Equal(1, Rows("SELECT * FROM SndAccounts WHERE ACC_ID = 'SUPA'").Count)
+        Assert.False(frm.CmdDelete.Enabled)
         frm.Close()
     End Sub
 
