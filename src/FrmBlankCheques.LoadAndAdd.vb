@@ -462,14 +462,15 @@ Partial Public Class FrmBlankCheques
         End If
     End Sub
     ''' <summary>
-    ''' Enter on a typed bank name ends the row: focus first moves to the branch box, then a new row
-    ''' is appended when the current row is the last, every editor is realigned to the current row,
-    ''' and focus finishes on txtChqNo.
+    ''' Enter on a typed bank name moves on to the branch box, which a new bank does not fill, and
+    ''' the branch box's own Enter ends the row. The row-ending steps below (a new row appended when
+    ''' the current row is the last, every editor realigned, focus on txtChqNo) are not reached.
     ''' </summary>
     Private Sub txtBankName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBankName.KeyDown
         Try
             If e.KeyCode = Keys.Return Then
                 txtBranchName.Focus()
+                Exit Sub
             End If
             If e.KeyCode = Keys.Return Then
                 ' Switched off so that any enter-cell event raised by the row change below does
@@ -550,7 +551,7 @@ Partial Public Class FrmBlankCheques
 
     ''' <summary>
     ''' Enter in remarks goes to the amount box when that column is shown. Otherwise it ends the row
-    ''' the same way as txtBankName_KeyDown: add a row if on the last one, realign the editors, and
+    ''' the same way as txtBranchName_KeyDown: add a row if on the last one, realign the editors, and
     ''' return to txtChqNo.
     ''' </summary>
     Private Sub txtRemarks_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtRemarks.KeyDown

@@ -101,6 +101,26 @@ Public Class ChequeTests
     End Sub
 
     <Fact>
+    Public Sub EnterOnANewBankNameGoesOnToItsBranch()
+        Ui.Login()
+        SeedCustomer()
+        Dim frm As FrmBlankCheques = OpenChequesMaster("B", "Blank Cheques Master", "mnuBlankChq")
+        StartAdd(frm)
+        frm.txtChqNo.Text = "123456"
+        frm.txtBankName.Text = "HDFC BANK"
+        Raise(frm.txtBankName, "OnKeyDown", New KeyEventArgs(Keys.Return))
+        Ui.Pump()
+        Assert.Equal(1, frm.flxChequeDetails.Row)
+        frm.txtBranchName.Text = "FC ROAD"
+        Assert.Equal("FC ROAD", frm.flxChequeDetails.TextMatrix(1, 6))
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Assert.Contains("1 Cheque(s) Saved Successfully", Ui.Messages)
+        Assert.Equal("FC ROAD", Rows("SELECT BANK_BRANCH FROM SndBlankcheque WHERE CHQ_NO = '123456'")(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub BlankChequeRulesShowTheFormsMessagesAndSaveNothing()
         Ui.Login()
         SeedCustomer()
