@@ -11,8 +11,7 @@ Partial Public Class FrmCRDE
     ''' <summary>
     ''' Returns no value; its results are the updated DataSet fields and the ByRef customer array.
     ''' Status "Y" is what loads the billing screen's scheme and tax rows for adding. Any exception
-    ''' is caught and discarded, so a failure part way through leaves the totals as far as they had
-    ''' got.
+    ''' is passed on to the caller as an ApplicationException, which shows it.
     ''' </summary>
     Private Function CalculateSchemeDiscount(ByRef objWSCDMisc() As BusServices.WSCDMiscelleanous.CustomerDetails, ByVal objBilling As FrmBilling, ByVal Status As String)
 
@@ -302,6 +301,7 @@ Partial Public Class FrmCRDE
 
 
         Catch ex As Exception
+            Throw New ApplicationException(ex.Message & vbNewLine & TypeName(Me) & ":" & ex.TargetSite.Name)
         End Try
 
     End Function
