@@ -525,6 +525,9 @@ Partial Public Class FrmCRDE
 
         Try
             If Not CmbDoctors.SelectedItem Is Nothing Then
+                ' The reference numbers of the chosen customer's and doctor's special price lists,
+                ' whatever products they hold ("%").
+                dstGetRefno = bsObj.GetSPPriceRefNo(If(cmbCustomer.SelectedItem Is Nothing, "", cmbCustomer.SelectedItem.col3) & "", CmbDoctors.SelectedValue & "", "%")
                 If dstGetRefno.Tables(0).Rows.Count > 0 Then
                     ' Binds the reference numbers from the "RefNo" table, using REF_NO as both
                     ' value and display text, and clears the selection so none is preselected.

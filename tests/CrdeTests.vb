@@ -439,6 +439,26 @@ Public Class CrdeTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub ADoctorPickedForAPriceDifferenceListsItsQuotations()
+        LoginAtDepot()
+        SeedInvoice()
+        Exec("INSERT INTO SndInstitution (ACC_ID, COM_ID, LOC_ID, ACC_CODE, ACC_NAME, STATUS) VALUES ('CRD01', 'C01', 'PNDP', 'CRD01', 'DR CRDE RAO', 'Y')")
+        Exec("INSERT INTO SndHoInstPrice (COM_ID, LOC_ID, ACC_ID, INST_ID, REF_NO, PROD_ID, INST_PRICE) VALUES ('C01', 'PNDP', 'CRC01', 'CRD01', 'Q-23', 'P00001', 30)")
+        Dim frm As FrmCRDE = OpenCrde("C000017", True, "mnuCNPriceDiff", "Credit Note(Price Difference)")
+        frm.cmdAdd.PerformClick()
+        Ui.Pump()
+        Ui.Pick(frm.cmbCustomer, "CRDE TEST CHEMISTS")
+        frm.CmbDoctors.SelectedValue = "CRD01"
+        Dim intMessages As Integer = Ui.Messages.Count
+        Raise(frm.CmbDoctors, "OnValidated")
+        Ui.Pump()
+        Assert.True(Ui.Messages.Count = intMessages, String.Join(" | ", Ui.Messages))
+        Assert.Equal(1, frm.cmbRefNo.Items.Count)
+        Assert.Equal("Q-23", frm.cmbRefNo.GetItemText(frm.cmbRefNo.Items(0)))
+        frm.Close()
+    End Sub
+
     ''' <summary>A request of FrmCRDE approved in FrmOrderApproval posts its note: the header and lines copied, the customer credited.</summary>
     <Fact>
     Public Sub ApprovedRequestPostsTheCreditNoteWithItsLines()
