@@ -167,7 +167,8 @@ Partial Public Class bsCDMiscelleanous
 
     ''' <summary>
     ''' The lines of a note as the form shows them again (table DocSource): the invoice line, its price,
-    ''' tax and discount and the revised figure of the note; for a note of a sales return, the RGA's lines.
+    ''' tax and discount, the party and the revised figure of the note; for a note of a sales return, the
+    ''' RGA's lines.
     ''' </summary>
     Public Function DocSource(ByVal strDocId As String, ByVal strReasonType As String, ByVal blnRequest As Boolean) As DataSet
         Try
@@ -178,13 +179,14 @@ Partial Public Class bsCDMiscelleanous
                     "LEFT JOIN SndHoProduct P ON P.PROD_ID = X.PROD_ID WHERE R.CN_DOC_ID = ? ORDER BY X.SEQ_ID", strDocId)
             End If
             Return Db.GetDataSet("DocSource", "SELECT X.INV_ID AS MAIN_ID, X.INV_DATE AS INVDATE, X.INV_DATE AS InvDate, IFNULL(I.DOC_NO, X.INV_NO) AS INVNO, IFNULL(I.DOC_NO, X.INV_NO) AS InvNo, " & _
-                "IFNULL(P.PROD_NAME, X.PROD_ID) AS Prod_Name, X.PROD_ID AS Prod_Code, IFNULL(X.BATCH_ID, '') AS Batch_Id, X.QTY AS QTY, X.FREE_QTY AS FQTY, " & _
+                "IFNULL(P.PROD_NAME, X.PROD_ID) AS PROD_NAME, X.PROD_ID AS Prod_Code, IFNULL(X.BATCH_ID, '') AS BATCH_ID, X.QTY AS QTY, X.FREE_QTY AS FQTY, " & _
                 "CASE WHEN H.REASON_ID IN ('C000003', 'D000003') THEN IFNULL(H.AMOUNT, 0) ELSE X.STAX END AS STAX_RATE, X.STAX AS BASE_STAX_RATE, X.PRICE AS BASE_PRICE, " & _
                 "CASE WHEN H.REASON_ID = 'C000017' THEN X.PRICE - X.PRICE_DIFF ELSE IFNULL(H.AMOUNT, 0) END AS PRICE, " & _
                 "CASE WHEN H.REASON_ID = 'C000005' THEN IFNULL(H.AMOUNT, X.DISC_RATE_DIFF) ELSE X.DISC_RATE END AS DISC_RATE, " & _
                 "IFNULL(A.ACC_NAME, '') AS ACC_NAME, IFNULL(A.ACC_NAME, '') AS Acc_name, IFNULL(H.DOC_VALUE, 0) AS DOC_VALUE, X.DOC_VALUE AS Prod_Inv_Doc_Value, " & _
                 "X.CGST AS CGST, X.CGST_AMT AS CGST_AMT, X.SGST AS SGST, X.SGST_AMT AS SGST_AMT, X.IGST AS IGST, X.IGST_AMT AS IGST_AMT, " & _
                 "X.UED AS UED, X.SP_PRICE AS SP_PRICE, X.STCK_MARGIN AS STCK_MARGIN, X.OLD_PTD AS OLD_PTD, X.NEW_PTD AS NEW_PTD, " & _
+                "X.PARTY_NAME AS PARTY_NAME, X.PARTY_NO AS PARTY_NO, X.PARTY_DATE AS PARTY_DATE, X.PRICE_DIFF AS PRICE_DIFF, " & _
                 "IFNULL(I.DUE_DATE, I.DOC_DATE) AS InvDueDate, X.INTEREST_RATE AS OVERDUE_INTEREST, X.DOC_VALUE AS DBNoteValue, X.INV_AMT AS Inv_Amount, " & _
                 "X.CHQ_NO AS CHQ_NO, X.CHQ_DD AS Chq_DD, NULLIF(X.RECEIPT_DATE, '') AS Receipt_Date, X.RECEIPT_AMT AS Receipt_Amount, X.OVERDUE_AMT AS OVERDUE_AMOUNT, " & _
                 "X.OVERDUE_DAYS AS OVERDUE_DAYS, NULLIF(X.RECEIPT_ID, '') AS ReceiptID, IFNULL(A.TAX_BASE, '') AS TAX_BASE, H.REMARKS AS Remarks " & _

@@ -337,7 +337,7 @@ Partial Public Class FrmCRDE_InstNew
                 Select Case dgrdView.Columns(intRowcount).Name
                     Case "INVNO", "INVDATE", "PROD_NAME", "BATCH_ID", "QTY"
                     Case "FREEQTY", "BASE_PRICE", "QTY", "FQTY"
-                    Case "PARTY_NAME", "PARTY_NO", "PARTY_DATE", "SP_PRICE", "STOCK_MARGIN", "PRICE_DIFF"
+                    Case "PARTY_NAME", "PARTY_NO", "PARTY_DATE", "SP_PRICE", "STCK_MARGIN", "PRICE_DIFF"
                     Case Else
                         dgrdView.Columns(intRowcount).Visible = False
                 End Select

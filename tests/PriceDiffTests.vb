@@ -73,6 +73,35 @@ Public Class PriceDiffTests
     End Sub
 
     <Fact>
+    Public Sub AFoundInstitutionNoteShowsItsStockMargin()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmCRDE_InstNew = InstitutionNote("mnuCNPriceDiffInsti", "Credit Note(Price Difference Institution(NEW))", False)
+        frm.rdbEntry.Checked = True
+        frm.txtPartyNo.Text = "SP-7"
+        frm.txtPartName.Text = "CITY HOSPITAL"
+        frm.txtSPPrice.Text = "30"
+        frm.cmdAddProduct.PerformClick()
+        Ui.Pump()
+        frm.cmdCalculate.PerformClick()
+        Ui.Pump()
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Dim intMessages As Integer = Ui.Messages.Count
+        frm.cmdFind.PerformClick()
+        Ui.Pump()
+        frm.dgFind.CurrentCell = frm.dgFind.Rows(0).Cells("USER_DOC_NO")
+        Raise(frm.dgFind, "OnDoubleClick")
+        Ui.Pump()
+        Assert.True(Ui.Messages.Count = intMessages, String.Join(" | ", Ui.Messages))
+        Assert.Equal("CITY HOSPITAL", frm.dgrdView.Rows(0).Cells("PARTY_NAME").Value)
+        Assert.True(frm.dgrdView.Columns("STCK_MARGIN").Visible)
+        Assert.Equal("Stck Margin", frm.dgrdView.Columns("STCK_MARGIN").HeaderText)
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub InstitutionPriceDifferenceRequestWaitsForApproval()
         LoginAtDepot()
         SeedInvoice()
