@@ -210,7 +210,7 @@ Public Class FrmFinishedGoodsApproval
 
     End Sub
 
-    Private Function getValidation()
+    Private Function getValidation() As Boolean
         Try
             Dim Dt As DataTable
             Dim dtlRows As Integer
@@ -238,6 +238,7 @@ Public Class FrmFinishedGoodsApproval
                     Exit Function
                 End If
             End If
+            getValidation = True
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -250,7 +251,7 @@ Public Class FrmFinishedGoodsApproval
         grdDetails.Columns.Clear()
 
         Try
-            Call getValidation()
+            If Not getValidation() Then Exit Sub
 
             Dim ws As New wsFinishedGoodsApproval.wsFinishedGoodsApproval
 
@@ -462,7 +463,7 @@ Public Class FrmFinishedGoodsApproval
     Private Sub cmdApproveOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApproveOK.Click
         Try
 
-            Call getValidation()
+            If Not getValidation() Then Exit Sub
             Dim strResult As String
             For intCtr As Integer = 0 To grdDetails.Rows.Count - 1
 
@@ -511,6 +512,8 @@ Public Class FrmFinishedGoodsApproval
                     For intCtr As Integer = 0 To grdDetails.Rows.Count - 1
                         If grdDetails.Rows(intCtr).Cells("Approve").Value = True Then
                             strResult = WsFG.InsertApprovalDtls(dtsApproveDtls, "A", gstrUserId, gstrSystemIPAddress, gstrSystemName, "Finished Goods Approved Successfully!!!", objScanDoc)
+                            ' The call sends every ticked row at once, so it is made once.
+                            Exit For
                         End If
                     Next
 
@@ -554,7 +557,7 @@ Public Class FrmFinishedGoodsApproval
 
     Private Sub cmdReject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReject.Click
         Try
-            Call getValidation()
+            If Not getValidation() Then Exit Sub
 
             If (MsgBox("Do You Wish To Reject Finished Goods..", MsgBoxStyle.YesNo, "Message") = MsgBoxResult.Yes) Then
                 Call COAUpload()
@@ -571,6 +574,8 @@ Public Class FrmFinishedGoodsApproval
                 For intCtr As Integer = 0 To grdDetails.Rows.Count - 1
                     If grdDetails.Rows(intCtr).Cells("Approve").Value = True Then
                         strResult = WsFG.InsertApprovalDtls(dtsApproveDtls, "D", gstrUserId, gstrSystemIPAddress, gstrSystemName, "Finished Goods Rejected Successfully!!!", objScanDoc)
+                        ' The call sends every ticked row at once, so it is made once.
+                        Exit For
                     End If
                 Next
 

@@ -435,4 +435,27 @@ Public Class LogisticsTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub WithoutACnfNameNothingIsListedOrRejected()
+        Ui.Login()
+        PendingGoods("HDOF/FGEN/A4", 14)
+        Dim frm As FrmFinishedGoodsApproval = OpenApproval()
+        Assert.Equal(1, frm.grdDetails.Rows.Count)
+        Dim strCoa As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(strCoa, "certificate of analysis")
+        frm.grdDetails.Rows(0).Cells("Approve").Value = True
+        frm.grdDetails.Rows(0).Cells("COA_PATH").Value = strCoa
+        frm.cmbCNFName.Text = ""
+        Ui.Answer("Yes")
+        frm.cmdReject.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select CNF Name ", Ui.Messages)
+        Assert.DoesNotContain("Finished Goods Rejected Successfully!!!", Ui.Messages)
+        Assert.Equal("N", Rows("SELECT FG_STATUS FROM SndFinishedGoods WHERE DOC_ID = 'HDOF/FGEN/A4'")(0)(0))
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Equal(0, frm.grdDetails.Rows.Count)
+        frm.Close()
+    End Sub
+
 End Class
