@@ -38,7 +38,8 @@ Public Class FrmTaxDetails
     Public gDocType As String
     ''' <summary>
     ''' Holds the element tables read during load (TaxDataProductWise, TaxDetails, Elements).
-    ''' cmdOk_Click adds the grid's table to it, submits it, then empties it and sets it to Nothing.
+    ''' cmdOk_Click adds the grid's table to it, submits it and, after a success reply, empties it
+    ''' and sets it to Nothing.
     ''' </summary>
     Dim dselements As New DataSet
     ''' <summary>
@@ -159,7 +160,9 @@ Public Class FrmTaxDetails
                 If Not dgElement.DataSource Is Nothing Then
                     ' Copies the grid's bound view into dselements as an extra table. ToTable
                     ' keeps only rows that pass the display filter, and it carries the "(+)"/"(-)"
-                    ' EFFECT text and the NetValue column.
+                    ' EFFECT text and the NetValue column. The copy left by an earlier OK that
+                    ' saved nothing is replaced.
+                    If dselements.Tables.Contains("TaxData") Then dselements.Tables.Remove("TaxData")
                     dselements.Tables.Add(DirectCast(dgElement.DataSource, DataView).ToTable.Copy)
                 End If
                 If gstrTransferMode = "P" Then
@@ -195,13 +198,14 @@ Public Class FrmTaxDetails
                     ' The flag is set after Close is requested. Both run inside this handler, so
                     ' the caller sees the flag once the dialog returns.
                     blnIsTransaction = True
+                    ' Removes tables from the last index down, so each RemoveAt leaves the earlier
+                    ' indices unchanged. This runs only after a success reply: after a failure the
+                    ' form keeps its tables, so OK can send the receipt again.
+                    For i As Integer = dselements.Tables.Count - 1 To 0 Step -1
+                        dselements.Tables.RemoveAt(i)
+                    Next
+                    dselements = Nothing
                 End If
-                ' Removes tables from the last index down, so each RemoveAt leaves the earlier
-                ' indices unchanged. This runs after both success and failure replies.
-                For i As Integer = dselements.Tables.Count - 1 To 0 Step -1
-                    dselements.Tables.RemoveAt(i)
-                Next
-                dselements = Nothing
             End If
         Catch ex As Exception
             ' Errors from the service calls end here as a message box, and the form stays open.

@@ -145,6 +145,33 @@ Public Class PurchaseTests
     End Sub
 
     <Fact>
+    Public Sub TaxDetailsSendTheReceiptAgainAfterAFailedReply()
+        LoginAtDepot()
+        Dim frm As FrmPurchase = OpenGrn("P", "PGRN", "mnuPurchase", "Goods Reciept Note(Purchase)")
+        AddHeader(frm, "MEDILINK PHARMA SUPPLIERS", "INV-104", "700")
+        AddLine(frm, "PARACETAMOL 500MG TAB", "PB001", "20", "0")
+        ' The first OK gets a failure reply (the header reaches the service without its source),
+        ' the second goes with the source.
+        WhenShown(Of FrmTaxDetails)(Sub(dlg)
+                                        Dim drHead As DataRow = dlg.HeaderDst.Tables(0).Rows(0)
+                                        Dim objAcc As Object = drHead("AccId")
+                                        drHead("AccId") = ""
+                                        dlg.cmdOk.PerformClick()
+                                        drHead("AccId") = objAcc
+                                        dlg.cmdOk.PerformClick()
+                                        If dlg.Visible Then dlg.Close()
+                                    End Sub)
+        Ui.Answer("Yes")
+        frm.cmdTaxDetails.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Select the source of the goods", Ui.Messages)
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("GRN No. 1 Saved Successfully"))
+        Dim drDoc As DataRow = Rows("SELECT * FROM SndDocument WHERE DOC_TYPE = 'PGRN' AND LOC_ID = 'PNDP'")(0)
+        Assert.Equal(84.0, CDbl(Rows("SELECT ELE_VALUE FROM SndGrnTaxData WHERE DOC_ID = ? AND PROD_ID = '' AND ELE_ID = '05'", drDoc("DOC_ID"))(0)(0)), 2)
+        Assert.NotEmpty(Rows("SELECT * FROM SndGrnTaxData WHERE DOC_ID = ? AND PROD_ID <> ''", drDoc("DOC_ID")))
+    End Sub
+
+    <Fact>
     Public Sub NewBatchTakesTheRatesOfTheLocationsState()
         LoginAtDepot()
         ' The latest batch also has Gujarat's rates, which sort before Maharashtra's.
