@@ -508,9 +508,9 @@ Public Class FrmInvoiceFreeProduct
 
     ''' <summary>
     ''' Because AcceptButton is cmdAllocate, pressing Enter also runs this handler. Cancel in the
-    ''' prompt keeps the form open. No, and a Yes whose validation fails, both fall through to Close
-    ''' with the outputs left unchanged. A calcAllocatedQty failure returns before Close, so the
-    ''' user can correct the quantities.
+    ''' prompt keeps the form open. No falls through to Close with the outputs left unchanged. A Yes
+    ''' whose validation or calcAllocatedQty fails returns before Close, so the user can correct the
+    ''' quantities.
     ''' </summary>
     Private Sub cmdAllocate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles _
          cmdAllocate.Click
@@ -530,6 +530,8 @@ Public Class FrmInvoiceFreeProduct
                         ' it shows only the rows that carried a positive quantity.
                         Me.UpdateFlxDetails_DS(dsFreeProductDetails)
                         blnConvertToPacklist = True
+                    Else
+                        Exit Sub
                     End If
             End Select
             Me.Close()

@@ -94,6 +94,24 @@ Public Class PackListTests
         Assert.Null(frm.dsFreeProductDetails)
     End Sub
 
+    <Fact>
+    Public Sub FreeProduct_RefusedAllocationStaysOpenToBeCorrected()
+        Ui.Login()
+        Dim frm As FrmInvoiceFreeProduct = OpenFreeProduct("9")
+        Ui.Answer("Yes")
+        frm.cmdAllocate.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Cannot Allocate Qty More Than Available Qty", Ui.Messages)
+        Assert.True(frm.Visible)
+        frm.txtStkAllocate.Text = "5"
+        frm.FlxDetails.TextMatrix(1, 14) = "5"
+        frm.cmdAllocate.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.blnConvertToPacklist)
+        Assert.Equal(5.0, Val(frm.dsFreeProductDetails.Tables(0).Rows(0)("FreeQty")))
+        Assert.False(frm.Visible)
+    End Sub
+
     ''' <summary>Presses OK in the billing dialog once it is shown (modally, by the pack list's Invoice button).</summary>
     Private Shared Sub OkBillingWhenShown()
         WhenShown(Of FrmBilling)(Sub(frm) frm.CmdOK.PerformClick())
