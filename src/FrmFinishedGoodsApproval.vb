@@ -538,7 +538,7 @@ Public Class FrmFinishedGoodsApproval
             ReDim objScanDoc(dsImport.Tables(0).Rows.Count() - 1)
             For intCnt As Integer = 0 To dsImport.Tables(0).Rows.Count - 1
 
-                If dsImport.Tables(0).Rows(intCnt)("COA_PATH") <> "" Then
+                If dsImport.Tables(0).Rows(intCnt)("COA_PATH").ToString <> "" Then
 
                     mstream = New System.IO.FileStream(dsImport.Tables(0).Rows(intCnt)("COA_PATH"), IO.FileMode.Open, IO.FileAccess.Read)
 

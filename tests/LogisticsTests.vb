@@ -436,6 +436,20 @@ Public Class LogisticsTests
     End Sub
 
     <Fact>
+    Public Sub GoodsAreRejectedWithoutACoa()
+        Ui.Login()
+        PendingGoods("HDOF/FGEN/A5", 15)
+        Dim frm As FrmFinishedGoodsApproval = OpenApproval()
+        frm.grdDetails.Rows(0).Cells("Approve").Value = True
+        Ui.Answer("Yes")
+        frm.cmdReject.PerformClick()
+        Ui.Pump()
+        Assert.Contains("Finished Goods Rejected Successfully!!!", Ui.Messages)
+        Assert.Equal("D", Rows("SELECT FG_STATUS FROM SndFinishedGoods WHERE DOC_ID = 'HDOF/FGEN/A5'")(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub WithoutACnfNameNothingIsListedOrRejected()
         Ui.Login()
         PendingGoods("HDOF/FGEN/A4", 14)
