@@ -227,7 +227,10 @@ Partial Public Class FrmOrderProcess
                 chkDocThroBank.Enabled = False
 
             End If
+            ' The group stays disabled while the panel is open, so its OK writes to this row;
+            ' CmdOk_Click and CmdCancel_Click enable it again.
             Grp.Enabled = False
+            Exit Sub
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try

@@ -411,6 +411,22 @@ Public Class OrderProcessTests
         frm.Dispose()
     End Sub
 
+    ''' <summary>While the bank details panel is open, the invoice group stays disabled, so no other row can be chosen for its OK.</summary>
+    <Fact>
+    Public Sub OrderProcessSTN_BankDetailsOpen_GroupStaysDisabled()
+        Ui.Login()
+        SeedMasters()
+        Post("LOPBR", 20, "ST", "ST")
+        Dim frm As FrmOrderProcess = OpenAndView("mnuOrderProcessSTN", "Order Process(Stock Transfer)", "STN", "ST")
+        frm.FgrInvoice.Row = 1
+        Ui.Pump()
+        frm.BtnBankDtl.PerformClick()
+        Ui.Pump()
+        Assert.True(frm.PanelBankDtl.Visible)
+        Assert.False(frm.Grp.Enabled)
+        frm.Close()
+    End Sub
+
     ''' <summary>Opened from the main window (MdiParent set), an invoice listed and a tax discount typed, then closed: the main window goes on and opens the next form.</summary>
     <Fact>
     Public Sub OrderProcessINV_ClosedInMainWindow_MainWindowGoesOn()
