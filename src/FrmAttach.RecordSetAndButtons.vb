@@ -43,7 +43,7 @@ Partial Public Class FrmAttach
                 flxArap.TextMatrix(i, 13) = IIf(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditAMount") = 0, "", Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("CreditAMount"), "0.00"))
                 flxArap.TextMatrix(i, 10) = Format(madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("DebitCreditAmount"), "0.00")
                 flxArap.TextMatrix(i, 11) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr2")
-                flxArap.TextMatrix(i, 11) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr")
+                flxArap.TextMatrix(i, 17) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr")
                 flxArap.TextMatrix(i, 19) = madoArapInsertDataRs.Tables(0).Rows(i - 1).Item("Drcr1")
                 ' Unlike the other amount columns, a zero adjusted amount shows as 0 rather than
                 ' blank.
