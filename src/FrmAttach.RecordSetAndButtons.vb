@@ -163,8 +163,8 @@ Partial Public Class FrmAttach
     Private Sub CmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOK.Click
         Dim objParam As New WsAttach.WsParam
         Dim intCt As Integer
-        Dim matchcredit As Long
-        Dim matchdebit As Long
+        Dim matchcredit As Double
+        Dim matchdebit As Double
         Try
             If Validation() Then
                 txtTotDebitBal.Text = 0
