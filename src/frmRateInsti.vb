@@ -47,10 +47,9 @@ Public Class frmRateInsti
     End Enum
 
     ''' <summary>
-    ''' Parameter read on Load and kept as text; some places compare it with "FALSE", others use it
-    ''' directly in If tests where VB converts it to Boolean, so it must hold text that converts to
-    ''' a Boolean. When it is True a division must be chosen and its ID replaces gStrLOBCode in
-    ''' every business call.
+    ''' Parameter read on Load and kept as text; division-wise pricing is on only when its
+    ''' upper-cased text is TRUE, and any other value, a missing one included, means off. When it
+    ''' is on a division must be chosen and its ID replaces gStrLOBCode in every business call.
     ''' </summary>
     Dim gblnLobwiseSpecialPrice As String
     ''' <summary>
@@ -298,12 +297,12 @@ Public Class frmRateInsti
 
                 ' Without division-wise pricing, customers are loaded here for the login location;
                 ' with it they wait until a division is chosen in cmbDivision_Validated.
-                If gblnLobwiseSpecialPrice = UCase("FALSE") Then
+                If UCase(gblnLobwiseSpecialPrice) <> "TRUE" Then
                     rsComp = bsCustomer.GetAccMasters(gStrLOBCode, gStrLocCode, gStrCompCode, objWsOrderEntry)
                 End If
                 cmbInstName.Items.Clear()
 
-                If gblnLobwiseSpecialPrice = UCase("FALSE") Then
+                If UCase(gblnLobwiseSpecialPrice) <> "TRUE" Then
                     If Not IsNothing(rsComp) Then
                         With ObjUtilities
                             Dim FldsDisp(3) As String
@@ -378,7 +377,7 @@ Public Class frmRateInsti
     ''' customers instead. HDOF uses the chosen location's col2, other logins their own location.
     ''' </summary>
     Private Sub cmbPlantValidate()
-        If gblnLobwiseSpecialPrice = UCase("FALSE") Then
+        If UCase(gblnLobwiseSpecialPrice) <> "TRUE" Then
             If Not Me.cmbPlantName.SelectedItem Is Nothing Then
                 Me.Cursor = Cursors.AppStarting
                 Dim rsInst As New DataSet

@@ -235,6 +235,18 @@ Public Class ProductTaxSpecialPriceAndBatchImportTests
     End Sub
 
     <Fact>
+    Public Sub RateInstiListsTheDepotsCustomersWhenDivisionPricingIsFalse()
+        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = 'False' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gblnLobwiseSpecialPrice'")
+        BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOB_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'L01', 'PNDP', 'LTC02', 'LTC02', 'LT DEPOT CLINIC', 'D')")
+        Ui.LoginAtDepot()
+        Dim frm As New frmRateInsti With {.strMnuItem = "mnuSpecialPrice"}
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbInstName, "LT DEPOT CLINIC")
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub RateInstiWantsACustomerAndPrices()
         Dim frm As frmRateInsti = OpenRateInsti()
         frm.CmdEdit.PerformClick()
