@@ -374,7 +374,8 @@ Public Class frmRateInsti
     End Sub
     ''' <summary>
     ''' Acts only when division-wise pricing is off; with it on, cmbDivision_Validated reloads
-    ''' customers instead. HDOF uses the chosen location's col2, other logins their own location.
+    ''' customers and doctors instead. HDOF uses the chosen location's col2, other logins their
+    ''' own location.
     ''' </summary>
     Private Sub cmbPlantValidate()
         If UCase(gblnLobwiseSpecialPrice) <> "TRUE" Then
@@ -1287,8 +1288,8 @@ Errorhandler:
 
     ''' <summary>
     ''' Reloads customers for the chosen division when division-wise pricing is on, or for
-    ''' gStrLOBCode otherwise; HDOF uses the chosen location's col2, other logins their own
-    ''' location.
+    ''' gStrLOBCode otherwise, and the doctors of the same location; HDOF uses the chosen
+    ''' location's col2, other logins their own location.
     ''' </summary>
     Private Sub cmbDivision_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDivision.Validated
         Try
@@ -1327,6 +1328,11 @@ Errorhandler:
                         FldsDisp(2) = "ACC_ID"
                         FldsDisp(3) = "CUST_TYPE_ID"
                         Call .Fill_IBISCombo(Me.cmbInstName, rsInst, FldsDisp)
+                        ' Doctors are loaded as in cmbPlantValidate, so col2 of a doctor item is ACC_ID.
+                        ReDim FldsDisp(1)
+                        FldsDisp(0) = "ACC_NAME"
+                        FldsDisp(1) = "ACC_ID"
+                        Call .Fill_IBISCombo(Me.cmbDoctorName, New BusServices.bsBonusMaster().GetDoctors(If(UCase(gStrLocCode) = UCase("HDOF"), Me.cmbPlantName.SelectedItem.col2, gStrLocCode), gStrCompCode), FldsDisp)
                     End With
                     bsCustomer = Nothing
                     rsInst = Nothing

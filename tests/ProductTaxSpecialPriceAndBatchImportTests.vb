@@ -235,6 +235,17 @@ Public Class ProductTaxSpecialPriceAndBatchImportTests
     End Sub
 
     <Fact>
+    Public Sub RateInstiListsDoctorsOnceADivisionIsChosen()
+        BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE LOC_ID = 'HDOF' AND PARAM_ID = 'gblnLobwiseSpecialPrice'")
+        Dim frm As frmRateInsti = OpenRateInsti()
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        Raise(frm.cmbDivision, "OnValidated")
+        Ui.Pick(frm.cmbInstName, "LT CITY HOSPITAL")
+        Ui.Pick(frm.cmbDoctorName, "DR LT RAO")
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub RateInstiListsTheDepotsCustomersWhenDivisionPricingIsFalse()
         BusServices.Db.Execute("UPDATE SndIbisParameter SET PARAM_VALUE = 'False' WHERE LOC_ID = 'PNDP' AND PARAM_ID = 'gblnLobwiseSpecialPrice'")
         BusServices.Db.Execute("INSERT INTO SndAccounts (COM_ID, LOB_ID, LOC_ID, ACC_ID, ACC_CODE, ACC_NAME, ACC_TYPE) VALUES ('C01', 'L01', 'PNDP', 'LTC02', 'LTC02', 'LT DEPOT CLINIC', 'D')")
