@@ -294,7 +294,7 @@ Public Class FrmBatchPrice
             dgRate.ReadOnly = False
 
         Catch ex As Exception
-            Throw New ApplicationException(ex.Message + ControlChars.NewLine + TypeName(Me) + ":" + ex.TargetSite.Name)
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Message")
         End Try
     End Sub
     ''' <summary>

@@ -159,6 +159,26 @@ Public Class BatchTests
     End Sub
 
     <Fact>
+    Public Sub BatchPriceViewShowsWhyARateCannotBeShown()
+        Ui.Login()
+        Dim frmMaster As frmBatchMaster = OpenBatchMaster()
+        AddBatch(frmMaster, "B101", "50", "40", "35")
+        frmMaster.Close()
+        ' The batch import leaves a rate that its sheet has blank empty (NULL).
+        Ui.Exec("UPDATE SndBatchRate SET RATE2 = NULL WHERE BATCH_ID = 'B101'")
+        Dim frm As New FrmBatchPrice With {.strMnuItem = "mnuBatchPrice", .Text = "Batch Price"}
+        frm.Show()
+        Ui.Pump()
+        Ui.Pick(frm.cmbprod_name, "PARACETAMOL 500MG TAB")
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        frm.txtOldBatchNo.Text = "B101"
+        frm.cmdView.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.Contains("FrmBatchPrice:"))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub RateEditChangesTheRatesOfATickedBatch()
         Ui.Login()
         Dim frmMaster As frmBatchMaster = OpenBatchMaster()
