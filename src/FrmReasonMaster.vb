@@ -28,14 +28,15 @@ Public Class FrmReasonMaster
 
     ''' <summary>
     ''' Grid column indices. They start at 1 because column 0 is the grid's narrow fixed column.
-    ''' LastColumn is the column count, so Cols = 5 gives columns 0 to 4.
+    ''' LastColumn is the column count, so Cols = 6 gives columns 0 to 5.
     ''' </summary>
     Private Enum flxReasonCols
         ReasonCode = 1
         ReasonName = 2
         SourceName = 3
         UpdateStock = 4
-        LastColumn = 5
+        IsMisc = 5
+        LastColumn = 6
     End Enum
 
     ''' <summary>
@@ -523,6 +524,7 @@ Public Class FrmReasonMaster
                     .flxReason.set_TextMatrix(.flxReason.Row, flxReasonCols.ReasonName, CStr(madoReasonRs.Tables(0).DefaultView(CInt(lonReasonCount))("Reason_Name")))
                     .flxReason.set_TextMatrix(.flxReason.Row, flxReasonCols.SourceName, CStr(madoReasonRs.Tables(0).DefaultView(CInt(lonReasonCount))("Source_Name")))
                     .flxReason.set_TextMatrix(.flxReason.Row, flxReasonCols.UpdateStock, CStr(madoReasonRs.Tables(0).DefaultView(CInt(lonReasonCount))("Update_Stock")))
+                    .flxReason.set_TextMatrix(.flxReason.Row, flxReasonCols.IsMisc, CStr(madoReasonRs.Tables(0).DefaultView(CInt(lonReasonCount))("Is_Misc")))
                 Next
             End With
 
@@ -533,7 +535,7 @@ Public Class FrmReasonMaster
     End Sub
     ''' <summary>
     ''' Sets up the grid's columns, widths and header texts. It must run before FillFlxReason,
-    ''' which writes into columns 1 to 4.
+    ''' which writes into columns 1 to 5.
     ''' </summary>
     Sub MainFgColName()
         Try
@@ -542,9 +544,10 @@ Public Class FrmReasonMaster
                 .flxReason.set_ColWidth(0, 250)
                 .flxReason.set_ColWidth(flxReasonCols.ReasonName, 4000)
                 .flxReason.set_ColWidth(flxReasonCols.ReasonCode, 2000)
-                ' Width 0 hides Source Name, but the value is still stored in each row and
-                ' read back by flxReason_DblClick.
+                ' Width 0 hides Source Name and Is Misc, but the values are still stored in
+                ' each row and read back by flxReason_DblClick.
                 .flxReason.set_ColWidth(flxReasonCols.SourceName, 0)
+                .flxReason.set_ColWidth(flxReasonCols.IsMisc, 0)
                 ' The Update Stock column is shown only for reasons. Receivers always save
                 ' "Y", so the column would carry no information for them.
                 If strFrmType = "REASON" Then
@@ -676,9 +679,8 @@ Public Class FrmReasonMaster
             Else
                 chkUpdateStock.Checked = False
             End If
-            ' The grid has no miscellaneous column, so the flag is always shown unticked after
-            ' loading a row.
-            Chkismisce.Checked = False
+            ' The miscellaneous flag comes from the hidden Is Misc column; only "Y" ticks it.
+            Chkismisce.Checked = (flxReason.get_TextMatrix(flxReason.Row, flxReasonCols.IsMisc) = "Y")
             tabReason.SelectedTab = sstabDetails
             txtReasonID.Enabled = False
             txtReasonName.Focus()

@@ -162,6 +162,28 @@ Public Class MastersTests
     End Sub
 
     <Fact>
+    Public Sub AMiscellaneousReasonStaysMiscellaneousWhenEdited()
+        Ui.Login()
+        Dim frm As FrmReasonMaster = OpenReasons("REASON", "mnuReasonMaster")
+        Ui.Answer("Yes")
+        frm.CmdAdd.PerformClick()
+        Ui.Pick(frm.icmbSourceID, "RGA")
+        frm.txtReasonName.Text = "SAMPLES"
+        frm.Chkismisce.Checked = True
+        frm.CmdSave.PerformClick()
+        frm.txtReasonName.Text = "SAMPLES"
+        frm.CmdFind.PerformClick()
+        frm.flxReason.Row = 1
+        DoubleClick(frm.flxReason)
+        Assert.True(frm.Chkismisce.Checked)
+        frm.CmdEdit.PerformClick()
+        frm.txtReasonName.Text = "FREE SAMPLES"
+        frm.CmdSave.PerformClick()
+        Assert.Equal("Y", Rows("SELECT IS_MISC FROM SndHoReason WHERE REASON_NAME = 'FREE SAMPLES'")(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub ReceiversAreKeptApartFromReasons()
         Ui.Login()
         Dim frm As FrmReasonMaster = OpenReasons("RECEIV", "mnuReceiverMst")
