@@ -26,7 +26,7 @@ Namespace wsGroupRights
         ''' <summary>Groups whose name, description and ID contain the texts given (blank finds all).</summary>
         Public Function cmdFind_Click(ByVal strName As String, ByVal strDescription As String, ByVal strGroupId As String) As DataSet
             Try
-                Return Db.GetDataSet("Groups", "SELECT GROUP_ID AS Group_ID, GROUPNAME AS GroupName, GROUPDESCRIPTION AS GroupDescription FROM SndHoGroup WHERE GROUPNAME LIKE ? AND GROUPDESCRIPTION LIKE ? AND GROUP_ID LIKE ? ORDER BY GROUP_ID", "%" & Trim(strName) & "%", "%" & Trim(strDescription) & "%", "%" & Trim(strGroupId) & "%")
+                Return Db.GetDataSet("Groups", "SELECT GROUP_ID AS Group_ID, GROUPNAME AS GroupName, GROUPDESCRIPTION AS GroupDescription FROM SndHoGroup WHERE IFNULL(GROUPNAME, '') LIKE ? AND IFNULL(GROUPDESCRIPTION, '') LIKE ? AND GROUP_ID LIKE ? ORDER BY GROUP_ID", "%" & Trim(strName) & "%", "%" & Trim(strDescription) & "%", "%" & Trim(strGroupId) & "%")
             Catch ex As Exception
                 Throw New ApplicationException(ex.Message)
             End Try

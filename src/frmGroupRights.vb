@@ -470,8 +470,8 @@ Public Class frmGroupRights
                     ' cleared.
                     flxList.Rows = i + 2
                     flxList.TextMatrix(i + 1, enList.GroupID) = .Item("Group_ID").ToString
-                    flxList.TextMatrix(i + 1, enList.Name) = .Item("GroupName")
-                    flxList.TextMatrix(i + 1, enList.Description) = .Item("GroupDescription")
+                    flxList.TextMatrix(i + 1, enList.Name) = .Item("GroupName").ToString
+                    flxList.TextMatrix(i + 1, enList.Description) = .Item("GroupDescription").ToString
                 End With
             Next
 

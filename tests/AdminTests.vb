@@ -96,6 +96,18 @@ Public Class AdminTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub AGroupWithoutDescriptionIsFound()
+        Ui.Login()
+        Ui.Exec("INSERT INTO SndHoGroup (GROUP_ID, GROUPNAME) VALUES ('0000', 'CASHIER')")
+        Dim frm As frmGroupRights = OpenGroupRights()
+        frm.txtName.Text = "CASH"
+        frm.cmdFind.PerformClick()
+        Assert.Equal("0000", frm.flxList.TextMatrix(1, 1))
+        Assert.Equal("", frm.flxList.TextMatrix(1, 3))
+        frm.Close()
+    End Sub
+
     Private Shared Function OpenUserRights() As frmUserRights
         Dim frm As New frmUserRights
         frm.strMnuItem = "mnuUserRights"
