@@ -64,8 +64,8 @@ Namespace WsUserRights
         End Function
 
         ''' <summary>
-        ''' Saves the user of table User with the locations (Location.YN), divisions
-        ''' (fillDiv.LobActive) and groups (GroupLocation.YN) marked Y, then works out his rights.
+        ''' Saves the user of table User (IS_ACTIVE from its YN) with the locations (Location.YN),
+        ''' divisions (fillDiv.LobActive) and groups (GroupLocation.YN) marked Y, then works out his rights.
         ''' A user's home location (the one the login offers him at) is the login location when he
         ''' works there, else his first location.
         ''' </summary>
@@ -81,9 +81,9 @@ Namespace WsUserRights
                 Using cn = Db.Open()
                     Using tx = cn.BeginTransaction()
                         If CLng(Db.Scalar(cn, "SELECT COUNT(*) FROM SndHoUser WHERE USER_ID = ?", strUserId)) = 0 Then
-                            Db.Execute(cn, "INSERT INTO SndHoUser (USER_ID, USER_NAME, USER_PWD, LOC_ID, COM_ID, IS_ACTIVE) VALUES (?, ?, ?, ?, ?, 'Y')", strUserId, dtrUser("User_Name").ToString, dtrUser("User_Pwd").ToString, strHomeLoc, strCompId)
+                            Db.Execute(cn, "INSERT INTO SndHoUser (USER_ID, USER_NAME, USER_PWD, LOC_ID, COM_ID, IS_ACTIVE) VALUES (?, ?, ?, ?, ?, ?)", strUserId, dtrUser("User_Name").ToString, dtrUser("User_Pwd").ToString, strHomeLoc, strCompId, dtrUser("YN").ToString)
                         Else
-                            Db.Execute(cn, "UPDATE SndHoUser SET USER_NAME = ?, USER_PWD = ?, LOC_ID = ?, COM_ID = ? WHERE USER_ID = ?", dtrUser("User_Name").ToString, dtrUser("User_Pwd").ToString, strHomeLoc, strCompId, strUserId)
+                            Db.Execute(cn, "UPDATE SndHoUser SET USER_NAME = ?, USER_PWD = ?, LOC_ID = ?, COM_ID = ?, IS_ACTIVE = ? WHERE USER_ID = ?", dtrUser("User_Name").ToString, dtrUser("User_Pwd").ToString, strHomeLoc, strCompId, dtrUser("YN").ToString, strUserId)
                         End If
                         Db.Execute(cn, "DELETE FROM SndHoUserLocation WHERE COM_ID = ? AND USER_ID = ?", strCompId, strUserId)
                         Db.Execute(cn, "DELETE FROM SndHoUserLob WHERE COM_ID = ? AND USER_ID = ?", strCompId, strUserId)

@@ -153,6 +153,7 @@ Public Class frmUserRights
                 drwUser("Com_ID") = gStrCompCode
                 drwUser("User_Name") = Me.txtUserName.Text
                 drwUser("User_Pwd") = Me.txtPwd.Text
+                drwUser("YN") = IIf(chkIsActive.Checked, "Y", "N")
                 mdataset.Tables("User").Rows.Add(drwUser)
             End If
 

@@ -221,6 +221,27 @@ Public Class AdminTests
     End Sub
 
     <Fact>
+    Public Sub AUserMadeInactiveIsSavedInactive()
+        Ui.Login()
+        Ui.Exec("INSERT INTO SndHoUser VALUES ('OLD', 'OLD CLERK', 'old123', 'HDOF', 'C01', 'ADMIN', 'Y')")
+        Ui.Exec("INSERT INTO SndHoUserLocation VALUES ('C01', 'OLD', 'HDOF')")
+        Ui.Exec("INSERT INTO SndHoUserLob VALUES ('C01', 'OLD', 'L01')")
+        Dim frm As frmUserRights = OpenUserRights()
+        frm.txtUserID.Text = "OLD"
+        frm.cmdFind.PerformClick()
+        DblClick(frm.flxList, 1, 1)
+        Assert.True(frm.chkIsActive.Checked)
+        frm.CmdEdit.PerformClick()
+        frm.chkIsActive.Checked = False
+        Ui.Answer("Yes")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains("User OLD saved sucessfully", Ui.Messages)
+        Assert.Equal("N", Q("SELECT IS_ACTIVE FROM SndHoUser WHERE USER_ID = 'OLD'").Rows(0)(0))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub TheGroupsOfALocationListAGroupWithoutDescription()
         Ui.Login()
         Ui.Exec("INSERT INTO SndHoGroup (GROUP_ID, GROUPNAME) VALUES ('0000', 'CASHIER')")
