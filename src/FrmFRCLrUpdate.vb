@@ -489,7 +489,7 @@ Public Class FrmFRCLrUpdate
     ''' <summary>
     ''' Runs on every cell change. It realigns all four editors to the new row, then shows them only
     ''' when the row holds a document, had no LR number when loaded, and the user may save. Rows
-    ''' loaded with an LR number stay read-only.
+    ''' loaded with an LR number stay read-only, and the blank last row hides them.
     ''' </summary>
     Private Sub FgrDetails_EnterCell(ByVal sender As Object, ByVal e As System.EventArgs) Handles FgrDetails.EnterCell
         Try
@@ -497,18 +497,16 @@ Public Class FrmFRCLrUpdate
             Call HorizontallyAlignControlOnGrid(DtpLr, FgrDetails)
             Call HorizontallyAlignControlOnGrid(CmbTransp, FgrDetails)
             Call HorizontallyAlignControlOnGrid(txtCaseNo, FgrDetails)
-            If FgrDetails.get_TextMatrix(FgrDetails.Row, pintcolDC_ID) <> "" Then
-                If FgrDetails.get_TextMatrix(FgrDetails.Row, pintOldLR_NO) = "" And mblnCanSave Then
-                    TxtLrNo.Visible = True
-                    DtpLr.Visible = True
-                    CmbTransp.Visible = True
-                    txtCaseNo.Visible = True
-                Else
-                    TxtLrNo.Visible = False
-                    DtpLr.Visible = False
-                    CmbTransp.Visible = False
-                    txtCaseNo.Visible = False
-                End If
+            If FgrDetails.get_TextMatrix(FgrDetails.Row, pintcolDC_ID) <> "" And FgrDetails.get_TextMatrix(FgrDetails.Row, pintOldLR_NO) = "" And mblnCanSave Then
+                TxtLrNo.Visible = True
+                DtpLr.Visible = True
+                CmbTransp.Visible = True
+                txtCaseNo.Visible = True
+            Else
+                TxtLrNo.Visible = False
+                DtpLr.Visible = False
+                CmbTransp.Visible = False
+                txtCaseNo.Visible = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message)

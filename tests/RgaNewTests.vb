@@ -331,4 +331,16 @@ Public Class RgaNewTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub FrcLrEditorsHideOnTheBlankLastRow()
+        LoginAtDepot()
+        SeedFrcs()
+        Dim frm As FrmFRCLrUpdate = OpenFrcLr()
+        Ui.ClickCell(frm.FgrDetails, 1, frm.pintcolLR_no)
+        Assert.True(frm.TxtLrNo.Visible)
+        Ui.ClickCell(frm.FgrDetails, frm.FgrDetails.Rows - 1, frm.pintcolLR_no)
+        Assert.False(frm.TxtLrNo.Visible Or frm.DtpLr.Visible Or frm.CmbTransp.Visible Or frm.txtCaseNo.Visible)
+        frm.Close()
+    End Sub
+
 End Class
