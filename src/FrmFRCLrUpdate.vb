@@ -727,7 +727,7 @@ Public Class FrmFRCLrUpdate
     ''' <summary>
     ''' Up and Down move the grid row while focus stays in TxtLrNo, then realign the editors and
     ''' show them only if the new row had no LR number when loaded. Up stops at row 1 and Down at
-    ''' the last row, Rows - 1.
+    ''' the last FRC row, Rows - 2, above the blank last row.
     ''' </summary>
     Private Sub TxtLrNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TxtLrNo.KeyDown
         If e.KeyValue = Keys.Up Then
@@ -750,7 +750,7 @@ Public Class FrmFRCLrUpdate
                 End If
             End If
         ElseIf e.KeyValue = Keys.Down Then
-            If FgrDetails.Row <> FgrDetails.Rows - 1 Then
+            If FgrDetails.Row < FgrDetails.Rows - 2 Then
                 FgrDetails.Row = FgrDetails.Row + 1
                 Call HorizontallyAlignControlOnGrid(TxtLrNo, FgrDetails)
                 Call HorizontallyAlignControlOnGrid(DtpLr, FgrDetails)

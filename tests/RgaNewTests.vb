@@ -343,4 +343,16 @@ Public Class RgaNewTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub FrcLrDownOnTheLastFrcStaysOnIt()
+        LoginAtDepot()
+        SeedFrcs()
+        Dim frm As FrmFRCLrUpdate = OpenFrcLr()
+        Ui.ClickCell(frm.FgrDetails, 2, frm.pintcolLR_no)
+        Raise(frm.TxtLrNo, "OnKeyDown", New KeyEventArgs(Keys.Down))
+        frm.TxtLrNo.Text = "LRF-79"
+        Assert.Equal("LRF-79", frm.FgrDetails.get_TextMatrix(2, frm.pintcolLR_no))
+        frm.Close()
+    End Sub
+
 End Class
