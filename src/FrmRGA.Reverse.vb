@@ -379,7 +379,8 @@ Partial Public Class FrmRGA
     End Sub
 
     ''' <summary>
-    ''' For each advice number it skips advices already converted. Otherwise it loads the advice's
+    ''' A failed transaction date check shows its message and raises no credit note. Past it, for
+    ''' each advice number it skips advices already converted. Otherwise it loads the advice's
     ''' document data, fills bsRetGoodAdv and the shared pstr values, and opens the billing form
     ''' modally. Advices are handled one at a time in list order, and a message for one does not
     ''' stop the rest.
@@ -399,10 +400,17 @@ Partial Public Class FrmRGA
             Dim strValiDate As String
 
             Dim objBsOrdEntry As New bsOrderEntry()
+            Dim objUtility As New Utilities.Utilities
             objBsRGA = New BusServices.WsRetGoodAdv.fnaLoginInf
             strValiDate = ""
-            ' The date check result is kept in strValiDate.
+            ' A non-empty date check result stops before any credit note; pdtTXDate, as it stands
+            ' after the call, is shown in UI date format beside the message.
             strValiDate = objBsOrdEntry.ValidateTransactDate(gStrCompCode, gStrLocCode, gStrLoginDate, pdtTXDate, gStrLOBCode)
+            If strValiDate <> "" Then
+                MsgBox(strValiDate & " " & objUtility.DateInUIFormat(pdtTXDate), MsgBoxStyle.Information, "Error Message")
+                Me.Cursor = Cursors.Default
+                Exit Function
+            End If
             ' An empty input gives one empty element, so the loop runs once.
             StrDoc_id_code = Split(StrDoc_id, ",")
             For IntRows = 0 To UBound(StrDoc_id_code)

@@ -199,4 +199,25 @@ Public Class RgaTests
         frm.Close()
     End Sub
 
+    <Fact>
+    Public Sub BulkCreditNoteIsRefusedWhenStockMovedAfterTheLoginDate()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As FrmRGA = SaveReturn(False, "4", "SALEABLE RETURN")
+        frm.CmdFind.PerformClick()
+        Ui.Pump()
+        Ui.DblClick(frm.flxList, 1, 18)
+        Exec("INSERT INTO SndStockLedger (COM_ID, LOB_ID, LOC_ID, DOC_ID, DOC_DATE, PROD_ID, BATCH_ID, QTY) VALUES ('C01', 'L01', 'PNDP', 'GRN9', ?, 'P00001', 'PB001', 5)", BusServices.bsBilling.LoginDate(gStrLoginDate).AddDays(2))
+        Dim blnBilling As Boolean = False
+        Ui.WhenShown(Of FrmBilling)(Sub(f)
+                                        blnBilling = True
+                                        f.Close()
+                                    End Sub)
+        frm.cmdCreditNoteBulk.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(m) m.StartsWith("Transactions exist after the login date."))
+        Assert.False(blnBilling)
+        frm.Close()
+    End Sub
+
 End Class
