@@ -248,9 +248,9 @@ Partial Public Class frmRgaNew
                     If dgrdDetails.Rows(iCntGrid).Cells("Reason_ID").Value = "R000002" And dgrdDetails.Rows(iCntGrid).Cells("Batch_Item").Value = "Y" Then
                         If dgrdDetails.Rows(iCntGrid).Cells("INV_NO").Value <> "Inv" Then
                             ' The service is asked about the row's invoice together with the
-                            ' product currently selected in cmbProdName. A True answer means the
-                            ' invoice carried a near-expiry allocation, so the row fails.
-                            If wActivity.IsNearExpiryAllocation(dgrdDetails.Rows(iCntGrid).Cells("INV_ID").Value, cmbProdName.SelectedValue) Then
+                            ' row's own product. A True answer means the invoice carried a
+                            ' near-expiry allocation, so the row fails.
+                            If wActivity.IsNearExpiryAllocation(dgrdDetails.Rows(iCntGrid).Cells("INV_ID").Value, ProductID) Then
                                 MsgBox("Product with Near Expiry Allocation in the Invoice:  " & dgrdDetails.Rows(iCntGrid).Cells("INV_NO").Value & "  hence cannot be taken back as Near Expiry.", MsgBoxStyle.Information, "Message")
                                 dgrdDetails.Rows(iCntGrid).Selected = True
                                 Me.dgrdDetails.Select()
