@@ -154,8 +154,8 @@ Partial Public Class frmRgaNew
                 With dgrdInvDetails.Columns(i)
                     ' Uses the grid names given by SetdgrdInvDetails (INV_QTY, INV_NO, STAX and so
                     ' on), so this loop only finds them because that call ran first.
-                    If .Name = "DOC_ID" Or .Name = "INV_NO" Or .Name = "INV_DATE" Or .Name = "INV_NO" Or .Name = "BATCH_ID" Or .Name = "MRP" Or .Name = "Rate" Or .Name = "STAX" Or .Name = "PRICE" Or
-                .Name = "INV_QTY" Or .Name = "INV_FQTY" Or .Name = "LOB_ID" Or .Name = "RET_QTY" Then
+                    If .Name = "DOC_ID" Or .Name = "INV_NO" Or .Name = "INV_DATE" Or .Name = "INV_NO" Or .Name = "BATCH_ID" Or .Name = "MRP" Or .Name = "RATE" Or .Name = "STAX" Or .Name = "PRICE" Or
+                .Name = "INV_QTY" Or .Name = "INV_FQTY" Or .Name = "LOB_ID" Or .Name = "RET_QTY" Or .Name = "RET_FQTY" Then
                         .ReadOnly = True
                     End If
 

@@ -332,6 +332,29 @@ Public Class RgaNewTests
     End Sub
 
     <Fact>
+    Public Sub InvoiceLinesPriceAndFreeReturnAreNotTyped()
+        LoginAtDepot()
+        SeedInvoice()
+        Dim frm As frmRgaNew = OpenRgaNew(False)
+        frm.CmdAdd.PerformClick()
+        Ui.Pump()
+        frm.cmbCustName.SelectedValue = "RNC01"
+        frm.txtLRNo.Text = "LR-603"
+        frm.DtpLRDate.Checked = True
+        frm.cmbProdName.SelectedValue = "P00001"
+        frm.cmbReason.SelectedValue = "R000003"
+        frm.txtBatch.Text = "PB001"
+        frm.txtReturnQty.Text = "4"
+        frm.cmdGetDetails.PerformClick()
+        Ui.Pump()
+        frm.dgrdInvDetails.CurrentCell = frm.dgrdInvDetails.Rows(0).Cells("RATE")
+        Assert.False(frm.dgrdInvDetails.BeginEdit(True))
+        frm.dgrdInvDetails.CurrentCell = frm.dgrdInvDetails.Rows(0).Cells("RET_FQTY")
+        Assert.False(frm.dgrdInvDetails.BeginEdit(True))
+        frm.Close()
+    End Sub
+
+    <Fact>
     Public Sub FrcLrEditorsHideOnTheBlankLastRow()
         LoginAtDepot()
         SeedFrcs()
