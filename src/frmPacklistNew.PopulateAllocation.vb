@@ -267,31 +267,36 @@ Partial Public Class frmPacklistNew
     End Function
 
     ''' <summary>
-    ''' The order's free ratio is read from row i and scaled to the allocated total. For example, 2
-    ''' free on an order of 12 with 6 allocated gives 1.
+    ''' The order's free ratio is read from row i and scaled to the allocated total, rounded to
+    ''' whole units. For example, 2 free on an order of 12 with 6 allocated gives 1.
     ''' </summary>
     Private Sub ApplyFreeQtyFromOrder(ByVal i As Integer, ByVal strPROD_ID As String, ByVal dblTotalAllocQty As Double)
         Dim dblFreeQty As Double
         Dim dblFreeQty_ As Double
+        Dim intLastRow As Integer = -1
         Try
             With dgrdOrd.Rows(i)
-                dblFreeQty = (.Cells("ORD_FREE_QTY").Value / .Cells("ORD_QTY").Value) * dblTotalAllocQty
+                dblFreeQty = Math.Round((.Cells("ORD_FREE_QTY").Value / .Cells("ORD_QTY").Value) * dblTotalAllocQty, 0)
                 dblFreeQty_ = dblFreeQty
             End With
             For j As Integer = 0 To dgrdOrd.RowCount - 1
                 With dgrdOrd.Rows(j)
                     If strPROD_ID = .Cells("PROD_ID").Value Then
                         ' The free quantity is split in proportion to each row's ALLOC_QTY,
-                        ' rounded to whole units with Math.Round's half-to-even rule. For example,
-                        ' 2 free over rows of 6 and 4 gives round(1.2) = 1 and round(0.8) = 1.
-                        ' Once nothing remains, later rows are skipped.
+                        ' rounded to whole units with Math.Round's half-to-even rule and never more
+                        ' than remains. For example, 2 free over rows of 6 and 4 gives round(1.2) =
+                        ' 1 and round(0.8) = 1. Once nothing remains, later rows are skipped.
                         If dblFreeQty_ > 0 Then
-                            .Cells("ALLOC_FREE_QTY").Value = Math.Round(((dblFreeQty / dblTotalAllocQty) * .Cells("ALLOC_QTY").Value), 0)
+                            .Cells("ALLOC_FREE_QTY").Value = Math.Min(Math.Round(((dblFreeQty / dblTotalAllocQty) * .Cells("ALLOC_QTY").Value), 0), dblFreeQty_)
                             dblFreeQty_ = dblFreeQty_ - .Cells("ALLOC_FREE_QTY").Value
                         End If
+                        If .Cells("ALLOC_QTY").Value > 0 Then intLastRow = j
                     End If
                 End With
             Next
+            ' What the rounded shares leave over goes to the product's last allocated row. For
+            ' example, 1 free over rows of 6 and 6 gives round(0.5) = 0 to each, then 1 to the second.
+            If dblFreeQty_ > 0 And intLastRow >= 0 Then dgrdOrd.Rows(intLastRow).Cells("ALLOC_FREE_QTY").Value += dblFreeQty_
         Catch ex As Exception
             Throw New ApplicationException(ex.Message & vbCrLf & TypeName(Me) & ":" & ex.TargetSite.Name)
         End Try

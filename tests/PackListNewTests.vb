@@ -87,6 +87,29 @@ Public Class PackListNewTests
         Assert.Equal("I", Rows("SELECT STATUS FROM SndPackList WHERE ACC_ID = 'C0201'")(0)(0))
     End Sub
 
+    ''' <summary>With free quantity taken from the order: 1 free on 12 ordered, allocated 6 and 6 from two batches, is not lost to rounding (0.5 each) but goes to the second.</summary>
+    <Fact>
+    Public Sub Invoice_OrderedFreeQtyIsNotLostOverTwoBatches()
+        Exec("UPDATE SndIbisParameter SET PARAM_VALUE = 'TRUE' WHERE PARAM_ID = 'gstrFreeQtyforInv'")
+        Ui.Login()
+        SeedStock()
+        Exec("UPDATE SndBatch SET QTY = 6 WHERE BATCH_ID = 'NB1'")
+        Exec("INSERT INTO SndBatch (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, EXP_DATE, QTY) VALUES ('C01', 'L01', 'HDOF', 'PN001', 'NB3', '2028-09-01 00:00:00', 6)")
+        Exec("INSERT INTO SndBatchRate (COM_ID, LOB_ID, LOC_ID, PROD_ID, BATCH_ID, STATE_ID, MRP, NRP, TRF, UED) VALUES ('C01', 'L01', 'HDOF', 'PN001', 'NB3', 'MH', 25, 20, 18, 0)")
+        Exec("INSERT INTO SndSalesOrder (COMP_DOC_ID, COM_ID, LOB_ID, LOC_ID, TRAN_TYPE, DOC_TYPE, DOC_SUB_TYPE, DOC_NO, DOC_DATE, ACC_ID, SO_STATUS) VALUES ('HDOF/SO/000309', 'C01', 'L01', 'HDOF', 'INV', 'SOIN', 'SI', '309', ?, 'C0201', 'P')", gStrLoginDate)
+        Exec("INSERT INTO SndSOD (COMP_DOC_ID, SEQ_NO, PROD_ID, LOB_ID, QTY, FREE_QTY, RATE) VALUES ('HDOF/SO/000309', 1, 'PN001', 'L01', 12, 1, 20)")
+        Dim frm As frmPacklistNew = Open("IN", "mnuSalePacklist", "Packlist (Invoice)")
+        frm.cmbOrderAccName.SelectedValue = "C0201"
+        Ui.Pump()
+        frm.cmbOrderNo.SelectedValue = "HDOF/SO/000309"
+        frm.cmdViewOrder.PerformClick()
+        Ui.Pump()
+        Assert.Equal(2, frm.dgrdOrd.RowCount)
+        Assert.Equal("6 0, 6 1", frm.dgrdOrd.Rows(0).Cells("ALLOC_QTY").Value & " " & frm.dgrdOrd.Rows(0).Cells("ALLOC_FREE_QTY").Value & ", " & _
+                                 frm.dgrdOrd.Rows(1).Cells("ALLOC_QTY").Value & " " & frm.dgrdOrd.Rows(1).Cells("ALLOC_FREE_QTY").Value)
+        frm.Close()
+    End Sub
+
     ''' <summary>Stockist, retailer and no-tax invoices (mnuSalesStockistPacklist, mnuSalesRetailorPacklist, mnuNoTaxSalesPacklist): the orders of their own sub type, an invoice of that sub type; no tax on a no-tax invoice.</summary>
     <Theory>
     <InlineData("02", "mnuSalePacklist", "Packlist (Stockist Invoice)", 434.0)>
