@@ -124,9 +124,8 @@ Partial Public Class FrmQuickInvoice
                     ' The discounted price is stored as the plain grid rate. DISC_RATE travels
                     ' alongside it without being applied here.
                     dr("DISC_PRICE") = .Cells("RATE").Value
-                    ' Unlike TAX_RATE, the octroi rate comes from the single text box, not from the
-                    ' row's own product.
-                    dr("OCT_RATE") = txtOctroi.Text
+                    ' Like TAX_RATE, the octroi rate is the row's own, looked up for its product.
+                    dr("OCT_RATE") = .Cells("Octroi").Value
 
                     dr("RATE1") = .Cells("RATE1").Value
                     dr("RATE2") = .Cells("RATE2").Value
@@ -187,7 +186,8 @@ Partial Public Class FrmQuickInvoice
                         End If
                         dr("DISC_RATE") = 0
                         dr("DISC_PRICE") = .Cells("RATE").Value
-                        dr("OCT_RATE") = txtOctroi.Text
+                        ' Free rows from the free-goods dialog carry no octroi, so Val gives them 0.
+                        dr("OCT_RATE") = Val(.Cells("Octroi").Value)
                         dr("RATE1") = .Cells("RATE1").Value
                         dr("RATE2") = .Cells("RATE2").Value
                         dr("RATE3") = .Cells("RATE3").Value

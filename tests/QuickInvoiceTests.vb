@@ -101,6 +101,21 @@ Public Class QuickInvoiceTests
         frm.Close()
     End Sub
 
+    ''' <summary>Each line keeps its own product's octroi (paracetamol 2, amoxycillin none), also once another product is picked and the octroi box is emptied.</summary>
+    <Fact>
+    Public Sub EachLineKeepsItsOwnProductsOctroi()
+        LoginAtDepot()
+        Exec("INSERT INTO SndHoProductOctroi (COM_ID, LOB_ID, LOC_ID, PROD_ID, OCTROI) VALUES ('C01', 'L01', 'PNDP', 'P00001', 2)")
+        Dim frm As FrmQuickInvoice = OpenQuickInvoice()
+        StartInvoice(frm, "QUICK CARE PHARMACY, PUNE")
+        AddProduct(frm, "PARACETAMOL 500MG TAB", "QB101", "10")
+        AddProduct(frm, "AMOXYCILLIN 250MG CAP", "QB201", "4")
+        Ui.Pick(frm.CmbProdName, "PARACETAMOL 500MG TAB")
+        Dim dt As DataTable = frm.GetDataSet().Tables(0)
+        Assert.Equal("2 0", dt.Rows(0)("OCT_RATE") & " " & dt.Rows(1)("OCT_RATE"))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub QuickSalesWithAFreeGoodsSchemeAllocatesTheFreeUnitsInTheDetailsDialog()
         LoginAtDepot()
