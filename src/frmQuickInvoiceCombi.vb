@@ -200,6 +200,8 @@ Public Class frmQuickInvoiceCombi
 
     Private Sub cmbPackCode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPackCode.SelectedIndexChanged
         If mblnFormLoaded = False Then Exit Sub
+        ' The grid holds the pack last viewed, so OK waits for View of the pack now chosen.
+        cmdOk.Enabled = False
         ' Text typed in the code box that matches no item leaves SelectedValue as Nothing, so the
         ' name box falls back to its first entry.
         If cmbPackCode.SelectedValue Is Nothing Then
@@ -214,12 +216,18 @@ Public Class frmQuickInvoiceCombi
 
     Private Sub cmbPackName_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPackName.SelectedIndexChanged
         If mblnFormLoaded = False Then Exit Sub
+        cmdOk.Enabled = False
         If cmbPackName.SelectedValue Is Nothing Then
             cmbPackCode.SelectedIndex = 0
             Exit Sub
         End If
         ' Mirrors the code handler: the selected name's row gives the pack code to show.
         cmbPackCode.Text = CType(cmbPackName.DataSource, DataTable).Rows(cmbPackName.SelectedIndex).Item("prod_code")
+    End Sub
+
+    Private Sub txtQty_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtQty.TextChanged
+        ' The grid holds the quantity last viewed, so OK waits for View of the quantity now entered.
+        cmdOk.Enabled = False
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click

@@ -256,6 +256,34 @@ Public Class QuickInvoiceTests
         frm.Close()
     End Sub
 
+    ''' <summary>After a pack is viewed, choosing another pack or quantity leaves OK waiting for View, so OK cannot confirm the pack the grid still shows.</summary>
+    <Fact>
+    Public Sub OkWaitsForViewOfThePackAndQuantityChosen()
+        LoginAtDepot()
+        Exec("INSERT INTO SndHoProduct (COM_ID, LOB_ID, PROD_ID, PROD_CODE, PROD_NAME, ISCOMBI_PACK) VALUES ('C01', 'L01', 'PQK01', 'KIT01', 'FEVER CARE KIT', 'Y'), ('C01', 'L01', 'PQK02', 'KIT02', 'AMOXY KIT', 'Y')")
+        Exec("INSERT INTO SndHoProductCombi (PROD_ID, COMBI_PROD_ID, BATCH_ID, QTY, FREE_QTY) VALUES ('PQK01', 'P00001', 'QB101', 2, 0), ('PQK02', 'P00002', 'QB201', 1, 0)")
+        Dim frm As FrmQuickInvoice = OpenQuickInvoice()
+        StartInvoice(frm, "QUICK CARE PHARMACY, PUNE")
+        Dim strOk As String = ""
+        WhenShown(Of frmQuickInvoiceCombi)(Sub(dlg)
+                                               dlg.cmbPackCode.SelectedValue = "PQK02"
+                                               dlg.txtQty.Text = "1"
+                                               dlg.cmdView.PerformClick()
+                                               dlg.cmbPackCode.SelectedValue = "PQK01"
+                                               strOk = dlg.cmdOk.Enabled.ToString
+                                               dlg.cmdView.PerformClick()
+                                               dlg.txtQty.Text = "2"
+                                               strOk &= " " & dlg.cmdOk.Enabled.ToString
+                                               dlg.cmdOk.PerformClick()
+                                               If dlg.Visible Then dlg.Close()
+                                           End Sub)
+        GetType(FrmQuickInvoice).GetMethod("cmdPack_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {frm.cmdPack, EventArgs.Empty})
+        Ui.Pump()
+        Assert.Equal("False False", strOk)
+        Assert.Equal(0, frm.dgrdOrder.RowCount)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub MistakesShowTheFormsMessagesAndSaveNothing()
         LoginAtDepot()
