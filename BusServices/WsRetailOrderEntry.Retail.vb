@@ -79,7 +79,7 @@ Namespace WsRetailOrderEntry
         ''' BASIS4CAL, EFFECT, ELE_RATE, BASED_ON, ELE_VALUE), saved as the document's elements with
         ''' the net value (element 20) added and the sales tax (11) also as tax rows. A line asking
         ''' for more than the batch's free stock stops the sale. Returns the message for the user;
-        ''' strDocId gets the invoice's id.
+        ''' strDocId gets the invoice's id, whose print rows are written for the DOS print.
         ''' </summary>
         Public Function InsertData(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strYear As String, _
                                    ByVal dtLoginDate As Date, ByVal dsLines As DataSet, ByVal dsTaxes As DataSet, ByVal strUserId As String, _
@@ -132,6 +132,7 @@ Namespace WsRetailOrderEntry
                 objLogin.LogDate = Format(dtLoginDate, "dd/MM/yyyy") : objLogin.LogYear = strYear : objLogin.UserId = strUserId
                 Dim strMessage As String = bsPackList.PostDocument(objInfo, objLogin, "IN", "RS", strAccId, "", dtLines, dsElement, dsTax, Nothing)
                 strDocId = CStr(Db.Scalar("SELECT DOC_ID FROM SndDocument WHERE COM_ID = ? AND LOC_ID = ? AND DOC_TYPE = 'IN' AND DOC_NO = ?", strCompId, strLocId, Val(objInfo.DocId)))
+                bsOrderProcess.RefreshPrintRows(strDocId)
                 Return strMessage
             Catch ex As Exception
                 Throw New ApplicationException(ex.Message)

@@ -56,6 +56,10 @@ Public Class FrmRetailOrderEntry
     ''' captures whatever total has built up by the time it is reached.
     ''' </summary>
     Dim NetProdVal As Double
+    ''' <summary>
+    ''' Id of the invoice the last Save stored, which CmdDOSPrint prints.
+    ''' </summary>
+    Dim mstrDocId As String
 
     ''' <summary>
     ''' Tax options read in Load from the parameter file. CalculateTaxes compares the first two with
@@ -1815,6 +1819,7 @@ Public Class FrmRetailOrderEntry
             strMessage = objWorder.InsertData(gStrCompCode, gStrLOBCode, gStrLocCode, gStrLOBYear, _
                                               gStrLoginDate, dsH, dsNewTaxes, gstrUserId, gstrCurrency, _
                                               gstrExchangeRate, strdoc_id)
+            mstrDocId = strdoc_id
 
             ' The returned text is shown but not checked. The form is cleared whenever InsertData
             ' returns without throwing.
@@ -1892,11 +1897,11 @@ Public Class FrmRetailOrderEntry
     End Sub
 
     ''' <summary>
-    ''' Prints the fixed document id with the same arguments as DosPrint plus gstrUserName. With no
-    ''' Try here, a printing error goes up to the caller of the click handler.
+    ''' Prints the invoice the last Save stored with the same arguments as DosPrint plus
+    ''' gstrUserName. With no Try here, a printing error goes up to the caller of the click handler.
     ''' </summary>
     Private Sub CmdDOSPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDOSPrint.Click
-        Dim strDoc_id As String = "ADGLCF01OR01INININP0100005"
+        Dim strDoc_id As String = mstrDocId
         Dim objDos As Object = New DosPrinting.bsRetailInvoiceADD
         objDos.PrintDocument(gStrCompCode, _
         gStrLocCode, _

@@ -79,6 +79,20 @@ Public Class RetailTests
         frm.Close()
     End Sub
 
+    ''' <summary>The print button after a save prints the sale just saved.</summary>
+    <Fact>
+    Public Sub PrintAfterSavePrintsTheSaleJustSaved()
+        LoginAtDepot()
+        Ui.NewPrintFolder()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.CmdDOSPrint.PerformClick()
+        Assert.Matches("TAX INVOICE[\s\S]*Invoice No\s+: 1\s[\s\S]*PARACETAMOL 500MG", Ui.Printed())
+        frm.Close()
+    End Sub
+
     ''' <summary>A scheme on paracetamol at the depot, in force 2020 to 2099, with one slab (1 to 1000) of intFree for every intBase; strExclusive goes on the scheme and its slab.</summary>
     Private Shared Sub AddScheme(ByVal strSchemeNo As String, ByVal strType As String, ByVal strDesc As String, ByVal strFreeProdId As String, ByVal strExclusive As String, ByVal intBase As Integer, ByVal intFree As Integer)
         Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
