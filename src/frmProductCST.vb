@@ -371,8 +371,8 @@ Public Class frmProductCST
                     Exit Sub
                 End If
 
-                ' The location is enabled, then locked again below for users outside HDOF; the
-                ' To-State stays locked while editing so rates are saved under the loaded state.
+                ' The location is enabled, then locked again below for every user, and the
+                ' To-State stays locked, so rates are saved under the loaded location and state.
                 .cmbLocation.Enabled = True
                 .cmbState.Enabled = False
             End With
@@ -389,7 +389,7 @@ Public Class frmProductCST
                 cmbLocation.Text = gstrLocationName
                 cmbLocation.Enabled = False
             Else
-                cmbLocation.Enabled = True
+                cmbLocation.Enabled = False
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -710,16 +710,16 @@ Public Class frmProductCST
         End Try
     End Sub
     ''' <summary>
-    ''' Shared reset to browse mode: disables Edit and Save, clears the edit and editor flags,
-    ''' relabels the view button "&amp;View" so Alt+V works, empties the grid to its header and
-    ''' clears the selections through ClearForm.
+    ''' Shared reset to browse mode: disables Edit and Save, frees the location for HDOF users only,
+    ''' clears the edit and editor flags, relabels the view button "&amp;View" so Alt+V works,
+    ''' empties the grid to its header and clears the selections through ClearForm.
     ''' </summary>
     Public Function BrowseState() As String
         Try
             With Me
                 .CmdEdit.Enabled = False
                 .CmdSave.Enabled = False
-                If gStrLocCode <> "HDOF" Then .cmbLocation.Enabled = False
+                .cmbLocation.Enabled = (gStrLocCode = "HDOF")
                 .cmbState.Enabled = True
                 mblnEditFlag = False
                 blnEnter_Cell = False

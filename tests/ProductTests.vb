@@ -320,6 +320,28 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    ''' <summary>While the rates are edited the location stays locked, so the edited rates are saved under the viewed location; after the save the head office may pick again.</summary>
+    <Fact>
+    Public Sub ProductCstEditKeepsTheViewedLocation()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Dim frm As frmProductCST = OpenProductCst()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbState, "GUJARAT")
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        frm.CmdApplyToAll.PerformClick()
+        frm.CmdEdit.PerformClick()
+        Assert.False(frm.cmbLocation.Enabled)
+        frm.txtCST.Text = "3"
+        Ui.Answer("Yes")
+        frm.cmdApply.PerformClick()
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(3.0, CDbl(BusServices.Db.Scalar("SELECT CST_RATE FROM SndHoProductCST WHERE LOC_ID = 'HDOF' AND PROD_ID = 'P00011'")))
+        Assert.True(frm.cmbLocation.Enabled)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub ProductOctroiStoresAnOctroiAppliedTwice()
         Ui.Login()
