@@ -276,8 +276,8 @@ Partial Public Class frmRgaNew
         End If
     End Sub
     ''' <summary>
-    ''' Attaches a key filter when a cell's editing TextBox appears. RET_QTY, MRP, PRICE and RATE
-    ''' get the decimal filter, while INV_QTY and INV_FQTY get the digits-only filter. If the
+    ''' Attaches a key filter when a cell's editing TextBox appears. RET_QTY, MRP, PRICE, RATE, STAX
+    ''' and RET_FQTY get the decimal filter, while INV_QTY and INV_FQTY get the digits-only filter. If the
     ''' editing control is not a TextBox, CType throws InvalidCastException, and the Catch shows it
     ''' in a message box.
     ''' </summary>
@@ -286,7 +286,9 @@ Partial Public Class frmRgaNew
             If dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("RET_QTY").Index Or _
                 dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("MRP").Index Or _
                     dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("PRICE").Index Or _
-                    dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("RATE").Index Then
+                    dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("RATE").Index Or _
+                    dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("STAX").Index Or _
+                    dgrdInvDetails.CurrentCell.ColumnIndex = dgrdInvDetails.Columns("RET_FQTY").Index Then
                 Dim tb As System.Windows.Forms.TextBox
                 tb = CType(e.Control, System.Windows.Forms.TextBox)
                 RemoveHandler tb.KeyPress, AddressOf InvQty_KeyPress
