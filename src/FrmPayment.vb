@@ -587,8 +587,8 @@ Public Class FrmPayment
     ''' <summary>
     ''' Recomputes one row after any cell edit. Outside EDIT mode, and when the edited cell is not
     ''' the interest column, the interest is rebuilt from the dates. In every case TDS_AMT is
-    ''' recomputed from the row's payment and interest amounts. If the row is ticked, the screen
-    ''' totals are refreshed through GetAmount.
+    ''' recomputed from the row's payment and interest amounts. If the row is ticked, or its tick was
+    ''' the cell edited (so an untick drops it too), the screen totals are refreshed through GetAmount.
     ''' </summary>
     Private Sub dgrdPayment_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgrdPayment.CellEndEdit
         Try
@@ -633,7 +633,7 @@ Public Class FrmPayment
             Else
                 dgRow.Cells("TDS_AMT").Value = ((Val(dgRow.Cells("Payment_AMT").Value) - Val(dgRow.Cells("Interest_Amt").Value)) * (Val(dgRow.Cells("TDS").Value) / 100))
             End If
-            If dgrdPayment.CurrentRow.Cells("CHK").Value = True Then
+            If e.ColumnIndex = dgrdPayment.Columns("Chk").Index OrElse dgrdPayment.CurrentRow.Cells("CHK").Value = True Then
                 Call GetAmount()
             End If
         Catch ex As Exception

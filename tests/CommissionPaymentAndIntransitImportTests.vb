@@ -246,6 +246,25 @@ Public Class CommissionPaymentAndIntransitImportTests
         frm.Close()
     End Sub
 
+    ''' <summary>Two invoices ticked, then one unticked: the totals and the saved payment count only the invoice still ticked.</summary>
+    <Fact>
+    Public Sub Payment_AnInvoiceUntickedLeavesTheTotals()
+        Ui.Login()
+        SeedAgent("AGP7", "RAJ AGENCIES")
+        SeedLinkedInvoice("AGP7", "8012", "121212")
+        SeedLinkedInvoice("AGP7", "8013", "131313")
+        Dim frm As FrmPayment = OpenPayment()
+        ViewAgent(frm, "AGP7")
+        Tick(frm.dgrdPayment, 0)
+        Tick(frm.dgrdPayment, 1)
+        frm.dgrdPayment.Rows(1).Cells("Chk").Value = False
+        Raise(frm.dgrdPayment, "OnCellEndEdit", New DataGridViewCellEventArgs(frm.dgrdPayment.CurrentCell.ColumnIndex, 1))
+        Assert.True("20" = frm.txtBDSAmt.Text, String.Join(" | ", Ui.Messages))
+        Save(frm)
+        Assert.Equal(20.0, CDbl(Rows("SELECT TOTALBDS_AMT FROM SndPayment WHERE ACC_ID = 'AGP7'")(0)(0)))
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub Payment_TwoPaymentsInARowWithACellCurrent()
         Ui.Login()
