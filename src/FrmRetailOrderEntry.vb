@@ -1537,8 +1537,8 @@ Public Class FrmRetailOrderEntry
 
     ''' <summary>
     ''' Clears the sale and fetches the element master again, so the next sale starts from fresh
-    ''' element rows; saving also calls this after InsertData. The counter is set to 0 before
-    ''' Rows.Clear because the RowsRemoved handler that Clear raises checks it.
+    ''' element rows; saving also calls this after InsertData saves the sale. The counter is set
+    ''' to 0 before Rows.Clear because the RowsRemoved handler that Clear raises checks it.
     ''' </summary>
     Private Sub CmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
         Try
@@ -1589,7 +1589,8 @@ Public Class FrmRetailOrderEntry
     ''' <summary>
     ''' Copies every grid row that has a PROD_ID and a positive QTY into a table of string columns
     ''' that default to "", with numbers passed through Val. The table goes to InsertData together
-    ''' with a copy of the tax breakdown. The form is then cleared through the cancel handler.
+    ''' with a copy of the tax breakdown. When the sale is saved the form is then cleared through
+    ''' the cancel handler.
     ''' </summary>
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         Try
@@ -1821,10 +1822,10 @@ Public Class FrmRetailOrderEntry
                                               gstrExchangeRate, strdoc_id)
             mstrDocId = strdoc_id
 
-            ' The returned text is shown but not checked. The form is cleared whenever InsertData
-            ' returns without throwing.
+            ' The returned text is shown. The form is cleared only when InsertData saved the sale,
+            ' which it tells by giving back the invoice id; a refused sale keeps its lines.
             MsgBox(strMessage, MsgBoxStyle.Information, "Message")
-            Call CmdCancel_Click(sender, e)
+            If strdoc_id <> "" Then Call CmdCancel_Click(sender, e)
         Catch Ex As Exception
             Me.txtInformation.Text = Ex.Message
             Throw New System.ApplicationException(Ex.Message & vbCrLf & TypeName(Me) & " : " & Ex.TargetSite.Name)

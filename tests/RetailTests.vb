@@ -93,6 +93,21 @@ Public Class RetailTests
         frm.Close()
     End Sub
 
+    ''' <summary>A sale refused for want of stock keeps its lines on the screen.</summary>
+    <Fact>
+    Public Sub RefusedSaleKeepsItsLines()
+        LoginAtDepot()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        EditQty(frm, 0, "150")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Contains(Ui.Messages, Function(s) s.EndsWith("Sale not saved."))
+        Assert.Equal(2, frm.grdProduct.Rows.Count)
+        Assert.Equal("150", frm.grdProduct.Rows(0).Cells("QTY").Value.ToString)
+        frm.Close()
+    End Sub
+
     ''' <summary>A scheme on paracetamol at the depot, in force 2020 to 2099, with one slab (1 to 1000) of intFree for every intBase; strExclusive goes on the scheme and its slab.</summary>
     Private Shared Sub AddScheme(ByVal strSchemeNo As String, ByVal strType As String, ByVal strDesc As String, ByVal strFreeProdId As String, ByVal strExclusive As String, ByVal intBase As Integer, ByVal intFree As Integer)
         Exec("INSERT INTO SndHoScheme (SCHEME_NO, COM_ID, LOB_ID, SCHEME_TYPE, SCHEME_DESC, FROM_DT, UPTO_DT, PROD_ID, FREE_PROD_ID, LOC_ID, IS_EXCLUSIVE, ISACTIVE) " & _
