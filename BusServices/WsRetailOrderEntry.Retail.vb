@@ -77,9 +77,11 @@ Namespace WsRetailOrderEntry
         ''' BATCH_ID, QTY including the free units, FREE_QTY, PRICE, DISC_RATE, TAX_RATE, NET_VAL the
         ''' document total); dsTaxes the form's element rows (ELE_ID, ELE_NAME, ELE_POSITION,
         ''' BASIS4CAL, EFFECT, ELE_RATE, BASED_ON, ELE_VALUE), saved as the document's elements with
-        ''' the net value (element 20) added and the sales tax (11) also as tax rows. A line asking
-        ''' for more than the batch's free stock stops the sale. Returns the message for the user;
-        ''' strDocId gets the invoice's id, whose print rows are written for the DOS print.
+        ''' the net value (element 20) added and the sales tax (11) also as tax rows; as on every
+        ''' invoice, the rounding (the location's 98) is saved as element 10, and the location's net
+        ''' amount before tax (10) is not saved. A line asking for more than the batch's free stock
+        ''' stops the sale. Returns the message for the user; strDocId gets the invoice's id, whose
+        ''' print rows are written for the DOS print.
         ''' </summary>
         Public Function InsertData(ByVal strCompId As String, ByVal strLobId As String, ByVal strLocId As String, ByVal strYear As String, _
                                    ByVal dtLoginDate As Date, ByVal dsLines As DataSet, ByVal dsTaxes As DataSet, ByVal strUserId As String, _
@@ -114,7 +116,10 @@ Namespace WsRetailOrderEntry
                 If dsTaxes IsNot Nothing AndAlso dsTaxes.Tables.Count > 0 Then
                     For Each dr As DataRow In dsTaxes.Tables(0).Rows
                         Dim strEle As String = dr("ELE_ID").ToString
-                        dtEl.Rows.Add("", strEle, dr("ELE_NAME").ToString, dr("ELE_POSITION").ToString, dr("BASIS4CAL").ToString, Val(dr("ELE_RATE").ToString), _
+                        ' The location's net amount (10) is the value before tax, which an invoice keeps
+                        ' as no element; its rounding (98) is saved as the invoice's rounding (10).
+                        If strEle = "10" Then Continue For
+                        dtEl.Rows.Add("", If(strEle = "98", bsBilling.EL_ROUNDING, strEle), dr("ELE_NAME").ToString, dr("ELE_POSITION").ToString, dr("BASIS4CAL").ToString, Val(dr("ELE_RATE").ToString), _
                             Math.Round(Val(dr("ELE_VALUE").ToString), 2), dr("EFFECT").ToString, "N", If(strEle = "98", Val(dr("ELE_VALUE").ToString), 0), dblNet, dblNet)
                         If strEle = "11" AndAlso Val(dr("ELE_VALUE").ToString) <> 0 Then
                             dtTax.Rows.Add(Math.Round(Val(dr("BASED_ON").ToString), 2), "", strEle, Val(dr("ELE_RATE").ToString), Math.Round(Val(dr("ELE_VALUE").ToString), 2), "GST", dr("ELE_RATE").ToString)

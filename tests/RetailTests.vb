@@ -93,6 +93,21 @@ Public Class RetailTests
         frm.Close()
     End Sub
 
+    ''' <summary>The printed round off is the sale's rounding: MRP 50.50 at 12% is 45.09 + 5.41 tax, rounded off by -0.50 to 50.00.</summary>
+    <Fact>
+    Public Sub PrintedRoundOffIsTheSalesRounding()
+        LoginAtDepot()
+        Exec("UPDATE SndBatchRate SET MRP = 50.5 WHERE BATCH_ID = 'RB101'")
+        Ui.NewPrintFolder()
+        Dim frm As FrmRetailOrderEntry = OpenRetail()
+        Scan(frm, "8901111000011")
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        frm.CmdDOSPrint.PerformClick()
+        Assert.Matches("Round Off\s+:\s+-0\.50\s[\s\S]*Net Amount\s+:\s+50\.00", Ui.Printed())
+        frm.Close()
+    End Sub
+
     ''' <summary>A sale refused for want of stock keeps its lines on the screen.</summary>
     <Fact>
     Public Sub RefusedSaleKeepsItsLines()
