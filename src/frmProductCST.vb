@@ -372,9 +372,11 @@ Public Class frmProductCST
                 End If
 
                 ' The location is enabled, then locked again below for every user, and the
-                ' To-State stays locked, so rates are saved under the loaded location and state.
+                ' To-State and division stay locked, so rates are saved under the loaded location
+                ' and state and a division change cannot empty the grid.
                 .cmbLocation.Enabled = True
                 .cmbState.Enabled = False
+                .cmbDivision.Enabled = False
             End With
             ' ActionState runs with its default True, so it disables Edit and enables Save without
             ' clearing the form.
@@ -710,9 +712,10 @@ Public Class frmProductCST
         End Try
     End Sub
     ''' <summary>
-    ''' Shared reset to browse mode: disables Edit and Save, frees the location for HDOF users only,
-    ''' clears the edit and editor flags, relabels the view button "&amp;View" so Alt+V works,
-    ''' empties the grid to its header and clears the selections through ClearForm.
+    ''' Shared reset to browse mode: disables Edit and Save, frees the location for HDOF users only
+    ''' and the division for all (ClearForm locks it again when only one exists), clears the edit
+    ''' and editor flags, relabels the view button "&amp;View" so Alt+V works, empties the grid to
+    ''' its header and clears the selections through ClearForm.
     ''' </summary>
     Public Function BrowseState() As String
         Try
@@ -721,6 +724,7 @@ Public Class frmProductCST
                 .CmdSave.Enabled = False
                 .cmbLocation.Enabled = (gStrLocCode = "HDOF")
                 .cmbState.Enabled = True
+                .cmbDivision.Enabled = True
                 mblnEditFlag = False
                 blnEnter_Cell = False
                 CmdApplyToAll.Text = "&View"

@@ -342,6 +342,29 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
+    ''' <summary>With two divisions, the division stays locked while the rates are edited, so the edited rates are saved; after the save it may be picked again.</summary>
+    <Fact>
+    Public Sub ProductCstEditKeepsTheViewedDivision()
+        Ui.Login()
+        SeedProductsAndCustomer()
+        Ui.Exec("INSERT INTO SndHoLob VALUES ('L02', 'GENERICS', 'C01')")
+        Dim frm As frmProductCST = OpenProductCst()
+        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
+        Ui.Pick(frm.cmbState, "GUJARAT")
+        Ui.Pick(frm.cmbDivision, "PHARMA")
+        frm.CmdApplyToAll.PerformClick()
+        frm.CmdEdit.PerformClick()
+        Assert.False(frm.cmbDivision.Enabled)
+        frm.txtCST.Text = "3"
+        Ui.Answer("Yes")
+        frm.cmdApply.PerformClick()
+        frm.CmdSave.PerformClick()
+        Ui.Pump()
+        Assert.Equal(3.0, CDbl(BusServices.Db.Scalar("SELECT CST_RATE FROM SndHoProductCST WHERE PROD_ID = 'P00011'")))
+        Assert.True(frm.cmbDivision.Enabled)
+        frm.Close()
+    End Sub
+
     <Fact>
     Public Sub ProductOctroiStoresAnOctroiAppliedTwice()
         Ui.Login()
