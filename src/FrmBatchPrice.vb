@@ -365,8 +365,9 @@ Public Class FrmBatchPrice
                                     For i1 As Integer = 1 To dsRateTypes.Tables(0).Rows.Count
 
                                         ' Each rate is shown with two decimals, so a stored 12.5
-                                        ' appears as "12.50".
-                                        dgRate.Rows(j).Cells(iRowCount).Value = Format(dsRateDetails.Tables(0).DefaultView.Item(j)("RATE" & i1), ".00")
+                                        ' appears as "12.50"; a NULL rate (a blank cell of the
+                                        ' batch import) shows blank.
+                                        dgRate.Rows(j).Cells(iRowCount).Value = If(IsDBNull(dsRateDetails.Tables(0).DefaultView.Item(j)("RATE" & i1)), "", Format(dsRateDetails.Tables(0).DefaultView.Item(j)("RATE" & i1), ".00"))
                                         iRowCount = iRowCount + 1
                                     Next
 
@@ -607,12 +608,12 @@ Public Class FrmBatchPrice
 
                             dr("STATE_ID") = dgRate.Rows(ii).Cells("STATE_ID").Value
                             dr("STATE_NAME") = dgRate.Rows(ii).Cells("STATE_NAME").Value
-                            ' Val reads the leading number of each cell, so an empty cell saves as
-                            ' 0 and "12.5.3" saves as 12.5.
-                            dr("MRP") = Val(dgRate.Rows(ii).Cells("MRP").Value)
-                            dr("UED") = Val(dgRate.Rows(ii).Cells("UED").Value)
-                            dr("NRP") = Val(dgRate.Rows(ii).Cells("NRP").Value)
-                            dr("TRF") = Val(dgRate.Rows(ii).Cells("TRF").Value)
+                            ' Val reads the leading number of each cell, so an empty cell, or one
+                            ' left NULL by the batch import, saves as 0 and "12.5.3" saves as 12.5.
+                            dr("MRP") = Val(dgRate.Rows(ii).Cells("MRP").Value & "")
+                            dr("UED") = Val(dgRate.Rows(ii).Cells("UED").Value & "")
+                            dr("NRP") = Val(dgRate.Rows(ii).Cells("NRP").Value & "")
+                            dr("TRF") = Val(dgRate.Rows(ii).Cells("TRF").Value & "")
 
                             iRowCount = 9
                             For i As Integer = 0 To dsRateTypes.Tables(0).Rows.Count - 1

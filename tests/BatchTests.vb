@@ -159,13 +159,13 @@ Public Class BatchTests
     End Sub
 
     <Fact>
-    Public Sub BatchPriceViewShowsWhyARateCannotBeShown()
+    Public Sub BatchPriceViewsAndCopiesABatchWithBlankRates()
         Ui.Login()
         Dim frmMaster As frmBatchMaster = OpenBatchMaster()
         AddBatch(frmMaster, "B101", "50", "40", "35")
         frmMaster.Close()
-        ' The batch import leaves a rate that its sheet has blank empty (NULL).
-        Ui.Exec("UPDATE SndBatchRate SET RATE2 = NULL WHERE BATCH_ID = 'B101'")
+        ' The batch import leaves TRF, and a rate whose sheet cell is blank, empty (NULL).
+        Ui.Exec("UPDATE SndBatchRate SET RATE2 = NULL, TRF = NULL WHERE BATCH_ID = 'B101'")
         Dim frm As New FrmBatchPrice With {.strMnuItem = "mnuBatchPrice", .Text = "Batch Price"}
         frm.Show()
         Ui.Pump()
@@ -173,8 +173,14 @@ Public Class BatchTests
         Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
         frm.txtOldBatchNo.Text = "B101"
         frm.cmdView.PerformClick()
+        Assert.Equal(Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B101' AND LOC_ID = 'HDOF'").Count, frm.dgRate.Rows.Count)
+        frm.CmdEdit.PerformClick()
+        frm.txtBatchNo.Text = "B201"
+        frm.CmdSave.PerformClick()
         Ui.Pump()
-        Assert.Contains(Ui.Messages, Function(m) m.Contains("FrmBatchPrice:"))
+        Dim dr As DataRow = Rows("SELECT * FROM SndBatchRate WHERE BATCH_ID = 'B201' AND STATE_ID = 'MH'")(0)
+        Assert.Equal(50.0, CDbl(dr("MRP")))
+        Assert.Equal(0.0, CDbl(dr("RATE2")))
         frm.Close()
     End Sub
 
