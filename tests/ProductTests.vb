@@ -320,31 +320,9 @@ Public Class ProductTests
         frm.Close()
     End Sub
 
-    ''' <summary>While the rates are edited the location stays locked, so the edited rates are saved under the viewed location; after the save the head office may pick again.</summary>
+    ''' <summary>While the rates are edited the location and division stay locked, so the edited rates are saved under the viewed ones; after the save the head office may pick again.</summary>
     <Fact>
-    Public Sub ProductCstEditKeepsTheViewedLocation()
-        Ui.Login()
-        SeedProductsAndCustomer()
-        Dim frm As frmProductCST = OpenProductCst()
-        Ui.Pick(frm.cmbLocation, "HEAD OFFICE")
-        Ui.Pick(frm.cmbState, "GUJARAT")
-        Ui.Pick(frm.cmbDivision, "PHARMA")
-        frm.CmdApplyToAll.PerformClick()
-        frm.CmdEdit.PerformClick()
-        Assert.False(frm.cmbLocation.Enabled)
-        frm.txtCST.Text = "3"
-        Ui.Answer("Yes")
-        frm.cmdApply.PerformClick()
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
-        Assert.Equal(3.0, CDbl(BusServices.Db.Scalar("SELECT CST_RATE FROM SndHoProductCST WHERE LOC_ID = 'HDOF' AND PROD_ID = 'P00011'")))
-        Assert.True(frm.cmbLocation.Enabled)
-        frm.Close()
-    End Sub
-
-    ''' <summary>With two divisions, the division stays locked while the rates are edited, so the edited rates are saved; after the save it may be picked again.</summary>
-    <Fact>
-    Public Sub ProductCstEditKeepsTheViewedDivision()
+    Public Sub ProductCstEditKeepsTheViewedLocationAndDivision()
         Ui.Login()
         SeedProductsAndCustomer()
         Ui.Exec("INSERT INTO SndHoLob VALUES ('L02', 'GENERICS', 'C01')")
@@ -354,13 +332,15 @@ Public Class ProductTests
         Ui.Pick(frm.cmbDivision, "PHARMA")
         frm.CmdApplyToAll.PerformClick()
         frm.CmdEdit.PerformClick()
+        Assert.False(frm.cmbLocation.Enabled)
         Assert.False(frm.cmbDivision.Enabled)
         frm.txtCST.Text = "3"
         Ui.Answer("Yes")
         frm.cmdApply.PerformClick()
         frm.CmdSave.PerformClick()
         Ui.Pump()
-        Assert.Equal(3.0, CDbl(BusServices.Db.Scalar("SELECT CST_RATE FROM SndHoProductCST WHERE PROD_ID = 'P00011'")))
+        Assert.Equal(3.0, CDbl(BusServices.Db.Scalar("SELECT CST_RATE FROM SndHoProductCST WHERE LOC_ID = 'HDOF' AND PROD_ID = 'P00011'")))
+        Assert.True(frm.cmbLocation.Enabled)
         Assert.True(frm.cmbDivision.Enabled)
         frm.Close()
     End Sub

@@ -79,23 +79,9 @@ Public Class RetailTests
         frm.Close()
     End Sub
 
-    ''' <summary>The print button after a save prints the sale just saved.</summary>
+    ''' <summary>The print button after a save prints the sale just saved, with the sale's rounding as its round off: MRP 50.50 at 12% is 45.09 + 5.41 tax, rounded off by -0.50 to 50.00.</summary>
     <Fact>
-    Public Sub PrintAfterSavePrintsTheSaleJustSaved()
-        LoginAtDepot()
-        Ui.NewPrintFolder()
-        Dim frm As FrmRetailOrderEntry = OpenRetail()
-        Scan(frm, "8901111000011")
-        frm.CmdSave.PerformClick()
-        Ui.Pump()
-        frm.CmdDOSPrint.PerformClick()
-        Assert.Matches("TAX INVOICE[\s\S]*Invoice No\s+: 1\s[\s\S]*PARACETAMOL 500MG", Ui.Printed())
-        frm.Close()
-    End Sub
-
-    ''' <summary>The printed round off is the sale's rounding: MRP 50.50 at 12% is 45.09 + 5.41 tax, rounded off by -0.50 to 50.00.</summary>
-    <Fact>
-    Public Sub PrintedRoundOffIsTheSalesRounding()
+    Public Sub PrintAfterSavePrintsTheSaleJustSavedWithItsRounding()
         LoginAtDepot()
         Exec("UPDATE SndBatchRate SET MRP = 50.5 WHERE BATCH_ID = 'RB101'")
         Ui.NewPrintFolder()
@@ -104,7 +90,9 @@ Public Class RetailTests
         frm.CmdSave.PerformClick()
         Ui.Pump()
         frm.CmdDOSPrint.PerformClick()
-        Assert.Matches("Round Off\s+:\s+-0\.50\s[\s\S]*Net Amount\s+:\s+50\.00", Ui.Printed())
+        Dim strText As String = Ui.Printed()
+        Assert.Matches("TAX INVOICE[\s\S]*Invoice No\s+: 1\s[\s\S]*PARACETAMOL 500MG", strText)
+        Assert.Matches("Round Off\s+:\s+-0\.50\s[\s\S]*Net Amount\s+:\s+50\.00", strText)
         frm.Close()
     End Sub
 
